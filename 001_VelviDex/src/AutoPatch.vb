@@ -1,0 +1,3 @@
+Public Class AutoPatch
+
+End Class

@@ -1,0 +1,57 @@
+Partial Class frmCompletions
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents lblResendFaxEmail As System.Windows.Forms.Label
+    Friend WithEvents btnResendAgain As System.Windows.Forms.Button
+    Friend WithEvents gbAutologFilters As System.Windows.Forms.GroupBox
+    Friend WithEvents cbAutologFilterDownUps As System.Windows.Forms.CheckBox
+    Friend WithEvents cbAutologFilterExamines As System.Windows.Forms.CheckBox
+    Friend WithEvents TicketTimeout As System.Windows.Forms.Timer
+    Friend WithEvents TicketUpdater As System.Windows.Forms.Timer
+    Friend WithEvents dgvAutolog As System.Windows.Forms.DataGridView
+    Friend WithEvents dgvDocuments As System.Windows.Forms.DataGridView
+    Friend WithEvents dgvAuxiliaryDetails As System.Windows.Forms.DataGridView
+    Friend WithEvents dgvDrawingDetails As System.Windows.Forms.DataGridView
+    Friend WithEvents dgvCommonDetails As System.Windows.Forms.DataGridView
+    Friend WithEvents dgvPrimaryDetails As System.Windows.Forms.DataGridView
+    Friend WithEvents dgvNavigationSideBar As System.Windows.Forms.DataGridView
+    Friend WithEvents pbPreview As System.Windows.Forms.PictureBox
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents A As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ReqNum As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents SubNum As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents gbOutputRequested As System.Windows.Forms.GroupBox
+    Public WithEvents bOutput_CADFile As System.Windows.Forms.CheckBox
+    Public WithEvents bOutput_ElectronicSketch As System.Windows.Forms.CheckBox
+    Public WithEvents bOutput_MarkedUpDrawing As System.Windows.Forms.CheckBox
+    Public WithEvents bOutput_PaintAndFlag As System.Windows.Forms.CheckBox
+    Public WithEvents lblTDLocateEntry_MiscellaneousDetails As System.Windows.Forms.GroupBox
+    Public WithEvents bServiceReq_PowerSweep As System.Windows.Forms.CheckBox
+    Public WithEvents bServiceReq_EMLocateMap As System.Windows.Forms.CheckBox
+    Public WithEvents bServiceReq_GPR As System.Windows.Forms.CheckBox
+    Public WithEvents bServiceReq_CameraInspect As System.Windows.Forms.CheckBox
+    Public WithEvents bServiceReq_FaultLocate As System.Windows.Forms.CheckBox
+    Public WithEvents bServiceReq_SondeLocate As System.Windows.Forms.CheckBox
+    Public WithEvents bServiceReq_InspectMeasure As System.Windows.Forms.CheckBox
+    Public WithEvents bServiceReq_GPS As System.Windows.Forms.CheckBox
+    Friend WithEvents btnSearchDrawings As System.Windows.Forms.Button
+    Friend WithEvents tcUSTAT As System.Windows.Forms.TabControl
+    Friend WithEvents tpStat As System.Windows.Forms.TabPage
+    Friend WithEvents tpQTR As System.Windows.Forms.TabPage
+    Public WithEvents tbQTR As System.Windows.Forms.TextBox
+    Public WithEvents bRestrictedAccess As System.Windows.Forms.CheckBox
+    Public WithEvents bPremarkedPaint As System.Windows.Forms.CheckBox
+    Public WithEvents bPremarkedStake As System.Windows.Forms.CheckBox
+    Public WithEvents bVacantLot As System.Windows.Forms.CheckBox
+    Public WithEvents bPrivateCommercial As System.Windows.Forms.CheckBox
+    Public WithEvents bPrivateResidential As System.Windows.Forms.CheckBox
+    Public WithEvents txtAssignedArea As System.Windows.Forms.TextBox
+    Friend WithEvents cbAutologFilterTicketProtection As System.Windows.Forms.CheckBox
+    Public WithEvents txtCustomer As System.Windows.Forms.TextBox
+    Public WithEvents lblCustomer As System.Windows.Forms.Label
+    Friend WithEvents btnAddOOC As System.Windows.Forms.Button
+    Friend WithEvents btnTakePicture As System.Windows.Forms.Button
+    Friend WithEvents btnAddInternal As System.Windows.Forms.Button
+    Friend WithEvents btnMGRS As System.Windows.Forms.Button
+End Class
