@@ -15,7 +15,7 @@ Public Class AutoUpdate
     End Function
 
     Private Function AvailableVersionList(ByVal ApplicationVersion) As List(Of Integer)
-        Dim tmpVersion = New System.Version(ApplicationVersion)
+        Dim tmpVersion = New System.Version(CStr(ApplicationVersion).Split("+"c)(0))
         Dim VersionList As New List(Of Integer)
         Dim Connection As New MySqlConnection("Server=" & Settings.DBServer & ";Port=" & Settings.DBPort & ";Database=" & Settings.DBName & ";Uid=" & Settings.DBUsername & ";Pwd=" & Settings.DBPassword & ";" & "Connect Timeout=7;")
         Dim Command As New MySqlCommand("SELECT VersionNumber,ID FROM AutoUpdate where ApplicationId = 1 ORDER BY ID DESC ", Connection)

@@ -52,7 +52,7 @@ Public Class MySQLDB
 
     Public Function ExecuteAllStoredQueries() As Boolean
         SQLGathering = False
-        ExecuteNonQuery(SQLInMemory)
+        ExecuteAllStoredQueries = ExecuteNonQuery(SQLInMemory)
         SQLInMemory = ""
     End Function
 
@@ -61,14 +61,14 @@ Public Class MySQLDB
             SQLInMemory += SQL & ";"
             Return True
         End If
-        Using Connection As MySqlConnection = New MySqlConnection(ConnectionString)
-            Using cmd As MySqlCommand = New MySqlCommand(SQL, Connection)
-                Connection.Open()
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
         Dim connectionOpenManually As Boolean = False
         Try
+            Using Connection As MySqlConnection = New MySqlConnection(ConnectionString)
+                Using cmd As MySqlCommand = New MySqlCommand(SQL, Connection)
+                    Connection.Open()
+                    cmd.ExecuteNonQuery()
+                End Using
+            End Using
             Return True
         Catch ex As Exception
             Return False
@@ -319,7 +319,7 @@ Public Class MySQLDB
                         End Try
                     Else
                         SqlToExecute += "@p" & values.Count & ","
-                        values.Add("" & row.Item(col.ColumnName))
+                        values.Add(row.Item(col.ColumnName))
                     End If
                 End If
             Next
@@ -398,11 +398,11 @@ Public Class MySQLDB
 
                 Else
                     StatementString += col.ColumnName & ","
-                    If col.DataType Is Type.GetType("System.DateTime") Then
+                    If col.DataType Is Type.GetType("System.DateTime") AndAlso Not IsDBNull(row.Item(col.ColumnName)) Then
                         SqlToExecute += "'" & ConvertDateAndTime(row.Item(col.ColumnName)) & "',"
                     Else
                         SqlToExecute += "@p" & values.Count & ","
-                        values.Add("" & row.Item(col.ColumnName))
+                        values.Add(row.Item(col.ColumnName))
                     End If
                 End If
             Next
@@ -431,6 +431,10 @@ Public Class MySQLDB
                 'therefore if it is DBNULL set the value to null
                 If Column.ColumnName = IgnoreField Then Continue For
                 If Column.ColumnName = PrimaryKeyName Then Continue For
+                If IsDBNull(row.Item(Column.ColumnName)) Then
+                    updateString += Column.ColumnName + "=null,"
+                    Continue For
+                End If
                 If Column.DataType Is System.Type.GetType("System.DateTime") Then
                     If IsDBNull(row.Item(Column.ColumnName)) Then
                         updateString += Column.ColumnName + "=null,"
@@ -479,7 +483,7 @@ Public Class MySQLDB
         Return ExecuteNonQuery("Delete from " + TableName)
     End Function
 
-    Public Function StoredProcedure(ProcedureName As String, Parameters() As SQLParameter) As DataSet
+    Public Function StoredProcedure(ProcedureName As String, ParamArray Parameters() As SQLParameter) As DataSet
         Dim ManuallyOpened As Boolean = False
         Try
             If Connection Is Nothing Then

@@ -86,7 +86,7 @@ Public Class RegistrationCheck
             My.Settings.ComputerID = lastInsertID
             My.Settings.VolumeSerial = VolumeSerial
 
-            Dim mySettings = New My.MySettings
+            Dim mySettings = My.Settings
             Call mySettings.Save()
 
         Catch ex As Exception

@@ -131,6 +131,7 @@ Public Class SQLiteDB
 
 			Dim comm As SQLiteCommand = New SQLiteCommand(SelectSQL, Connection)
 			result.result = comm.ExecuteScalar
+			result.success = True
 
 			Return result
 		Catch ex As Exception
@@ -163,6 +164,7 @@ Public Class SQLiteDB
 			Dim dataAdapter As New SQLiteDataAdapter(SelectSQL, Connection)
 			result.result = New DataTable
 			dataAdapter.Fill(result.result)
+			result.success = True
 
 			Return result
 		Catch ex As Exception
@@ -193,6 +195,7 @@ Public Class SQLiteDB
 			Dim dataAdapter As New SQLiteDataAdapter(SelectSQL, Connection)
 			result.result = New DataTable
 			dataAdapter.Fill(result.result)
+			result.success = True
 
 			Return result
 		Catch ex As Exception
@@ -224,7 +227,7 @@ Public Class SQLiteDB
 			result = New DataTable
 			dataAdapter.Fill(result)
 
-			Return result
+			Return New DataView(result, "", OrderByClause, DataViewRowState.CurrentRows).ToTable
 		Catch ex As Exception
 			Return Nothing
 		Finally
@@ -487,7 +490,7 @@ Public Class SQLiteDB
 		' this function will convert a convention date into YYYY-MM-DD HH:mi:ss format
 		Try
 
-			Return InputDate.ToString("yyyy-MM-dd HH:mm:ss")
+			Return InputDate.ToString("yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
 
 		Catch ex As Exception
 			Return String.Empty
