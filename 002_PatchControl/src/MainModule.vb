@@ -32,6 +32,13 @@ Friend Class MainModule
                 PatchForm.ProgressBar1.Increment(30 / iPatchCount)
             Next
 
+            If sArgs.Length > 4 Then
+                Try
+                    RecordUpdate(GetLastUserID(Application.StartupPath), getComputerName(), sArgs(4), 1)
+                Catch
+                End Try
+            End If
+
             If sArgs(3) = "True" Then
                 System.Diagnostics.Process.Start(sArgs(2))
             End If
@@ -49,8 +56,9 @@ Friend Class MainModule
     Public Shared Sub RunAdditionalPrograms(ByRef PatchForm As Form1)
         Dim programs As String = Application.StartupPath() & "\Manifest.xml"
         If Not File.Exists(programs) Then Exit Sub
-        Dim dt As New DataTable
-        dt.ReadXml(programs)
+        Dim manifest As New DataSet
+        manifest.ReadXml(programs)
+        Dim dt As DataTable = manifest.Tables(0)
         Dim exitCode As Integer
         For Each dr As DataRow In dt.Rows
             Dim p As System.Diagnostics.Process = Process.Start(Application.StartupPath() & "\" & dr(0))

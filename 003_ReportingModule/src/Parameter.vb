@@ -45,8 +45,8 @@ Public Class Parameter
     End Property
 
     ''' <summary>
-    ''' Value is a string for every parameter type. Dates are stored as year-month-day with no zero
-    ''' padding, so the third month appears as "-3-", not "-03-".
+    ''' Value is a string for every parameter type. Dates are stored as yyyy-MM-dd, the form both
+    ''' databases compare dates in.
     ''' </summary>
     Public Property Value() As String
         Get

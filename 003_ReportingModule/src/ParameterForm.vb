@@ -64,7 +64,7 @@ Public Class ParameterForm
                     Case Parameter.TypeofParam.PDate
                         Dim Calendar As DateTimePicker = DirectCast(control, DateTimePicker)
                         Dim p As Parameter = Report.Parameters.Item(control.Name.Replace("Parameter", ""))
-                        p.Value = Calendar.Value.Year & "-" & Calendar.Value.Month & "-" & Calendar.Value.Day
+                        p.Value = Calendar.Value.ToString("yyyy-MM-dd")
                         p.DisplayValue = p.Value
                         Successfull = True
                     Case Parameter.TypeofParam.PInteger

@@ -145,7 +145,7 @@ Public Class WebReport
         CreateSubTitle()
         'Only try and report if wheree clause was succesfull
         If WheropertiesClauseSuccess Then
-            ProductionBehaviour.Produce()
+            Return ProductionBehaviour.Produce()
         End If
 
     End Function

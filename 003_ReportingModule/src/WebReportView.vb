@@ -99,7 +99,7 @@ Implements IReportBehaviour
 
         reportSet.WriteXml(ServerRoot & SessionID & "\" & report.File & ".xml")
         ODBCConn.Close()
-
+        Return True
     End Function
 
 
