@@ -40,16 +40,8 @@ Public Class EditTaskTimes
 
 
             ' Converts the 24-hour value for display, e.g. 15 becomes 3 PM and 0 becomes 12 AM.
-            If _Task.StartDate.Hour > 12 Then
-                cbStartAMPM.SelectedItem = "PM"
-                cbStartHour.SelectedItem = _Task.StartDate.Hour - 12
-            ElseIf _Task.StartDate.Hour = 0 Then
-                cbStartHour.SelectedItem = 12
-                cbStartAMPM.SelectedItem = "AM"
-            Else
-                cbStartHour.SelectedItem = _Task.StartDate.Hour
-                cbStartAMPM.SelectedItem = "AM"
-            End If
+            cbStartAMPM.SelectedItem = If(_Task.StartDate.Hour < 12, "AM", "PM")
+            cbStartHour.SelectedItem = (_Task.StartDate.Hour + 11) Mod 12 + 1
             ' Pads to match the "00" and "05" string items.
             If _Task.StartDate.Minute < 10 Then
                 cbStartMin.SelectedItem = ("0" & _Task.StartDate.Minute)
@@ -57,16 +49,8 @@ Public Class EditTaskTimes
                 cbStartMin.SelectedItem = _Task.StartDate.Minute
             End If
 
-            If _Task.EndDate.Hour > 12 Then
-                cbEndAMPM.SelectedItem = "PM"
-                cbEndHour.SelectedItem = _Task.EndDate.Hour - 12
-            ElseIf _Task.EndDate.Hour = 0 Then
-                cbEndHour.SelectedItem = 12
-                cbEndAMPM.SelectedItem = "AM"
-            Else
-                cbEndHour.SelectedItem = _Task.EndDate.Hour
-                cbEndAMPM.SelectedItem = "AM"
-            End If
+            cbEndAMPM.SelectedItem = If(_Task.EndDate.Hour < 12, "AM", "PM")
+            cbEndHour.SelectedItem = (_Task.EndDate.Hour + 11) Mod 12 + 1
             If _Task.EndDate.Minute < 10 Then
                 cbEndMinute.SelectedItem = ("0" & _Task.EndDate.Minute)
             Else
@@ -95,28 +79,21 @@ Public Class EditTaskTimes
     Private Sub btnDone_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Try
             Dim HourStart, HourEnd, MinuteStart, MinuteEnd As Integer
-            HourStart = cbStartHour.SelectedItem
+            ' 12 AM is hour 0 and 12 PM is hour 12, e.g. 3 PM becomes 15.
+            HourStart = cbStartHour.SelectedItem Mod 12
             MinuteStart = cbStartMin.SelectedItem
-            ' PM adds 12, e.g. 3 PM becomes 15.
             If cbStartAMPM.SelectedItem = "PM" Then HourStart = HourStart + 12
-            ' Keeps the hour within 0-23; New Date throws on 24.
-            If HourStart = 24 Then HourStart = 0
-
-
-
-            ' Only the time changes; the task's existing start date is kept.
-            _Task.SetStartDateTime(New Date(_Task.StartDate.Year, _Task.StartDate.Month, _Task.StartDate.Day, HourStart, MinuteStart, 0))
-
-
-            HourEnd = cbEndHour.SelectedItem
+            HourEnd = cbEndHour.SelectedItem Mod 12
             MinuteEnd = cbEndMinute.SelectedItem
             If cbEndAMPM.SelectedItem = "PM" Then HourEnd = HourEnd + 12
-            If HourEnd = 24 Then HourEnd = 0
 
-            _Task.SetEndDateTime(New Date(_Task.EndDate.Year, _Task.EndDate.Month, _Task.EndDate.Day, HourEnd, MinuteEnd, 0))
-            ' Both times are already written to the task before this check. Equal times are
-            ' rejected too, and the form stays open.
-            If _Task.StartDate < _Task.EndDate Then
+            ' Only the time changes; the task's existing dates are kept.
+            Dim NewStart As New Date(_Task.StartDate.Year, _Task.StartDate.Month, _Task.StartDate.Day, HourStart, MinuteStart, 0)
+            Dim NewEnd As New Date(_Task.EndDate.Year, _Task.EndDate.Month, _Task.EndDate.Day, HourEnd, MinuteEnd, 0)
+            ' Equal times are rejected too, and the form stays open with the task unchanged.
+            If NewStart < NewEnd Then
+                _Task.SetStartDateTime(NewStart)
+                _Task.SetEndDateTime(NewEnd)
                 Close()
             Else
                 MsgBox("End Time cannot be earlier than the start Time")

@@ -24,6 +24,8 @@ Partial Public Class PlannedDay
 			Header.Font = New Font("Arial", 14.0!, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
 			Header.TextAlign = System.Drawing.ContentAlignment.TopCenter
 			Header.Margin = New Padding(0, 0, 0, 0)
+			Controls.Add(Header)
+			Flow.Top = Header.Height
 
 			Me.Padding = New Padding(0, 0, 0, 0)
 

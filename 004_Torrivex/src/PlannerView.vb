@@ -53,6 +53,7 @@ Public Class PlannerView
             Flow.Controls.RemoveAt(3)
 
             Dim c As New PlannedDay(EndDay.AddDays(-4))
+            AddHandler c.LocatorProgressChanged, AddressOf LocatorProgressChange
             EndDay = EndDay.AddDays(-1)
 
             Flow.Controls.Add(c)
@@ -73,6 +74,7 @@ Public Class PlannerView
             Flow.Controls.RemoveAt(0)
             EndDay = EndDay.AddDays(1)
             Dim c As New PlannedDay(EndDay)
+            AddHandler c.LocatorProgressChanged, AddressOf LocatorProgressChange
 
             Flow.Controls.Add(c)
         Catch ex As Exception

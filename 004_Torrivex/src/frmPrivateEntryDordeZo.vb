@@ -5,6 +5,8 @@ Friend Class frmPrivateEntryDordeZo
     Implements iPrivateForm
     Dim formIsLoading As Boolean
     Private AlternateNumber As String
+    ''' <summary>The locator (UserID) the meet scheduler gave; saved as AppointmentArea.</summary>
+    Private MeetAreaID As Integer = 0
 
     Public Assignment As Assignment
 
@@ -218,7 +220,7 @@ Friend Class frmPrivateEntryDordeZo
                 & Chr(39) & Convert.ToByte(chk3rdPartyLocates.Checked) & "','" & Convert.ToByte(chkGoTransitOther.Checked) & "'," _
                 & Chr(39) & Convert.ToByte(bSiteMeetRequired.Checked) & "','" & PhoneNumber.Text.Replace(" ", "") & "'," _
                 & Chr(39) & PhoneExtension.Text.Replace(" ", "") & "','" & AlternateNumber & "'," _
-                & Chr(39) & FaxNumber.Text & "','" & CleanString(Email.Text) & "', '" & CleanString(MeetLocation.Text) & "','" & CleanString(MeetLocation.Text) & "'," _
+                & Chr(39) & FaxNumber.Text & "','" & CleanString(Email.Text) & "', '" & CleanString(MeetLocation.Text) & "','" & MeetAreaID & "'," _
                 & Chr(39) & CleanString(Remarks.Text) & "','" & CreateDateString & "',"
             cnnExecString = cnnExecString & IIf(IsNothing(excavationDateString), "Null", "'" & excavationDateString & "'") & ","
             cnnExecString = cnnExecString & IIf(IsNothing(excavationDateString), "Null", "'" & excavationDateString & "'") & ","
@@ -405,6 +407,7 @@ Friend Class frmPrivateEntryDordeZo
             Else
                 If frm.AppointmentArea <> 0 Then
                     MeetLocation.Text = frm.AppointmentAreaDesc
+                    MeetAreaID = frm.AppointmentArea
                 End If
                 If frm.AppointmentDate <> Date.MinValue Then
                     AppointmentDate.Text = frm.AppointmentDate

@@ -69,7 +69,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
             lblMileage.Visible = True
             txtMileage.Visible = True
             lblMetro.Visible = True
-            MetrolinksNum.Visible = True
+            IxnolixNum.Visible = True
             lblCostCode.Visible = True
             CostCodeNum.Visible = True
         End If
@@ -99,8 +99,8 @@ Partial Friend Class frmPrivateEntryEVBENOR
                         End If
                     Next
                 Catch ex As Exception
-                    If GetDebugMode() = 1 Then
-                        ReportError(ex, "frmPrivateEntry.frmPrivateEntry_Load: System was unable to complete the operation", "ERROR IN frmPrivateEntry.frmPrivateEntry_Load")
+                    If CodeConstructionTools.GetDebugMode() = 1 Then
+                        CodeConstructionTools.ReportError(ex, "frmPrivateEntry.frmPrivateEntry_Load: System was unable to complete the operation", "ERROR IN frmPrivateEntry.frmPrivateEntry_Load")
                     End If
                 End Try
             End If

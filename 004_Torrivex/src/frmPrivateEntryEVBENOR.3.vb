@@ -192,7 +192,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
             Values.Add("@PONum", PONum.Text)
             Values.Add("@JobNumber", JobNum.Text)
             Values.Add("@CostCode", CostCodeNum.Text)
-            Values.Add("@Cyvivo", MetrolinksNum.Text)
+            Values.Add("@Cyvivo", IxnolixNum.Text)
             Values.Add("@Mileage", txtMileage.Text)
             Values.Add("@LocateAddress", StreetName.Text)
             Values.Add("@LocateCrossStreet", txtCrossRoad.Text)
@@ -221,7 +221,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
             Values.Add("@email", Email.Text)
             Values.Add("@MeetLocation", MeetLocation.Text)
             ' The meet location is saved in both MeetLocation and AppointmentArea.
-            Values.Add("@AppointmentArea", MeetLocation.Text)
+            Values.Add("@AppointmentArea", CStr(MeetAreaID))
             Values.Add("@Remarks", Remarks.Text)
             Values.Add("@EntryDate", cnnServerConnection.ConvertDateAndTime(Now))
             Values.Add("@CallDate", CallDateString)

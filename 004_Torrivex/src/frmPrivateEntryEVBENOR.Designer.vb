@@ -70,7 +70,7 @@ Partial Class frmPrivateEntryEVBENOR
     Public WithEvents txtMileage As System.Windows.Forms.TextBox
     Friend WithEvents UtilityGroupBox As System.Windows.Forms.GroupBox
     Friend WithEvents UtilityComboBox As System.Windows.Forms.ComboBox
-    Public WithEvents MetrolinksNum As System.Windows.Forms.TextBox
+    Public WithEvents IxnolixNum As System.Windows.Forms.TextBox
     Public WithEvents lblMetro As System.Windows.Forms.Label
     Public WithEvents CostCodeNum As System.Windows.Forms.TextBox
     Public WithEvents lblCostCode As System.Windows.Forms.Label

@@ -232,6 +232,9 @@ Partial Friend Class frmPrivateField
         End Try
     End Sub
 
+    ''' <summary>The locator (UserID) the meet scheduler gave; saved as AppointmentArea.</summary>
+    Private MeetAreaID As Integer = 0
+
     Private Function LaunchMeetSchedule() As Boolean
         Try
             Dim frmMeet As New frmMeetScheduler
@@ -251,6 +254,7 @@ Partial Friend Class frmPrivateField
                 ' "<> Nothing" on a value type compares against its default value. A default date
                 ' from the scheduler therefore clears the appointment in the Else branch.
                 If frmMeet.AppointmentArea <> Nothing Then Me.MeetLocation.Text = frmMeet.AppointmentAreaDesc
+                MeetAreaID = frmMeet.AppointmentArea
 
                 If frmMeet.AppointmentDate <> Nothing Then
                     ' The date is turned into text in the current culture. DateTime.Parse reads it

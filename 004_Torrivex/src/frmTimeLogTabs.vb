@@ -60,7 +60,7 @@ Public Class frmTimeLogTabs
             For Each r As DataRow In dt.Rows
                 ' A null Hours throws into the Catch, leaving the rows already added in the grid.
                 thisdouble = Double.Parse(r.Item("Hours"))
-                dgvEditTravel.Rows.Add(r(0), r.Item("FirstName"), r.Item("StartDate"), r.Item("StartTime"), r.Item("EndTime"), thisdouble, r.Item("RequestNumber"))
+                dgvEditTravel.Rows.Add(r.Item("TimeLogID"), r.Item("FirstName"), r.Item("StartDate"), r.Item("StartTime"), r.Item("EndTime"), thisdouble, r.Item("RequestNumber"))
             Next
             Return dt
         Catch ex As Exception
@@ -215,8 +215,8 @@ Public Class frmTimeLogTabs
                 Exit Sub
             End If
             dgvInvoice.Rows.Clear()
-            txtSubDivision.Text = dt.Rows(0).Item("LocateSubDivision")
-            txtCustomerInfo.Text = dt.Rows(0).Item("CustomerName") & vbCrLf & dt.Rows(0).Item("Address") & vbCrLf & dt.Rows(0).Item("City") & ", " & dt.Rows(0).Item("Province") & vbCrLf & dt.Rows(0).Item("PostalCode")
+            TextBox2.Text = dt.Rows(0).Item("LocateSubDivision")
+            TextBox1.Text = dt.Rows(0).Item("CustomerName") & vbCrLf & dt.Rows(0).Item("Address") & vbCrLf & dt.Rows(0).Item("City") & ", " & dt.Rows(0).Item("Province") & vbCrLf & dt.Rows(0).Item("PostalCode")
             ' Format is year-CustomerID-new invoice ID, for example customer 42 and ID 117 give
             ' "<year>-42-117". CreateInvoiceID inserts a PrivateInvoice row, so every load
             ' consumes a new ID.
@@ -375,9 +375,9 @@ Public Class frmTimeLogTabs
             drNew = dt.NewRow
             drNew("Item") = dgvInvoice.Rows(iRow).Cells(1).Value
             drNew("Resource") = dgvInvoice.Rows(iRow).Cells(2).Value
-            drNew("BillTo") = txtCustomerInfo.Text
-            drNew("Project") = txtSubDivision.Text
-            drNew("Message") = txtMessage.Text
+            drNew("BillTo") = TextBox1.Text
+            drNew("Project") = TextBox2.Text
+            drNew("Message") = TextBox4.Text
             drNew("PONumber") = txtPONumber.Text
             drNew("InvoiceNumber") = txtInvoiceNumber.Text
             If IsNumeric(dgvInvoice.Rows(iRow).Cells(3).Value) Then drNew("Rate") = dgvInvoice.Rows(iRow).Cells(3).Value
