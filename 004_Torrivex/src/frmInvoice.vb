@@ -57,7 +57,7 @@ Public Class frmInvoice
             Dim objFile As New DBFile
             ' Backslashes and quotes are doubled to keep the text inside the SQL literals; ?ID and
             ' ?File are left for StoreFile.
-            Dim strSql As String = "Insert into tbCompletions_Documents (DocumentID,AssignmentID,`Date`,Description, FileName,DocumentTypeID,RequestNumber,bFieldAdded,`File`) Values(?ID," & AssignmentID & ", NULL, '" & Replace(Replace(Description, "\", "\\"), "'", "''") & "','" & Replace(Replace(docFileName, "\", "\\"), "'", "''") & "',4, 0,False,?File)"
+            Dim strSql As String = "Insert into tbCompletions_Documents (DocumentID,AssignmentID,CreationDate,Description, FileName,DocumentTypeID,RequestNumber,bFieldAdded,`File`) Values(?ID," & AssignmentID & ", NULL, '" & Replace(Replace(Description, "\", "\\"), "'", "''") & "','" & Replace(Replace(docFileName, "\", "\\"), "'", "''") & "',4, 0,False,?File)"
 
             objFile.StoreFile(docFullPath, strSql, "tbCompletions_Documents")
 

@@ -118,6 +118,8 @@ Partial Public Class frmMeetScheduler
             '      then as long as the nextdate year or month is higher, the sql statement will always be larger
             '      then the Now date
             sDateStart = startDate.Year & "-" & startDate.Month & "-" & startDate.Day
+            ' The day after the end date, so that meets on the end date itself are listed.
+            endDate = endDate.AddDays(1)
             sDateEnd = endDate.Year & "-" & endDate.Month & "-" & endDate.Day
 
             ' whereClause is appended right after the date test, so it must start with " and ".
@@ -510,7 +512,7 @@ Partial Public Class frmMeetScheduler
                    " FROM tbCompletions_Assignments " & _
                    " INNER JOIN tbAdmin_Excavators ON " & _
                         " tbCompletions_Assignments.ExcavatorID = tbAdmin_Excavators.ExcavatorID " & _
-                   " INNER JOIN tbLogin_Users ON " & _
+                   " LEFT JOIN tbLogin_Users ON " & _
                         " tbLogin_Users.UserID = tbCompletions_Assignments.CurrentLocatorID " & _
                    " WHERE tbCompletions_Assignments.AppointmentDate is not null and " & _
                    " tbCompletions_Assignments.AppointmentArea = " & UserId & _

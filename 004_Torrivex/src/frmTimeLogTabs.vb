@@ -424,7 +424,7 @@ Public Class frmTimeLogTabs
         Dim myfile() As Byte = newstream.GetBuffer
         Dim mystore As DBFile = New DBFile
         If isNew = True Then
-            Dim mySQL As String = "Insert into tbCompletions_Documents (DocumentID,AssignmentID,`Date`,Description,FileName,DocumentTypeID,RequestNumber,bFieldAdded,`File`) Values(?ID,0,NULL,'XML Invoice','" & InvoiceID & ".xml',4,NULL,false,?File)"
+            Dim mySQL As String = "Insert into tbCompletions_Documents (DocumentID,AssignmentID,CreationDate,Description,FileName,DocumentTypeID,RequestNumber,bFieldAdded,`File`) Values(?ID,0,NULL,'XML Invoice','" & InvoiceID & ".xml',4,NULL,false,?File)"
             mystore.StoreFile(myfile, mySQL, "tbCompletions_Documents")
 
             UpdateXMLDocumentID(InvoiceID)

@@ -61,7 +61,7 @@ Public Class frmWorksheetView
         Try
             Dim db As New VelviDex.DBFile
             SQL = "Insert into tbCompletions_Documents" & _
-            " (DocumentID,AssignmentID,`Date`,Description, FileName,DocumentTypeID,RequestNumber,bFieldAdded,`File`)" & _
+            " (DocumentID,AssignmentID,CreationDate,Description, FileName,DocumentTypeID,RequestNumber,bFieldAdded,`File`)" & _
             " Values(?ID," & AssignmentID & ", NULL, '" & Replace(Replace(Description, "\", "\\"), "'", "''") & "','" & Replace(Replace(docFileName, "\", "\\"), "'", "''") & "',4, 0,False,?File)"
             db.StoreFile(docFullPath, SQL, "tbCompletions_Documents")
             Me.Cursor = Cursors.Default
