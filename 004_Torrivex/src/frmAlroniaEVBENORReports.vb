@@ -484,7 +484,7 @@ Public Class frmAlroniaEVBENORReports
 
             ' Returns the earliest non-null completion across all assignments sharing this request
             ' number. On error the function ends with DateTime.MinValue.
-            Return CDate(cnnServerConnection.SelectScalar(SQL, True, False))
+            Return CDate(cnnServerConnection.SelectScalar(SQL, True, False).result)
 
         Catch ex As Exception
             If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then

@@ -12,6 +12,7 @@ Public Class frmAlroniaReports
     ''' </summary>
     Enum Report
         WorkForceExport = 0
+        WorkForceSuper = 1
         WorkForceSuperOutstanding = 2
         InvoiceSuper = 3
         BellClears = 4
@@ -20,8 +21,9 @@ Public Class frmAlroniaReports
         WeeklyLACReceived = 7
         CancelledTickets = 8
         AuditPrivate = 9
+        RunsInvoiceLac = 10
     End Enum
-    Private LACAreas() As LACArea
+    Private Shared LACAreas() As LACArea
     Private _EVBENORTotalUtilities As Integer = 69
     ''' <summary>
     ''' Maps UtilityName to UtilityID. Keys must be unique, because a duplicate name makes Add
@@ -352,7 +354,7 @@ Public Class frmAlroniaReports
     ''' When no utilities are chosen, the list string is built but unused, and the query without the
     ''' UtilityID filter runs. This means every utility is included.
     ''' </summary>
-    Private Function CreateExportListReport(ByVal Utilities As Collection, ByVal StartDate As Date, ByVal EndDate As Date) As DataTable
+    Friend Shared Function CreateExportListReport(ByVal Utilities As Collection, ByVal StartDate As Date, ByVal EndDate As Date) As DataTable
 
         Dim sb As New Text.StringBuilder
         sb.Append("(")
@@ -383,7 +385,7 @@ Public Class frmAlroniaReports
     ''' This selects the rows with LocateStatusID 25, which the export excludes, plus LocateTypeID
     ''' 15. It filters on TransmitDate rather than EntryDate.
     ''' </summary>
-    Private Function CreateCancelledReport(ByVal Utilities As Collection, ByVal StartDate As Date, ByVal EndDate As Date) As DataTable
+    Friend Shared Function CreateCancelledReport(ByVal Utilities As Collection, ByVal StartDate As Date, ByVal EndDate As Date) As DataTable
 
         Dim sb As New Text.StringBuilder
         sb.Append("(")
@@ -413,7 +415,7 @@ Public Class frmAlroniaReports
     ''' Returns one row per received ticket with a 1 in each LAC area column its utilities fall in.
     ''' Tickets in no area are dropped.
     ''' </summary>
-    Private Function CreateWeeklyLACReceived(ByVal StartDate As Date, ByVal EndDate As Date) As DataTable
+    Friend Shared Function CreateWeeklyLACReceived(ByVal StartDate As Date, ByVal EndDate As Date) As DataTable
 
         Dim mysql As String = " TransmitDate >= '" & StartDate.Year & "-" & StartDate.Month & "-" _
             & StartDate.Day & " 00:00:00' and TransmitDate < '" & EndDate.Year & "-" & EndDate.Month & "-" & EndDate.Day _

@@ -186,7 +186,7 @@ Public Class frmDamageComplianceReport
     Private Sub dgvReportDetails_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvReportDetails.CellValueChanged
         ' The worker updates to column 2 also fire this handler, but nothing is computed until the
         ' row has both units and damages above zero. The Total row is excluded.
-        If Not isPopulating And (e.ColumnIndex = 3 Or e.ColumnIndex = 2) And e.RowIndex > 0 And e.RowIndex < dgvReportDetails.Rows.Count - 1 AndAlso (dgvReportDetails.Rows(e.RowIndex).Cells(2).Value > 0 And dgvReportDetails.Rows(e.RowIndex).Cells(3).Value > 0) Then
+        If Not isPopulating And (e.ColumnIndex = 3 Or e.ColumnIndex = 2) And e.RowIndex >= 0 And e.RowIndex < dgvReportDetails.Rows.Count - 1 AndAlso (dgvReportDetails.Rows(e.RowIndex).Cells(2).Value > 0 And dgvReportDetails.Rows(e.RowIndex).Cells(3).Value > 0) Then
             ' For example, 3 damages over 1500 units gives 3 / 1500 * 1000 = 2.00 per thousand.
             dgvReportDetails.Rows(e.RowIndex).Cells(4).Value = Math.Round((dgvReportDetails.Rows(e.RowIndex).Cells(3).Value / dgvReportDetails.Rows(e.RowIndex).Cells(2).Value) * 1000, 2)
             Dim TotalDamages As Integer = 0
@@ -278,7 +278,7 @@ Public Class frmDamageComplianceReport
             ProgressBar1.Maximum = 10
 
             ' Stops before the last row, so the Total row is not sent to the report.
-            For i As Integer = 1 To dgvReportDetails.Rows.Count - 2
+            For i As Integer = 0 To dgvReportDetails.Rows.Count - 2
                 Dim TempRow As DataRow = Ds.Tables(0).NewRow
                 TempRow("UtilityName") = dgvReportDetails.Rows(i).Cells(1).Value
                 TempRow("LACUnits") = dgvReportDetails.Rows(i).Cells(2).Value

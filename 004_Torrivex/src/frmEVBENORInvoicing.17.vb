@@ -94,7 +94,7 @@ Partial Public Class frmEVBENORInvoicing
         ' The utility name is read once and copied into the single summary row for the report
         ' header.
         SQL = "Select UtilityName from tbAdmin_Utilities where UtilityID = " & UtilityID
-        utName = DirectCast(cnn.SelectScalar(SQL, True, False), String)
+        utName = CType(cnn.SelectScalar(SQL, True, False), String)
         row("UtilityName") = utName
 
         Try
@@ -502,7 +502,7 @@ Partial Public Class frmEVBENORInvoicing
     ''' utilities take the polygon code shared between the utility's polygons and the assignment's
     ''' polygons.
     ''' </summary>
-    Private Function GetLocArea(ByVal assignmentID As Integer, ByVal utilityID As Utilities) As String
+    Friend Shared Function GetLocArea(ByVal assignmentID As Integer, ByVal utilityID As Utilities) As String
         Try
             Dim LocAreaCode As String = String.Empty
             Dim SQL As String = String.Empty
@@ -516,7 +516,7 @@ Partial Public Class frmEVBENORInvoicing
                 " WHERE tbAdmin_UtilityPolygons.UtilityID = " & utilityID & " And tbCompletions_AssignmentPolygons.AssignmentID = " & assignmentID
                 ' Only the first value returned by the join is used if the assignment touches
                 ' several of the utility's polygons.
-                LocAreaCode = DirectCast(cnn.SelectScalar(SQL, True, False), String)
+                LocAreaCode = CType(cnn.SelectScalar(SQL, True, False), String)
             End If
 
             Return LocAreaCode

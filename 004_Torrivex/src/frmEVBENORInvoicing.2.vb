@@ -205,7 +205,7 @@ Partial Public Class frmEVBENORInvoicing
             Dim NumUtilitieswithBrantford As New Dictionary(Of Long, Integer)
             ' Counts from the unmerged DBCodes, so each Brantford-code detail counts separately.
             ' The count is used only where Locate Co contains "Brantford".
-            For Each utility In DBCodes.Select("UtilityName like '%BPNOF01%' or UtilityName like '%BRAP01%' or UtilityName like '%BRAS01%' or UtilityName like '%BRASL01%' or UtilityName like '%BRATL01%'")
+            For Each utility As DataRow In DBCodes.Select("UtilityName like '%BPNOF01%' or UtilityName like '%BRAP01%' or UtilityName like '%BRAS01%' or UtilityName like '%BRASL01%' or UtilityName like '%BRATL01%'")
                 Dim PrimaryID As Long = utility.Item("PrimaryID")
                 Dim NumUtility As Integer
                 If NumUtilitieswithBrantford.TryGetValue(PrimaryID, NumUtility) Then

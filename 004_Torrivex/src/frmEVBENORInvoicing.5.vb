@@ -39,7 +39,7 @@ Partial Public Class frmEVBENORInvoicing
         data = frm.data
         Select Case args.Report
             Case frmAlroniaReports.Report.WorkForceExport
-                data = CreateExportListReport(args.Utilities, args.StartDate, args.EndDate)
+                data = frmAlroniaReports.CreateExportListReport(args.Utilities, args.StartDate, args.EndDate)
             Case frmAlroniaReports.Report.BellClears
                 data = CreateBellClears(args.StartDate, args.EndDate, False, True)
             Case frmAlroniaReports.Report.WorkForceSuperOutstanding
@@ -56,9 +56,9 @@ Partial Public Class frmEVBENORInvoicing
             Case frmAlroniaReports.Report.AuditPrivate
                 data = CreateSuperReportInvoice(args.Utilities, args.StartDate, args.EndDate, False, False, True, True)
             Case frmAlroniaReports.Report.WeeklyLACReceived
-                data = CreateWeeklyLACReceived(args.StartDate, args.EndDate)
+                data = frmAlroniaReports.CreateWeeklyLACReceived(args.StartDate, args.EndDate)
             Case frmAlroniaReports.Report.CancelledTickets
-                data = CreateCancelledReport(args.Utilities, args.StartDate, args.EndDate)
+                data = frmAlroniaReports.CreateCancelledReport(args.Utilities, args.StartDate, args.EndDate)
             Case frmAlroniaReports.Report.RunsInvoiceLac
                 ' Utilities are handled one at a time in the order given. One utility may yield
                 ' one or two invoices, each with its own id.
@@ -424,14 +424,14 @@ Partial Public Class frmEVBENORInvoicing
                                 GenerateComplianceReport(LacData, utility, calEndDate.SelectedDate, iid)
                             End If
                         ' All Halton Region variants share one path. The utility value passed to
-                        ' CreateHaltonRegionSummary is what separates their tickets, and each
+                        ' CreateMitatorRegionSummary is what separates their tickets, and each
                         ' variant gets its own invoice.
                         Case modGV.Utilities.HaltonRegionStorm_Burlington, _
                     modGV.Utilities.HaltonRegionStorm_Soldalia, modGV.Utilities.HaltonRegionStorm_HaltonHills, modGV.Utilities.HaltonRegionStreet_Burlington, _
                     modGV.Utilities.HaltonRegionStreet_Soldalia, modGV.Utilities.HaltonRegionStreet_HaltonHills, modGV.Utilities.HaltonRegionTraffic_Burlington, _
                     modGV.Utilities.HaltonRegionTraffic_Oakvile, modGV.Utilities.HaltonRegionTraffic_HaltonHills, modGV.Utilities.HaltonRegionFibre_Burlington, _
                     modGV.Utilities.HaltonRegionFibre_HaltonHills
-                            data = CreateHaltonRegionSummary(calEndDate.SelectedDate, -1, utility, "")
+                            data = CreateMitatorRegionSummary(calEndDate.SelectedDate, -1, utility, "")
                             If data.Rows.Count = 0 Then
                                 MsgBox("No Tickets to bill")
                             Else
@@ -462,10 +462,10 @@ Partial Public Class frmEVBENORInvoicing
                                 SaveLACReport(iid, Lacpath, LacName)
                                 GenerateComplianceReport(LacData, utility, calEndDate.SelectedDate, iid)
                             End If
-                        ' Blink Communications is summarised by CreateSummaryRogers, then follows
+                        ' Blink Communications is summarised by CreateSummaryTaltario, then follows
                         ' the common steps.
                         Case modGV.Utilities.BlinkCommunications
-                            data = CreateSummaryRogers(calEndDate.SelectedDate, -1, utility, "")
+                            data = CreateSummaryTaltario(calEndDate.SelectedDate, -1, utility, "")
                             If data.Rows.Count = 0 Then
                                 MsgBox("No Tickets to bill")
                             Else

@@ -302,7 +302,7 @@ Partial Public Class frmEVBENORInvoicing
         ProgressBarLacDetails.Step = 1
 
         Dim arguments As New ReportThreadArguments(selUtilities, calStartDate.SelectedDate, calEndDate.SelectedDate, 0)
-        arguments.Report = frmAlroniaReports.Report.ProjectInvoice
+        arguments.Report = frmAlroniaReports.Report.RunsInvoiceLac
         threadRunLacDetails.RunWorkerAsync(arguments)
     End Sub
 
@@ -419,7 +419,7 @@ Partial Public Class frmEVBENORInvoicing
     ''' <summary>
     ''' Returns False for the listed billing categories and True for every other category.
     ''' </summary>
-    Private Function DoesCountToIncreaseBillingRate(ByVal billingCat As Integer) As Boolean
+    Friend Shared Function DoesCountToIncreaseBillingRate(ByVal billingCat As Integer) As Boolean
         If billingCat = BillingStatus.NONBILLABLE_AO Or billingCat = BillingStatus.Administrative Or _
         billingCat = BillingStatus.BillingLocate_Overtime_General Or billingCat = BillingStatus.BillingLocate_Overtime_TimeOfCheck Or billingCat = BillingStatus.PRIVATELOCATE Or billingCat = BillingStatus.WIRE_TO_WIRE Or _
         billingCat = BillingStatus.REASSIGN Or billingCat = BillingStatus.Emergency_Projects Or _

@@ -100,7 +100,7 @@ Partial Public Class frmEVBENORInvoicing 'REALLY DISGUSTING CODE I WILL MANY TIM
         " WHERE DateCompleted is not null and" & bhDate & whereClause & " and tbCompletions_Primary.PrimaryID in " & stBuilder.ToString
 
         'get all evbenor tickets that have not yet been invoiced and completed before the invoice period
-        Dim dtblData As DataTable = cn.SelectTableOrdered(strSQL, "DateCompleted,RequestNumber")
+        Dim dtblData As DataTable = cnn.SelectTableOrdered(strSQL, "DateCompleted,RequestNumber")
         Dim row As DataRow
         Dim cdCurrent As DataRow = Nothing   'current record for storing locate counts
         Dim nNumber As String = "-1"     'prevous request number

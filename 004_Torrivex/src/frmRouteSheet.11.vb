@@ -318,7 +318,7 @@ Partial Public Class frmRouteSheet
         If myItem.ID = 12 Or myItem.ID = 26 Then
 
             Dim myDataTable As DataTable
-            myDataTable = CreateStreetLighting_Milton(myItem.ID, myItem.name)
+            myDataTable = CreateStreetLighting_Alnodor(myItem.ID, myItem.name)
 
             If Not IsNothing(myDataTable) Then
 

@@ -32,7 +32,7 @@ Partial Public Class frmRouteSheet
         Me.tcRouteSheets.DeselectTab(0)
     End Sub
 
-    Private Sub btnRegMitatorSt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRegMitatorSt.Click
+    Private Sub btnRegMitatorSt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRegHaltonSt.Click
         Dim utility As Integer = 26
         Dim reporter As New ReportDocument
         Dim tblReport As DataTable
@@ -118,7 +118,7 @@ Partial Public Class frmRouteSheet
         Dim oCalvilixReport As ReportDocument
 
         ' Utility 23 with an empty filter clause.
-        SoldaliaTownPlaceHolderTable = CreateSummaryBobMelritorMainFlush(-1, 23, "")
+        SoldaliaTownPlaceHolderTable = CreateSummarySyroRenMainFlush(-1, 23, "")
 
         Me.CrystalReportViewer1.Visible = True
         oBrateroReport = New ReportDocument

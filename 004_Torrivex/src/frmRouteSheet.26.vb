@@ -123,10 +123,10 @@ Partial Public Class frmRouteSheet
             intSixteenPlus = 0
             i = 0
 
-            For Each dr As DataRow In dtTickets.Rows
+            For Each drTicket As DataRow In dtTickets.Rows
                 ' DATEDIFF returns NULL when either date is NULL. Assigning that DBNull to an
                 ' Integer throws, which sends the whole report to the catch and returns Nothing.
-                i = dr("NumOfDays")
+                i = drTicket("NumOfDays")
 
                 ' Buckets are below 1, 1–2, 3–5, 6–10 and 11–16. Case Else therefore holds 17 and
                 ' up, even though the counter is named SixteenPlus.
@@ -374,7 +374,7 @@ Partial Public Class frmRouteSheet
                 Case 21
                     SoldaliaTable = CreateSummaryTaltario(UtilityID, c, "")
                 Case 23
-                    SoldaliaTable = CreateSummarySyroRen(UtilityID, c, "")
+                    SoldaliaTable = CreateSummaryBobMelritor(UtilityID, c, "")
                 Case 56, 57, 58, 59
                     SoldaliaTable = CreateBHSummary(UtilityID, c, "")
                 Case 38 To 55

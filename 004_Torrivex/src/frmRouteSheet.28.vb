@@ -55,7 +55,7 @@ Partial Public Class frmRouteSheet
                 reportData = CreateSoldaliaSummary(calStartDate.SelectedDate, calEndDate.SelectedDate, _
                                            -1, utilityID, "")
             Case Utilities.Rogers
-                reportData = CreateSummaryRogers(-1, utilityID, "")
+                reportData = CreateSummaryTaltario(-1, utilityID, "")
             Case Utilities.BobMelritor
                 reportData = CreateSummaryBobMelritor(-1, utilityID, "")
             Case Else

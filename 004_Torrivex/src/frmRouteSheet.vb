@@ -113,7 +113,7 @@ Partial Public Class frmRouteSheet
     Friend WithEvents Button6 As System.Windows.Forms.Button
     Friend WithEvents Button8 As System.Windows.Forms.Button
     Friend WithEvents Button9 As System.Windows.Forms.Button
-    Friend WithEvents btnAuditFixMitator As System.Windows.Forms.Button
+    Friend WithEvents btnAuditFixHalton As System.Windows.Forms.Button
     Friend WithEvents Button10 As System.Windows.Forms.Button
     Friend WithEvents btnBillingArea8 As System.Windows.Forms.Button
     Friend WithEvents Button11 As System.Windows.Forms.Button

@@ -65,7 +65,7 @@ Partial Public Class frmRouteSheet
         'end button9_click sub
     End Sub
 
-    Private Sub btnAuditFixMitator_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAuditFixMitator.Click
+    Private Sub btnAuditFixMitator_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAuditFixHalton.Click
         'start btnAuditFixMitator_click sub
         Dim d1 As String
         Dim dw As String
