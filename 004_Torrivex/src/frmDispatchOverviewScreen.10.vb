@@ -202,7 +202,11 @@ Partial Public Class frmDispatchOverviewScreen
                 ' skips its sketches and the log entry.
                 If TextToBePrinted = String.Empty Then Exit Sub
                 Dim pdToPrint As PrintDocument = New PrintDocument
-                AddHandler pdToPrint.PrintPage, AddressOf PrintPageHandler
+                Dim pageText As String = TextToBePrinted
+                AddHandler pdToPrint.PrintPage, Sub(s As Object, a As PrintPageEventArgs)
+                                                    TextToBePrinted = pageText
+                                                    PrintPageHandler(s, a)
+                                                End Sub
                 RunningList.Add(pdToPrint)
             End If
 
@@ -237,7 +241,11 @@ Partial Public Class frmDispatchOverviewScreen
                 SketchFullFileName = strLocalDirectory & strFileName
 
                 Dim pdToPrint As PrintDocument = New PrintDocument
-                AddHandler pdToPrint.PrintPage, AddressOf PrintImage
+                Dim sketchFile As String = SketchFullFileName
+                AddHandler pdToPrint.PrintPage, Sub(s As Object, a As PrintPageEventArgs)
+                                                    SketchFullFileName = sketchFile
+                                                    PrintImage(s, a)
+                                                End Sub
                 RunningList.Add(pdToPrint)
             Next
 

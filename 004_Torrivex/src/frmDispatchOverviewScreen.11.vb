@@ -273,16 +273,16 @@ Partial Public Class frmDispatchOverviewScreen
 
             Using data As DataTable = PopulateGrid(dgView, clause, "", "")
                 dgView.Invoke(New UpdateSearchGridCallback(AddressOf UpdateSearchGrid), New Object() {data})
-                bSearchingThread = False
             End Using
             Return True
         Catch ex As Exception
             Return False
         Finally
+            bSearchingThread = False
         End Try
     End Function
 
-    Private Sub tpLocalMap_Enter()
+    Private Sub tpLocalMap_Enter() Handles tpLocalMap.Enter
         PopulateMap(MapData)
     End Sub
     Private Sub ShowMap()

@@ -222,7 +222,7 @@ Partial Public Class frmDispatchOverviewScreen
         dgvMyActivityLog.Focus()
     End Sub
 
-    Private Sub SetupMyActivityLog()
+    Private Sub SetupMyActivityLog() Handles dgvMyActivityLog.DataBindingComplete
         Try
             For Each col As DataGridViewColumn In dgvMyActivityLog.Columns
                 If col.Name.Equals("AutologID") OrElse col.Name.Equals("bFieldAdded") OrElse col.Name.Equals("UserID") OrElse col.Name.Equals("AssignmentID") Then

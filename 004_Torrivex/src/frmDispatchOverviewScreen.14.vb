@@ -10,7 +10,7 @@ Partial Public Class frmDispatchOverviewScreen
 
 #Region "Search Tab Functionality"
 
-    Public WithEvents cmdIDSearch As Button, cmdRequestNumSearch As Button
+    Public WithEvents cmdIDSearch As Button
 
     Private Sub OpenNewSearchTab(ByVal e As TabPage)
         Try

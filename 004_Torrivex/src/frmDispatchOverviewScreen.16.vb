@@ -218,7 +218,7 @@ Partial Public Class frmDispatchOverviewScreen
 
   Private Sub addCopyOfPrimaryDetails(ByVal UtilityID As Long, ByVal fromPrimaryID As Long, ByVal toPrimaryID As Long)
     Try
-      Dim _rs = cnnServerConnection.SelectTable("SELECT UtilityID,PrimaryDetailsFieldID,FieldValue,bFieldAdded,isUpdated FROM tbCompletions_PrimaryDetails inner join tbAdmin_PrimaryDetailFields using (PrimaryDetailsFieldID) inner join tbAdmin_PrimaryDetailsCategories using (PrimaryDetailCategoryID) inner join tbAdmin_PrimaryDetailsCategories using (UtilityType) where PrimaryID=" & fromPrimaryID & " and UtilityID=" & UtilityID, True, False)
+      Dim _rs = cnnServerConnection.SelectTable("SELECT UtilityID,PrimaryDetailsFieldID,FieldValue,bFieldAdded,isUpdated FROM tbCompletions_PrimaryDetails inner join tbAdmin_PrimaryDetailFields using (PrimaryDetailsFieldID) inner join tbAdmin_PrimaryDetailsCategories using (PrimaryDetailCategoryID) inner join tbAdmin_Utilities using (UtilityType) where PrimaryID=" & fromPrimaryID & " and UtilityID=" & UtilityID, True, False)
 
       Dim _ds As DataTable = _rs.result
       If Not _ds Is Nothing AndAlso _ds.Rows.Count > 0 Then
@@ -246,7 +246,7 @@ Partial Public Class frmDispatchOverviewScreen
   ''' </summary>
   Private Sub reassignPrimaryDetails(ByVal UtilityID As Long, ByVal fromPrimaryID As Long, ByVal toPrimaryID As Long)
     Try
-      Dim _rs = cnnServerConnection.SelectTable("SELECT PrimaryDetailID,UtilityID,PrimaryDetailsFieldID,FieldValue,bFieldAdded,isUpdated FROM tbCompletions_PrimaryDetails inner join tbAdmin_PrimaryDetailFields using (PrimaryDetailsFieldID) inner join tbAdmin_PrimaryDetailsCategories using (PrimaryDetailCategoryID) inner join tbAdmin_PrimaryDetailsCategories using (UtilityType) where PrimaryID=" & fromPrimaryID & " and UtilityID=" & UtilityID, True, False)
+      Dim _rs = cnnServerConnection.SelectTable("SELECT PrimaryDetailID,UtilityID,PrimaryDetailsFieldID,FieldValue,bFieldAdded,isUpdated FROM tbCompletions_PrimaryDetails inner join tbAdmin_PrimaryDetailFields using (PrimaryDetailsFieldID) inner join tbAdmin_PrimaryDetailsCategories using (PrimaryDetailCategoryID) inner join tbAdmin_Utilities using (UtilityType) where PrimaryID=" & fromPrimaryID & " and UtilityID=" & UtilityID, True, False)
 
       Dim _ds As DataTable = _rs.result
       If Not _ds Is Nothing AndAlso _ds.Rows.Count > 0 Then

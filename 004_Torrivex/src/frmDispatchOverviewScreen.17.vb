@@ -104,7 +104,10 @@ Partial Public Class frmDispatchOverviewScreen
     End Sub
 
     Private Sub btnSendToLSPLookup_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSendToLSPLookup.Click
-
+        For Each row As DataGridViewRow In dgvLookupRequired.SelectedRows
+            SendToLSP(row.Cells("AssignmentID").Value, row.Cells("SubNum").Value)
+        Next
+        RefreshFormData(True, False, False, "Unused")
     End Sub
 
 #End Region

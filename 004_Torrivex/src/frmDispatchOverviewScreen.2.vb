@@ -202,7 +202,7 @@ Partial Public Class frmDispatchOverviewScreen
     End Function
 
 
-    Private Sub frmCompletions_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub frmCompletions_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         ExitDispatcherOverview()
 
@@ -212,7 +212,7 @@ Partial Public Class frmDispatchOverviewScreen
     ''' formLoading stays True for the whole load and is reset in the Finally block, so it is
     ''' cleared even when a step below throws.
     ''' </summary>
-    Private Sub frmDispatchOverviewScreen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmDispatchOverviewScreen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             formLoading = True
 
@@ -501,7 +501,7 @@ Partial Public Class frmDispatchOverviewScreen
                     ShowMap()
                     ' The click handler is attached after ShowMap, since it needs the map's
                     ' Document.
-                    wbMap.Document.AttachEventHandler("onclick", AddressOf t)
+                    AddHandler wbMap.DocumentCompleted, Sub() wbMap.Document.AttachEventHandler("onclick", AddressOf t)
                     EraseDefaultLabels()
                 End If
             End If

@@ -33,7 +33,7 @@ Partial Public Class frmDispatchOverviewScreen
 
                 CheckForIllegalCrossThreadCalls = False
 
-                RunningSearchThread = New System.Threading.Thread(AddressOf PerformSearch)
+                RunningSearchThread = New System.Threading.Thread(AddressOf PopulateGridSearch)
                 RunningSearchThread.Start(New Object() {Grid, searchClause})
 
                 bSearchingThread = True
@@ -102,7 +102,7 @@ Partial Public Class frmDispatchOverviewScreen
 
             CheckForIllegalCrossThreadCalls = False
 
-            RunningSearchThread = New System.Threading.Thread(AddressOf fPerformSearch)
+            RunningSearchThread = New System.Threading.Thread(AddressOf PopulateGridSearch)
             RunningSearchThread.Start(New Object() {Grid, searchClause})
 
             bSearchingThread = True
@@ -310,7 +310,7 @@ Partial Public Class frmDispatchOverviewScreen
                 For Each Row As DataGridViewRow In Grid.SelectedRows
                     SubNumb = Row.Cells("SubNum").Value
                     ReqNum = Row.Cells("RequestNum").Value
-                    CreateNewAutolog(Row.Cells("AssignmentID").Value, EnumAutoLogTypes.alTicketPrinted, UserID, Now & " Ticket Printed by " & UserName & " with full request number " & ReqNum & "-" & SubNumb & vbCrLf, Now, False)
+                    CreateNewAutolog(Row.Cells("AssignmentID").Value, UserID, EnumAutoLogTypes.alTicketPrinted, Now & " Ticket Printed by " & UserName & " with full request number " & ReqNum & "-" & SubNumb & vbCrLf, Now, False)
                 Next
 
             End If

@@ -265,7 +265,7 @@ Partial Public Class frmDispatchOverviewScreen
             'Disable cross threading violations
             Control.CheckForIllegalCrossThreadCalls = False
 
-            RunningSearchThread = New Threading.Thread(AddressOf GetSearchData)
+            RunningSearchThread = New Threading.Thread(AddressOf PopulateGridSearch)
             ' GetSearchData receives the grid and the clause packed in one Object array in this
             ' order.
             RunningSearchThread.Start(New Object() {ActiveGrid, searchClause})

@@ -249,7 +249,7 @@ Partial Public Class frmDispatchOverviewScreen
         End Try
     End Sub
 
-    Private Sub frmDispatchOverviewScreen_Shown(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmDispatchOverviewScreen_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Me.BringToFront()
         ' RunWorkerAsync throws if the worker is already busy.
         BackgroundWorker1.RunWorkerAsync()  'Start BGW

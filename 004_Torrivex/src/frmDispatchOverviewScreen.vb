@@ -136,4 +136,40 @@ Partial Public Class frmDispatchOverviewScreen
     Public MySQLDriver As String
     Dim TextToBePrinted As String
     Dim SketchFullFileName As String
+
+    Public Sub New()
+        InitializeComponent()
+        frmCompletionCollection = New List(Of frmCompletions)
+        ActiveWhereClauses = New Collection
+        AlwaysHiddenColumns = New List(Of String)(New String() {"AssignmentID", "Archived", "Latitude", "Longitude", "CallTypeID", "TransmitDate", "OriginalExcavationDate", _
+            "EntryDate", "RegionID", "AutologgedComments", "LocateStatusID", "SubStatusID", "Remarks", "ExtentOfWork", "AreaID", _
+            "bSiteMeetRequired", "CurrentLocatorID", "isPrinted", "CLID", "Assigned ID"})
+        HiddenColumns = New List(Of String)(AlwaysHiddenColumns)
+        FaxGridHiddenColumns = New List(Of String)(New String() {"FaxGridType", "FaxID", "StatusID"})
+        ColumnOrderDict = New Dictionary(Of String, Integer)
+        ColumnWidth = New Dictionary(Of String, Integer)
+        For Each columnName As String In New String() {"Call Date", "Work to Begin Date", "Orig. Excavation Date", "Call Type", "RequestNum", "SubNum", "Status", _
+            "SubStatus", "City", "Excavator", "ThirdParty", "MapRef", "InternalMapRef", "House #", "Street Name", "Type of Work", "Trans. Type", "WAP", _
+            "Region", "Community", "Date Completed", "Assigned Name", "Meeting Req", "App Date", "ThirdPartyID", "Area", "ManagerArea", "Township", "Completed By"}
+            ColumnOrderDict.Add(columnName, ColumnOrderDict.Count)
+            ColumnWidth.Add(columnName, 100)
+        Next
+        temporarySelectedTickets = New List(Of Long)
+        CompletionLoadThread = New Thread(New ThreadStart(AddressOf NewCompletions))
+        newSearchTabIndex = 1
+        _imageLocation = New Point(20, 4)
+    End Sub
+
+    ''' <summary>The map page's onclick handler: shows the clicked ticket or region.</summary>
+    Private Sub t(ByVal sender As Object, ByVal e As EventArgs)
+        RefreshLabels()
+    End Sub
+
+    Private Function IsForegroundWindow(ByVal frm As Form) As Boolean
+        Return Form.ActiveForm Is frm
+    End Function
+
+    Private Function FromDataGridViewRowToStringArray(ByVal row As DataGridViewRow) As String()
+        Return row.Cells.Cast(Of DataGridViewCell)().Select(Function(cell) Convert.ToString(cell.Value)).ToArray()
+    End Function
 End Class

@@ -177,7 +177,7 @@ Public Class frmFullSearchCriteria
                 End If
                 ' The request number is an exact match, while the text fields below use
                 ' contains-style LIKE '%value%'.
-                SearchClause = SearchClause & " RequestNumber " & txtExclude & " = '" & SqlText(Trim(txtSearchRequestNum.Text)) & "' AND"
+                SearchClause = SearchClause & " " & txtExclude & "RequestNumber = '" & SqlText(Trim(txtSearchRequestNum.Text)) & "' AND"
             End If
             If Trim(txtSearchWAP.Text) <> String.Empty Then
                 If cbWAPExclude.Checked = True Then
@@ -631,9 +631,9 @@ Public Class frmFullSearchCriteria
                         If rb.Text = "Any" Then
                             rb.Checked = True
                         End If
-                    ElseIf TypeOf c Is Calendar Then
-                        Dim cal As Calendar = CType(c, Calendar)
-                        cal.SelectedDate = Now
+                    ElseIf TypeOf c Is DateTimePicker Then
+                        Dim cal As DateTimePicker = CType(c, DateTimePicker)
+                        cal.Value = Now
                         cal.Visible = True
                         cal.Visible = False
                     End If

@@ -210,13 +210,17 @@ Partial Public Class frmLeadHand
                 .Rows(Current).Cells(5).Value = countAssignedLocates
                 .Rows(Current).Cells(2).Value = CountExcavationDate
                 Current += 1
+                GrandTotalNumLines += GrandTotalPType
+                GrandTotalLates += GrandTotalMType
+                GrandTotalExcavationDates += CountExcavationDate
+                GrandTotalAssignedLocates += countAssignedLocates
                 dgvTeamSummary.Rows.Clear()
                 dgvTeamSummary.Rows.Add()
                 dgvTeamSummary.Rows(0).Cells(0).Value = "Summary"
-                dgvTeamSummary.Rows(0).Cells(1).Value = GrandTotalNumLines
-                dgvTeamSummary.Rows(0).Cells(2).Value = GrandTotalLates
-                dgvTeamSummary.Rows(0).Cells(3).Value = GrandTotalAssignedLocates
-                dgvTeamSummary.Rows(0).Cells(4).Value = GrandTotalExcavationDates
+                dgvTeamSummary.Rows(0).Cells(1).Value = GrandTotalExcavationDates
+                dgvTeamSummary.Rows(0).Cells(2).Value = GrandTotalNumLines
+                dgvTeamSummary.Rows(0).Cells(3).Value = GrandTotalLates
+                dgvTeamSummary.Rows(0).Cells(4).Value = GrandTotalAssignedLocates
 
             End With
 

@@ -221,7 +221,6 @@ Public Class FTPclient
                         ' Close Stream
                         strm.Close()
                     End Using
-                Catch ex As Exception
                 Finally
                     'Close File
                     fs.Close()
