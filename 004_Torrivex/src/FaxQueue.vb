@@ -302,7 +302,7 @@ Public Class FaxQueue
             Dim mdaQueue As New MySql.Data.MySqlClient.MySqlDataAdapter("select * from FaxStatus", cnnDatabase)
             ' The increment is done inside the UPDATE itself, so two callers counting at once both
             ' take effect instead of overwriting each other.
-            Dim mcmUpdate As New MySql.Data.MySqlClient.MySqlCommand("update FaxQueue set Attempts=Attempts + 1 where EmailID=" & FaxID, cnnDatabase)
+            Dim mcmUpdate As New MySql.Data.MySqlClient.MySqlCommand("update FaxQueue set Attempts=Attempts + 1 where FaxID=" & FaxID, cnnDatabase)
             mdaQueue.UpdateCommand = mcmUpdate
             mdaQueue.UpdateCommand.ExecuteNonQuery()
         Catch ex As Exception
@@ -327,7 +327,7 @@ Public Class FaxQueue
         Try
             Conn.Open()
             Dim Str As String
-            Command2 = New MySql.Data.MySqlClient.MySqlCommand("select AssignmentID from FaxQueue where EmailID=" & FaxID, Conn)
+            Command2 = New MySql.Data.MySqlClient.MySqlCommand("select AssignmentID from FaxQueue where FaxID=" & FaxID, Conn)
             ' If no row matches, ExecuteScalar returns Nothing, which converts to 0, and the
             ' autolog is then written with AssignmentID 0.
             logAssignmentID = Command2.ExecuteScalar

@@ -9,6 +9,7 @@ Public Class backgroundCompletions
     Dim selectedPrimaryID As Int64
     Dim BillingCatID As Integer
     Dim success As Boolean = False
+    Dim ds As DataSet
     Public Sub New(ByVal assignmentID As Int64, ByVal primaryID As Int64, ByVal BillingCatID As Integer)
         selectedAssignmentID = assignmentID
         selectedPrimaryID = primaryID

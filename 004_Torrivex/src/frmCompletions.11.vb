@@ -331,9 +331,7 @@ Partial Friend Class frmCompletions
                 dtAuxilaryDrawings = PrepareAuxilaryDrawingsForViewing(crReportDocument, DrawingType.AuxSewer)
                 intAuxilaryDrawingID = 11 'A Sewer Lateral needs an auxilary sheet so we set it to the correct default here
             Else
-                ' The drawing type is passed negated while previewing and positive otherwise. For
-                ' example, type 5 is passed as -5 when previewing.
-                dtAuxilaryDrawings = PrepareAuxilaryDrawingsForViewing(crReportDocument, intAuxilaryDrawingID * IIf(isPreviewing = True, -1, 1))
+                dtAuxilaryDrawings = PrepareAuxilaryDrawingsForViewing(crReportDocument, , isPreviewing)
 
             End If
 

@@ -208,7 +208,7 @@ Partial Class frmCompletions
             Else : frmDispatchOverview.RefreshVisableGrid()
             End If
         Catch ex As Exception
-            If GetDebugMode() = DebugModes.ShowErrors Then ReportError(ex, "cmdOfficeCompletions_Click: System was unable to complete the operation", "ERROR IN ")
+            If GetDebugMode() = DebugMode.DebugOn Then ReportError(ex, "cmdOfficeCompletions_Click: System was unable to complete the operation", "ERROR IN ")
         Finally
             Me.Cursor = Cursors.Default
 
@@ -249,7 +249,7 @@ Partial Class frmCompletions
         Catch ex As Exception
             ' On an error the box keeps any rows already added, and the error is shown only in
             ' ShowErrors debug mode.
-            If GetDebugMode() = DebugModes.ShowErrors Then ReportError(ex, "PopulateLocatorsListBox: System was unable to complete the operation", "ERROR IN PopulateLocatorsListBox")
+            If GetDebugMode() = DebugMode.DebugOn Then ReportError(ex, "PopulateLocatorsListBox: System was unable to complete the operation", "ERROR IN PopulateLocatorsListBox")
         Finally
             cnnConnectionLocal.Close()
         End Try
@@ -330,7 +330,7 @@ Partial Class frmCompletions
             frmDispatchOverview.RefreshFormData(False, True, False, "Unused")
 
         Catch ex As Exception
-            If GetDebugMode() = DebugModes.ShowErrors Then ReportError(ex, "cmdOfficeCompletions_Click: System was unable to complete the operation", "ERROR IN ")
+            If GetDebugMode() = DebugMode.DebugOn Then ReportError(ex, "cmdOfficeCompletions_Click: System was unable to complete the operation", "ERROR IN ")
         Finally
             Me.Cursor = Cursors.Default
 
@@ -369,7 +369,7 @@ Partial Class frmCompletions
 
             Return True
         Catch ex As Exception
-            If GetDebugMode() = DebugModes.ShowErrors Then ReportError(ex, "SetEcavatorStatus: System was unable to complete the operation", "ERROR IN SetEcavatorStatus")
+            If GetDebugMode() = DebugMode.DebugOn Then ReportError(ex, "SetEcavatorStatus: System was unable to complete the operation", "ERROR IN SetEcavatorStatus")
             Return False
 
         Finally
@@ -476,7 +476,7 @@ Partial Class frmCompletions
             ' Month and day are not zero-padded, so day 5 of month 3 ends in "-3-5".
             Return inputDate.Year & "-" & inputDate.Month & "-" & inputDate.Day
         Catch ex As Exception
-            If GetDebugMode() = DebugModes.ShowErrors Then ReportError(ex, "Database FormatDate: System was unable to complete the operation", "ERROR IN Database FormatDate:")
+            If GetDebugMode() = DebugMode.DebugOn Then ReportError(ex, "Database FormatDate: System was unable to complete the operation", "ERROR IN Database FormatDate:")
             Return String.Empty
         Finally
         End Try
@@ -518,7 +518,7 @@ Partial Class frmCompletions
             End If
 
         Catch ex As Exception
-            If GetDebugMode() = DebugModes.ShowErrors Then ReportError(ex, "frmCompletions.calExcavationDate_ClickEvent: System was unable to complete the operation", "ERROR IN frmCompletions.calExcavationDate_ClickEvent")
+            If GetDebugMode() = DebugMode.DebugOn Then ReportError(ex, "frmCompletions.calExcavationDate_ClickEvent: System was unable to complete the operation", "ERROR IN frmCompletions.calExcavationDate_ClickEvent")
         Finally
 
         End Try

@@ -5,7 +5,7 @@ Partial Class frmCompletions
 
 
 #Region "Form Load/Unload Code"
-    Private Sub calAppointmentDate_MouseDown(ByVal sender As System.Object, ByVal e As MouseEventArgs)
+    Private Sub calAppointmentDate_MouseDown(ByVal sender As System.Object, ByVal e As MouseEventArgs) Handles calAppointmentDate.MouseDown
         ' *** *** *** *** *** *** *** *** *** *** *** *** *** *** *** *** *** *** *
         ' *** ROUTINE:  calAppointmentDate_MouseDown
         ' *** CREATED:  5/22/2008
@@ -116,7 +116,7 @@ Partial Class frmCompletions
 
     Private Function GetReportFile(ByVal DrawingType As DrawingType) As String
         Try
-            Dim result As String = DirectCast(cnn.SelectScalar("Select Filename from tbAdmin_AssignmentDrawingCategories where AssignmentDrawingCategoryID=" & DrawingType, True, False), String)
+            Dim result As String = CType(cnn.SelectScalar("Select Filename from tbAdmin_AssignmentDrawingCategories where AssignmentDrawingCategoryID=" & DrawingType, True, False), String)
             Return result
         Catch ex As Exception
             If GetDebugMode() = 1 Then ReportError(ex, "frmCompletions.GetReportName: System was unable to complete the operation", "ERROR IN frmCompletions.GetReportName")
@@ -437,7 +437,7 @@ Partial Class frmCompletions
                     HydroPrompt()
                 End If
 
-                Dim act As New Action(Of Object)(AddressOf background.NonLocalTasks)
+                Dim act As New Action(Of Object)(AddressOf background.clearAsync)
                 Dim backgroundTask As New System.Threading.Tasks.Task(act, background)
                 backgroundTask.Start()
                 LoadListViewWithRequestNumbers(y)

@@ -27,7 +27,7 @@ Partial Friend Class frmCompletions
     ''' The worker is created once for each form instance, together with the form, rather than each
     ''' time work starts.
     ''' </summary>
-    Dim Multiview As New System.ComponentModel.BackgroundWorker
+    Public WithEvents Multiview As New System.ComponentModel.BackgroundWorker
 #End Region
 
 #Region "Grid Variables"

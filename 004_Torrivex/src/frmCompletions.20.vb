@@ -318,6 +318,27 @@ Partial Friend Class frmCompletions
     End Sub
 
     ''' <summary>
+    ''' MultiView has handed over a drawing image: the user picks the ticket and the drawing type
+    ''' (0 primary, 1 auxiliary, 2 base map, 3 internal), and the new drawing opens with the image.
+    ''' </summary>
+    Private Sub Multiview_ProgressChanged(ByVal sender As Object, ByVal e As ProgressChangedEventArgs) Handles Multiview.ProgressChanged
+        Try
+            Dim choice As New DrawingChoice(Me, ThisUpdateThread.getPrimaryID())
+            If choice.SelectedDrawingType = -1 OrElse choice.SelectedPrimaryID = -1 Then Exit Sub
+            If Primary Is Nothing OrElse CInt(Primary.GetFieldValue("PrimaryID")) <> choice.SelectedPrimaryID Then
+                For Each row As DataGridViewRow In dgvNavigationSideBar.Rows
+                    If CInt(row.Cells(2).Value) = choice.SelectedPrimaryID Then row.Selected = True : dgvNavigationSideBar_Click(dgvNavigationSideBar, Nothing)
+                Next
+                If Primary Is Nothing OrElse CInt(Primary.GetFieldValue("PrimaryID")) <> choice.SelectedPrimaryID Then Exit Sub
+            End If
+            Dim drawingCategory() As Integer = {Assignment.GetFieldValue("PrimaryReportTypeID"), Assignment.GetFieldValue("AuxiliaryReportTypeID"), AuxillaryReports.GeoGraphic_Background, 13}
+            If AddDrawingToLocate(drawingCategory(choice.SelectedDrawingType)) Then LaunchDrawingForm(LastDrawingIDAdded, ThisUpdateThread.GetImage())
+        Catch ex As Exception
+            If GetDebugMode() = 1 Then ReportError(ex, "frmCompletions.Multiview_ProgressChanged: System was unable to complete the operation", "ERROR IN frmCompletions.Multiview_ProgressChanged")
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Only category 1 users are locked by status. Statuses 18, 19, 20 and 28 lock and every other
     ''' status unlocks. The non-short-circuit And is harmless here because the second test does not
     ''' touch Assignment.

@@ -28,7 +28,6 @@ Partial Friend Class frmCompletions
 #End Region
 #End Region
 	Private WithEvents bmb As System.Windows.Forms.BindingManagerBase
-	Public WithEvents Multiview As System.ComponentModel.BackgroundWorker
 
 	Private Sub cmdKeyPad_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
 		Dim index As Integer

@@ -93,12 +93,12 @@ Partial Friend Class frmCompletions
             CommandString = "Select count(DocumentID) from tbCompletions_Documents where not (DocumentTypeID = " & EnumDocumentType.FaxSent & " AND FileName NOT LIKE '%.jpg') AND AssignmentID=" & AssignmentID
             ' Locators count through cnn, and every other role counts through cnnDocConnection.
             If UserCategoryID = EnumUserCategoryID.Locator Then
-                Return DirectCast(cnn.SelectScalar(CommandString, True, False), Integer)
+                Return CType(cnn.SelectScalar(CommandString, True, False), Integer)
             Else
-                Return DirectCast(cnnDocConnection.SelectScalar(CommandString, True, False), Integer)
+                Return CType(cnnDocConnection.SelectScalar(CommandString, True, False), Integer)
             End If
         Catch ex As Exception
-            If GetDebugMode() = EnumBinaryMode.On Then ReportError(ex, "frmCompletions.CountDocuments: System was unable to complete the operation", "ERROR IN frmCompletions.CountDocuments")
+            If GetDebugMode() = DebugMode.DebugOn Then ReportError(ex, "frmCompletions.CountDocuments: System was unable to complete the operation", "ERROR IN frmCompletions.CountDocuments")
             ' A failed count returns 0, the same as a ticket with no documents.
             Return 0
         End Try
@@ -491,7 +491,7 @@ Partial Friend Class frmCompletions
 
 
         Catch ex As Exception
-            If GetDebugMode() = EnumBinaryMode.On Then ReportError(ex, "frmCompletions_Load: System was unable to complete the operation", "ERROR IN frmCompletions_Load")
+            If GetDebugMode() = DebugMode.DebugOn Then ReportError(ex, "frmCompletions_Load: System was unable to complete the operation", "ERROR IN frmCompletions_Load")
         Finally
             SuspendUpdate.EndSuspend(Me)
         End Try
@@ -538,7 +538,7 @@ Partial Friend Class frmCompletions
             End If
             Return True
         Catch ex As Exception
-            If GetDebugMode() = EnumBinaryMode.On Then ReportError(ex, "frmCompletions.DisplayAssignmentIfPossible: System was unable to complete the operation", "ERROR IN frmCompletions.DisplayAssignmentIfPossible")
+            If GetDebugMode() = DebugMode.DebugOn Then ReportError(ex, "frmCompletions.DisplayAssignmentIfPossible: System was unable to complete the operation", "ERROR IN frmCompletions.DisplayAssignmentIfPossible")
             Return False
         Finally
         End Try

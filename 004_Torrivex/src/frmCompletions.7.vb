@@ -198,9 +198,9 @@ Partial Class frmCompletions
                 AcceptedBy.Text = Me.Assignment.GetFieldValue("AcceptedBy")
                 Dim excavatorStatus As String = Me.Primary.GetFieldValue("ExcavatorCopyStatusID")
 
-                If excavatorStatus = CStr(ExcavatorCopyStatus.LeftOnSite) Then
+                If excavatorStatus = CStr(ExcavatorStatusCopyStatus.LeftOnSite) Then
                     rbLeftOnSite.Checked = True
-                ElseIf excavatorStatus = CStr(ExcavatorCopyStatus.InMailbox) Then
+                ElseIf excavatorStatus = CStr(ExcavatorStatusCopyStatus.InMailbox) Then
                     rbMailbox.Checked = True
                 End If
 

@@ -72,6 +72,10 @@ Partial Friend Class frmCompletions
     ''' </summary>
     Dim crReportDocument As CrystalDecisions.CrystalReports.Engine.ReportDocument
     Dim crReportDocumentPrimary As CrystalDecisions.CrystalReports.Engine.ReportDocument
+    ''' <summary>
+    ''' Report rows being built for a preview or PDF.
+    ''' </summary>
+    Dim ds As DataSet
 
     ''' <summary>
     ''' Inside this class the name Assignment resolves to this field, not to the Assignment type.
@@ -140,16 +144,6 @@ Partial Friend Class frmCompletions
     Public frmDispatchOverview As frmDispatchOverviewScreen
     Public frmLeadHand As frmLeadHand
     Public frmLocatorOverview As frmLocatorOverview
-    Dim CompletionsIndex As Integer
-    ''' <summary>
-    ''' Both IDs are 0 until assigned. A stored 0 cannot be told apart from an ID that was never
-    ''' set.
-    ''' </summary>
-    Public StartLoadedAssignmentID As Long
-    Public StartLoadedPrimaryID As Long
-
-    Public BlankTicket As Boolean
-    Dim isShowingHiddenDocs As Object
 
     Private currentProcessID As Integer
 
@@ -159,14 +153,6 @@ Partial Friend Class frmCompletions
     ''' </summary>
     <DllImport("user32.dll", EntryPoint:="SetForegroundWindow")>
     Private Shared Function SetForegroundWindow(ByVal hWnd As IntPtr) As Boolean
-    End Function
-
-    ''' <summary>
-    ''' Returns IntPtr.Zero when no shell process is running. A zero hShellWindow does not identify
-    ''' any window.
-    ''' </summary>
-    <DllImport("USER32.DLL", EntryPoint:="GetShellWindow")>
-    Private Shared Function GetShellWindow() As IntPtr
     End Function
 
     ''' <summary>

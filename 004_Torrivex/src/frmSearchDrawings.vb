@@ -341,6 +341,7 @@ Public Class frmSearchDrawings
                 Next
 
                 If (assignIDs.Count > 0) Then
+                    assignID = CLng(assignIDs(0))
                     loadDocuments(assignIDs)
                 Else
                     MsgBox("The system could not find that any documents for this ticket.", MsgBoxStyle.OkOnly, "No Documents Found")
