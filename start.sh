@@ -85,6 +85,8 @@ AuxilaryReportImageHeight 500
 PrimaryReportImageWidth 700
 PrimaryReportImageHeight 500
 ApplicationID 1
+FtpHost 127.0.0.1
+ReportExportFolder LateReports
 EOF
     echo '</DocumentElement>'
   } > "$OUT/settings.dat"

@@ -1,8 +1,8 @@
 -- Torrivex server database (MariaDB/MySQL): the tables, columns and stored procedures that the program's SQL uses,
--- and the lookup rows whose ids the program's enums (modGV) name. Load into an empty database, after documents.sql:
---   mariadb torrivex < server.sql
+-- and the lookup rows whose ids the program's enums (modGV) name. Load with the mariadb client (DELIMITER) into an empty
+-- database, after documents.sql:  mariadb torrivex < server.sql
 -- The locator's local SQLite copy is built from these tables' layout (inserts without column lists), so the column order
--- of each table is part of the schema. No user row is made here: the README shows how the first user is made.
+-- of each table is part of the schema. No user who can log in is made here: the README shows how the first user is made.
 
 -- Users and their computers --------------------------------------------------------------------------------------
 CREATE TABLE tbLogin_UserCategories (
@@ -985,8 +985,9 @@ INSERT INTO tbAdmin_Utilities (UtilityID, UtilityName) VALUES
  (65, 'BURLINGTONHYDRO');
 
 -- The documents database's table as the server connection sees it (frmTimeLogTabs' invoice and worksheet SQL joins
--- it with server tables). The documents database is named torrivex_docs.
-CREATE VIEW tbCompletions_Documents AS SELECT * FROM torrivex_docs.tbCompletions_Documents;
+-- it with server tables). The documents database is named torrivex_docs; where documents.sql was loaded into this same
+-- database, the table is already here and no view is made.
+CREATE VIEW IF NOT EXISTS tbCompletions_Documents AS SELECT * FROM torrivex_docs.tbCompletions_Documents;
 
 -- Stored procedures ------------------------------------------------------------------------------------------------
 DELIMITER //
