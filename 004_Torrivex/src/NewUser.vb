@@ -17,7 +17,7 @@ Public Class NewUser
         ' Each queued command must be a statement that can take the appended "Where UserID = ..."
         ' clause.
         If ListOfChangesToEnact.Count > 0 Then
-            For Each command In ListOfChangesToEnact
+            For Each command As String In ListOfChangesToEnact
                 Dim didWork = cnnServerConnection.ExecuteNonQuery(command & " Where UserID = " & UserID)
             Next
             ' Cleared so that the next Commit does not run these commands again.

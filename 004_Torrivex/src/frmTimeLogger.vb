@@ -26,7 +26,7 @@ Public Class frmTimeLogger
             FlowLayoutPanel1.Controls.SetChildIndex(NewDay, 0)
 
         Catch ex As Exception
-            DisplayError(ex)
+            U2Error.DisplayError(ex)
         End Try
     End Sub
     Private Sub btnFuture_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFuture.Click
@@ -54,7 +54,7 @@ Public Class frmTimeLogger
             FlowLayoutPanel1.Controls.RemoveAt(0)
 
         Catch ex As Exception
-            DisplayError(ex)
+            U2Error.DisplayError(ex)
         End Try
     End Sub
 
@@ -79,7 +79,7 @@ Public Class frmTimeLogger
                 ServiceItems.Add(si)
             Next
         Catch ex As Exception
-            DisplayError(ex)
+            U2Error.DisplayError(ex)
         End Try
     End Sub
 

@@ -39,12 +39,17 @@ Module modGlobalFunctions
         Return ConnectionStr
     End Function
 
+    ''' <summary>Joins a folder and a path relative to it with one "\".</summary>
+    Public Function PathAndFile(ByVal folder As String, ByVal relative As String) As String
+        Return folder.TrimEnd("\"c, "/"c) & "\" & relative.TrimStart("\"c, "/"c)
+    End Function
+
     'Returns UserID of suggested candidate (0 if nobody available)
     Public Function DetermineAutoDispatchUser(ByVal AssignmentID As Long, ByVal PrimaryID As Long, ByVal NNX As String) As Long
         Try
             Dim ExcavatorID As Long = cnnServerConnection.SelectScalar("Select Code From tbAdmin_Excavators Join tbCompletions_Assignments Using (ExcavatorID) Where AssignmentID = " & AssignmentID, True, False)
             'Required parameters as of now: ExcavatorID, NNX.
-            Dim suggestedUser As Object = AutoDispatch.GetSuggestedUser(ExcavatorID, NNX)
+            Dim suggestedUser As Object = AutoDispatch.bd(ExcavatorID, NNX)
             Return CLng(suggestedUser)
 
         Catch ex As Exception
@@ -220,11 +225,11 @@ Module modGlobalFunctions
     End Function
 
     Public Sub CreateNewAutolog(ByVal assignID As Integer, ByVal logUserID As Integer, ByVal logDescID As String, Optional ByVal logExplaination As String = "", Optional ByRef logDate As Date = Nothing, Optional ByVal serverUpload As Boolean = False)
-        If UserCategoryID = UserCategoryType.Manager Then
+        If UserCategoryID = UserCategoryType.Locator Then
             CreateNewAutologSynchronized(assignID, logUserID, logDescID, logExplaination, logDate, serverUpload)
         Else
             Dim pr As New autologParams(assignID, logUserID, logDescID, logExplaination, logDate, serverUpload)
-            Dim t As New Task(AddressOf createNewAutologAsync, pr)
+            Dim t As New Threading.Tasks.Task(AddressOf createNewAutologAsync, pr)
             t.Start()
         End If
     End Sub
@@ -243,7 +248,7 @@ Module modGlobalFunctions
             'Replacing apostropes with 2 apostropes - Saving as 1 will terminate access to the fields after the apostrophe
             'Replacing "Smart Quotes with double apostrophes
 
-            If UserCategoryID = UserCategoryType.Manager And Not serverUpload Then
+            If UserCategoryID = UserCategoryType.Locator And Not serverUpload Then
                 strSQL = "Insert into tbCompletions_Autolog ( AssignmentID, UserID, DescID, Explaination, logDate, bFieldAdded) values (" & _
                 assignID & "," & logUserID & "," & logDescID & ",'" & logExplaination & "', '" & cnn.ConvertDateAndTime(logDate) & "'," & _
                 1 & ")"

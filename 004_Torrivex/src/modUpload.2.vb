@@ -13,7 +13,7 @@ Partial Module modUpload
             ' Separators are stripped so the culture-formatted time can be used as a folder name.
             Dim str As String = Now.ToString.Replace("/", "").Replace(":", "").Replace(".", "").Replace("-", "").Replace("\", "").Replace(",", "").Replace(" ", "")
             Directory.CreateDirectory(Application.StartupPath & "\Databases\ " & str)
-            File.Copy((Application.StartupPath & Settings.DBLocalServer), (Application.StartupPath & "\Databases\ " & str & "\utilocate.db"))
+            File.Copy((Application.StartupPath & VelviDex.Settings.DBLocalServer), (Application.StartupPath & "\Databases\ " & str & "\utilocate.db"))
 
             Dim DBFile As New DBFile
             ' ?ID and ?File are left as parameter markers for StoreFile to fill.
