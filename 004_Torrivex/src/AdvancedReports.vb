@@ -19,7 +19,7 @@ Public Class AdvancedReports
             dt = cnn.SelectTable(sSql)
             Return dt
         Catch ex As Exception
-            DisplayError(ex)
+            U2Error.DisplayError(ex)
             Return Nothing
         End Try
 
@@ -40,7 +40,7 @@ Public Class AdvancedReports
             dt = cnn.SelectTable(sSql)
             Return dt
         Catch ex As Exception
-            DisplayError(ex)
+            U2Error.DisplayError(ex)
             Return Nothing
         End Try
 
@@ -74,7 +74,7 @@ Public Class AdvancedReports
             dt = cnn.SelectTable(sSql)
             Return dt
         Catch ex As Exception
-            DisplayError(ex)
+            U2Error.DisplayError(ex)
             Return Nothing
         End Try
         
@@ -147,7 +147,7 @@ Public Class AdvancedReports
             ' End Coding for the locates and clears report
             Return dt2
         Catch ex As Exception
-            DisplayError(ex)
+            U2Error.DisplayError(ex)
             Return Nothing
         End Try
 
@@ -519,7 +519,7 @@ Public Class AdvancedReports
             dt = cnn.SelectTable(sSql)
             Return dt
         Catch ex As Exception
-            DisplayError(ex)
+            U2Error.DisplayError(ex)
             Return Nothing
         End Try
 
@@ -572,7 +572,7 @@ Public Class AdvancedReports
             Next
             Return dt
         Catch ex As Exception
-            DisplayError(ex)
+            U2Error.DisplayError(ex)
             Return Nothing
         End Try
     End Function
@@ -606,7 +606,7 @@ Public Class AdvancedReports
             Next
             Return dt
         Catch ex As Exception
-            DisplayError(ex)
+            U2Error.DisplayError(ex)
             Return Nothing
         End Try
     End Function
@@ -639,7 +639,7 @@ Public Class AdvancedReports
             dt = cnn.SelectTable(sSql)
             Return dt
         Catch ex As Exception
-            DisplayError(ex)
+            U2Error.DisplayError(ex)
             Return Nothing
         End Try
     End Function
@@ -712,7 +712,7 @@ Public Class AdvancedReports
             dt.Rows(0)(8) = Year
             Return dt
         Catch ex As Exception
-            DisplayError(ex)
+            U2Error.DisplayError(ex)
             Return Nothing
         End Try
 

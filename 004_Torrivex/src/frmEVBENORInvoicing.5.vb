@@ -321,10 +321,10 @@ Partial Public Class frmEVBENORInvoicing
                                 data.WriteXml(invoiceXmlFilepath, XmlWriteMode.WriteSchema)
                                 Dim iid As Long = SaveInvoiceReport(CInt(utility), args.EndDate, invoiceXmlFilepath, invoiceXmlFilename)
                                 data = CreateNewBellLac(calStartDate.SelectedDate, calEndDate.SelectedDate, -1, "20,4,79", False, True)
-                                ' This copy goes to a fixed path outside LateReports and is not
+                                ' This copy goes to a fixed name in the report export folder, not
                                 ' linked to the invoice id. Every Bell Canada or Bell Aliant batch
                                 ' overwrites it.
-                                data.WriteXml("C:\BellWeeklyLacReport.xml")
+                                data.WriteXml(IO.Path.Combine(LocalSettings.ReportExportFolder, "BellWeeklyLacReport.xml"))
                                 Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True)
                                 Dim filename As String
                                 Dim filepath As String
@@ -361,9 +361,9 @@ Partial Public Class frmEVBENORInvoicing
                                 ' and the "98" argument. Its late and LAC outputs also come from
                                 ' this table rather than the invoiced summary.
                                 data = CreateNewBellTorontoLac(calStartDate.SelectedDate, calEndDate.SelectedDate, -1, "98", False, True)
-                                ' Fixed path outside LateReports, overwritten by every Bell
+                                ' Fixed name in the report export folder, overwritten by every Bell
                                 ' Toronto batch.
-                                data.WriteXml("C:\BellTorontoWeeklyLacReport.xml")
+                                data.WriteXml(IO.Path.Combine(LocalSettings.ReportExportFolder, "BellTorontoWeeklyLacReport.xml"))
                                 Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True)
                                 Dim filename As String
                                 Dim filepath As String

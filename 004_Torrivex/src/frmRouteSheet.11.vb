@@ -431,7 +431,7 @@ Partial Public Class frmRouteSheet
 
             ' Outside develop mode, any exception here is dropped without a message. That includes
             ' the ApplicationException raised for a missing table.
-            If GetDebugMode() = DebugModes.Develop Then
+            If GetDebugMode() = DebugMode.DebugOn Then
 
                 ReportError(ex, "cmdIncentiveProgramReport_click: System was unable to complete the operation", "ERROR IN cmdIncentiveProgramReport_click")
 
@@ -451,7 +451,7 @@ Partial Public Class frmRouteSheet
             Return
         Catch ex As Exception
 
-            If GetDebugMode() = DebugModes.Develop Then
+            If GetDebugMode() = DebugMode.DebugOn Then
 
                 ReportError(ex, " cmdExit_Click: System was unable to complete the operation", "ERROR IN cmdExit_Click")
 

@@ -35,7 +35,7 @@ Public Class frmSoldaliaOEBReport
             CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None
 
             CrystalReportViewer1.ReportSource = oReport
-            oebTotals.WriteXmlSchema("D:\OEBReport.xsl")
+            oebTotals.WriteXmlSchema(IO.Path.Combine(LocalSettings.ReportExportFolder, "OEBReport.xsl"))
         End If
 
 
