@@ -310,7 +310,7 @@ SkipBottom:
                 Dim rfr As String = String.Empty
                 If Settings.ContainsKey(79) AndAlso Settings(79) = 1 Then
                     Dim sql1 As String = "Select RequestNumber From tbCompletions_Assignments Where AssignmentID = " & CLng(row("AssignmentID"))
-                    Dim requestNumber As String = DirectCast(cnnServerConnection.SelectScalar(sql1, True, False), String)
+                    Dim requestNumber As String = CType(cnnServerConnection.SelectScalar(sql1, True, False), String)
                     ' A document whose assignment has no request number is skipped, so it is not
                     ' downloaded.
                     If requestNumber Is Nothing Then
