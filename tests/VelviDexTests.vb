@@ -230,6 +230,27 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
+    Public Sub V22_ActivationRefusesAnUnknownCompanyCode()
+        Exec("CREATE TABLE IF NOT EXISTS CompanyCodes (CompanyID INT, Code VARCHAR(50), Licenses INT);" &
+             "CREATE TABLE IF NOT EXISTS ActiveComputers (ComputerID INT AUTO_INCREMENT PRIMARY KEY, CompanyID INT, ComputerSignature VARCHAR(255))")
+        Dim refused, active As Boolean
+        Dim form As ActivationForm = Nothing
+        WhenShown(Of ActivationForm)(Sub(f)
+                                         form = f
+                                         f.Controls.Find("TextBox1", True)(0).Text = "NO-SUCH-CODE"
+                                         WhenShown(Of Form)(Sub(box)
+                                                                refused = True
+                                                                box.Close()
+                                                            End Sub, Sub() CType(f.Controls.Find("btnSubmit", True)(0), Button).PerformClick(), "MessageBoxForm")
+                                         CType(f.Controls.Find("btnExit", True)(0), Button).PerformClick()
+                                     End Sub, Sub() active = Activation.isActive())
+        form.Dispose()
+        Assert.True(refused)
+        Assert.False(active)
+        Assert.Equal(0L, Scalar("select count(*) from ActiveComputers"))
+    End Sub
+
+    <Fact>
     Public Sub V23_RegistrationRefusesACodeItCannotMatch()
         CodeConstructionTools.DebugMode = CodeConstructionTools.DebugModeTypes.runSilent
         Try
@@ -312,6 +333,16 @@ Public Class VelviDexTests
             VelviDexError.ChangeNotification(New NotifyMsgBox())
         End Try
         Assert.All(logs, Sub(log) Assert.Contains("boom", File.ReadAllText(log)))
+    End Sub
+
+    <Fact>
+    Public Sub V29_MsgBoxNotifierShowsTheMessage()
+        Dim caption As String = Nothing
+        WhenShown(Of Form)(Sub(box)
+                               caption = box.Text
+                               box.Close()
+                           End Sub, Sub() NotificationFactory.getNotifyMsgBox().Notify("copied"), "MessageBoxForm")
+        Assert.Equal("Title", caption)
     End Sub
 
     <Fact>

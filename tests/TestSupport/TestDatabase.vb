@@ -58,6 +58,29 @@ Public Class TestDatabase
         Return loaded
     End Function
 
+    Private schemaLoaded As Boolean
+
+    ''' <summary>
+    ''' Loads the program's schema (004_Torrivex/src/Database: documents.sql, then server.sql) into Name,
+    ''' once a run, with the mariadb client as the schema asks (DELIMITER).
+    ''' </summary>
+    Public Sub LoadSchema()
+        If schemaLoaded Then Return
+        Dim folder = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "004_Torrivex", "src", "Database"))
+        For Each file In {"documents.sql", "server.sql"}
+            Dim start As New ProcessStartInfo("mariadb", "-h" & Server & " -u" & User & " -p" & Password & " " & Name) With {
+                .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardError = True}
+            Using p = Process.Start(start)
+                p.StandardInput.Write(IO.File.ReadAllText(Path.Combine(folder, file)))
+                p.StandardInput.Close()
+                Dim errors = p.StandardError.ReadToEnd()
+                p.WaitForExit()
+                If p.ExitCode <> 0 Then Throw New InvalidOperationException(file & ": " & errors)
+            End Using
+        Next
+        schemaLoaded = True
+    End Sub
+
     ''' <summary>Runs SQL (several statements allowed) on the test database.</summary>
     Public Sub Execute(ByVal sql As String)
         MySqlHelper.ExecuteNonQuery(ConnectionString, sql)
