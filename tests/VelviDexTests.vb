@@ -359,6 +359,48 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
+    Public Sub V33_EmailNotifierSendsTheMessageOverSmtp()
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        listener.Start()
+        Dim received As New Text.StringBuilder()
+        Dim smtp As New Threading.Thread(Sub()
+                                             Using client = listener.AcceptTcpClient(), reader As New StreamReader(client.GetStream()), writer As New StreamWriter(client.GetStream()) With {.AutoFlush = True, .NewLine = vbCrLf}
+                                                 writer.WriteLine("220 test")
+                                                 Dim inData As Boolean
+                                                 Do
+                                                     Dim line = reader.ReadLine()
+                                                     If line Is Nothing Then Exit Do
+                                                     received.AppendLine(line)
+                                                     If inData Then
+                                                         If line = "." Then inData = False : writer.WriteLine("250 queued")
+                                                     ElseIf line.StartsWith("EHLO") Then
+                                                         writer.WriteLine("250-test") : writer.WriteLine("250 AUTH PLAIN")
+                                                     ElseIf line.StartsWith("AUTH") Then
+                                                         writer.WriteLine("235 ok")
+                                                     ElseIf line = "DATA" Then
+                                                         inData = True : writer.WriteLine("354 go")
+                                                     ElseIf line = "QUIT" Then
+                                                         writer.WriteLine("221 bye") : Exit Do
+                                                     Else
+                                                         writer.WriteLine("250 ok")
+                                                     End If
+                                                 Loop
+                                             End Using
+                                         End Sub)
+        smtp.Start()
+        Dim settings = VelviDexMySettings()
+        settings("EmailSMTPServer") = "127.0.0.1" : settings("EmailSMTPPort") = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
+        settings("EmailFromAddress") = "ftp@example.com" : settings("EmailUsername") = "ftp" : settings("EmailPassword") = "secret"
+        NotificationFactory.getNotifyEmail(New Collection From {"office@example.com"}, "Downloads").Notify("3 tickets downloaded")
+        smtp.Join(10000)
+        listener.Stop()
+        Dim mail = received.ToString()
+        Assert.Contains("RCPT TO:<office@example.com>", mail)
+        Assert.Contains("Subject: Downloads", mail)
+        Assert.Contains("3 tickets downloaded", mail)
+    End Sub
+
+    <Fact>
     Public Sub V32_DownloadNotifiersWriteTheirRows()
         Exec("CREATE TABLE IF NOT EXISTS tbFTPDownload (FileID INT AUTO_INCREMENT PRIMARY KEY, DateDownload DATETIME NULL, Filename VARCHAR(255), RequestNumber INT NULL, CallTypeID INT NULL, Status INT, FileTypeID INT);" &
              "CREATE TABLE IF NOT EXISTS tbCompletions_Documents (DocumentID INT AUTO_INCREMENT PRIMARY KEY, AssignmentID INT, Date DATETIME NULL, Description VARCHAR(255), FileName VARCHAR(255), DocumentTypeID INT, RequestNumber INT)")

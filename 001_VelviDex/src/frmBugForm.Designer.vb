@@ -39,6 +39,7 @@ Partial Class frmBugForm
         Me.txtErrorText.ScrollBars = System.Windows.Forms.ScrollBars.Both
         Me.txtErrorText.Size = New System.Drawing.Size(460, 160)
         Me.txtErrorText.TabIndex = 1
+        Me.txtErrorText.TabStop = False
         '
         'lblComments
         '
