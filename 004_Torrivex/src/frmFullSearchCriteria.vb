@@ -17,8 +17,9 @@ Public Class frmFullSearchCriteria
     Private Sub cmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExit.Click
         bCancelled = True
         SearchClause = String.Empty
-        ' Hide rather than Close keeps the instance and its fields readable by the caller.
-        Me.Hide()
+        ' Closing a dialog shown with ShowDialog only hides it, so the instance and its fields stay
+        ' readable by the caller (Hide would leave the caller disabled under Mono).
+        Me.Close()
     End Sub
     ''' <summary>
     ''' Must run before the form is shown. It fills every combo and puts a shared "Any" item with ID
@@ -529,7 +530,7 @@ Public Class frmFullSearchCriteria
             bCancelled = False
             ' Only reached when building succeeded. On an exception the form stays open and
             ' bCancelled keeps its earlier value.
-            Me.Hide()
+            Me.Close()
         Catch ex As Exception
             If CodeConstructionTools.GetDebugMode() = 1 Then
                 CodeConstructionTools.ReportError(ex, "frmFullSearchCriteria.cmdAccept_Click: System was unable to complete the operation", "ERROR IN frmFullSearchCriteria.cmdAccept_Click")

@@ -51,7 +51,7 @@ Public Class frmManageGroupings
 
         cancelledStatus = True
 
-        Me.Hide()
+        Me.Close()
 
     End Sub
     ''' <summary>
@@ -91,7 +91,7 @@ Public Class frmManageGroupings
                        "to compete your request and will return to the calling " & vbNewLine & _
                        "form.", MsgBoxStyle.Exclamation, "ERROR: NO LOCATES AVAILABLE TO GROUP")
                 cancelledStatus = True
-                Me.Hide()
+                Me.Close()
                 Exit Sub
             End If
 
@@ -116,7 +116,7 @@ Public Class frmManageGroupings
                        "with the records in the database.  The system is not able to continue " & vbNewLine & _
                        "with the grouping procedure.", MsgBoxStyle.Critical, "ERROR: UNABLE TO LOCATE DATABASE RECORDS")
                 cancelledStatus = True
-                Me.Hide()
+                Me.Close()
                 Exit Sub
             End If
 
@@ -173,7 +173,7 @@ Public Class frmManageGroupings
             cnnServerConnection.ExecuteNonQuery(strGroupLocates)
 
             ' cancelledStatus stays False here, which tells the caller the grouping was applied.
-            Me.Hide()
+            Me.Close()
 
         Catch excError As Exception
             ' Errors are shown only in debug mode, and the form stays open.
