@@ -49,6 +49,8 @@ EOF
 tables() { mariadb -uroot -N -e "select count(*) from information_schema.tables where table_schema='$1'"; }
 [ "$(tables $DOCS)" != 0 ] || mariadb -uroot $DOCS < "$SQL/documents.sql"
 [ "$(tables $DB)" != 0 ] || mariadb -uroot $DB < "$SQL/server.sql"
+# The server connection's invoice and worksheet SQL joins the documents table with server tables.
+mariadb -uroot $DB -e "CREATE VIEW IF NOT EXISTS tbCompletions_Documents AS SELECT * FROM $DOCS.tbCompletions_Documents"
 
 # The program, built once.
 if [ ! -f "$OUT/Torrivex.exe" ]; then

@@ -187,6 +187,7 @@ CREATE TABLE tbCompletions_Primary (
   NetworkXNum VARCHAR(50) NOT NULL DEFAULT '',
   DiameterOfMain VARCHAR(50) NOT NULL DEFAULT '',
   Other VARCHAR(255) NOT NULL DEFAULT '',
+  bFieldAdded TINYINT NOT NULL DEFAULT 0,
   KEY (AssignmentID)
 );
 
@@ -260,6 +261,7 @@ CREATE TABLE tbCompletions_AssignmentPolygons (
   AssignmentID INT NOT NULL,
   PolygonCode VARCHAR(20) NOT NULL,
   hasResponded TINYINT NOT NULL DEFAULT 0,
+  bFieldAdded TINYINT NOT NULL DEFAULT 0,
   PRIMARY KEY (AssignmentID, PolygonCode)
 );
 
@@ -394,6 +396,13 @@ CREATE TABLE tbAdmin_UtilityBillingCategories (
   DataType VARCHAR(20) NOT NULL DEFAULT 'decimal',
   FieldOrder INT NOT NULL DEFAULT 0,
   reasonid VARCHAR(20) NOT NULL DEFAULT ''
+);
+
+-- The billing rows an auxiliary (utility) of a ticket gets (modUpload_AddNewAuxilaryBillingRecords).
+CREATE TABLE tbAdmin_UtilityBillingDetails (
+  UtilityID INT NOT NULL,
+  UtilityBillingCatID INT NOT NULL,
+  PRIMARY KEY (UtilityID, UtilityBillingCatID)
 );
 
 CREATE TABLE tbAdmin_UtilityBillingRates (
@@ -983,11 +992,9 @@ INSERT INTO tbAdmin_Utilities (UtilityID, UtilityName) VALUES
  (57, 'HaltonRegionStorm_Burlington'), (58, 'HaltonRegionFibre_HaltonHills'), (59, 'HaltonRegionFibre_Burlington'),
  (60, 'GrimsbyPower'), (61, 'BurlingtonTraffic'), (62, 'BurlingtonStreet'), (63, 'BurlingtonStorm'), (64, 'BurlingtonFibre'),
  (65, 'BURLINGTONHYDRO');
-
--- The documents database's table as the server connection sees it (frmTimeLogTabs' invoice and worksheet SQL joins
--- it with server tables). The documents database is named torrivex_docs; where documents.sql was loaded into this same
--- database, the table is already here and no view is made.
-CREATE VIEW IF NOT EXISTS tbCompletions_Documents AS SELECT * FROM torrivex_docs.tbCompletions_Documents;
+-- Every utility gets the marked, S and cleared billing rows.
+INSERT INTO tbAdmin_UtilityBillingDetails (UtilityID, UtilityBillingCatID)
+  SELECT UtilityID, UtilityBillingCatID FROM tbAdmin_Utilities, tbAdmin_UtilityBillingCategories WHERE UtilityBillingCatID IN (1, 2, 5);
 
 -- Stored procedures ------------------------------------------------------------------------------------------------
 DELIMITER //
