@@ -25,8 +25,8 @@ Friend Class frmAuxiliaryDrawing
     ''' New Bitmap throws if the file is missing, so the form cannot be created without these
     ''' images.
     ''' </summary>
-    Dim CollapseImage As New Bitmap(Application.StartupPath & "\images\Collapse.bmp")
-    Dim ExpandImage As New Bitmap(Application.StartupPath & "\images\Expand.bmp")
+    Dim CollapseImage As New Bitmap(IO.Path.Combine(Application.StartupPath, "images", "Collapse.bmp"))
+    Dim ExpandImage As New Bitmap(IO.Path.Combine(Application.StartupPath, "images", "Expand.bmp"))
 
     ''' <summary>
     ''' One instance is shared and reused, so the drawings collection lives as long as that instance

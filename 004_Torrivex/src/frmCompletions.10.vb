@@ -370,7 +370,7 @@ Partial Friend Class frmCompletions
                         ' keeps a file-based Bitmap's file locked until disposal. The thumbnail is
                         ' forced to 180x180 whatever the aspect ratio. Any load failure, such as a
                         ' non-image file, clears the preview.
-                        Dim oImage As Image = New Bitmap(pdfPath & LCFilename)
+                        Dim oImage As Image = New Bitmap((pdfPath & LCFilename).Replace("\"c, IO.Path.DirectorySeparatorChar))
                         Dim oCallback As Image.GetThumbnailImageAbort = Nothing
                         pbPreview.Image = oImage.GetThumbnailImage(180, 180, oCallback, IntPtr.Zero)
                         oImage.Dispose()

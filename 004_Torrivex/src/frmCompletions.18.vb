@@ -32,6 +32,8 @@ Partial Class frmCompletions
         ' *** MODIFIED: 8/10/2008
         ' *** DESCRIP:  Confirms and logs a change of the excavation date.
         ' *** *** *** *** *** *** *** *** *** *** *** *** *** *** *** *** *** *** *
+        ' The designer sets a date while the form is built, before any ticket is loaded.
+        If Assignment Is Nothing Then Exit Sub
         Try
             If Assignment.GetFieldValue("ExcavationDate") = "" OrElse calExcavationDate.SelectedDate <> DateTime.Parse(Assignment.GetFieldValue("ExcavationDate")) Then
                 Dim msgResult As Integer = MsgBox("Please confirm you want to change the excavation date of this locate to " & calExcavationDate.SelectedDate & ".", MsgBoxStyle.YesNo, "CONFIRM EXCAVATION DATE CHANGE")

@@ -36,8 +36,8 @@ Partial Friend Class frmCompletions
     ''' missing or unreadable file in the images folder under the startup path therefore makes the
     ''' constructor throw. GDI+ also keeps each file open for as long as its Bitmap lives.
     ''' </summary>
-    Dim CollapseImage As New System.Drawing.Bitmap(Application.StartupPath + "\images\Collapse.bmp")
-    Dim ExpandImage As New System.Drawing.Bitmap(Application.StartupPath + "\images\Expand.bmp")
+    Dim CollapseImage As New System.Drawing.Bitmap(IO.Path.Combine(Application.StartupPath, "images", "Collapse.bmp"))
+    Dim ExpandImage As New System.Drawing.Bitmap(IO.Path.Combine(Application.StartupPath, "images", "Expand.bmp"))
 #End Region
 #End Region
 
@@ -67,11 +67,10 @@ Partial Friend Class frmCompletions
 #Region "START STATUS WINDOW VARIABLES AND METHODS"
 
     ''' <summary>
-    ''' Field initializers run before the constructor body, so this handle is read once per form
-    ''' instance. It is not refreshed later, for example if the shell restarts, and it may be
-    ''' IntPtr.Zero.
+    ''' Read by GetOpenWindowsFromPID before each window enumeration (a Windows desktop call, so
+    ''' not while the form is built); it may be IntPtr.Zero.
     ''' </summary>
-    Dim hShellWindow As IntPtr = GetShellWindow()
+    Dim hShellWindow As IntPtr
 
     '//CREATE EMPTY DICTIONARY, THIS IS WHERE VALUES(HWND AND PROGRAM TITLE) WILL BE STORED
     Private dictWindows As New Dictionary(Of IntPtr, String)

@@ -278,7 +278,7 @@ Partial Friend Class frmCompletions
                         AddDrawingToLocate(LocateType, -1, Category, Filename, True)
 
                         AddedDrawing = True
-                        Background = Image.FromFile(Filename & ".jpg")
+                        Background = Image.FromFile((Filename & ".jpg").Replace("\"c, IO.Path.DirectorySeparatorChar))
                         Exit For
                     Else
                         MsgBox("Native File not found: " & Filename & vbCrLf & vbCrLf & "This drawing will not be added to the ticket" & vbCrLf & "Please add this image separately to add it as a background image")

@@ -203,7 +203,7 @@ Partial Friend Class frmCompletions
                     tFileName = "Picture" + iterator.ToString + ".jpg"
                     tFileDestination = Application.StartupPath() & "\Documents\" & Me.Assignment.GetFieldValue("AssignmentID") & "\" & tFileName
                 Loop While File.Exists(tFileDestination)
-                frm.bitmap.Save(tFileDestination, Imaging.ImageFormat.Jpeg)
+                frm.bitmap.Save(tFileDestination.Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Jpeg)
                 CreateNewAutolog(Me.Assignment.GetFieldValue("AssignmentID"), UserID, 4, "", Now, False)
                 UpdateAssignment()
                 AddSupplementalDocumentToLocalTable(Me.Assignment.GetFieldValue("AssignmentID"), tFileName, description, True, 3)
@@ -258,6 +258,7 @@ Partial Friend Class frmCompletions
     Public Function GetOpenWindowsFromPID(ByVal processID As Int32) As IDictionary(Of IntPtr, String)
         dictWindows.Clear()
         currentProcessID = processID
+        hShellWindow = GetShellWindow()
         EnumWindows(AddressOf enumWindowsInternal, 0)
         Return dictWindows
     End Function

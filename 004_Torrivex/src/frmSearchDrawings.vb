@@ -153,7 +153,7 @@ Public Class frmSearchDrawings
                         ' A thumbnail copy is taken and the source bitmap disposed at once,
                         ' because a Bitmap built from a file keeps that file locked until it is
                         ' disposed.
-                        Dim myBitmap As New System.Drawing.Bitmap(path & fileName)
+                        Dim myBitmap As New System.Drawing.Bitmap((path & fileName).Replace("\"c, IO.Path.DirectorySeparatorChar))
                         pbPreview.Image = myBitmap.GetThumbnailImage(180, 180, Nothing, IntPtr.Zero)
                         myBitmap.Dispose()
                     Catch
