@@ -970,11 +970,15 @@ INSERT INTO tbAdmin_UtilityBillingCategories (UtilityBillingCatID, FieldTypeCat,
  (15, 'HALTON STREET', 'decimal', 15), (16, 'UNASSUMED FC', 'boolean', 16), (17, 'MAIN FLUSH', 'boolean', 17),
  (18, 'MITATOR STREET', 'decimal', 18);
 
-INSERT INTO tbAdmin_AssignmentDrawingCategories (AssignmentDrawingCategoryID, DrawingCategory) VALUES
- (1, 'Primary Paper Map'), (2, 'Auxiliary Locate Report'), (3, 'Geographic Background'), (4, 'Primary With Disclaimer'),
- (5, 'Primary Paper Map RP'), (7, 'Proceed Primary Sewer'), (8, 'Primary Field Verified Map'), (9, 'Private With Disclaimer'),
- (10, 'Stop Primary Sewer'), (11, 'Aux Sewer'), (14, 'Sketch Basic'), (15, 'Sketch Expanded'),
- (16, 'UtiliMap AccuMap SketchMap'), (21, 'Line');
+-- Filename is the report template (Reports\<Filename>) the completions screen fills for the category; pages are 700 x 500.
+INSERT INTO tbAdmin_AssignmentDrawingCategories (AssignmentDrawingCategoryID, DrawingCategory, Filename, DrawingWidth, DrawingHeight) VALUES
+ (1, 'Primary Paper Map', 'PrimarySheet.rpt', 700, 500), (2, 'Auxiliary Locate Report', 'AuxiliarySheet.rpt', 700, 500),
+ (3, 'Geographic Background', 'AuxiliarySheet.rpt', 700, 500), (4, 'Primary With Disclaimer', 'PrimarySheet.rpt', 700, 500),
+ (5, 'Primary Paper Map RP', 'PrimarySheet.rpt', 700, 500), (7, 'Proceed Primary Sewer', 'PrimarySheet.rpt', 700, 500),
+ (8, 'Primary Field Verified Map', 'PrimarySheet.rpt', 700, 500), (9, 'Private With Disclaimer', 'PrimarySheet.rpt', 700, 500),
+ (10, 'Stop Primary Sewer', 'PrimarySheet.rpt', 700, 500), (11, 'Aux Sewer', 'AuxiliarySheet.rpt', 700, 500),
+ (14, 'Sketch Basic', 'PrimarySheet.rpt', 700, 500), (15, 'Sketch Expanded', 'PrimarySheet.rpt', 700, 500),
+ (16, 'UtiliMap AccuMap SketchMap', 'PrimarySheet.rpt', 700, 500), (21, 'Line', 'PrimarySheet.rpt', 700, 500);
 
 INSERT INTO tbAdmin_Utilities (UtilityID, UtilityName) VALUES
  (1, 'BellCanada'), (2, 'BellAliant'), (3, 'BellHourly'), (4, 'Soldalia'), (5, 'BellToronto'), (6, 'BellFibreToTheHome'),
