@@ -46,10 +46,11 @@ Public Class MultipleTicketChangeSelectionForm
 
     ''' <summary>
     ''' A user close is cancelled and the form only hidden, so the instance and its public flags
-    ''' stay readable by the caller afterwards.
+    ''' stay readable by the caller afterwards. A close that Accept or Cancel started (DialogResult
+    ''' set; Mono reports it as UserClosing) goes ahead, so ShowDialog returns that result.
     ''' </summary>
     Private Sub MultipleTicketChangeSelectionForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        If e.CloseReason = CloseReason.UserClosing Then
+        If e.CloseReason = CloseReason.UserClosing AndAlso Me.DialogResult = DialogResult.None Then
             e.Cancel = True
             Me.Hide()
         End If
