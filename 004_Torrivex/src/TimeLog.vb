@@ -487,13 +487,13 @@ Public Class TimeLog
             'removed all fields
             LocalTimeDB.Delete("TimeLog_ServiceItems", "LocalID=" & LocalID)
             If PrimaryID <> 0 Then
-                cnn.ExecuteNonQuery("update tbCompletions_PrimaryDetails set `Value`=0 where PrimaryID=" & PrimaryID)
+                cnn.ExecuteNonQuery("update tbCompletions_PrimaryDetails set FieldValue=0 where PrimaryID=" & PrimaryID)
             End If
             For Each thisservice As ServiceItem In Me.ServiceItems
                 LocalTimeDB.ExecuteNonQuery("Insert into TimeLog_ServiceItems (LocalID,ServiceItemID) values (" & LocalID & "," & thisservice.ID & ")")
                 'post save
                 If PrimaryID <> 0 Then
-                    cnn.ExecuteNonQuery("update tbCompletions_PrimaryDetails set `Value`=1 where PrimaryID=" & PrimaryID & " and PrimaryDetailsFieldID=" & thisservice.ID)
+                    cnn.ExecuteNonQuery("update tbCompletions_PrimaryDetails set FieldValue=1 where PrimaryID=" & PrimaryID & " and PrimaryDetailsFieldID=" & thisservice.ID)
                 End If
             Next
         Catch ex As Exception

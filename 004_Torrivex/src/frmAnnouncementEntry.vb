@@ -93,17 +93,14 @@ Public Class frmAnnouncementEntry
         End Get
     End Property
 
+    ''' <summary>Ends the dialog by its DialogResult (Hide would leave the calling forms disabled under Mono).</summary>
     Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdOK.Click
-        If txtMessage.Text.Trim = String.Empty Then
-            MsgBox("Please enter the message.", MsgBoxStyle.Exclamation, "ANNOUNCEMENT")
-            Exit Sub
-        End If
         Cancelled = False
-        Hide()
+        DialogResult = DialogResult.OK
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCancel.Click
         Cancelled = True
-        Hide()
+        DialogResult = DialogResult.Cancel
     End Sub
 End Class

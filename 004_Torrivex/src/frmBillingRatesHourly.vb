@@ -93,7 +93,7 @@ Public Class frmBillingRatesHourly
         Try
             Dim strSQL As String
 
-            strSQL = "update tbBilling_RatesHourly set "
+            strSQL = "update tbBilling_HourlyRates set "
             ' Invariant culture always writes a period as the decimal separator, whatever the
             ' workstation's regional settings: a rate of 12.5 goes into the SQL as 12.5, never
             ' 12,5. CDec throws on an empty or non-numeric cell, which lands in the Catch.

@@ -212,7 +212,7 @@ Public Class frmCustomers
             End If
 
             sSQL = "UPDATE tbAdmin_Excavators SET "
-            For i As Integer = 1 To controlTxtFields.Length - 1
+            For i As Integer = 0 To controlTxtFields.Length - 1
                 sSQL &= excavatorFields(i) & "='" & controlTxtFieldValues(i) & "',"
             Next
 

@@ -2,8 +2,22 @@ Imports MySql.Data.MySqlClient
 
 Public Class frmTimeLogger
     Private StartDay As Date
-    Public TaskList As Tasks
+    Public Shared TaskList As Tasks
     Public Shared ServiceItems As New List(Of ServiceItem)
+
+    ''' <summary>
+    ''' Yesterday and today with their quarter-hour slots, then the next two days with their tasks only (four
+    ''' panels fill the strip, as btnPast/btnFuture keep it). Days start at midnight, which TimeManager's blocks
+    ''' count from. The service items come first: each drawn time log looks its own up in them.
+    ''' </summary>
+    Private Sub frmTimeLogger_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        LoadServiceItems()
+        TaskList = New Tasks
+        StartDay = Today.AddDays(-1)
+        For i As Integer = 0 To 3
+            FlowLayoutPanel1.Controls.Add(New Day(StartDay.AddDays(i)))
+        Next
+    End Sub
     Private Sub btnPast_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPast.Click
         Try
             StartDay = StartDay.AddDays(-1)

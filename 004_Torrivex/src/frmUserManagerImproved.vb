@@ -203,6 +203,8 @@ Public Class frmUserManagerImproved
         Dim sql As String
 
         newvalue = dgv.Item(e.ColumnIndex, e.RowIndex).Value
+        ' Stored as the login compares it: its MD5 hash when setting 12 is 1, as frmPasswordManager saves it.
+        If dgv.Columns(e.ColumnIndex).Name = "Password" AndAlso Settings.ContainsKey(12) AndAlso Settings(12) = 1 Then newvalue = GetMd5Hash(Security.Cryptography.MD5.Create(), If(newvalue, ""))
         ' Every value, numbers included, is written as a quoted string, so backslashes and single
         ' quotes are doubled. A null cell becomes ''.
         Dim sqlValue As String = If(newvalue, "").Replace("\", "\\").Replace("'", "''")
@@ -382,14 +384,13 @@ Public Class frmUserManagerImproved
                     cnnServerConnection.ExecuteNonQuery(change)
                 Next
                 ListOfChangesToEnact.Clear()
-
-                For Each AutoLog In AutologsToAdd
-                    AutoLog.Commit()
-                Next
-
-                AutologsToAdd.Clear()
                 SuccessfulSave = True
             End If
+            ' Autologs of added users too, whose edits are in their own lists.
+            For Each AutoLog In AutologsToAdd
+                AutoLog.Commit()
+            Next
+            AutologsToAdd.Clear()
             If SuccessfulSave = True Then
                 MsgBox("Changes Saved Successfully", MsgBoxStyle.OkOnly, "Saving Complete")
             Else
@@ -415,14 +416,12 @@ Public Class frmUserManagerImproved
                     cnnServerConnection.ExecuteNonQuery(change)
                 Next
                 ListOfChangesToEnact.Clear()
-
-                For Each AutoLog In AutologsToAdd
-                    AutoLog.Commit()
-                Next
-
-                AutologsToAdd.Clear()
                 MsgBox("Changes Saved Successfully", MsgBoxStyle.OkOnly, "Saving Complete")
             End If
+            For Each AutoLog In AutologsToAdd
+                AutoLog.Commit()
+            Next
+            AutologsToAdd.Clear()
             ' Reached only if every commit succeeds; on an error the form stays open.
             Me.Close()
         Catch
