@@ -77,16 +77,20 @@ Public Class LocatorTaskView
     End Function
 
     Dim _MouseisDown As Boolean = False
+    Dim _Dragging As Boolean = False
 
     Private Sub Task_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown, txtComments.MouseDown, lblStartDate.MouseDown, lblEndDate.MouseDown, lblExcavatorName.MouseDown, lblSubDivision.MouseDown
         Me._MouseisDown = True
     End Sub
 
     Private Sub Task_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove, txtComments.MouseMove, lblStartDate.MouseMove, lblEndDate.MouseMove, lblExcavatorName.MouseMove, lblSubDivision.MouseMove
-        If Me._MouseisDown Then
+        If Me._MouseisDown AndAlso Not _Dragging Then
             ' Starts the drag on the first move after a press, with no distance threshold.
-            ' DoDragDrop blocks until the drop ends, so the flag is cleared only afterwards.
+            ' DoDragDrop blocks until the drop ends, so the flag is cleared only afterwards. Mono
+            ' still sends moves here during the drag, which must not start a second one.
+            _Dragging = True
             Me.DoDragDrop(Me.Task, DragDropEffects.Move)
+            _Dragging = False
             Me._MouseisDown = False
 
         End If

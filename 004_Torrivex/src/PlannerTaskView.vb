@@ -13,6 +13,7 @@ Public Class PlannerTaskView
     ''' without a new press will not start a second drag.
     ''' </summary>
     Private _MouseisDown As Boolean = False
+    Private _Dragging As Boolean = False
 
     Public Sub New(ByVal TaskDataRow As DataRow, ByVal MyDate As DateTime)
         InitializeComponent()
@@ -94,10 +95,13 @@ Public Class PlannerTaskView
     End Sub
 
     Private Sub Task_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove, lblExcavatorName.MouseMove, lblSubDivision.MouseMove, lblInstructions.MouseMove
-        If _MouseisDown Then
+        If _MouseisDown AndAlso Not _Dragging Then
             ' DoDragDrop blocks until the drop completes or is cancelled. The flag is cleared only
-            ' after it returns, so it stays set for the whole drag.
+            ' after it returns, so it stays set for the whole drag. Mono still sends moves here
+            ' during the drag, which must not start a second one.
+            _Dragging = True
             DoDragDrop(Me, DragDropEffects.Move)
+            _Dragging = False
             _MouseisDown = False
         End If
     End Sub
@@ -256,10 +260,13 @@ Public Class PlannerTaskView
     Public Function GetDataPresent(ByVal format As System.Type) As Boolean Implements System.Windows.Forms.IDataObject.GetDataPresent
     End Function
 
+    ' Mono's drag start lists the formats, so this must not be Nothing.
     Public Function GetFormats() As String() Implements System.Windows.Forms.IDataObject.GetFormats
+        Return New String() {"PlannerTaskView"}
     End Function
 
     Public Function GetFormats(ByVal autoConvert As Boolean) As String() Implements System.Windows.Forms.IDataObject.GetFormats
+        Return GetFormats()
     End Function
 
     Public Sub SetData(ByVal data As Object) Implements System.Windows.Forms.IDataObject.SetData

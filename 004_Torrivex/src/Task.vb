@@ -282,12 +282,13 @@ Public Class Task
 
     End Function
 
+    ' Mono's drag start lists the formats, so this must not be Nothing.
     Public Function GetFormats() As String() Implements System.Windows.Forms.IDataObject.GetFormats
-
+        Return New String() {"Task"}
     End Function
 
     Public Function GetFormats(ByVal autoConvert As Boolean) As String() Implements System.Windows.Forms.IDataObject.GetFormats
-
+        Return GetFormats()
     End Function
 
     Public Sub SetData(ByVal data As Object) Implements System.Windows.Forms.IDataObject.SetData
