@@ -242,7 +242,7 @@ Partial Class frmCompletions
                 If UserCategoryID <> 1 Then
                     Dim FilePath As String
                     For Each FilePath In Dialog.FileNames
-                        Dim FileStruct() As String = Split(FilePath, "\")
+                        Dim FileStruct() As String = Split(FilePath, IO.Path.DirectorySeparatorChar)
                         Dim FileName As String = FileStruct(FileStruct.GetLength(0) - 1)
                         AddSupplementalDocumentToSever(FileName, FilePath, isSendable, "", DocType)
                     Next
@@ -274,7 +274,7 @@ Partial Class frmCompletions
                         ' *** Create filename
                         ' *** 
                         ' *** 
-                        Dim FileStruct() As String = Split(FilePath, "\")
+                        Dim FileStruct() As String = Split(FilePath, IO.Path.DirectorySeparatorChar)
                         Dim FileName As String = FileStruct(FileStruct.GetLength(0) - 1)
                         Dim FileNewPath As String = Application.StartupPath & _
                                                  "\Documents\" & _
