@@ -1438,11 +1438,13 @@ Friend Class frmMain
 
             If flgOperation = MsgBoxResult.Yes Then
 
-                modUpload_RefreshAdminTables()
+                If modUpload_RefreshAdminTables() Then
+                    MsgBox("Sytem data restored.")
+                Else
+                    MsgBox("The system data could not be refreshed. Check the connection to the server and try again.", MsgBoxStyle.Exclamation)
+                End If
 
             End If
-
-            MsgBox("Sytem data restored.")
         Catch s As Exception
             If GetDebugMode() = 1 Then ReportError(s, "cmdRefreshSystemData_Click: System was unable to complete the operation", "ERROR IN cmdRefreshSystemData_Click")
 

@@ -989,7 +989,7 @@ SkipDueDates:
         If (Settings.ContainsKey(AllowCreateDrawing) Or Settings.ContainsKey(AllowChangePolygonChanges)) _
              AndAlso (Settings.Item(AllowCreateDrawing) Or Settings.Item(AllowChangePolygonChanges)) Then
 
-            Dim sql As String = "update tbcompletions_assignments set DrawingStatusID= " & DrawingStatus.OasisOnline &
+            Dim sql As String = "update tbCompletions_Assignments set DrawingStatusID= " & DrawingStatus.OasisOnline &
                 " where assignmentID =" & AssignmentID
             cnn.ExecuteNonQuery(sql)
         End If
