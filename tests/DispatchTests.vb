@@ -7,6 +7,7 @@ Imports Torrivex
 ''' </summary>
 <Collection("Database")>
 Public Class DispatchTests
+    Implements IDisposable
     Private ReadOnly db As TestDatabase
     Private Shared nextRequest As Long = 500000 + (Now.Ticks \ 10000000) Mod 100000 * 10
 
@@ -28,11 +29,27 @@ Public Class DispatchTests
                    "INSERT IGNORE INTO DispatchExcavator (ID, ExcavatorCode, Description, LocatorID) VALUES (9001, '777', 'Bob to Liz', 9003)")
         db.Execute("UPDATE tbCompletions_Assignments SET CurrentLocatorID = 0 WHERE CurrentLocatorID = 9001")
         modGV.Settings.Clear()
-        For Each key In {5, 6, 7, 10, 37, 41, 42, 90}
+        For Each key In {5, 6, 7, 10, 37, 41, 42, 45, 90}
             modGV.Settings(key) = 1
         Next
         LogIn(9001, 4, "Dana Dispatcher")
         VelviDex.CodeConstructionTools.DebugMode = VelviDex.CodeConstructionTools.DebugModeTypes.runSilent
+    End Sub
+
+    ''' <summary>Closes the overview once its summary worker has finished, so no query outlives the test.</summary>
+    Private Shared Sub Done(ByVal f As frmDispatchOverviewScreen)
+        Pump(Function() Not f.BackgroundWorker1.IsBusy)
+        f.Dispose()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ' tray balloons the summary raised while no overview was in front
+        For Each balloon In Application.OpenForms.Cast(Of Form).Where(Function(w) w.GetType().Name = "BalloonWindow").ToList()
+            balloon.Close()
+        Next
+        MySql.Data.MySqlClient.MySqlConnection.ClearAllPools()
+        ' the searches turn this on; left on, a finalizer touching a window at unload throws
+        Control.CheckForIllegalCrossThreadCalls = False
     End Sub
 
     Private Shared Sub LogIn(ByVal id As Integer, ByVal category As Integer, ByVal name As String)
@@ -127,7 +144,7 @@ Public Class DispatchTests
             Assert.Equal(EmergColour, f.txtUnassignedEmergencies.BackColor)
             Assert.True(CInt(f.txtNumUnassigned.Text) >= 1)
         Finally
-            f.Dispose()
+            Done(f)
         End Try
     End Sub
 
@@ -148,7 +165,7 @@ Public Class DispatchTests
             Assert.Null(Row(f.dgvOverviewScreen, ticket))
             Assert.True(f.cmdAssignLocates.Enabled AndAlso f.Enabled)
         Finally
-            f.Dispose()
+            Done(f)
         End Try
     End Sub
 
@@ -163,7 +180,7 @@ Public Class DispatchTests
             Assert.Equal(9004, CInt(Field(byArea, "CurrentLocatorID")))
             Assert.Equal(17, CInt(Field(byArea, "LocateStatusID")))
         Finally
-            f.Dispose()
+            Done(f)
         End Try
     End Sub
 
@@ -175,7 +192,7 @@ Public Class DispatchTests
             f.dgvOverviewScreen.ClearSelection()
             Assert.Contains("NO TICKETS CURRENTLY SELECTED", MessageOf(Sub() f.cmdAssignLocates.PerformClick()))
         Finally
-            f.Dispose()
+            Done(f)
         End Try
     End Sub
     ''' <summary>
@@ -220,7 +237,7 @@ Public Class DispatchTests
             Assert.NotNull(Row(f.dgvSearch1, other))
             Assert.True(f.Enabled)
         Finally
-            f.Dispose()
+            Done(f)
         End Try
     End Sub
 
@@ -231,14 +248,15 @@ Public Class DispatchTests
             f.txtSearchID.Text = "abc"
             Assert.Contains("INVALID SEARCH CRITERIA", MessageOf(Sub() f.cmdIDSearch.PerformClick()))
         Finally
-            f.Dispose()
+            Done(f)
         End Try
     End Sub
 
     <Fact>
     Public Sub D10_CancelWithAReason_ArchivesLogsAndQueuesThe360Note()
         modGV.Settings(94) = 1
-        db.Execute("INSERT INTO tbAdmin_UtilityPolygons (PolygonCode, UtilityID, Password360) SELECT 'BELL01', 7, 1 FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM tbAdmin_UtilityPolygons WHERE PolygonCode = 'BELL01')")
+        Polygons()
+        db.Execute("UPDATE tbAdmin_UtilityPolygons SET Password360 = 1 WHERE PolygonCode = 'BELL01'")
         Dim ticket = NewTicket()
         Dim f = Overview()
         Try
@@ -249,7 +267,7 @@ Public Class DispatchTests
             Assert.Equal("9/9001:Cancelled: duplicate request", Autologs(ticket))
             Assert.Equal("BELL01", Field(ticket, "PolygonCode", "ThreeSixtyQueue"))
         Finally
-            f.Dispose()
+            Done(f)
         End Try
     End Sub
 
@@ -263,7 +281,7 @@ Public Class DispatchTests
             Assert.Equal(21, CInt(Field(ticket, "LocateStatusID")))
             Assert.Equal("9/9001:Ticket has been Placed On Hold", Autologs(ticket))
         Finally
-            f.Dispose()
+            Done(f)
         End Try
     End Sub
 
@@ -297,7 +315,7 @@ Public Class DispatchTests
             f.cmdMarkAsProcessed.PerformClick()
             Assert.Equal(32, CInt(Field(ticket, "LocateStatusID")))
         Finally
-            f.Dispose()
+            Done(f)
         End Try
     End Sub
 
@@ -318,7 +336,7 @@ Public Class DispatchTests
             Next
             Assert.True(f.Enabled)
         Finally
-            f.Dispose()
+            Done(f)
         End Try
     End Sub
 
@@ -338,7 +356,337 @@ Public Class DispatchTests
             Assert.Equal(group, Field(second, "SubRequestNumber"))
             Assert.True(f.Enabled)
         Finally
+            Done(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub D2_ActiveTicketsFilteredByLocator_WithWorkloadSummary()
+        Dim mine = NewTicket(), other = NewTicket()
+        db.Execute("UPDATE tbCompletions_Assignments SET CurrentLocatorID = 9004 WHERE AssignmentID = " & mine)
+        Dim f = Overview("tpActive")
+        Try
+            f.cbUsers.SelectedItem = f.cbUsers.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 9004)
+            f.chkUsers.Checked = True
+            Assert.NotNull(Row(f.dgvActiveTickets, mine))
+            Assert.Null(Row(f.dgvActiveTickets, other))
+            Dim summary = f.dgvLocatorSummary.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value) & "=" & CStr(r.Cells(1).Value)).ToList()
+            Assert.Contains("Lou=Locator", summary)
+        Finally
+            Done(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub D5_MoveAnNnxIntoAnAreaAndAddANewOne()
+        nextRequest += 1
+        Dim nnx = "T" & nextRequest
+        db.Execute("INSERT INTO DispatchNNX (NNX, AreaID) VALUES ('" & nnx & "', 0)")
+        Dim f As New frmAutoDispatchNNX
+        f.Show()
+        Try
+            f.cbArea.SelectedItem = f.cbArea.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 9001)
+            f.lbNNX2.SelectedItem = f.lbNNX2.Items.Cast(Of ComboItem).First(Function(c) c.name = nnx)
+            f.btnAddToAssigned.PerformClick()
+            Assert.Equal(9001, CInt(db.Scalar("SELECT AreaID FROM DispatchNNX WHERE NNX = '" & nnx & "'")))
+            f.tbAddNewNNX.Text = nnx & "N"
+            f.btnAddNewNNX.PerformClick()
+            Assert.Equal(1L, CLng(db.Scalar("SELECT COUNT(*) FROM DispatchNNX WHERE NNX = '" & nnx & "N'")))
+        Finally
             f.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub D6_PriorityDispatchAddsAContractorAndGivesItALocator()
+        nextRequest += 1
+        Dim code = CStr(nextRequest)
+        Dim f As New frmPriorityDispatch
+        f.Show()
+        Try
+            WhenShown(Of frmAddNewPriorityDispatch)(Sub(d)
+                                                        d.tbContractor.Text = code
+                                                        d.tbDescription.Text = "Cliff's Crew"
+                                                        d.btnSave.PerformClick()
+                                                    End Sub, Sub() f.btnAddNew.PerformClick())
+            Assert.Equal("Cliff's Crew", db.Scalar("SELECT Description FROM DispatchExcavator WHERE ExcavatorCode = " & code))
+            f.cbLocators.SelectedValue = 9004
+            f.btnAssignLocator.PerformClick()
+            Assert.Equal(9004, CInt(db.Scalar("SELECT LocatorID FROM DispatchExcavator WHERE ExcavatorCode = " & code)))
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub D7_SubRegionGivenToALeadHand()
+        db.Execute("INSERT INTO DispatchLookup (SubRegion, SubDivision, LeadhandID) VALUES ('WELLAND', 'NORTH END', 0)")
+        Dim id = CInt(db.Scalar("SELECT MAX(ID) FROM DispatchLookup"))
+        Dim f As New frmAutoDispatch
+        f.Show()
+        Try
+            Dim combo = f.autopanel.Controls.OfType(Of ComboBox).First(Function(c) CInt(c.Tag) = id)
+            combo.SelectedItem = combo.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 9002)
+            f.btnSave.PerformClick()
+            Assert.Equal("9002/1", db.Scalar("SELECT CONCAT(LeadhandID, '/', IsNew) FROM DispatchLookup WHERE ID = " & id))
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    Private Sub Polygons()
+        db.Execute("INSERT INTO tbAdmin_UtilityPolygons (PolygonCode, UtilityID) SELECT p, u FROM (SELECT 'BELL01' p, 7 u UNION SELECT 'GAS01', 11 UNION SELECT 'TST01', 9001) x " &
+                   "WHERE NOT EXISTS (SELECT 1 FROM tbAdmin_UtilityPolygons y WHERE y.PolygonCode = x.p);" &
+                   "INSERT IGNORE INTO tbAdmin_Utilities (UtilityID, UtilityName, UtilityType) VALUES (9001, 'TestWater', 9001);" &
+                   "INSERT IGNORE INTO tbAdmin_PrimaryDetailsCategories VALUES (9001, 'Water', 9001);" &
+                   "INSERT IGNORE INTO tbAdmin_PrimaryDetailFields (PrimaryDetailsFieldID, PrimaryDetailCategoryID, DisplayText) VALUES (9001, 9001, 'Main size')")
+    End Sub
+
+    Private Function Utilities(ByVal id As Long) As String
+        Return CStr(db.Scalar("SELECT GROUP_CONCAT(UtilityID ORDER BY UtilityID) FROM tbCompletions_AuxiliaryDetails JOIN tbCompletions_Primary USING (PrimaryID) WHERE AssignmentID = " & id))
+    End Function
+
+    <Fact>
+    Public Sub D15_SplitMovesAUtilityToANewTicket()
+        Polygons()
+        Dim ticket = NewTicket()
+        Dim f = Overview("tpActive")
+        Try
+            SelectOnly(f.dgvActiveTickets, ticket)
+            WhenShown(Of frmUtilitySplitOptions)(Sub(d)
+                                                     d.utilityCheckedListBox.Controls.OfType(Of CheckBox).First(Function(c) c.Name = "11").Checked = True
+                                                     d.btnSplit.PerformClick()
+                                                 End Sub, Sub() f.btnSplitTicketUtilities.PerformClick())
+            Dim copy = CLng(db.Scalar("SELECT MAX(AssignmentID) FROM tbCompletions_Assignments WHERE RequestNumber = '" & CStr(Field(ticket, "RequestNumber")) & "'"))
+            Assert.NotEqual(ticket, copy)
+            Assert.Equal("7", Utilities(ticket))
+            Assert.Equal("11", Utilities(copy))
+            Assert.Equal("GAS01", Field(copy, "PolygonCode", "tbCompletions_AssignmentPolygons"))
+            Assert.Contains("52/9001:Split: ", Autologs(copy))
+        Finally
+            Done(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub D15_MergeTakesTheOtherTicketsUtilityAndDetails_AndCancelsIt()
+        Polygons()
+        Dim keep = NewTicket()
+        Dim other = NewTicket(request:=CLng(Field(keep, "RequestNumber")))
+        db.Execute("UPDATE tbCompletions_AuxiliaryDetails JOIN tbCompletions_Primary USING (PrimaryID) SET UtilityID = 9001 WHERE AssignmentID = " & other & " AND UtilityID = 11;" &
+                   "INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES (" & other & ", 'TST01');" &
+                   "INSERT INTO tbCompletions_PrimaryDetails (PrimaryID, PrimaryDetailsFieldID, FieldValue) SELECT PrimaryID, 9001, '150mm' FROM tbCompletions_Primary WHERE AssignmentID = " & other)
+        Dim f = Overview("tpActive")
+        Try
+            SelectOnly(f.dgvActiveTickets, keep)
+            Answer("OK", Sub() f.btnMergeTicketUtilities.PerformClick())
+            Assert.Equal("7,11,9001", Utilities(keep))
+            Assert.Equal("150mm", db.Scalar("SELECT FieldValue FROM tbCompletions_PrimaryDetails JOIN tbCompletions_Primary USING (PrimaryID) WHERE AssignmentID = " & keep))
+            Assert.Equal(25, CInt(Field(other, "LocateStatusID")))
+            Assert.Contains("64/9001:Merge: ", Autologs(keep))
+        Finally
+            Done(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub D16_FailedFaxMarkedAsSentManually()
+        Dim ticket = NewTicket()
+        db.Execute("INSERT IGNORE INTO ThirdParty VALUES (9001, 'EXCAVATOR');" &
+                   "INSERT INTO FaxQueue (PrimaryID, AssignmentID, FaxNumber, StatusID, ThirdPartyID) SELECT PrimaryID, AssignmentID, '9055551234', 2, 9001 FROM tbCompletions_Primary WHERE AssignmentID = " & ticket)
+        Dim fax = CLng(db.Scalar("SELECT MAX(FaxID) FROM FaxQueue"))
+        Dim f = Overview("tpFax")
+        Try
+            f.dgvFax.ClearSelection()
+            f.dgvFax.Rows.Cast(Of DataGridViewRow).First(Function(r) CLng(r.Cells("FaxID").Value) = fax AndAlso CInt(r.Cells("FaxGridType").Value) = 0).Selected = True
+            f.btnFaxManual.PerformClick()
+            Assert.Equal(7, CInt(db.Scalar("SELECT Status FROM FaxStatus WHERE FaxID = " & fax & " ORDER BY StatusID DESC LIMIT 1")))
+            Assert.Equal("27/9001:FaxID: " & fax & "  Faxed Manually by User  ", Autologs(ticket))
+        Finally
+            Done(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub D17_FaxCheckSeparatesCompletedTicketsWithAndWithoutAFaxLog()
+        Dim faxed = NewTicket(), notFaxed = NewTicket()
+        db.Execute("UPDATE tbCompletions_Assignments SET FaxNumber = '9055551234' WHERE AssignmentID IN (" & faxed & "," & notFaxed & ");" &
+                   "UPDATE tbCompletions_Primary SET DateCompleted = NOW() WHERE AssignmentID IN (" & faxed & "," & notFaxed & ");" &
+                   "INSERT INTO tbCompletions_Autolog (AssignmentID, UserID, DescID, logDate) VALUES (" & faxed & ", 9001, 24, NOW())")
+        Dim f = Overview("tpFaxCheck")
+        Try
+            Assert.NotNull(Row(f.dgvFaxed, faxed))
+            Assert.Null(Row(f.dgvFaxed, notFaxed))
+            Assert.NotNull(Row(f.dgvFaxCheck, notFaxed))
+        Finally
+            Done(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub D19_DotMatrixPrintLogsThePrinterAsTheUser()
+        Dim ticket = NewTicket()
+        modGV.Settings(5) = 0
+        Dim f = Overview("tpSearchScreen")
+        Try
+            Mine(f, "tpYourTickets_Processed", ticket)
+            SelectOnly(f.dgvYourTickets_Processed, ticket)
+            f.btnPrintMyTickets.Visible = True ' the designer hides it and nothing shows it
+            f.btnPrintMyTickets.PerformClick()
+            Assert.StartsWith("23/9001:", Autologs(ticket))
+        Finally
+            Done(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub D21_DamageDetailsAndMarkComplete()
+        db.Execute("INSERT INTO tbCompletions_DamageReports (RequestNumber, LocateStatusID, EntryDate, Remarks) VALUES ('D1', 0, NOW(), 'cut cable')")
+        Dim damage = CLng(db.Scalar("SELECT MAX(AssignmentID) FROM tbCompletions_DamageReports"))
+        Dim f = Overview("tpDamages")
+        Try
+            SelectOnly(f.dgvDamages, damage)
+            f.cmdMarkDamageAsComplete.PerformClick()
+            Assert.Equal(20, CInt(Field(damage, "LocateStatusID", "tbCompletions_DamageReports")))
+            Assert.Equal("cut cable", f.Remarks.Text)
+        Finally
+            Done(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub D23_MapReferenceMarkedRural()
+        nextRequest += 1
+        db.Execute("INSERT INTO IncentiveMapReferences (MapReference, isRural) VALUES ('R" & nextRequest & "', 0)")
+        Dim id = CInt(db.Scalar("SELECT MAX(MapReferenceID) FROM IncentiveMapReferences"))
+        Dim f = Overview()
+        Try
+            WhenShown(Of frmRuralvsUrban)(Sub(d)
+                                              d.autopanel.Controls.OfType(Of CheckBox).First(Function(c) CInt(c.Tag) = id).Checked = True
+                                              d.btnSave.PerformClick()
+                                          End Sub, Sub() f.btnRuralManager.PerformClick())
+            Assert.Equal(1, CInt(db.Scalar("SELECT isRural FROM IncentiveMapReferences WHERE MapReferenceID = " & id)))
+        Finally
+            Done(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub D24_MyActivityLogShowsTodaysEntries()
+        Dim ticket = NewTicket()
+        db.Execute("INSERT INTO tbCompletions_Autolog (AssignmentID, UserID, DescID, Explaination, logDate) VALUES (" & ticket & ", 9001, 48, 'called the excavator', NOW())")
+        Dim f = Overview("tpMyActivityLog")
+        Try
+            Assert.Contains("called the excavator", f.dgvMyActivityLog.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Explaination").Value)))
+            Assert.False(f.dgvMyActivityLog.Columns("AutologID").Visible)
+        Finally
+            Done(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub D25_LookupTicketSentToTheLsp()
+        Dim ticket = NewTicket()
+        db.Execute("INSERT IGNORE INTO tbAdmin_LSPSettings (LSPID, Name, isEmail) VALUES (9001, 'LOCATES INC', 0);" &
+                   "INSERT INTO tbAdmin_UtilityPolygons (PolygonCode, UtilityID, LSPID) SELECT 'LSP01', 7, 9001 FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM tbAdmin_UtilityPolygons WHERE PolygonCode = 'LSP01');" &
+                   "INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES (" & ticket & ", 'LSP01');" &
+                   "UPDATE tbCompletions_Assignments SET SubStatusID = 4 WHERE AssignmentID = " & ticket)
+        Dim f = Overview("tpLookupRequired")
+        Try
+            SelectOnly(f.dgvLookupRequired, ticket)
+            f.btnSendToLSPLookup.Visible = True ' the designer hides it and nothing shows it
+            f.btnSendToLSPLookup.PerformClick()
+            Assert.Equal("TO BE LOCATED", db.Scalar("SELECT Status FROM LSP_Queue WHERE StationCode = 'LSP01' AND RequestNumber = '" & CStr(Field(ticket, "RequestNumber")) & "'"))
+            Assert.Equal(28, CInt(Field(ticket, "LocateStatusID")))
+            Assert.Equal(1, CInt(Field(ticket, "Archived", "tbCompletions_Primary")))
+        Finally
+            Done(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub E1_AfterHoursSelfAssign()
+        Dim ticket = NewTicket()
+        LogIn(9003, 1, "Liz Locator")
+        Dim f As New frmDispatchEmergency
+        f.Show()
+        Try
+            SelectOnly(f.dgvTicketOverviewScreen, ticket)
+            f.cmdAssignLocates.PerformClick()
+            Assert.Equal("9003/17", db.Scalar("SELECT CONCAT(CurrentLocatorID, '/', LocateStatusID) FROM tbCompletions_Assignments WHERE AssignmentID = " & ticket))
+            Assert.Equal("6/9003:Assigned by Liz Locator to Liz Locator", Autologs(ticket))
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub L1_LeadHandQuickAssignsNewWorkToATeamMember()
+        Dim ticket = NewTicket()
+        db.Execute("UPDATE tbCompletions_Assignments SET CurrentLocatorID = 9002 WHERE AssignmentID = " & ticket)
+        LogIn(9002, 2, "Lee Leadhand")
+        Dim f As New frmLeadHand
+        f.Show()
+        Try
+            SelectOnly(f.dgvLocatesToAssign, ticket)
+            f.cbTeamMembers.SelectedItem = f.cbTeamMembers.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 9004)
+            f.cmdQuickAssign.PerformClick()
+            Assert.Equal("9004/17", db.Scalar("SELECT CONCAT(CurrentLocatorID, '/', LocateStatusID) FROM tbCompletions_Assignments WHERE AssignmentID = " & ticket))
+            Assert.StartsWith("6/9002:Lead Hand Quick Assignment by Lee Leadhand", Autologs(ticket))
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub L2_TeamPerformanceTotalsIncludeTheLastLocator()
+        For Each locator In {9003, 9004}
+            Dim ticket = NewTicket()
+            db.Execute("UPDATE tbCompletions_Primary SET CompletingLocatorID = " & locator & ", DateCompleted = NOW() - INTERVAL 1 DAY WHERE AssignmentID = " & ticket & ";" &
+                       "INSERT INTO tbCompletions_Billing (AuxiliaryDetailID, UtilityBillingCatID, FieldValue) SELECT AuxiliaryDetailID, 3, 2 FROM tbCompletions_AuxiliaryDetails JOIN tbCompletions_Primary USING (PrimaryID) WHERE AssignmentID = " & ticket & " AND UtilityID = 7")
+        Next
+        LogIn(9002, 2, "Lee Leadhand")
+        Dim f As New frmLeadHand
+        f.Show()
+        Try
+            f.tcLeadHandFunctions.SelectedTab = f.tpTeamPerformance
+            f.calTeamPerformanceStartDate.SelectedDate = Today.AddDays(-3)
+            f.calTeamPerformanceEndDate.SelectedDate = Today.AddDays(1)
+            f.cmdRegnerateEval.PerformClick()
+            Dim perLocator = f.dgvTeamGraph.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.Cells(0).Value IsNot Nothing).ToList()
+            Dim summary = f.dgvTeamSummary.Rows(0)
+            For column = 2 To 5
+                Dim c = column
+                Assert.Equal(perLocator.Sum(Function(r) CDbl(r.Cells(c).Value)), CDbl(summary.Cells(c - 1).Value))
+            Next
+            Assert.True(CDbl(summary.Cells(1).Value) >= 2)
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub F1_FtpClientUploadsTo_AndReportsAFailedUpload()
+        Dim root = Path.Combine(Path.GetTempPath(), "ftp" & nextRequest)
+        Directory.CreateDirectory(Path.Combine(root, "incoming"))
+        Process.Start("chown", "ftp " & Path.Combine(root, "incoming")).WaitForExit()
+        Dim conf = Path.Combine(root, "..", "vsftpd" & nextRequest & ".conf")
+        File.WriteAllText(conf, "listen=YES" & vbLf & "listen_port=2121" & vbLf & "anonymous_enable=YES" & vbLf & "no_anon_password=YES" & vbLf &
+                          "write_enable=YES" & vbLf & "anon_upload_enable=YES" & vbLf & "anon_root=" & root & vbLf & "local_enable=NO" & vbLf &
+                          "seccomp_sandbox=NO" & vbLf & "secure_chroot_dir=/var/run/vsftpd/empty" & vbLf & "pasv_min_port=30100" & vbLf & "pasv_max_port=30200" & vbLf)
+        Directory.CreateDirectory("/var/run/vsftpd/empty")
+        Dim server = Process.Start("vsftpd", conf)
+        Try
+            Threading.Thread.Sleep(1000)
+            VelviDex.CodeConstructionTools.ChangeNotification(VelviDex.NotificationFactory.getNotifyNone())
+            Dim local = Path.Combine(Path.GetTempPath(), "360-" & nextRequest & ".xml")
+            File.WriteAllText(local, "<LocateCollection />")
+            Dim client As New Torrivex.Utilites.FTP.FTPclient("127.0.0.1", "", "", 2121)
+            Assert.True(client.Upload(local, "/incoming/response.xml"))
+            Assert.Equal("<LocateCollection />", File.ReadAllText(Path.Combine(root, "incoming", "response.xml")))
+            Assert.False(client.Upload(local, "/missing/response.xml"))
+        Finally
+            server.Kill()
         End Try
     End Sub
 
