@@ -35,6 +35,7 @@ Partial Class frmDispatchOverviewScreen
     Friend WithEvents TabPage5 As System.Windows.Forms.TabPage
     Friend WithEvents TabPage6 As System.Windows.Forms.TabPage
     Friend WithEvents btnPrintMyTickets As System.Windows.Forms.Button
+    Private WithEvents popup As Popup
     Public WithEvents cmdUnarchive As System.Windows.Forms.Button
     Public WithEvents cmdUncomplete As System.Windows.Forms.Button
     Friend WithEvents cbSearchLocator As System.Windows.Forms.ComboBox
