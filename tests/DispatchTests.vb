@@ -18,7 +18,8 @@ Public Class DispatchTests
         ServerConnectionString = GetConnectionString(2)
         cnnServerConnection = New VelviDex.MySQLDB(ServerConnectionString)
         cnn = cnnServerConnection
-        cnnDocConnection = New VelviDex.MySQLDB(GetConnectionString(3))
+        DocumentsConnectionString = GetConnectionString(3)
+        cnnDocConnection = New VelviDex.MySQLDB(DocumentsConnectionString)
         db.Execute("INSERT IGNORE INTO tbLogin_Users (UserID, UserCategoryID, Supervisor, FirstName, LastName) VALUES " &
                    "(9001, 4, 0, 'Dana', 'Dispatcher'), (9002, 2, 0, 'Lee', 'Leadhand'), (9003, 1, 9002, 'Liz', 'Locator'), (9004, 1, 9002, 'Lou', 'Locator');" &
                    "INSERT IGNORE INTO tbAdmin_RegionList VALUES (1, 'NIAGARA'); INSERT IGNORE INTO tbAdmin_SubRegionsList VALUES (1, 1, 'WELLAND');" &
@@ -687,6 +688,64 @@ Public Class DispatchTests
             Assert.False(client.Upload(local, "/missing/response.xml"))
         Finally
             server.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub D18_OocPrintLogsThePrintAndColoursTheTicketPrinted()
+        modGV.Settings(67) = 1
+        Dim ticket = NewTicket()
+        Dim f = Overview()
+        Try
+            SelectOnly(f.dgvOverviewScreen, ticket)
+            f.btnPrintTickets.PerformClick()
+            Assert.Equal("23/9001:Locate and Sketches Printed", Autologs(ticket))
+            Assert.Equal(1, CInt(Row(f.dgvOverviewScreen, ticket).Cells("isPrinted").Value))
+        Finally
+            Done(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub D18_EachQueuedPagePrintsItsOwnTicket()
+        modGV.Settings(67) = 1
+        Dim tickets = {NewTicket(), NewTicket()}
+        Dim f = Overview()
+        Try
+            Dim pages As New List(Of Drawing.Printing.PrintDocument)
+            Dim queue = GetType(frmDispatchOverviewScreen).GetMethod("PrintOOCPrintout", BindingFlags.NonPublic Or BindingFlags.Instance)
+            For Each t In tickets
+                queue.Invoke(f, New Object() {t, pages})
+            Next
+            Dim onPrintPage = GetType(Drawing.Printing.PrintDocument).GetMethod("OnPrintPage", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Dim printed = GetType(frmDispatchOverviewScreen).GetField("TextToBePrinted", BindingFlags.NonPublic Or BindingFlags.Instance)
+            For i = 0 To 1
+                Using page As New Drawing.Bitmap(850, 1100), g = Drawing.Graphics.FromImage(page)
+                    onPrintPage.Invoke(pages(i), New Object() {New Drawing.Printing.PrintPageEventArgs(g, New Drawing.Rectangle(0, 0, 850, 1100), New Drawing.Rectangle(0, 0, 850, 1100), Nothing)})
+                End Using
+                Assert.Contains("Ticket #: " & CStr(Field(tickets(i), "RequestNumber")), CStr(printed.GetValue(f)))
+            Next
+        Finally
+            Done(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub D26_D28_ColumnWidthIsSavedOnLeavingAndKeptNextTime()
+        Dim layout = Path.Combine(Application.StartupPath, "ColumnInformationDispatcher.xml")
+        NewTicket()
+        Dim f = Overview()
+        Try
+            f.dgvOverviewScreen.Columns("Call Type").Width = 173
+            f.cmdExit.PerformClick()
+            Assert.True(f.IsDisposed)
+            Assert.True(frmMain.DefInstance.Visible)
+            f = Overview()
+            Assert.Equal(173, f.dgvOverviewScreen.Columns("Call Type").Width)
+        Finally
+            Done(f)
+            frmMain.DefInstance.Dispose()
+            File.Delete(layout)
         End Try
     End Sub
 
