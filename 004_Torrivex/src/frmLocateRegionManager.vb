@@ -247,8 +247,8 @@ Public Class frmLocateRegionManager
     End Sub
 
     Private Sub ExitForm()
-        ' Disposing closes the dialog and releases its controls.
-        Me.Dispose()
+        ' Closing ends the dialog (Dispose would leave the caller disabled under Mono).
+        Me.Close()
     End Sub
 
     Private Sub EmptyFileds()

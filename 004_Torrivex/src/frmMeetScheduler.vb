@@ -57,8 +57,8 @@ Partial Public Class frmMeetScheduler
 #Region "Properties"
 
     ''' <summary>
-    ''' This is True after any exit that does not store a new date. Read it after the form hides,
-    ''' since the form is hidden rather than closed.
+    ''' This is True after any exit that does not store a new date. Read it once ShowDialog returns;
+    ''' a modal form is only hidden by Close (Hide would leave its owner disabled under Mono).
     ''' </summary>
     Public ReadOnly Property Cancelled() As Boolean
         Get
@@ -279,7 +279,7 @@ Partial Public Class frmMeetScheduler
             Exit Sub
         End Try
 
-        Me.Hide()
+        Me.Close()
     End Sub
 
     'Set the text of the selected date textbox to the case that is selected.
@@ -301,7 +301,7 @@ Partial Public Class frmMeetScheduler
         ' CurrentDate is left untouched, so AppointmentDate returns what the caller set.
         _Cancelled = True
 
-        Me.Hide()
+        Me.Close()
     End Sub
 
     'Refresh the appointment overview when the tab selection changes.
@@ -398,7 +398,7 @@ Partial Public Class frmMeetScheduler
             Call AddUsersScheduleToCalendar(CInt(SelectedLocatorUserID))
 
             ' This overwrites the area the caller passed in, and the caller reads the new value
-            ' back after the form hides.
+            ' back after the form closes.
             AppointmentArea = CInt(SelectedLocatorUserID)
             AppointmentAreaDesc = SelectedItem.name
 
@@ -654,7 +654,7 @@ Partial Public Class frmMeetScheduler
     Private Sub Button1_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles Button1.Click
         ' This behaves like Button2 without the message: it cancels and hides with no date stored.
         _Cancelled = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
 #End Region

@@ -323,7 +323,7 @@ Friend Class frmPrivateEntryDordeZo
             Dim clickta As MsgBoxResult
             clickta = MsgBox("Are you sure you want to exit without saving?" & vbCrLf & "This will cancel the entry.", MsgBoxStyle.OkCancel, "PLEASE CONFIRM CANCELLATION")
             If clickta = MsgBoxResult.Ok Then
-                Me.Dispose()
+                Me.Close()
             Else
                 Exit Sub
             End If
@@ -481,7 +481,7 @@ Friend Class frmPrivateEntryDordeZo
             SaveOK = SaveNewAssignment()
 
             If SaveOK = True Then
-                Me.Dispose()
+                Me.Close()
             Else
                 MsgBox("There was an unexpected error in saving the new entry.  Please " & vbCrLf & _
                        "try again, or contact your support personel for assistance.", MsgBoxStyle.Exclamation, "ERROR IN SAVING ENTRY")

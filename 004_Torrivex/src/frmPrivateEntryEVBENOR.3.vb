@@ -55,7 +55,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
 
             Dim InsertSQL As String
 
-            Dim LocatorID As String
+            Dim LocatorID As String = String.Empty
 
             Dim TypeToCall As modGV.CallType
             Dim PrimaryReportTypeID As Integer
@@ -138,7 +138,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
 
 
             ' The map reference is looked up only when this setting is 1, and otherwise stays
-            ' Nothing. Any failure in the lookup leaves it empty instead of stopping the save.
+            ' empty (the column takes no NULL). Any failure in the lookup leaves it empty instead of stopping the save.
             If modGV.Settings.ContainsKey(SettingsType.PrivateMapReferenceSource) AndAlso (modGV.Settings.Item(SettingsType.PrivateMapReferenceSource) = 1) Then
                 Try
                     Dim areaCode As ComboItem
@@ -242,6 +242,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
             ' here on the row stays saved even if a later step throws and the method returns
             ' False.
             Dim NewID As Integer = cnnServerConnection.ExecuteParameterizedNonQuery(InsertSQL, Values, True)
+            If NewID <= 0 Then Return False
 
             ' The number is built by prefixing 3 to the new ID, so ID 457 gives request number
             ' 3457. This must run after the insert because the ID does not exist earlier.

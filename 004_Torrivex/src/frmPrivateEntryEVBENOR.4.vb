@@ -19,9 +19,9 @@ Partial Friend Class frmPrivateEntryEVBENOR
             Dim IsSuccess As Boolean = False
             IsSuccess = SaveNewAssignment()
             If IsSuccess = True Then
-                ' Disposing closes the entry window, so this only happens once the save has
-                ' reported success.
-                Me.Dispose()
+                ' Closing ends the entry window (Dispose would leave a modal caller disabled under Mono),
+                ' so this only happens once the save has reported success.
+                Me.Close()
             Else
                 MsgBox("There was an unexpected error in saving the new entry.  Please " & System.Environment.NewLine & "try again, or contact your support personel for assistance.", _
                        MsgBoxStyle.Exclamation, "ERROR IN SAVING ENTRY")

@@ -101,7 +101,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
     End Sub
 
     Private Sub cmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExit.Click
-        If MsgBox("Are you sure you want to exit without saving?" & vbCrLf & "This will cancel the entry.", MsgBoxStyle.OkCancel, "PLEASE CONFIRM CANCELLATION") = MsgBoxResult.Ok Then Dispose()
+        If MsgBox("Are you sure you want to exit without saving?" & vbCrLf & "This will cancel the entry.", MsgBoxStyle.OkCancel, "PLEASE CONFIRM CANCELLATION") = MsgBoxResult.Ok Then Close()
     End Sub
 
     ''' <summary>Picks the meet's time and locator on the meet scheduler.</summary>

@@ -225,6 +225,8 @@ Public Class frmTimeLogTabs
             Dim CurrentRate As Integer = 0
             Dim currentrow As Integer = 0
             Dim CurrentBillCatID As Integer = 0
+            ' The minutes of the category block being listed; its Total line shows them at its rate.
+            Dim BlockMinutes As Double = 0
             ' CurrentBillCatID 0 marks the first row. Zero-Duration rows add no line but still
             ' take part in category breaks.
             For Each dr As DataRow In dt.Rows
@@ -233,10 +235,11 @@ Public Class frmTimeLogTabs
                 ElseIf CurrentBillCatID <> dr.Item("BillingCategoryID") Then
                     dgvInvoice.Rows.Add(New DataGridViewRow)
                     dgvInvoice.Rows(currentrow).Cells(2).Value = "Total"
-                    dgvInvoice.Rows(currentrow).Cells(3).Value = dr.Item("Rate")
-                    dgvInvoice.Rows(currentrow).Cells(4).Value = dr.Item("Duration") / 60
+                    dgvInvoice.Rows(currentrow).Cells(3).Value = CurrentRate
+                    dgvInvoice.Rows(currentrow).Cells(4).Value = BlockMinutes / 60
                     ' Amount is rate times minutes over 60, for example 85 * 90 / 60 = 127.5.
-                    dgvInvoice.Rows(currentrow).Cells(5).Value = (dr.Item("Rate") * dr.Item("Duration")) / 60
+                    dgvInvoice.Rows(currentrow).Cells(5).Value = (CurrentRate * BlockMinutes) / 60
+                    BlockMinutes = 0
                     CurrentBillCatID = dr.Item("BillingCategoryID")
                     currentrow = currentrow + 1
                 End If
@@ -245,15 +248,16 @@ Public Class frmTimeLogTabs
                     dgvInvoice.Rows(currentrow).Cells(1).Value = dr.Item("FirstName") & " " & dr.Item("LastName")
                     dgvInvoice.Rows(currentrow).Cells(2).Value = dr.Item("DisplayText")
                     CurrentRate = dr.Item("Rate")
+                    BlockMinutes += dr.Item("Duration")
                     currentrow = currentrow + 1
                 End If
                 ' DataRow.Equals compares references, so only the final row matches.
                 If dr.Equals(dt.Rows(dt.Rows.Count - 1)) Then
                     dgvInvoice.Rows.Add(New DataGridViewRow)
                     dgvInvoice.Rows(currentrow).Cells(2).Value = "SubTotal"
-                    dgvInvoice.Rows(currentrow).Cells(3).Value = dr.Item("Rate")
-                    dgvInvoice.Rows(currentrow).Cells(4).Value = dr.Item("Duration") / 60
-                    dgvInvoice.Rows(currentrow).Cells(5).Value = (dr.Item("Rate") * dr.Item("Duration")) / 60
+                    dgvInvoice.Rows(currentrow).Cells(3).Value = CurrentRate
+                    dgvInvoice.Rows(currentrow).Cells(4).Value = BlockMinutes / 60
+                    dgvInvoice.Rows(currentrow).Cells(5).Value = (CurrentRate * BlockMinutes) / 60
                     CurrentBillCatID = dr.Item("BillingCategoryID")
                 End If
             Next
@@ -443,8 +447,8 @@ Public Class frmTimeLogTabs
         isNew = True
     End Sub
     ''' <summary>
-    ''' Goes from request to sub-request to PrivateInvoice ID. A missing sub-request is searched as
-    ''' an empty string. No match returns 0.
+    ''' Goes from request to sub-request to the newest PrivateInvoice ID that has a saved document (the
+    ''' invoice tab's rows have none). A missing sub-request is searched as an empty string. No match returns 0.
     ''' </summary>
     Private Function GetInvoiceID(ByVal RequestNumber As String) As Long
         Dim cnn As New MySqlConnection(GetConnectionString(ConnectionType.Server))
@@ -454,7 +458,7 @@ Public Class frmTimeLogTabs
             Dim cmd As New MySqlCommand(MySQL1, cnn)
             cmd.Parameters.AddWithValue("?RequestNumber", RequestNumber)
             Dim dbReturnValue As String = cmd.ExecuteScalar
-            Dim dtFileID As New MySqlDataAdapter("Select ID from PrivateInvoice where SubRequestNumber=?SubRequestNumber", cnn)
+            Dim dtFileID As New MySqlDataAdapter("Select ID from PrivateInvoice where SubRequestNumber=?SubRequestNumber and DataFileID <> 0 order by ID desc", cnn)
             dtFileID.SelectCommand.Parameters.AddWithValue("?SubRequestNumber", If(dbReturnValue, String.Empty))
             Dim result As Long = dtFileID.SelectCommand.ExecuteScalar
             If result <= 0 Then Return 0
@@ -863,7 +867,7 @@ Public Class frmTimeLogTabs
     End Sub
     ''' <summary>
     ''' Runs a query on every key once the text exceeds two characters. The button is enabled only
-    ''' when a saved PrivateInvoice exists for the sub-request. A Nothing scalar compares as 0, and
+    ''' when a PrivateInvoice with a saved document exists for the sub-request. A Nothing scalar compares as 0, and
     ''' an error leaves the button as it was.
     ''' </summary>
     Private Sub txtRequestNumber_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtRequestNumber.KeyUp
@@ -875,7 +879,7 @@ Public Class frmTimeLogTabs
                 Dim cmd As New MySqlCommand(MySQL1, cnn)
                 cmd.Parameters.AddWithValue("?RequestNumber", txtRequestNumber.Text)
                 Dim dbReturnValue As String = cmd.ExecuteScalar
-                Dim dtFileID As New MySqlCommand("Select ID from PrivateInvoice where SubRequestNumber=?SubRequestNumber limit 0,1", cnn)
+                Dim dtFileID As New MySqlCommand("Select ID from PrivateInvoice where SubRequestNumber=?SubRequestNumber and DataFileID <> 0 limit 0,1", cnn)
                 dtFileID.Parameters.AddWithValue("?SubRequestNumber", If(dbReturnValue, String.Empty))
                 If dtFileID.ExecuteScalar > 0 Then
                     btnLoadSaved.Enabled = True
@@ -896,14 +900,14 @@ Public Class frmTimeLogTabs
     End Sub
 
     ''' <summary>
-    ''' The text is matched against SubRequestNumber. With several assignments, ExecuteScalar
-    ''' returns the first. An error returns 0.
+    ''' The text is matched against SubRequestNumber, or RequestNumber for the worksheet's request. With
+    ''' several assignments, ExecuteScalar returns the first. An error returns 0.
     ''' </summary>
     Private Function GetAssignmentID(ByVal SubRequestNumber As String) As Long
         Dim cnn As New MySqlConnection(GetConnectionString(ConnectionType.Server))
         cnn.Open()
         Try
-            Dim cmd As New MySqlCommand("select Distinct AssignmentID from tbCompletions_Assignments where SubRequestNumber=?SubRequestNumber", cnn)
+            Dim cmd As New MySqlCommand("select Distinct AssignmentID from tbCompletions_Assignments where ?SubRequestNumber in (SubRequestNumber, RequestNumber)", cnn)
             cmd.Parameters.AddWithValue("?SubRequestNumber", SubRequestNumber)
             Dim dtAdapter As New MySqlDataAdapter(cmd)
             Dim result As Long = dtAdapter.SelectCommand.ExecuteScalar

@@ -37,6 +37,9 @@ Public Class frmTravelEditAssign
                 Dim enddt As DateTime = DateAdd(DateInterval.Minute, (CDbl(txtHours.Text) * 60), CDate(dt.Rows(0)("StartDate")))
 
                 Dim RequestNumberUpdate As String = String.Empty
+                ' The split points at the travel log this one was split from, if any, so that
+                ' log's unassigned hours stay right.
+                Dim SourceID As Long = If(CLng(dt.Rows(0)("SourceID")) > 0, CLng(dt.Rows(0)("SourceID")), _TimeLogID)
 
                 ' "-1" means no work request, as the form's label says. AssignmentID and PrimaryID
                 ' are then stored as -1 as well.
@@ -44,10 +47,9 @@ Public Class frmTravelEditAssign
                     'Select one with the assignment/primary
                     Result = cnnServerConnection.SelectTable("Select * from tbCompletions_Assignments inner join tbCompletions_Primary on tbCompletions_Primary.AssignmentID = tbCompletions_Assignments.AssignmentID where RequestNumber='" & SqlText(txtRequestNumber.Text) & "'", Result.success, False)
                     Dim dtRequestNumber As DataTable = Result.result
-                    ' SourceID links the split-off entry back to the entry it came from.
-                    RequestNumberUpdate = "insert into TimeLogs (StartDate,EndDate,Address,Title,RequestNumber,UserID,AssignmentID,PrimaryID,SourceID) values ('" & cnnServerConnection.ConvertDateAndTime(startdt) & "','" & cnnServerConnection.ConvertDateAndTime(enddt) & "','" & SqlText(dt.Rows(0)("Address")) & "','" & SqlText(dt.Rows(0)("Title")) & "','" & SqlText(txtRequestNumber.Text) & "'," & dt.Rows(0)("UserID") & "," & dtRequestNumber.Rows(0)("AssignmentID") & "," & dtRequestNumber.Rows(0)("PrimaryID") & "," & _TimeLogID & ")"
+                    RequestNumberUpdate = "insert into TimeLogs (StartDate,EndDate,Address,Title,RequestNumber,UserID,AssignmentID,PrimaryID,SourceID) values ('" & cnnServerConnection.ConvertDateAndTime(startdt) & "','" & cnnServerConnection.ConvertDateAndTime(enddt) & "','" & SqlText(dt.Rows(0)("Address")) & "','" & SqlText(dt.Rows(0)("Title")) & "','" & SqlText(txtRequestNumber.Text) & "'," & dt.Rows(0)("UserID") & "," & dtRequestNumber.Rows(0)("AssignmentID") & "," & dtRequestNumber.Rows(0)("PrimaryID") & "," & SourceID & ")"
                 Else
-                    RequestNumberUpdate = "insert into TimeLogs (StartDate,EndDate,Address,Title,RequestNumber,UserID,AssignmentID,PrimaryID,SourceID) values ('" & cnnServerConnection.ConvertDateAndTime(startdt) & "','" & cnnServerConnection.ConvertDateAndTime(enddt) & "','" & SqlText(dt.Rows(0)("Address")) & "','" & SqlText(dt.Rows(0)("Title")) & "','" & SqlText(txtRequestNumber.Text) & "'," & dt.Rows(0)("UserID") & "," & "-1" & "," & "-1" & "," & _TimeLogID & ")"
+                    RequestNumberUpdate = "insert into TimeLogs (StartDate,EndDate,Address,Title,RequestNumber,UserID,AssignmentID,PrimaryID,SourceID) values ('" & cnnServerConnection.ConvertDateAndTime(startdt) & "','" & cnnServerConnection.ConvertDateAndTime(enddt) & "','" & SqlText(dt.Rows(0)("Address")) & "','" & SqlText(dt.Rows(0)("Title")) & "','" & SqlText(txtRequestNumber.Text) & "'," & dt.Rows(0)("UserID") & "," & "-1" & "," & "-1" & "," & SourceID & ")"
                 End If
 
                 ' The service item copy needs this new key, so the insert must run before it.
