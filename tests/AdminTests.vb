@@ -75,6 +75,27 @@ Public Class AdminTests
     End Sub
 
     <Fact>
+    Public Sub J6_ArchivedUserIsSavedAndOnlyTheArchivedListOffersUnarchive()
+        db.Execute("INSERT INTO tbLogin_Users (UserID, UserCategoryID, FirstName, LastName) VALUES (9105, 1, 'Ann', 'Archivable') ON DUPLICATE KEY UPDATE Archived = 0")
+        Dim f As New frmUserManagerImproved
+        f.Show()
+        Try
+            Assert.False(f.btnUnarchive.Visible)
+            f.dgvUsers.ClearSelection()
+            f.dgvUsers.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("UserID").Value) = 9105).Selected = True
+            f.btnArchive.PerformClick()
+            MessageOf(Sub() f.btnSaveChanges.PerformClick())
+            Assert.Equal(1, CInt(db.Scalar("SELECT Archived FROM tbLogin_Users WHERE UserID = 9105")))
+            Pump(Function() CInt(db.Scalar("SELECT COUNT(*) FROM tbCompletions_Autolog WHERE DescID = 45 AND Explaination = 'User (9105) archived'")) > 0)
+            Assert.Equal(1L, CLng(db.Scalar("SELECT COUNT(*) FROM tbCompletions_Autolog WHERE DescID = 45 AND Explaination = 'User (9105) archived'")))
+            f.CheckBox1.Checked = True
+            Assert.True(f.btnUnarchive.Visible)
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub J7_AnnouncementIsAddedEditedAndDeleted()
         Dim f As New frmAnnouncements
         f.Show()
@@ -239,9 +260,9 @@ Public Class AdminTests
         f.Show()
         Try
             Dim days = f.FlowLayoutPanel1.Controls.Cast(Of Day).ToList()
-            Assert.Equal({Today.AddDays(-1), Today, Today.AddDays(1), Today.AddDays(2)}, days.Select(Function(d) d.MyDate))
-            Dim task = days(2).Tasks.Cast(Of LocatorTaskView).Single().Task
-            Dim slot = days(1).TimeContainer.Controls.OfType(Of EmptyLog).First(Function(x) x.StartDate = Today.AddHours(9))
+            Assert.Equal({Today, Today.AddDays(1), Today.AddDays(2), Today.AddDays(3)}, days.Select(Function(d) d.MyDate))
+            Dim task = days(1).Tasks.Cast(Of LocatorTaskView).Single().Task
+            Dim slot = days(0).TimeContainer.Controls.OfType(Of EmptyLog).First(Function(x) x.StartDate = Today.AddHours(9))
             WhenShown(Of ServiceItems)(Sub(dialog)
                                            dialog.lstServices.SelectedItem = dialog.lstServices.Items.Cast(Of ServiceItem).First(Function(i) i.ID = 9201)
                                            dialog.btnSave.PerformClick()
@@ -251,7 +272,7 @@ Public Class AdminTests
             Assert.Equal(Today.AddHours(9.75), CDate(logged("EndDate")))
             Assert.Equal(9201L, CLng(LocalTimeDB.SelectScalar("select ServiceItemID from TimeLog_ServiceItems where LocalID = " & logged("LocalID"), True, False).result))
             Assert.Equal("1", CStr(db.Scalar("SELECT FieldValue FROM tbCompletions_PrimaryDetails WHERE PrimaryID = 9201")))
-            Dim log = days(1).TimeContainer.Controls.OfType(Of TimeLog).Single()
+            Dim log = days(0).TimeContainer.Controls.OfType(Of TimeLog).Single()
             Drop(f.Trash1.Label1, log)
             Assert.Equal(0L, CLng(LocalTimeDB.SelectScalar("select count(*) from TimeLogs", True, False).result))
         Finally

@@ -276,6 +276,7 @@ Public Class TimeLog
 
 #Region "CHANGE TIMES"
     Dim mMouseDown As Boolean = False
+    Dim mDragging As Boolean = False
     Dim mEdge As EdgeEnum = EdgeEnum.None
     Private mWidth As Integer = 8
 #Region "BOTTOM CONTROLS"
@@ -544,13 +545,12 @@ Public Class TimeLog
 
 
     End Function
+    ' Mono's drag start lists the formats, so this must not be Nothing.
     Public Function GetFormats() As String() Implements System.Windows.Forms.IDataObject.GetFormats
-
-
+        Return New String() {"TimeLog"}
     End Function
     Public Function GetFormats(ByVal autoConvert As Boolean) As String() Implements System.Windows.Forms.IDataObject.GetFormats
-
-
+        Return GetFormats()
     End Function
     Public Sub SetData(ByVal data As Object) Implements System.Windows.Forms.IDataObject.SetData
 
@@ -566,9 +566,11 @@ Public Class TimeLog
     End Sub
 
     Private Sub Task_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove, lblAddress.MouseMove, lstServices.MouseMove, lblTitle.MouseMove
-        If mMouseDown = True Then
-
+        ' Mono still sends moves here during the drag, which must not start a second one.
+        If mMouseDown = True AndAlso Not mDragging Then
+            mDragging = True
             Me.DoDragDrop(Me, DragDropEffects.Move)
+            mDragging = False
             mMouseDown = False
         End If
     End Sub

@@ -26,7 +26,7 @@ Public Class frmGoodNightReports
             ' Yesterday and All StationCodes.
             Dim dt As DataTable = cnn.SelectTable("Select FileID, Filename, StationCode as 'Station', DateFromFile From tbGoodNightFile Where Date(DateFromFile) = Date(SUBDATE(NOW(),1))", True, False)
             dgvGoodNightFile.DataSource = dt
-            dgvGoodNightFile.Columns.Item("fileID").Visible = False
+            dgvGoodNightFile.Columns.Item("FileID").Visible = False
             dgvGoodNightFile.Columns.Item("Filename").AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
 
 
@@ -113,7 +113,7 @@ Public Class frmGoodNightReports
         ' listed.
         Dim dt As DataTable = cnn.SelectTable("Select FileID, Filename, StationCode as 'Station', DateFromFile From tbGoodNightFile Where 1 " + filter, True, False)
         dgvGoodNightFile.DataSource = dt
-        dgvGoodNightFile.Columns.Item("fileID").Visible = False
+        dgvGoodNightFile.Columns.Item("FileID").Visible = False
         dgvGoodNightFile.Columns.Item("Filename").AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
     End Sub
 

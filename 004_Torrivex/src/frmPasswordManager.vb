@@ -17,7 +17,7 @@ Public Class frmPasswordManager
         Dim SQL As String
         SQL = "SELECT *    FROM tbLogin_Users where UserID = " & modGV.UserID
         Dim dt As DataTable
-        dt = cnn.SelectTable(SQL, True, False)
+        dt = If(ConnectedToServer, cnnServerConnection, cnn).SelectTable(SQL, True, False)
         Dim dr As DataRow
         If dt.Rows.Count = 0 Then GoTo line50
         dr = dt.Rows(0)
@@ -83,9 +83,8 @@ line50:
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
-        Dim frmMain As New frmMain
         Me.Close()
-        frmMain.Show()
+        frmMain.DefInstance.Show()
     End Sub
 
     Private Sub PasswordVisible_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PasswordVisible.MouseDown

@@ -27,7 +27,7 @@ Public Class frmPopupMesg
     Private Sub cmdExit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdExit.Click
         'Returns to the main screen and closes this form
         frmMain.DefInstance.Show()
-        ' Disposing closes this form for good, so each new message needs a new instance.
-        Me.Dispose()
+        ' Close ends the modal loop, which gives the main screen its input back; each message takes a new instance.
+        Me.Close()
     End Sub
 End Class

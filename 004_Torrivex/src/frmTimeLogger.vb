@@ -6,14 +6,14 @@ Public Class frmTimeLogger
     Public Shared ServiceItems As New List(Of ServiceItem)
 
     ''' <summary>
-    ''' Yesterday and today with their quarter-hour slots, then the next two days with their tasks only (four
-    ''' panels fill the strip, as btnPast/btnFuture keep it). Days start at midnight, which TimeManager's blocks
-    ''' count from. The service items come first: each drawn time log looks its own up in them.
+    ''' Today with its quarter-hour slots, then the next three days with their tasks only (four panels fill the
+    ''' strip, as btnPast/btnFuture keep it). Days start at midnight, which TimeManager's blocks count from. The
+    ''' service items come first: each drawn time log looks its own up in them.
     ''' </summary>
     Private Sub frmTimeLogger_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         LoadServiceItems()
         TaskList = New Tasks
-        StartDay = Today.AddDays(-1)
+        StartDay = Today
         For i As Integer = 0 To 3
             FlowLayoutPanel1.Controls.Add(New Day(StartDay.AddDays(i)))
         Next
