@@ -749,4 +749,21 @@ Public Class DispatchTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub O1_LocatorSeesTheDownloadedTicketInTheirOverview()
+        Dim ticket = NewTicket()
+        db.Execute("UPDATE tbCompletions_Assignments SET CurrentLocatorID = 9003, LocateStatusID = 17 WHERE AssignmentID = " & ticket)
+        LogIn(9003, 1, "Liz Locator")
+        cnn = New VelviDex.SQLiteDB(db.SQLiteConnectionString)
+        Assert.True(modUpload_BuildLocalDatabase() AndAlso modUpload_RefreshAdminTables() AndAlso modUpload_GetAssignments(False, Nothing))
+        Dim f As New frmLocatorOverview
+        f.Show()
+        Try
+            Assert.Equal("DISPATCHED TO LOCATOR", Row(f.dgvOutstandingWork, ticket).Cells("Status").Value)
+            Assert.Contains("Num:=" & f.dgvOutstandingWork.Rows.Count, f.dgvLocatorSummary.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value) & "=" & CStr(r.Cells(1).Value)))
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
 End Class
