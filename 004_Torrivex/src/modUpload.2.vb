@@ -49,6 +49,7 @@ Partial Module modUpload
             modUpload_DeleteLocalTable("tbCompletions_Billing")
             modUpload_DeleteLocalTable("tbCompletions_Documents")
             modUpload_DeleteLocalTable("tbCompletions_Autolog")
+            modUpload_DeleteLocalTable("tbCompletions_AssignmentPolygons")
 
             modUpload_DeleteLocalTable("tbLogin_Users")
             modUpload_DeleteLocalTable("Emails")
@@ -86,6 +87,7 @@ Partial Module modUpload
             modUpload_DeleteLocalTable("tbLogin_UsersRegion")
             modUpload_DeleteLocalTable("tbLogin_UsersSubRegion")
             modUpload_DeleteLocalTable("tbAdmin_AssignmentDrawingCategories")
+            modUpload_DeleteLocalTable("tbAdmin_DetailsBilling")
 
             cnn.ManualClose()
             ' The drops leave free pages in the file; vacuum rebuilds it to give that space back.

@@ -113,7 +113,7 @@ Partial Module modUpload
     End Function
 
     ''' <summary>
-    ''' Finds the next free ID above the highest key on the server and in local non-field rows. For
+    ''' Finds the next free ID above the highest key on the server and in the local rows. For
     ''' example, with a server maximum of 120 and a local maximum of 118, the first replacement ID
     ''' is 121.
     ''' </summary>
@@ -129,6 +129,10 @@ Partial Module modUpload
         MaxID = MaxID + 1
         ' Field-added rows were left out of LocalData, so they are read here on their own.
         Dim NewData As DataTable = cnn.SelectTable("Select * from " & TableName & " where bFieldAdded=1", True, False)
+        ' Their keys count too, so a re-keyed row never lands on another field-added row.
+        For Each row As DataRow In NewData.Rows
+            If row(ChildPrimaryKeyName) >= MaxID Then MaxID = CLng(row(ChildPrimaryKeyName)) + 1
+        Next
         For Each newrow As DataRow In NewData.Rows
             For Each servrow As DataRow In ServerData.Rows
                 ' A field-added row clashes when its key equals a downloaded server key. Each
@@ -136,6 +140,11 @@ Partial Module modUpload
                 If servrow(ChildPrimaryKeyName) = newrow(ChildPrimaryKeyName) Then
                     'update it 
                     sqlCommand = "update " & TableName & " set " & ChildPrimaryKeyName & "=" & MaxID & " where " & ChildPrimaryKeyName & "=" & newrow(ChildPrimaryKeyName)
+                    cnn.ExecuteNonQuery(sqlCommand)
+                    ' What points at the moved key follows it: the tickets of a customer added in the field, the billing of
+                    ' a utility added in the field.
+                    Dim child As String = If(TableName = "tbAdmin_Excavators", "tbCompletions_Assignments", If(TableName = "tbCompletions_AuxiliaryDetails", "tbCompletions_Billing", ""))
+                    If child <> "" Then cnn.ExecuteNonQuery("update " & child & " set " & ChildPrimaryKeyName & "=" & MaxID & " where " & ChildPrimaryKeyName & "=" & newrow(ChildPrimaryKeyName))
                     MaxID += 1
 
                 End If

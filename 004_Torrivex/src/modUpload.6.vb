@@ -8,7 +8,7 @@ Partial Module modUpload
         "tbAdmin_BillingRules", "tbAdmin_LocateStatus", "tbAdmin_SubStatus", "tbAdmin_LocateType", "tbAdmin_PrimaryDetailFields",
         "tbAdmin_PrimaryDetailsCategories", "tbAdmin_RegionList", "tbAdmin_ReportFieldCategories", "tbAdmin_RequesterType",
         "tbAdmin_SubRegionsList", "tbAdmin_Utilities", "tbAdmin_UtilityBillingCategories", "tbAdmin_UtilityBillingDetails",
-        "tbAdmin_UtilityPolygons", "tbAdmin_AssignmentDrawingCategories"}
+        "tbAdmin_UtilityPolygons", "tbAdmin_AssignmentDrawingCategories", "tbAdmin_DetailsBilling"}
     Private ReadOnly LocalWorkTables() As String = {"tbCompletions_Assignments", "tbCompletions_Primary", "tbCompletions_PrimaryDetails",
         "tbCompletions_CommonDetails", "tbCompletions_AuxiliaryDetails", "tbCompletions_AssignmentPolygons", "tbCompletions_Autolog",
         "tbCompletions_Billing", "Emails", "tbAdmin_Excavators", "tbCompletions_AssignmentDetailDrawings",
@@ -23,6 +23,11 @@ Partial Module modUpload
             For Each table As String In LocalAdminTables.Concat(LocalWorkTables)
                 If Not CreateLocalTable(table, ServerConnectionString) Then Return False
             Next
+            ' The upload sends a detail's or billing row's value only when isUpdated = 1, which no screen sets.
+            For Each table As String In {"tbCompletions_PrimaryDetails", "tbCompletions_CommonDetails", "tbCompletions_Billing"}
+                cnn.ExecuteNonQuery("create trigger if not exists " & table & "_isUpdated after update of FieldValue on " & table &
+                    " when new.FieldValue is not old.FieldValue begin update " & table & " set isUpdated = 1 where rowid = new.rowid; end")
+            Next
             Return CreateLocalTable("tbCompletions_Documents", DocumentsConnectionString)
         Catch ex As Exception
             If GetDebugMode() = 1 Then ReportError(ex, "modUpload_BuildLocalDatabase: System was unable to complete the operation", "ERROR IN modUpload_BuildLocalDatabase")
@@ -31,7 +36,7 @@ Partial Module modUpload
     End Function
 
     Private Function CreateLocalTable(ByVal tableName As String, ByVal connectionString As String) As Boolean
-        Dim layout As DataTable = MySqlHelper.ExecuteDataset(connectionString, "select COLUMN_NAME, DATA_TYPE, EXTRA from information_schema.COLUMNS " &
+        Dim layout As DataTable = MySqlHelper.ExecuteDataset(connectionString, "select COLUMN_NAME, DATA_TYPE, EXTRA, COLUMN_DEFAULT from information_schema.COLUMNS " &
             "where TABLE_SCHEMA = database() and TABLE_NAME = @table order by ORDINAL_POSITION", New MySqlParameter("@table", tableName)).Tables(0)
         If layout.Rows.Count = 0 Then Return False
         Dim columns As New List(Of String)
@@ -45,6 +50,8 @@ Partial Module modUpload
                 Case Else : type = "text"
             End Select
             If CStr(col("EXTRA")).Contains("auto_increment") Then type &= " primary key"
+            ' The server's plain defaults too: rows added in the field leave columns out, and the upload sends them on.
+            If Text.RegularExpressions.Regex.IsMatch(col("COLUMN_DEFAULT") & "", "^(NULL|-?[0-9.]+|'.*')$") Then type &= " default " & col("COLUMN_DEFAULT")
             columns.Add("""" & col("COLUMN_NAME") & """ " & type)
         Next
         Return cnn.ExecuteNonQuery("create table if not exists " & tableName & " (" & String.Join(", ", columns) & ")")
@@ -59,10 +66,11 @@ Partial Module modUpload
         Return modUpload_ReplaceUsersTable() AndAlso modUpload_ReplaceLocalTable("tbLogin_UserCategories")
     End Function
 
-    ''' <summary>True when the local table answers and holds at least minimumRows rows.</summary>
+    ''' <summary>True when the local table answers and holds at least minimumRows rows, or is as empty as the server's.</summary>
     Private Function VerifyTableRefresh(ByVal tableName As String, ByVal minimumRows As Integer) As Boolean
         Dim count As DBResult = cnn.SelectScalar("select count(*) from " & tableName, True, True)
-        Return count.success AndAlso CInt(count.result) >= minimumRows
+        If Not count.success Then Return False
+        Return CInt(count.result) >= minimumRows OrElse CInt(cnnServerConnection.SelectScalar("select count(*) from " & tableName, True, True).result) = 0
     End Function
 
     ''' <summary>
@@ -85,7 +93,11 @@ Partial Module modUpload
             If cancelled() Then Return True
 
             report(2)
-            Dim assignments As String = modUpload_CopyServerTableToLocalTable("tbCompletions_Assignments", "CurrentLocatorID = " & UserID, "AssignmentID")
+            ' Customers not held yet (the ticket screens join them); the table survives the clears.
+            If modUpload_CopyServerTableToLocalTable("tbAdmin_Excavators", "ExcavatorID > 0", "ExcavatorID") = ErrorMesg Then Return False
+            ' Local assignments have no bFieldAdded (all come from the server), so the ones held are left out here.
+            Dim held As String = String.Concat(CType(cnn.SelectTable("select AssignmentID from tbCompletions_Assignments", True, False), DataTable).Rows.Cast(Of DataRow).Select(Function(r) " and AssignmentID <> " & r(0)))
+            Dim assignments As String = modUpload_CopyServerTableToLocalTable("tbCompletions_Assignments", "CurrentLocatorID = " & UserID & held, "AssignmentID")
             If assignments = ErrorMesg Then Return False
             If assignments <> String.Empty Then
                 If cancelled() Then Return True
@@ -112,11 +124,7 @@ Partial Module modUpload
                 modUpload_GetEmails(openCondition)
                 If Not modUpload_DownloadSupplementalDocuments(worker) Then Return False
             End If
-            If Not bInTheField Then
-                ' Everything was uploaded before a full download, so the old drawings go to the backup folder.
-                modUpload_TransferCompletedDrawingsToBackupStorage()
-                CleanDocumentsFolder("Documents", 30)
-            End If
+            If Not bInTheField Then CleanDocumentsFolder("Documents", 30)
             report(8)
             Return True
         Catch ex As Exception
@@ -177,15 +185,25 @@ Partial Module modUpload
         End Try
     End Function
 
-    ''' <summary>The completed tickets the upload hands back, with their primary and excavator addresses.</summary>
-    Private Function CompletedLocalTickets() As DataTable
-        Return cnn.SelectTable("select a.AssignmentID, p.PrimaryID, a.email, a.FaxNumber from tbCompletions_Assignments a inner join tbCompletions_Primary p on a.AssignmentID = p.AssignmentID " &
+    ''' <summary>
+    ''' The completed tickets the upload hands back with a sendable document on the server (the office's rule,
+    ''' frmCompletions.QueueExcavatorDocumentSending), with their primary and addresses; Nothing when the read fails.
+    ''' </summary>
+    Private Function CompletedLocalTickets() As List(Of DataRow)
+        Dim tickets As DataTable = cnn.SelectTable("select a.AssignmentID, p.PrimaryID, a.email, a.FaxNumber from tbCompletions_Assignments a inner join tbCompletions_Primary p on a.AssignmentID = p.AssignmentID " &
             "where a.LocateStatusID in (" & LocateStatusType.DigCompleted & "," & LocateStatusType.LocateCompleted & "," & LocateStatusType.ProjectFinished & ")", True, False)
+        If tickets Is Nothing Then Return Nothing
+        Return tickets.Rows.Cast(Of DataRow).Where(Function(t) CInt(MySqlHelper.ExecuteScalar(DocumentsConnectionString, "select count(*) from tbCompletions_Documents where isSendable = 1 and AssignmentID = @id", New MySqlParameter("@id", t("AssignmentID")))) > 0).ToList()
+    End Function
+
+    ''' <summary>True when the address is valid and not on the blacklist table.</summary>
+    Private Function Sendable(ByVal address As String, ByVal valid As Boolean, ByVal blacklist As String, ByVal column As String) As Boolean
+        Return valid AndAlso CInt(MySqlHelper.ExecuteScalar(ServerConnectionString, "select count(*) from " & blacklist & " where " & column & " = @a", New MySqlParameter("@a", address))) = 0
     End Function
 
     ''' <summary>
-    ''' The completion screen queues hazard e-mails on the server as they are entered (FaxQueue.AddHazardEmail), for a
-    ''' locator too, so no hazard is held locally; only the hydro locate request waits for the upload.
+    ''' The only hazard e-mail the completion screen holds back for a locator is the hydro locate request (office users
+    ''' queue it as they answer, frmCompletions.HydroPrompt), which UploadAdditionalHydroLocate sends.
     ''' </summary>
     Private Function UploadHazards() As Boolean
         Return True
@@ -214,13 +232,14 @@ Partial Module modUpload
         Return True
     End Function
 
-    ''' <summary>Queues the excavator's fax copy of each completed ticket that has a valid fax number.</summary>
+    ''' <summary>Queues the fax copy of a completed ticket that gets no e-mail (or every one, setting 58), as the office does.</summary>
     Private Function UploadFaxQueue() As Boolean
-        Dim tickets As DataTable = CompletedLocalTickets()
+        Dim tickets As List(Of DataRow) = CompletedLocalTickets()
         If tickets Is Nothing Then Return False
         Dim queue As New FaxQueue
-        For Each ticket As DataRow In tickets.Rows
-            If Not IsDBNull(ticket("FaxNumber")) AndAlso isValidFax(ticket("FaxNumber")) Then
+        For Each ticket As DataRow In tickets
+            If (Settings.ContainsKey(58) AndAlso Settings(58) = 1 OrElse Not Sendable(ticket("email") & "", isValidEmail(ticket("email") & ""), "EmailBlacklist", "EmailAddress")) AndAlso
+                Sendable(ticket("FaxNumber") & "", isValidFax(ticket("FaxNumber") & ""), "FaxBlacklist", "FaxNumber") Then
                 Dim faxID As Long = queue.AddFax(ticket("PrimaryID"), ticket("FaxNumber"), ticket("AssignmentID"))
                 If faxID = -1 Then Return False
                 queue.AddStatus(faxID, FaxQueue.FaxStatus.Gathered)
@@ -229,13 +248,13 @@ Partial Module modUpload
         Return True
     End Function
 
-    ''' <summary>Queues the excavator's e-mail copy of each completed ticket that has a valid address.</summary>
+    ''' <summary>Queues the e-mail copy of each completed ticket with a valid address that is not blacklisted.</summary>
     Private Function UploadEmailQueue() As Boolean
-        Dim tickets As DataTable = CompletedLocalTickets()
+        Dim tickets As List(Of DataRow) = CompletedLocalTickets()
         If tickets Is Nothing Then Return False
         Dim queue As New FaxQueue
-        For Each ticket As DataRow In tickets.Rows
-            If Not IsDBNull(ticket("email")) AndAlso isValidEmail(ticket("email")) Then
+        For Each ticket As DataRow In tickets
+            If Sendable(ticket("email") & "", isValidEmail(ticket("email") & ""), "EmailBlacklist", "EmailAddress") Then
                 Dim emailID As Long = queue.AddEmail(ticket("PrimaryID"), ticket("email"), ticket("AssignmentID"), 0, 1)
                 If emailID = -1 Then Return False
                 queue.AddStatus("Email", emailID, FaxQueue.FaxStatus.Gathered)

@@ -21,7 +21,7 @@ Partial Module modUpload
         Try
             Dim sql As String = "PRAGMA table_info(tbAdmin_Excavators);"
             dt = cnn.SelectTable(sql, True, False)
-            If dt.Rows.Count = 20 Then
+            If dt.Rows.Count >= 21 Then
                 dt = CType(cnn.SelectTable("Select * From tbAdmin_Excavators Where bFieldEdited = 1 And bFieldAdded = 0", True, False), DataTable)
                 If dt.Rows.Count > 0 Then
                     ' One UpdateNum serves every row in this pass: if the server maximum is 41,
@@ -60,12 +60,12 @@ Partial Module modUpload
     ''' <summary>
     ''' Inserts locally added excavators on the server and returns a map from local ExcavatorID to
     ''' the new server key. It also rewrites the local row to the server key. The map is empty when
-    ''' nothing was added, and the function returns Nothing if any step throws.
+    ''' nothing was added, and the function returns Nothing if any step throws (a failed insert included).
     ''' </summary>
     Private Function InsertOntoServer() As Dictionary(Of Long, Long)
+        Dim CustomerChangeDictionary As New Dictionary(Of Long, Long)
         Try
             Dim changedExcavators As DataTable = cnn.SelectTable("Select * from tbAdmin_Excavators where bFieldAdded=1", True, False)
-            Dim CustomerChangeDictionary As New Dictionary(Of Long, Long)
             If changedExcavators.Rows.Count > 0 Then
                 Dim UpdateNum As Integer = cnnServerConnection.SelectScalar("Select Max(UpdateNum) From tbAdmin_Excavators", True, False).result + 1
 
@@ -75,18 +75,21 @@ Partial Module modUpload
                     Excavator("bFieldAdded") = 0
                     Excavator("UpdateNum") = UpdateNum
                     Dim newID As Long = cnnServerConnection.InsertRowWIthKey(Excavator, "tbAdmin_Excavators", "ExcavatorID")
+                    If newID = -1 Then Throw New Exception("Insert into tbAdmin_Excavators failed for customer " & Excavator("ExcavatorID"))
                     ' Dictionary.Add throws if the same local ID appears twice, which ends the
                     ' loop through the Catch.
                     CustomerChangeDictionary.Add(Excavator("ExcavatorID"), newID)
 
                     'the row was inserted on the server... update the sent column for the record to false since it not needs to update with the server only after some change has been made
                     cnn.ExecuteNonQuery("Update tbAdmin_Excavators set ExcavatorID =" & newID & ",bFieldAdded=0, UpdateNum=" & UpdateNum &
-                    " where ExcavatorID =" & CustomerChangeDictionary(Excavator("ExcavatorID")))
+                    " where ExcavatorID =" & Excavator("ExcavatorID"))
                 Next
             End If
             Return CustomerChangeDictionary
         Catch ex As Exception
             Call VelviDexError.DisplayError(ex)
+            ' The customers already re-keyed locally still get their assignments moved; Nothing then stops the upload.
+            UpdateCustomerIDs(CustomerChangeDictionary)
             Return Nothing
         End Try
     End Function
