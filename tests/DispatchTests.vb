@@ -40,6 +40,7 @@ Public Class DispatchTests
     ''' <summary>Closes the overview once its summary worker has finished, so no query outlives the test.</summary>
     Private Shared Sub Done(ByVal f As frmDispatchOverviewScreen)
         Pump(Function() Not f.BackgroundWorker1.IsBusy)
+        f.NotifyIcon1.Visible = False ' as leaving the overview does
         f.Dispose()
     End Sub
 
@@ -75,8 +76,17 @@ Public Class DispatchTests
         Return db.Scalar("SELECT " & column & " FROM " & table & " WHERE AssignmentID = " & id)
     End Function
 
+    ''' <summary>The ticket's autolog as "DescID/UserID:text|...", once it stops growing (office users' logs are written on a task).</summary>
     Private Function Autologs(ByVal id As Long) As String
-        Return CStr(db.Scalar("SELECT GROUP_CONCAT(CONCAT(DescID, '/', UserID, ':', IFNULL(Explaination, '')) ORDER BY AutologID SEPARATOR '|') FROM tbCompletions_Autolog WHERE AssignmentID = " & id))
+        Dim last As String = Nothing
+        For i = 1 To 50
+            Threading.Thread.Sleep(100)
+            Dim found = db.Scalar("SELECT GROUP_CONCAT(CONCAT(DescID, '/', UserID, ':', IFNULL(Explaination, '')) ORDER BY AutologID SEPARATOR '|') FROM tbCompletions_Autolog WHERE AssignmentID = " & id)
+            Dim text = If(IsDBNull(found), Nothing, CStr(found))
+            If text IsNot Nothing AndAlso text = last Then Exit For
+            last = text
+        Next
+        Return last
     End Function
 
     Private Shared Sub Pump(Optional ByVal until As Func(Of Boolean) = Nothing, Optional ByVal seconds As Integer = 10)
@@ -754,8 +764,11 @@ Public Class DispatchTests
         Dim ticket = NewTicket()
         db.Execute("UPDATE tbCompletions_Assignments SET CurrentLocatorID = 9003, LocateStatusID = 17 WHERE AssignmentID = " & ticket)
         LogIn(9003, 1, "Liz Locator")
+        File.Delete(db.SQLitePath)
         cnn = New VelviDex.SQLiteDB(db.SQLiteConnectionString)
-        Assert.True(modUpload_BuildLocalDatabase() AndAlso modUpload_RefreshAdminTables() AndAlso modUpload_GetAssignments(False, Nothing))
+        Assert.True(modUpload_BuildLocalDatabase())
+        Assert.True(modUpload_RefreshAdminTables())
+        Assert.True(modUpload_GetAssignments(False, Nothing))
         Dim f As New frmLocatorOverview
         f.Show()
         Try
@@ -763,6 +776,27 @@ Public Class DispatchTests
             Assert.Contains("Num:=" & f.dgvOutstandingWork.Rows.Count, f.dgvLocatorSummary.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value) & "=" & CStr(r.Cells(1).Value)))
         Finally
             f.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub D20_SearchResultsExportedToCsv()
+        Dim ticket = NewTicket()
+        Dim csv = Path.Combine(Path.GetTempPath(), "search" & ticket & ".csv")
+        Dim f = Overview("tpSearchScreen")
+        Try
+            f.txtSearchRequestNum.Text = CStr(Field(ticket, "RequestNumber"))
+            f.cmdRequestNumSearch.PerformClick()
+            WhenShown(Of Form)(Sub(d)
+                                   d.Controls.OfType(Of ComboBox).First(Function(c) c.Text.EndsWith(".csv")).Text = csv
+                                   d.Controls.OfType(Of Button).First(Function(b) b.Text = "Save").PerformClick()
+                               End Sub, Sub() f.btnExportCSV.PerformClick(), "DialogForm")
+            Dim lines = File.ReadAllLines(csv)
+            Assert.Contains("RequestNum", lines(0).Split(","c))
+            Assert.Contains("""" & CStr(Field(ticket, "RequestNumber")) & """", lines(1).Split(","c))
+        Finally
+            Done(f)
+            File.Delete(csv)
         End Try
     End Sub
 
