@@ -800,4 +800,38 @@ Public Class DispatchTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub D9_DoubleClickOpensTheTicketInACompletionsWindow()
+        For Each folder In {"images", "Reports", "Drawings"} ' the runner is the program here
+            My.Computer.FileSystem.CopyDirectory(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, folder), Path.Combine(Application.StartupPath, folder), True)
+        Next
+        Dim ticket = NewTicket()
+        Dim f = Overview()
+        Try
+            GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.dgvOverviewScreen, New Object() {New DataGridViewCellEventArgs(1, Row(f.dgvOverviewScreen, ticket).Index)})
+            Dim window = Application.OpenForms.OfType(Of frmCompletions).Single()
+            Assert.Equal(CStr(Field(ticket, "RequestNumber")), CStr(window.Assignment.GetFieldValue("RequestNumber")))
+        Finally
+            For Each window In Application.OpenForms.OfType(Of frmCompletions).ToList()
+                window.Dispose()
+            Next
+            Done(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub D27_CustomerManagerOpensFromTheOverview()
+        Dim f = Overview()
+        Dim opened As Boolean
+        Try
+            WhenShown(Of frmCustomers)(Sub(d)
+                                           opened = True
+                                           d.Close()
+                                       End Sub, Sub() f.btnCustomerManager.PerformClick())
+            Assert.True(opened)
+        Finally
+            Done(f)
+        End Try
+    End Sub
+
 End Class
