@@ -1,0 +1,254 @@
+Imports Torrivex
+
+''' <summary>
+''' The completions screen (issue 6): each test opens frmCompletions as the program does for an office
+''' user (server database) or a locator (local SQLite database filled by the main menu's download), uses
+''' it as a user would and reads the result in the databases.
+''' </summary>
+<Collection("Database")>
+Public Class CompletionsTests
+    Implements IDisposable
+    Private ReadOnly db As TestDatabase
+    Private ReadOnly forms As New List(Of Form)
+    Private Const Office As Integer = 8101, Locator As Integer = 8102, Other As Integer = 8103
+
+    Public Sub New(ByVal db As TestDatabase)
+        Me.db = db
+        db.LoadSchema()
+        db.PointSettings()
+        ServerConnectionString = GetConnectionString(2)
+        DocumentsConnectionString = GetConnectionString(3)
+        cnnServerConnection = New VelviDex.MySQLDB(ServerConnectionString)
+        cnnDocConnection = New VelviDex.MySQLDB(DocumentsConnectionString)
+        db.Execute("INSERT IGNORE INTO tbLogin_Users (UserID, UserCategoryID, FirstName, LastName, EmployeeID) VALUES " &
+                   "(8101, 4, 'Oscar', 'Office', 1), (8102, 1, 'Lucy', 'Locator', 2), (8103, 4, 'Olga', 'Other', 3);" &
+                   "INSERT IGNORE INTO tbAdmin_Excavators (ExcavatorID, ExcavatorName) VALUES (8101, 'DIG CO');" &
+                   "INSERT IGNORE INTO tbAdmin_SubRegionsList (SubRegionID, SubRegionDesc) VALUES (8101, 'HAMILTON');" &
+                   "UPDATE tbAdmin_AssignmentDrawingCategories SET DrawingWidth = 700, DrawingHeight = 500, " &
+                   "Filename = IF(AssignmentDrawingCategoryID IN (2, 3, 11), 'AuxiliarySheet.rpt', 'PrimarySheet.rpt');" &
+                   "UPDATE tbCompletions_Assignments SET CurrentLocatorID = 0")
+        ' The runner is the program here: its folder gets what Sub Main and the build give the program's.
+        For Each folder In {"images", "Reports", "Drawings"}
+            My.Computer.FileSystem.CopyDirectory(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, folder), Path.Combine(Application.StartupPath, folder), True)
+        Next
+        Directory.CreateDirectory(Path.Combine(Application.StartupPath, "Documents"))
+        modGV.Settings.Clear()
+        VelviDex.CodeConstructionTools.DebugMode = VelviDex.CodeConstructionTools.DebugModeTypes.runSilent
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f In forms
+            f.Dispose()
+        Next
+        For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) TypeOf x Is frmLocatorOverview).ToList()
+            f.Dispose()
+        Next
+        MySql.Data.MySqlClient.MySqlConnection.ClearAllPools()
+    End Sub
+
+    ''' <summary>A ticket for user with Bell (1) and its four billing rows; returns its AssignmentID.</summary>
+    Private Function NewTicket(ByVal user As Integer, Optional ByVal reportType As Integer = 1) As Long
+        db.Execute("INSERT INTO tbCompletions_Assignments (RequestNumber, CurrentLocatorID, CallTypeID, LocateTypeID, LocateStatusID, RequesterTypeID, " &
+                   "SubRegionID, ExcavatorID, PrimaryReportTypeID, AuxiliaryReportTypeID, EntryDate, CallDate, OriginalExcavationDate, ExcavationDate, " &
+                   "StartHouseNumber, LocateAddress, PhoneNumber, email, FaxNumber) VALUES (FLOOR(RAND() * 90000000) + 10000000, " & user & ", 7, 1, 17, 1, 8101, 8101, " &
+                   reportType & ", 2, NOW(), NOW(), NOW() + INTERVAL 2 DAY, NOW() + INTERVAL 2 DAY, '12', 'MAIN ST', '905-555-0100', 'joe@dig.example', '')")
+        Dim id = CLng(db.Scalar("SELECT MAX(AssignmentID) FROM tbCompletions_Assignments"))
+        db.Execute("INSERT INTO tbCompletions_Primary (AssignmentID, UserID) VALUES (" & id & ", " & user & ");" &
+                   "INSERT INTO tbCompletions_AuxiliaryDetails (PrimaryID, UtilityID) SELECT PrimaryID, 1 FROM tbCompletions_Primary WHERE AssignmentID = " & id & ";" &
+                   "INSERT INTO tbCompletions_Billing (AuxiliaryDetailID, UtilityBillingCatID) SELECT AuxiliaryDetailID, c FROM tbCompletions_AuxiliaryDetails " &
+                   "JOIN tbCompletions_Primary USING (PrimaryID), (SELECT 1 c UNION SELECT 5 UNION SELECT 6 UNION SELECT 7) x WHERE AssignmentID = " & id)
+        Return id
+    End Function
+
+    Private Function Server(ByVal id As Long, ByVal column As String, Optional ByVal table As String = "tbCompletions_Assignments") As Object
+        Return db.Scalar("SELECT " & column & " FROM " & table & " WHERE AssignmentID = " & id)
+    End Function
+
+    Private Function Local(ByVal sql As String) As Object
+        Return CType(cnn.SelectScalar(sql, True, False), VelviDex.DBResult).result
+    End Function
+
+    ''' <summary>The screen as the program opens it for user (office roles: server database).</summary>
+    Private Function Open(ByVal user As Integer, Optional ByVal category As Integer = 4) As frmCompletions
+        UserID = user : UserCategoryID = category : UserName = "Test User"
+        If category <> 1 Then cnn = cnnServerConnection
+        Dim f As New frmCompletions
+        forms.Add(f)
+        f.Show()
+        Pump(seconds:=1)
+        Return f
+    End Function
+
+    ''' <summary>The locator's screen after the main menu's download into a fresh local database.</summary>
+    Private Function OpenAsLocator() As frmCompletions
+        UserID = Locator : UserCategoryID = 1
+        File.Delete(db.SQLitePath)
+        cnn = New VelviDex.SQLiteDB(db.SQLiteConnectionString)
+        ' The main menu's full download (frmMain.cmdDownload_0_Click and its worker).
+        Assert.True(modUpload.modUpload_BuildLocalDatabase() AndAlso modUpload.modUpload_RefreshAdminTables() AndAlso modUpload.modUpload_GetAssignments(False, Nothing))
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Drawings", "emptyDrawing.db"), Path.Combine(Application.StartupPath, "Drawings", "emptyDrawing.db"), True) 'TEMP until core keeps the template
+        Return Open(Locator, 1)
+    End Function
+
+    Private Shared Sub Pump(Optional ByVal until As Func(Of Boolean) = Nothing, Optional ByVal seconds As Integer = 10)
+        Dim stopAt = Now.AddSeconds(seconds)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop Until Now > stopAt OrElse (until IsNot Nothing AndAlso until())
+    End Sub
+
+    ''' <summary>Runs action, answering every MsgBox it raises with the button of that text; returns their texts.</summary>
+    Private Shared Function Answering(ByVal button As String, ByVal action As Action) As String
+        Dim texts As New Text.StringBuilder
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   For Each box In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.GetType().Name = "MessageBoxForm").ToList()
+                                       texts.Append(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(box) & "|")
+                                       box.Controls.OfType(Of Button).First(Function(b) b.Text = button).PerformClick()
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            action()
+            Pump(seconds:=1)
+        Finally
+            timer.Dispose()
+        End Try
+        Return texts.ToString()
+    End Function
+
+    ''' <summary>Shows the tab that holds the button, as the user must, and clicks it.</summary>
+    Private Shared Sub Click(ByVal f As frmCompletions, ByVal button As Button)
+        Dim parent As Control = button
+        Do Until parent Is Nothing OrElse TypeOf parent Is TabPage
+            parent = parent.Parent
+        Loop
+        If parent IsNot Nothing Then f.tabControl_Completions.SelectedTab = CType(parent, TabPage)
+        Pump(Function() button.CanSelect, 3)
+        button.PerformClick()
+    End Sub
+
+    ''' <summary>A user's click on a grid cell: it becomes the current cell and the grid raises the event.</summary>
+    Private Shared Sub CellClick(ByVal grid As DataGridView, ByVal row As DataGridViewRow, ByVal column As Integer, ByVal [event] As String, ByVal args As EventArgs)
+        grid.CurrentCell = row.Cells(column)
+        GetType(DataGridView).GetMethod("On" & [event], Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(grid, {args})
+    End Sub
+
+    ''' <summary>Clicks the billing check box of a category row (MARKED, CLEARED, ...).</summary>
+    Private Shared Sub Tick(ByVal f As frmCompletions, ByVal category As String)
+        Dim row = f.dgvAuxiliaryDetails.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(5).Value) = category)
+        CellClick(f.dgvAuxiliaryDetails, row, 6, "CellMouseClick", New DataGridViewCellMouseEventArgs(6, row.Index, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)))
+    End Sub
+
+    ''' <summary>Opens the drawing of the row in the drawing window (the UDraw stand-in) and saves it.</summary>
+    Private Shared Sub DrawAndSave(ByVal f As frmCompletions, ByVal row As DataGridViewRow)
+        CellClick(f.dgvDrawingDetails, row, 6, "CellContentClick", New DataGridViewCellEventArgs(6, row.Index))
+        Dim drawing As Object = Application.OpenForms.Cast(Of Form).First(Function(x) x.GetType().FullName = "UDraw.frmDrawing" AndAlso x.Visible)
+        drawing.btnExit.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub J01_J02_OfficeUserOpensTheScreenListsHisTicketAndBrowsesEveryTab()
+        Dim id = NewTicket(Office)
+        Dim f = Open(Office)
+        Assert.Equal(id, CLng(f.dgvNavigationSideBar.Rows(0).Cells(0).Value))
+        Assert.Equal(CStr(Server(id, "RequestNumber")), f.RequestNumber.Text)
+        Assert.Equal("DIG CO", f.ExcavatorName.Text)
+        Assert.Equal("STANDARD", f.CallTypeDesc.Text)
+        For Each page As TabPage In f.tabControl_Completions.TabPages
+            f.tabControl_Completions.SelectedTab = page
+            Pump(seconds:=1)
+        Next
+        Assert.Equal(1, CInt(db.Scalar("SELECT COUNT(*) FROM tbCompletions_Autolog WHERE DescID = 19 AND AssignmentID = " & id)))
+    End Sub
+
+    <Fact>
+    Public Sub J03_ASecondOfficeUserOnlyViewsALockedTicket()
+        Dim id = NewTicket(Office)
+        Open(Office)
+        db.Execute("UPDATE tbCompletions_Assignments SET CurrentLocatorID = " & Other & " WHERE AssignmentID = " & id)
+        Dim second As frmCompletions = Nothing
+        Dim message = Answering("OK", Sub() second = Open(Other))
+        Assert.Contains("This ticket is currently being accessed by Office, Oscar", message)
+        second.DispatcherRemarks.Text = "not mine"
+        second.UpdateInternalRemarks = True
+        second.UpdateAssignment()
+        Assert.Equal(Office, CInt(db.Scalar("SELECT UserID FROM ProtectedTickets WHERE AssignmentID = " & id)))
+        Assert.NotEqual("not mine", CStr(Server(id, "IFNULL(DispatcherRemarks, '')")))
+    End Sub
+
+    <Fact>
+    Public Sub J04_J05_OfficeEditsRemarksCommentsCopyStatusAndBilling()
+        Dim id = NewTicket(Office)
+        Dim f = Open(Office)
+        f.DispatcherRemarks.Text = "Dog in yard"
+        f.UpdateInternalRemarks = True
+        f.CommentsToExcavator.Text = "Marked in yellow"
+        f.rbLeftOnSite.Checked = True
+        Tick(f, "MARKED")
+        f.UpdateAssignment()
+        Assert.Equal("Dog in yard", Server(id, "DispatcherRemarks"))
+        Assert.Equal("Marked in yellow", Server(id, "CommentsToExcavator", "tbCompletions_Primary"))
+        Assert.Equal(2, CInt(Server(id, "ExcavatorCopyStatusID", "tbCompletions_Primary")))
+        Assert.Equal(1.0, CDbl(db.Scalar("SELECT FieldValue FROM tbCompletions_Billing JOIN tbCompletions_AuxiliaryDetails USING (AuxiliaryDetailID) " &
+                                         "JOIN tbCompletions_Primary USING (PrimaryID) WHERE UtilityBillingCatID = 1 AND AssignmentID = " & id)))
+        Assert.Contains("MARKED: 0 -> 1", CStr(db.Scalar("SELECT Explaination FROM tbCompletions_Autolog WHERE DescID = 59 AND AssignmentID = " & id)))
+    End Sub
+
+    <Fact>
+    Public Sub J23_OfficeCompletionStoresStatusBillingPdfAndQueuesTheExcavatorsEmail()
+        Dim id = NewTicket(Office, reportType:=14)
+        Dim f = Open(Office)
+        Tick(f, "MARKED")
+        Click(f, f.cmdOfficeCompletions)
+        Pump(seconds:=2)
+        Assert.Equal(20, CInt(Server(id, "LocateStatusID")))
+        Assert.Equal(0, CInt(Server(id, "CurrentLocatorID")))
+        Assert.Equal("1|" & Office, CStr(Server(id, "CONCAT(Archived, '|', CompletingLocatorID)", "tbCompletions_Primary")))
+        Assert.Equal(1, CInt(db.Scalar("SELECT COUNT(*) FROM tbCompletions_Documents WHERE DocumentTypeID = 3 AND isSendable = 1 AND File IS NOT NULL AND AssignmentID = " & id)))
+        Assert.Equal("joe@dig.example", Server(id, "EmailAddress", "EmailQueue"))
+        Assert.Contains("to Locate Completed", CStr(db.Scalar("SELECT Explaination FROM tbCompletions_Autolog WHERE DescID = 9 AND AssignmentID = " & id)))
+    End Sub
+
+    <Fact>
+    Public Sub J23_CompletingWithoutChoosingWhoCompletedIsRefused()
+        Dim id = NewTicket(Office)
+        Dim f = Open(Office)
+        f.cbLocators.SelectedIndex = -1
+        Assert.Contains("You must select which locator or dispatcher completed the locate", Answering("OK", Sub() Click(f, f.cmdOfficeCompletions)))
+        Assert.Equal(17, CInt(Server(id, "LocateStatusID")))
+    End Sub
+
+    <Fact>
+    Public Sub J07_SigningOutWithNoSignInTimeIsRefused_ThenTimesAreSaved()
+        Dim id = NewTicket(Locator)
+        Dim f = OpenAsLocator()
+        Assert.Contains("You must record a valid sign in time before you can sign out", Answering("OK", Sub() f.cmdRecordTimeOut.PerformClick()))
+        Assert.Equal("", f.TimeOut.Text)
+        f.cmdRecordTimeIn.PerformClick()
+        f.cmdRecordTimeOut.PerformClick()
+        f.UpdateAssignment()
+        Assert.NotNull(Local("SELECT TimeOut FROM tbCompletions_Primary WHERE AssignmentID = " & id))
+    End Sub
+
+    <Fact>
+    Public Sub J20_J27_LocatorAddsADrawingAndCompletes_StatusBillingAutologAndPdfInTheLocalDatabase()
+        Dim id = NewTicket(Locator)
+        Dim f = OpenAsLocator()
+        f.cmdRecordTimeIn.PerformClick()
+        f.cmdRecordTimeOut.PerformClick()
+        Click(f, f.cmdAddPrimaryDrawing)
+        Dim drawing = CLng(Local("SELECT DrawingID FROM tbCompletions_AssignmentDetailDrawings"))
+        DrawAndSave(f, f.dgvDrawingDetails.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(6).Value) = "Open"))
+        Assert.True(File.Exists(Path.Combine(Application.StartupPath, "Drawings", drawing & ".jpg")))
+        Tick(f, "MARKED")
+        Dim said = Answering("No", Sub() Click(f, f.cmdMarkAsLocateCompleted))
+        Assert.True(20L = CLng(Local("SELECT LocateStatusID FROM tbCompletions_Assignments WHERE AssignmentID = " & id)), said)
+        Assert.Equal(CLng(Locator), CLng(Local("SELECT CompletingLocatorID FROM tbCompletions_Primary WHERE AssignmentID = " & id)))
+        Assert.Equal(1.0, CDbl(Local("SELECT FieldValue FROM tbCompletions_Billing WHERE UtilityBillingCatID = 1")))
+        Assert.Equal(1L, CLng(Local("SELECT COUNT(*) FROM tbCompletions_Autolog WHERE DescID = 9")))
+        Dim pdf = CStr(Local("SELECT FileName FROM tbCompletions_Documents WHERE DocumentTypeID = 3 AND AssignmentID = " & id))
+        Assert.True(File.Exists(Path.Combine(Application.StartupPath, "Documents", CStr(id), pdf)))
+    End Sub
+End Class
