@@ -1,0 +1,191 @@
+Imports Torrivex
+
+''' <summary>
+''' Torrivex's start, login, main menu, options and the password change (issue 3), through the program's own forms.
+''' </summary>
+<Collection("Database")>
+Public Class StartMenuTests
+    Private ReadOnly db As TestDatabase
+
+    Public Sub New(ByVal db As TestDatabase)
+        Me.db = db
+        db.LoadSchema()
+        db.PointSettings()
+        VelviDex.Settings.DBLocalServer = "\" & db.Name & ".db"
+        ServerConnectionString = GetConnectionString(2)
+        DocumentsConnectionString = GetConnectionString(3)
+        cnnServerConnection = New VelviDex.MySQLDB(ServerConnectionString)
+        ConnectedToServer = True
+        VelviDex.CodeConstructionTools.DebugMode = VelviDex.CodeConstructionTools.DebugModeTypes.runSilent
+        db.Execute("INSERT IGNORE INTO tbLogin_Users (UserID, UserCategoryID, FirstName, LastName, Password, FirstLog) VALUES " &
+                   "(9301, 4, 'Sue', 'Supervisor', MD5('Super4pass'), 0), (9302, 4, 'Fred', 'Firsttime', MD5('Start4pass'), 1), (9309, 9, 'Ned', 'Nobody', MD5('Nobody9pass'), 0);" &
+                   "INSERT IGNORE INTO tbAdmin_Holidays (Name, HolidayDate) VALUES ('New Year', MAKEDATE(YEAR(NOW()) + 1, 1))")
+    End Sub
+
+    Private Function UserRow(ByVal id As Integer) As DataRow
+        Return CType(cnnServerConnection.SelectTable("select * from tbLogin_Users where UserID = " & id, True, False), DataTable).Rows(0)
+    End Function
+
+    ''' <summary>Runs action, closing the announcements popup and any MsgBox it raises; returns the popup's text and the MsgBox titles.</summary>
+    Private Shared Function Answering(ByVal action As Action) As String
+        Dim seen As String = ""
+        WhenShown(Of frmPopupMesg)(Sub(p)
+                                       seen &= p.TextBox1.Text
+                                       p.cmdExit.PerformClick()
+                                   End Sub,
+            Sub() WhenShown(Of Form)(Sub(box)
+                                         seen &= box.Text
+                                         box.Close()
+                                     End Sub, action, "MessageBoxForm"))
+        Return seen
+    End Function
+
+    Private Function LogIn(ByVal id As Integer, ByVal password As String) As String
+        Dim form As New frmLogin
+        form.Show()
+        form.cbUsers.SelectedItem = form.cbUsers.Items.Cast(Of ComboItem).First(Function(i) CInt(i.ID) = id)
+        form.txtPassword.Text = password
+        Return Answering(Sub() form.cmdLogin.PerformClick())
+    End Function
+
+    Private Shared Sub CloseAll()
+        For Each f In Application.OpenForms.Cast(Of Form).ToList()
+            f.Dispose()
+        Next
+    End Sub
+
+    Private Shared Function VisibleButtons(ByVal menu As Form) As String
+        Return String.Join(",", menu.Controls.OfType(Of Button).Where(Function(b) b.Visible AndAlso b.Text.Length > 7).Select(Function(b) b.Text).OrderBy(Function(t) t))
+    End Function
+
+    <Fact>
+    Public Sub J1_StartReachesTheServerAndRefusesAWrongOne()
+        Assert.True(modStartup_ConnectToServerDatabase())
+        ServerConnectionString = ServerConnectionString.Replace(db.Name, db.Name & "_missing")
+        Assert.False(modStartup_ConnectToServerDatabase())
+        ServerConnectionString = GetConnectionString(2)
+    End Sub
+
+    <Fact>
+    Public Sub J2_LoginSetsTheUserRemembersItAndShowsTheMenu()
+        Try
+            LogIn(9301, "Super4pass")
+            Assert.Equal(9301, UserID)
+            Assert.Equal("Sue Supervisor", UserName)
+            Assert.Equal(4, UserCategoryID)
+            Assert.Equal(9301, VelviDex.CodeConstructionTools.UserID)
+            Assert.True(frmMain.DefInstance.Visible)
+            Assert.Equal("9301", XDocument.Load(Application.StartupPath & "\localSettings.dat").Root.Element("ConfigValues").Element("OptionValue").Value)
+        Finally
+            CloseAll()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J2_WrongPasswordAndUnknownCategoryAreRefused()
+        Dim login As New frmLogin
+        Settings(12) = 1
+        Assert.Equal("", login.CheckLogin(UserRow(9301), "Super4pass"))
+        Assert.Equal("The password is incorrect.", login.CheckLogin(UserRow(9301), "super4pass"))
+        Assert.Equal("This user's category gives no access to the system.", login.CheckLogin(UserRow(9309), "Nobody9pass"))
+        Settings(12) = 0
+        Assert.Equal("The password is incorrect.", login.CheckLogin(UserRow(9301), "Super4pass"))
+    End Sub
+
+    <Fact>
+    Public Sub EachCategorySeesItsOwnButtons()
+        Settings.Clear()
+        Settings(12) = 1 : Settings(34) = 1 : Settings(54) = 1
+        Dim expected As New Dictionary(Of Integer, String) From {
+            {1, "Change Password,Create Auxiliary Drawing,Download Assignments,Self Assign Emergency,Sync Time Logs,Time Logger"},
+            {4, "Announcements,Appointments,Change Password,Enter Completions,Good Night Reports,Route Sheet,View Reports"},
+            {5, "Adjust System Options,Announcements,Change Password,Erase Local Database,Maintenance Module,Refresh System Data"},
+            {6, "Announcements,Appointments,Enter Completions,Good Night Reports,Holiday Tracker,Route Sheet,User Manager,View Reports"}}
+        For Each category In expected.Keys
+            UserID = 9301 : UserCategoryID = category
+            cnn = New VelviDex.SQLiteDB(GetConnectionString(1))
+            Dim menu = frmMain.DefInstance
+            Try
+                Answering(Sub() menu.Show())
+                Assert.Equal(expected(category), VisibleButtons(menu))
+            Finally
+                menu.Dispose()
+            End Try
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub J3_FirstLoginOpensThePasswordChangeInsteadOfTheMenu()
+        Try
+            Assert.Contains("FIRST LOG IN", LogIn(9302, "Start4pass"))
+            Dim change = Application.OpenForms.OfType(Of frmPasswordManager).Single()
+            Assert.False(change.cmdCancel.Enabled)
+            Assert.False(frmMain.DefInstance.Visible)
+        Finally
+            CloseAll()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J4_ChangedPasswordIsSavedHashedAndTheMenuComesBack()
+        Try
+            LogIn(9301, "Super4pass")
+            frmMain.DefInstance.cmdChangePassword.PerformClick()
+            Dim change = Application.OpenForms.OfType(Of frmPasswordManager).Single()
+            change.Password.Text = "Changed4pass"
+            change.Password2.Text = "Changed4pass"
+            Assert.Contains("OPERATION COMPLETED", Answering(Sub() change.cmdSave.PerformClick()))
+            Assert.Equal("1", CStr(db.Scalar("SELECT Password = MD5('Changed4pass') FROM tbLogin_Users WHERE UserID = 9301")))
+            Assert.Single(Application.OpenForms.OfType(Of frmMain).Where(Function(m) m.Visible))
+        Finally
+            db.Execute("UPDATE tbLogin_Users SET Password = MD5('Super4pass') WHERE UserID = 9301")
+            CloseAll()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J5_TodaysAnnouncementsForTheCategoryPopUpAtLogin()
+        db.Execute("INSERT INTO tbAdmin_Announcements (StartDate, EndDate, Message, UserCategoryID) VALUES (CURDATE(), CURDATE(), 'Supervisors: meeting at nine', 4), (CURDATE(), CURDATE(), 'Locators only', 1)")
+        Try
+            Dim shown = LogIn(9301, "Super4pass")
+            Assert.Contains(") Supervisors: meeting at nine", shown)
+            Assert.DoesNotContain("Locators only", shown)
+        Finally
+            CloseAll()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J22_OptionsSaveTheDatabaseSettingsToTheLoadedFile()
+        Dim file = IO.Path.Combine(db.Folder, "settings.dat")
+        AppSettings = New LocalSettings(file)
+        db.PointSettings()
+        Dim options = frmOptions.DefInstance
+        Try
+            options.Show()
+            options.Controls("DocumentsDBName").Text = "elsewhere"
+            options.cmdSave.PerformClick()
+            Assert.True(options.WasDatabaseDocsChanged)
+            Assert.False(options.WasDatabaseChanged)
+            Assert.Contains("<OptionValue>elsewhere</OptionValue>", IO.File.ReadAllText(file))
+        Finally
+            options.Dispose()
+            db.PointSettings()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J30_LogOffShowsTheLoginAgainWithoutThePassword()
+        Try
+            LogIn(9301, "Super4pass")
+            Dim menu = frmMain.DefInstance
+            menu.cmdLogOff.PerformClick()
+            Assert.True(menu.IsDisposed)
+            Assert.True(frmLogin.DefInstance.Visible)
+            Assert.Equal("", frmLogin.DefInstance.txtPassword.Text)
+        Finally
+            frmLogin.DefInstance.Hide()
+            CloseAll()
+        End Try
+    End Sub
+End Class
