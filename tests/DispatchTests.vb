@@ -415,6 +415,7 @@ Public Class DispatchTests
         Dim f As New frmPriorityDispatch
         f.Show()
         Try
+            Assert.Equal(db.Scalar("SELECT CONCAT(LastName, ', ', FirstName) FROM DispatchExcavator JOIN tbLogin_Users ON UserID = LocatorID ORDER BY ID LIMIT 1"), f.lblCurrentLocator.Text)
             WhenShown(Of frmAddNewPriorityDispatch)(Sub(d)
                                                         d.tbContractor.Text = code
                                                         d.tbDescription.Text = "Cliff's Crew"

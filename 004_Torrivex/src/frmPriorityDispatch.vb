@@ -42,17 +42,17 @@ Public Class frmPriorityDispatch
 		cbContractors.DataSource = ContractorTable
 		cbContractors.ValueMember = "ExcavatorCode"
 		cbContractors.DisplayMember = "ExcavatorCode"
-		If ContractorTable.Rows.Count > 0 Then
-			formloading = False
-			cbContractors.SelectedIndex = 0
-			tbDescription.Text = ContractorTable.Rows(0).Item("Description")
-			formloading = True
-		End If
-
 		LocatorTable = cnn.SelectTable("Select UserID, CONCAT(LastName, ', ', FirstName) as Name FROM tbLogin_Users Order By LastName", True, False)
 		cbLocators.DataSource = LocatorTable
 		cbLocators.ValueMember = "UserID"
 		cbLocators.DisplayMember = "Name"
+		If ContractorTable.Rows.Count > 0 Then
+			formloading = False
+			cbContractors.SelectedIndex = 0
+			tbDescription.Text = ContractorTable.Rows(0).Item("Description")
+			' The index is already 0 after binding, so the first contractor's locator is shown here.
+			cbContractors_SelectedIndexChanged(cbContractors, EventArgs.Empty)
+		End If
 		formloading = False
 	End Sub
 
