@@ -1731,6 +1731,10 @@ Friend Class frmMain
 
                 If Not bSuccess Then
                     MsgBox("Local Database rebuild failed.  Please try download again.")
+                    prgsDownloadStatus.Visible = False
+                    prgsDownloadStatus.Value = 0
+                    lblDownloadProgress.Visible = False
+                    EnableValidCmdButtons()
                     Exit Sub
                 End If
 
@@ -1882,6 +1886,10 @@ Friend Class frmMain
             modUpload_ClearLocalDatabase()
             cmdCancelDownload.Visible = False
             cmdDownload(0).Visible = True
+            prgsDownloadStatus.Visible = False
+            prgsDownloadStatus.Value = 0
+            lblDownloadProgress.Visible = False
+            EnableValidCmdButtons()
             txtServerConnectionStatus.Text = "Download Cancelled."
         Else
             Dim SummaryInfo As String = modUpload_GetSummaryInformation()

@@ -536,17 +536,18 @@ Public Module modGV
         MainFlush = 17
         MitatorStreet = 18
     End Enum
+    ' Billing categories that do not raise a ticket's utility count (frmEVBENORInvoicing.DoesCountToIncreaseBillingRate).
     Public Enum BillingStatus
-        NONBILLABLE_AO = 1
-        Administrative = 2
-        BillingLocate_Overtime_General = 3
-        BillingLocate_Overtime_TimeOfCheck = 4
-        PRIVATELOCATE = 5
-        WIRE_TO_WIRE = 6
-        REASSIGN = 7
-        Emergency_Projects = 8
-        MANUAL = 9
-        BILLINGLOCATE_MULTIPLECREWS = 10
+        REASSIGN = 14
+        NONBILLABLE_AO = 19
+        Administrative = 20
+        BillingLocate_Overtime_General = 21
+        BillingLocate_Overtime_TimeOfCheck = 22
+        PRIVATELOCATE = 23
+        WIRE_TO_WIRE = 24
+        Emergency_Projects = 25
+        MANUAL = 26
+        BILLINGLOCATE_MULTIPLECREWS = 27
     End Enum
 
     ' tbAdmin_Utilities.UtilityID (pinned by the reports' literals: 1 gas, 5 Cogeco, 12 Milton, 21 Rogers, 23, 26 Soldalia, 38-55 Halton, 56-59 Burlington).
