@@ -18,6 +18,7 @@ Public Class AdminTests
         cnnServerConnection = New VelviDex.MySQLDB(ServerConnectionString)
         cnn = cnnServerConnection
         ConnectedToServer = True
+        VelviDex.CodeConstructionTools.DebugMode = VelviDex.CodeConstructionTools.DebugModeTypes.runSilent
         modGV.Settings.Clear()
         modGV.Settings(12) = 1
         db.Execute("INSERT IGNORE INTO tbLogin_Users (UserID, UserCategoryID, FirstName, LastName) VALUES (9101, 6, 'Mona', 'Manager'), (9102, 7, 'Bill', 'Biller'), (9104, 1, 'Lou', 'Locator')")
