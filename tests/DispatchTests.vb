@@ -835,4 +835,24 @@ Public Class DispatchTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub L1_ReturnToDispatchLogsTheReasonAsked()
+        Dim ticket = NewTicket()
+        db.Execute("UPDATE tbCompletions_Assignments SET CurrentLocatorID = 9002 WHERE AssignmentID = " & ticket)
+        LogIn(9002, 2, "Lee Leadhand")
+        Dim f As New frmLeadHand
+        f.Show()
+        Try
+            SelectOnly(f.dgvLocatesToAssign, ticket)
+            Reply("no access to the site", Sub() WhenShown(Of frmSelectPersonToAssignTicketTo)(Sub(d)
+                                                                                                     d.rbLeadHand_ReturnToDispatch.Checked = True
+                                                                                                     d.cmdAccept.PerformClick()
+                                                                                                 End Sub, Sub() f.cmdAssignNewWork.PerformClick()), "Form")
+            Assert.Equal("0/35", db.Scalar("SELECT CONCAT(CurrentLocatorID, '/', LocateStatusID) FROM tbCompletions_Assignments WHERE AssignmentID = " & ticket))
+            Assert.EndsWith("Lead Hand Assignment by Lee Leadhand to 0: no access to the site", Autologs(ticket))
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
 End Class

@@ -287,6 +287,7 @@ Partial Public Class frmLeadHand
                     Dim CurrentUpdate As String
                     Dim StatusUpdate As String = String.Empty
                     Dim UpdatePrimary As String = String.Empty
+                    Dim TempDescription As String = String.Empty
                     ' Category 1 makes the ticket Available again and clears DateCompleted on its
                     ' primary record. Category 2 marks it OutSourced. Category 3 returns it to
                     ' dispatch.
@@ -300,7 +301,6 @@ Partial Public Class frmLeadHand
                             StatusUpdate = String.Empty
                             StatusUpdate = ", tbCompletions_Assignments.LocateStatusID = " & CStr(modGV.LocateStatus.ReturnToDispatch)
                             ' CHECK TO MAKE SURE THAT THE DESCRIPTION IS NOT BLANK
-                            Dim TempDescription As String = String.Empty
                             ' InputBox gives an empty string on Cancel as well as on blank input,
                             ' so this loop only ends once text is entered. The reason is asked for
                             ' once per selected row.
@@ -316,7 +316,7 @@ Partial Public Class frmLeadHand
 
                     ' CREATE THE AUTOLOG FOR THIS CHANGE
 
-                    CreateNewAutolog(CInt(Assignment), modGV.UserID, CStr(modGV.AutologStatus.Assignment), "Lead Hand Assignment by " & modGV.UserName & " to " & fmSelectUser.SelectedUserID, Now, False)
+                    CreateNewAutolog(CInt(Assignment), modGV.UserID, CStr(modGV.AutologStatus.Assignment), "Lead Hand Assignment by " & modGV.UserName & " to " & fmSelectUser.SelectedUserID & If(TempDescription = String.Empty, "", ": " & TempDescription), Now, False)
                     cnnServerConnection.ExecuteNonQuery(CurrentUpdate)
 
                     ' Rows without a SubNum have no primary record to reassign.
