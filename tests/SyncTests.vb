@@ -24,10 +24,10 @@ Public Class SyncTests
         modGV.Settings.Clear()
         firstLogIn = False
         VelviDex.CodeConstructionTools.DebugMode = VelviDex.CodeConstructionTools.DebugModeTypes.runSilent
-        db.Execute("INSERT IGNORE INTO tbLogin_Users (UserID, UserCategoryID, FirstName, LastName, FirstLog) VALUES (8501, 1, 'Liz', 'Locator', 0), (8502, 5, 'Ada', 'Admin', 0);" &
+        db.Execute("INSERT IGNORE INTO tbLogin_Users (UserID, UserCategoryID, FirstName, LastName, FirstLog) VALUES (8501, 1, 'Sam', 'Synclocator', 0), (8502, 5, 'Ada', 'Syncadmin', 0);" &
                    "REPLACE INTO tbAdmin_Excavators (ExcavatorID, ExcavatorName) VALUES (8501, 'SYNC DIGGING');" &
                    "INSERT INTO tbAdmin_UtilityPolygons (PolygonCode, UtilityID) SELECT 'SYNC01', 7 FROM DUAL WHERE NOT EXISTS (SELECT * FROM tbAdmin_UtilityPolygons WHERE PolygonCode = 'SYNC01');" &
-                   "UPDATE tbCompletions_Assignments SET CurrentLocatorID = 0 WHERE CurrentLocatorID = 8501")
+                   "UPDATE tbCompletions_Assignments SET CurrentLocatorID = 8599 WHERE CurrentLocatorID IN (0, 8501) AND email = 'sync@dig.example'")
         File.Delete(LocalFile)
         cnn = New VelviDex.SQLiteDB(GetConnectionString(1))
         Directory.CreateDirectory(Application.StartupPath & "\Documents") ' as Sub Main does
@@ -45,7 +45,7 @@ Public Class SyncTests
     ''' <summary>A ticket dispatched to the locator, with the Bell polygon; returns its AssignmentID.</summary>
     Private Function NewTicket() As Long
         db.Execute("INSERT INTO tbCompletions_Assignments (RequestNumber, CurrentLocatorID, CallTypeID, LocateTypeID, LocateStatusID, ExcavatorID, " &
-                   "EntryDate, ExcavationDate, email) VALUES (FLOOR(RAND() * 90000000), 8501, 7, 1, 17, 8501, NOW(), NOW() + INTERVAL 2 DAY, 'joe@dig.example');" &
+                   "EntryDate, ExcavationDate, email) VALUES (FLOOR(RAND() * 90000000), 8501, 7, 1, 17, 8501, NOW(), NOW() + INTERVAL 2 DAY, 'sync@dig.example');" &
                    "INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES (LAST_INSERT_ID(), 'SYNC01')")
         Return CLng(db.Scalar("SELECT MAX(AssignmentID) FROM tbCompletions_Assignments"))
     End Function
@@ -165,10 +165,10 @@ Public Class SyncTests
 
     <Fact>
     Public Sub J20_RefreshSystemDataReplacesTheLocalAdminTables()
-        db.Execute("INSERT IGNORE INTO tbAdmin_CallType VALUES (8501, 'SYNC REFRESHED')")
+        db.Execute("INSERT IGNORE INTO tbAdmin_AutologDesc VALUES (8501, 'SYNC REFRESHED')")
         Dim m = OpenMenu(Admin, 5)
         Click(m.cmdRefreshSystemData, "Yes")
-        Assert.Equal("SYNC REFRESHED", Local("select CallTypeDesc from tbAdmin_CallType where CallTypeID = 8501"))
+        Assert.Equal("SYNC REFRESHED", Local("select AutologDesc from tbAdmin_AutologDesc where AutologDescID = 8501"))
         ' Copied after tables the server holds no rows of.
         Assert.Equal(CLng(db.Scalar("select count(*) from tbAdmin_AssignmentDrawingCategories")), Local("select count(*) from tbAdmin_AssignmentDrawingCategories"))
         Assert.Equal(CLng(Admin), Local("select UserID from tbLogin_Users"))
