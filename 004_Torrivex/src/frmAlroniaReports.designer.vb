@@ -219,6 +219,7 @@ Partial Class frmAlroniaReports
         '
         'gridInvoices
         '
+        Me.gridInvoices.AllowUserToAddRows = False
         Me.gridInvoices.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.gridInvoices.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.gridInvoices.EditMode = System.Windows.Forms.DataGridViewEditMode.EditProgrammatically

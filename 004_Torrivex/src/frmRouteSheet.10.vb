@@ -122,7 +122,7 @@ Partial Public Class frmRouteSheet
 
             ' The breaks below rely on the ORDER BY keeping each locator's rows, and within them
             ' each request's rows, next to one another.
-            While counter < (dt.Rows.Count - 1)
+            While counter < dt.Rows.Count
 
                 'CHECK TO MAKE SURE THAT THE LAST DR ISN'T A DUPLICATE FROM THE FIRST ROW OF THE NEW ONE
                 If (Not (dr Is Nothing)) Then
@@ -175,7 +175,7 @@ Partial Public Class frmRouteSheet
 
                 ' Stays on one summary row until CompletingLocatorID changes, so a locator gets
                 ' one row for the whole range, not one per day.
-                While counter < (dt.Rows.Count - 1) AndAlso currentRow("CompletingLocatorID") = comparevalue
+                While counter < dt.Rows.Count AndAlso currentRow("CompletingLocatorID") = comparevalue
 
 
                     Dim primaryId As Integer
@@ -202,7 +202,7 @@ Partial Public Class frmRouteSheet
 
                     ' Consumes every billing-category row of one request number, so the code after
                     ' this loop runs once per ticket.
-                    While (counter < dt.Rows.Count - 1 AndAlso currentRow("RequestNumber") = rn)
+                    While (counter < dt.Rows.Count AndAlso currentRow("RequestNumber") = rn)
 
                         ' NotApplicable or PreviouslyCharged rows with FieldValue 1 add neither a
                         ' utility nor a mark.
@@ -230,7 +230,7 @@ Partial Public Class frmRouteSheet
 
                         counter = counter + 1
 
-                        If (counter < dt.Rows.Count - 1) Then currentRow = dt.Rows(counter)
+                        If (counter < dt.Rows.Count) Then currentRow = dt.Rows(counter)
                     End While
 
 
