@@ -18,7 +18,7 @@ Public Class StartMenuTests
         ConnectedToServer = True
         VelviDex.CodeConstructionTools.DebugMode = VelviDex.CodeConstructionTools.DebugModeTypes.runSilent
         db.Execute("INSERT IGNORE INTO tbLogin_Users (UserID, UserCategoryID, FirstName, LastName, Password, FirstLog) VALUES " &
-                   "(9301, 4, 'Sue', 'Supervisor', MD5('Super4pass'), 0), (9302, 4, 'Fred', 'Firsttime', MD5('Start4pass'), 1), (9309, 9, 'Ned', 'Nobody', MD5('Nobody9pass'), 0);" &
+                   "(9401, 4, 'Sue', 'Supervisor', MD5('Super4pass'), 0), (9402, 4, 'Fred', 'Firsttime', MD5('Start4pass'), 1), (9409, 9, 'Ned', 'Nobody', MD5('Nobody9pass'), 0);" &
                    "INSERT IGNORE INTO tbAdmin_Holidays (Name, HolidayDate) VALUES ('New Year', MAKEDATE(YEAR(NOW()) + 1, 1))")
     End Sub
 
@@ -69,13 +69,13 @@ Public Class StartMenuTests
     <Fact>
     Public Sub J2_LoginSetsTheUserRemembersItAndShowsTheMenu()
         Try
-            LogIn(9301, "Super4pass")
-            Assert.Equal(9301, UserID)
+            LogIn(9401, "Super4pass")
+            Assert.Equal(9401, UserID)
             Assert.Equal("Sue Supervisor", UserName)
             Assert.Equal(4, UserCategoryID)
-            Assert.Equal(9301, VelviDex.CodeConstructionTools.UserID)
+            Assert.Equal(9401, VelviDex.CodeConstructionTools.UserID)
             Assert.True(frmMain.DefInstance.Visible)
-            Assert.Equal("9301", XDocument.Load(Application.StartupPath & "\localSettings.dat").Root.Element("ConfigValues").Element("OptionValue").Value)
+            Assert.Equal("9401", XDocument.Load(Application.StartupPath & "\localSettings.dat").Root.Element("ConfigValues").Element("OptionValue").Value)
         Finally
             CloseAll()
         End Try
@@ -85,11 +85,11 @@ Public Class StartMenuTests
     Public Sub J2_WrongPasswordAndUnknownCategoryAreRefused()
         Dim login As New frmLogin
         Settings(12) = 1
-        Assert.Equal("", login.CheckLogin(UserRow(9301), "Super4pass"))
-        Assert.Equal("The password is incorrect.", login.CheckLogin(UserRow(9301), "super4pass"))
-        Assert.Equal("This user's category gives no access to the system.", login.CheckLogin(UserRow(9309), "Nobody9pass"))
+        Assert.Equal("", login.CheckLogin(UserRow(9401), "Super4pass"))
+        Assert.Equal("The password is incorrect.", login.CheckLogin(UserRow(9401), "super4pass"))
+        Assert.Equal("This user's category gives no access to the system.", login.CheckLogin(UserRow(9409), "Nobody9pass"))
         Settings(12) = 0
-        Assert.Equal("The password is incorrect.", login.CheckLogin(UserRow(9301), "Super4pass"))
+        Assert.Equal("The password is incorrect.", login.CheckLogin(UserRow(9401), "Super4pass"))
     End Sub
 
     <Fact>
@@ -102,7 +102,7 @@ Public Class StartMenuTests
             {5, "Adjust System Options,Announcements,Change Password,Erase Local Database,Maintenance Module,Refresh System Data"},
             {6, "Announcements,Appointments,Enter Completions,Good Night Reports,Holiday Tracker,Route Sheet,User Manager,View Reports"}}
         For Each category In expected.Keys
-            UserID = 9301 : UserCategoryID = category
+            UserID = 9401 : UserCategoryID = category
             cnn = New VelviDex.SQLiteDB(GetConnectionString(1))
             Dim menu = frmMain.DefInstance
             Try
@@ -117,7 +117,7 @@ Public Class StartMenuTests
     <Fact>
     Public Sub J3_FirstLoginOpensThePasswordChangeInsteadOfTheMenu()
         Try
-            Assert.Contains("FIRST LOG IN", LogIn(9302, "Start4pass"))
+            Assert.Contains("FIRST LOG IN", LogIn(9402, "Start4pass"))
             Dim change = Application.OpenForms.OfType(Of frmPasswordManager).Single()
             Assert.False(change.cmdCancel.Enabled)
             Assert.False(frmMain.DefInstance.Visible)
@@ -129,16 +129,16 @@ Public Class StartMenuTests
     <Fact>
     Public Sub J4_ChangedPasswordIsSavedHashedAndTheMenuComesBack()
         Try
-            LogIn(9301, "Super4pass")
+            LogIn(9401, "Super4pass")
             frmMain.DefInstance.cmdChangePassword.PerformClick()
             Dim change = Application.OpenForms.OfType(Of frmPasswordManager).Single()
             change.Password.Text = "Changed4pass"
             change.Password2.Text = "Changed4pass"
             Assert.Contains("OPERATION COMPLETED", Answering(Sub() change.cmdSave.PerformClick()))
-            Assert.Equal("1", CStr(db.Scalar("SELECT Password = MD5('Changed4pass') FROM tbLogin_Users WHERE UserID = 9301")))
+            Assert.Equal("1", CStr(db.Scalar("SELECT Password = MD5('Changed4pass') FROM tbLogin_Users WHERE UserID = 9401")))
             Assert.Single(Application.OpenForms.OfType(Of frmMain).Where(Function(m) m.Visible))
         Finally
-            db.Execute("UPDATE tbLogin_Users SET Password = MD5('Super4pass') WHERE UserID = 9301")
+            db.Execute("UPDATE tbLogin_Users SET Password = MD5('Super4pass') WHERE UserID = 9401")
             CloseAll()
         End Try
     End Sub
@@ -147,7 +147,7 @@ Public Class StartMenuTests
     Public Sub J5_TodaysAnnouncementsForTheCategoryPopUpAtLogin()
         db.Execute("INSERT INTO tbAdmin_Announcements (StartDate, EndDate, Message, UserCategoryID) VALUES (CURDATE(), CURDATE(), 'Supervisors: meeting at nine', 4), (CURDATE(), CURDATE(), 'Locators only', 1)")
         Try
-            Dim shown = LogIn(9301, "Super4pass")
+            Dim shown = LogIn(9401, "Super4pass")
             Assert.Contains(") Supervisors: meeting at nine", shown)
             Assert.DoesNotContain("Locators only", shown)
         Finally
@@ -177,7 +177,7 @@ Public Class StartMenuTests
     <Fact>
     Public Sub J30_LogOffShowsTheLoginAgainWithoutThePassword()
         Try
-            LogIn(9301, "Super4pass")
+            LogIn(9401, "Super4pass")
             Dim menu = frmMain.DefInstance
             menu.cmdLogOff.PerformClick()
             Assert.True(menu.IsDisposed)
