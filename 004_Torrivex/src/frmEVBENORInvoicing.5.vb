@@ -93,9 +93,9 @@ Partial Public Class frmEVBENORInvoicing
                                 ' above this line leaves it without an id.
                                 Dim iid As Long = SaveInvoiceReport(CInt(utility), args.EndDate, invoiceXmlFilepath, invoiceXmlFilename)
                                 ' The late table here and the LAC table below are both derived
-                                ' from the same invoiced summary. The extra True argument is the
-                                ' only difference between the two calls.
-                                Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True)
+                                ' from the same invoiced summary. The late call keeps only lates
+                                ' and writes its summary to the popup file instead of a message.
+                                Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True, False)
                                 Dim filename As String
                                 Dim filepath As String
                                 filename = "Late" + Now.ToString("hhmmss") + [Enum].GetName(GetType(modGV.Utilities), utility) + ".pdf"
@@ -147,7 +147,7 @@ Partial Public Class frmEVBENORInvoicing
                                 invoiceXmlFilepath = Application.StartupPath + "\" + "LateReports\" + invoiceXmlFilename
                                 data.WriteXml(invoiceXmlFilepath, XmlWriteMode.WriteSchema)
                                 Dim iid As Long = SaveInvoiceReport(CInt(utility), args.EndDate, invoiceXmlFilepath, invoiceXmlFilename)
-                                Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True)
+                                Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True, False)
                                 Dim filename As String
                                 Dim filepath As String
                                 filename = "Late" + Now.ToString("hhmmss") + [Enum].GetName(GetType(modGV.Utilities), utility) + ".pdf"
@@ -183,7 +183,7 @@ Partial Public Class frmEVBENORInvoicing
                                 invoiceXmlFilepath = Application.StartupPath + "\" + "LateReports\" + invoiceXmlFilename
                                 data.WriteXml(invoiceXmlFilepath, XmlWriteMode.WriteSchema)
                                 Dim iid As Long = SaveInvoiceReport(CInt(utility), args.EndDate, invoiceXmlFilepath, invoiceXmlFilename)
-                                Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True)
+                                Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True, False)
                                 Dim filename As String
                                 Dim filepath As String
                                 filename = "Late" + Now.ToString("hhmmss") + [Enum].GetName(GetType(modGV.Utilities), utility) + ".pdf"
@@ -215,7 +215,7 @@ Partial Public Class frmEVBENORInvoicing
                                 invoiceXmlFilepath = Application.StartupPath + "\" + "LateReports\" + invoiceXmlFilename
                                 data.WriteXml(invoiceXmlFilepath, XmlWriteMode.WriteSchema)
                                 Dim iid As Long = SaveInvoiceReport(CInt(utility), args.EndDate, invoiceXmlFilepath, invoiceXmlFilename)
-                                Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True)
+                                Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True, False)
                                 Dim filename As String
                                 Dim filepath As String
                                 filename = "Late" + Now.ToString("hhmmss") + [Enum].GetName(GetType(modGV.Utilities), utility) + ".pdf"
@@ -250,7 +250,7 @@ Partial Public Class frmEVBENORInvoicing
                                 invoiceXmlFilepath = Application.StartupPath + "\" + "LateReports\" + invoiceXmlFilename
                                 data.WriteXml(invoiceXmlFilepath, XmlWriteMode.WriteSchema)
                                 Dim iid As Long = SaveInvoiceReport(CInt(utility), args.EndDate, invoiceXmlFilepath, invoiceXmlFilename)
-                                Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True)
+                                Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True, False)
                                 Dim filename As String
                                 Dim filepath As String
                                 filename = "Late" + Now.ToString("hhmmss") + [Enum].GetName(GetType(modGV.Utilities), utility) + ".pdf"
@@ -281,7 +281,7 @@ Partial Public Class frmEVBENORInvoicing
                                 invoiceXmlFilepath = Application.StartupPath + "\" + "LateReports\" + invoiceXmlFilename
                                 data.WriteXml(invoiceXmlFilepath, XmlWriteMode.WriteSchema)
                                 Dim iid As Long = SaveInvoiceReport(CInt(utility), args.EndDate, invoiceXmlFilepath, invoiceXmlFilename)
-                                Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True)
+                                Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True, False)
                                 Dim filename As String
                                 Dim filepath As String
                                 filename = "Late" + Now.ToString("hhmmss") + [Enum].GetName(GetType(modGV.Utilities), utility) + ".pdf"
@@ -325,7 +325,7 @@ Partial Public Class frmEVBENORInvoicing
                                 ' linked to the invoice id. Every Bell Canada or Bell Aliant batch
                                 ' overwrites it.
                                 data.WriteXml(IO.Path.Combine(LocalSettings.ReportExportFolder, "BellWeeklyLacReport.xml"))
-                                Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True)
+                                Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True, False)
                                 Dim filename As String
                                 Dim filepath As String
                                 filename = "Late" + Now.ToString("hhmmss") + [Enum].GetName(GetType(modGV.Utilities), utility) + ".pdf"
@@ -364,7 +364,7 @@ Partial Public Class frmEVBENORInvoicing
                                 ' Fixed name in the report export folder, overwritten by every Bell
                                 ' Toronto batch.
                                 data.WriteXml(IO.Path.Combine(LocalSettings.ReportExportFolder, "BellTorontoWeeklyLacReport.xml"))
-                                Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True)
+                                Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True, False)
                                 Dim filename As String
                                 Dim filepath As String
                                 filename = "Late" + Now.ToString("hhmmss") + [Enum].GetName(GetType(modGV.Utilities), utility) + ".pdf"
@@ -401,7 +401,7 @@ Partial Public Class frmEVBENORInvoicing
                                 data.WriteXml(invoiceXmlFilepath, XmlWriteMode.WriteSchema)
                                 Dim iid As Long = SaveInvoiceReport(CInt(utility), args.EndDate, invoiceXmlFilepath, invoiceXmlFilename)
                                 Dim lateData As DataTable
-                                lateData = CreateLacSummarySoldalia(data, -1, utility, True, True)
+                                lateData = CreateLacSummarySoldalia(data, -1, utility, True, True, False)
                                 Dim filename As String
                                 Dim filepath As String
                                 filename = "Late" + Now.ToString("hhmmss") + [Enum].GetName(GetType(modGV.Utilities), utility) + ".pdf"
@@ -440,7 +440,7 @@ Partial Public Class frmEVBENORInvoicing
                                 invoiceXmlFilepath = Application.StartupPath + "\" + "LateReports\" + invoiceXmlFilename
                                 data.WriteXml(invoiceXmlFilepath, XmlWriteMode.WriteSchema)
                                 Dim iid As Long = SaveInvoiceReport(CInt(utility), args.EndDate, invoiceXmlFilepath, invoiceXmlFilename)
-                                Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True)
+                                Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True, False)
                                 Dim filename As String
                                 Dim filepath As String
                                 filename = "Late" + Now.ToString("hhmmss") + [Enum].GetName(GetType(modGV.Utilities), utility) + ".pdf"
@@ -474,7 +474,7 @@ Partial Public Class frmEVBENORInvoicing
                                 invoiceXmlFilepath = Application.StartupPath + "\" + "LateReports\" + invoiceXmlFilename
                                 data.WriteXml(invoiceXmlFilepath, XmlWriteMode.WriteSchema)
                                 Dim iid As Long = SaveInvoiceReport(CInt(utility), args.EndDate, invoiceXmlFilepath, invoiceXmlFilename)
-                                Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True)
+                                Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True, False)
                                 Dim filename As String
                                 Dim filepath As String
                                 filename = "Late" + Now.ToString("hhmmss") + [Enum].GetName(GetType(modGV.Utilities), utility) + ".pdf"
@@ -508,7 +508,7 @@ Partial Public Class frmEVBENORInvoicing
                                 invoiceXmlFilepath = Application.StartupPath + "\" + "LateReports\" + invoiceXmlFilename
                                 data.WriteXml(invoiceXmlFilepath, XmlWriteMode.WriteSchema)
                                 Dim iid As Long = SaveInvoiceReport(CInt(utility), args.EndDate, invoiceXmlFilepath, invoiceXmlFilename)
-                                Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True)
+                                Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True, False)
                                 Dim filename As String
                                 Dim filepath As String
                                 filename = "Late" + Now.ToString("hhmmss") + [Enum].GetName(GetType(modGV.Utilities), utility) + ".pdf"
@@ -542,7 +542,7 @@ Partial Public Class frmEVBENORInvoicing
                                 invoiceXmlFilepath = Application.StartupPath + "\" + "LateReports\" + invoiceXmlFilename
                                 data.WriteXml(invoiceXmlFilepath, XmlWriteMode.WriteSchema)
                                 Dim iid As Long = SaveInvoiceReport(CInt(utility), args.EndDate, invoiceXmlFilepath, invoiceXmlFilename)
-                                Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True)
+                                Dim lateData As DataTable = CreateLacSummary(data, -1, utility, True, False)
                                 Dim filename As String
                                 Dim filepath As String
                                 filename = "Late" + Now.ToString("hhmmss") + [Enum].GetName(GetType(modGV.Utilities), utility) + ".pdf"
