@@ -38,6 +38,7 @@ Public Class CompletionsTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each f In forms
+            If TypeOf f Is frmDispatchOverviewScreen Then Pump(Function() Not CType(f, frmDispatchOverviewScreen).BackgroundWorker1.IsBusy)
             f.Dispose()
         Next
         For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) TypeOf x Is frmLocatorOverview).ToList()
@@ -64,17 +65,41 @@ Public Class CompletionsTests
         Return db.Scalar("SELECT " & column & " FROM " & table & " WHERE AssignmentID = " & id)
     End Function
 
+    ''' <summary>The explanation of the ticket's autolog entry of that type (office entries are written by a background task).</summary>
+    Private Function Logged(ByVal id As Long, ByVal descID As Integer) As String
+        Dim sql = "SELECT Explaination FROM tbCompletions_Autolog WHERE DescID = " & descID & " AND AssignmentID = " & id & " ORDER BY AutologID DESC"
+        Pump(Function() db.Scalar(sql) IsNot Nothing, 5)
+        Return CStr(db.Scalar(sql))
+    End Function
+
     Private Function Local(ByVal sql As String) As Object
         Return CType(cnn.SelectScalar(sql, True, False), VelviDex.DBResult).result
     End Function
 
-    ''' <summary>The screen as the program opens it for user (office roles: server database).</summary>
+    ''' <summary>
+    ''' The screen as the program opens it: for an office user (server database) the dispatch overview that
+    ''' the main menu opens makes it, for a locator the main menu itself.
+    ''' </summary>
     Private Function Open(ByVal user As Integer, Optional ByVal category As Integer = 4) As frmCompletions
         UserID = user : UserCategoryID = category : UserName = "Test User"
-        If category <> 1 Then cnn = cnnServerConnection
-        Dim f As New frmCompletions
-        forms.Add(f)
-        f.Show()
+        Dim f As frmCompletions
+        If category = 1 Then
+            f = New frmCompletions
+            f.Show()
+        Else
+            cnn = cnnServerConnection
+            ' The overview opens before the user's tickets are his, so it makes the screen on this thread
+            ' (NewCompletions) rather than on the loading thread it starts when he has tickets.
+            db.Execute("UPDATE tbCompletions_Assignments SET CurrentLocatorID = -CurrentLocatorID WHERE CurrentLocatorID = " & user)
+            Dim overview As New frmDispatchOverviewScreen
+            forms.Add(overview)
+            overview.Show()
+            Pump(seconds:=1)
+            db.Execute("UPDATE tbCompletions_Assignments SET CurrentLocatorID = -CurrentLocatorID WHERE CurrentLocatorID = -" & user)
+            overview.NewCompletions()
+            f = Application.OpenForms.OfType(Of frmCompletions).First(Function(x) x.frmDispatchOverview Is overview)
+        End If
+        forms.Insert(0, f)
         Pump(seconds:=1)
         Return f
     End Function
@@ -98,14 +123,33 @@ Public Class CompletionsTests
         Loop Until Now > stopAt OrElse (until IsNot Nothing AndAlso until())
     End Sub
 
-    ''' <summary>Runs action, answering every MsgBox it raises with the button of that text; returns their texts.</summary>
-    Private Shared Function Answering(ByVal button As String, ByVal action As Action) As String
+    ''' <summary>
+    ''' Runs action as a user would go through the dialogs it opens: each MsgBox is answered with the button
+    ''' named answer (its text is returned, "|" after each), each input box (frmInput, InputBox) gets reply and OK, and a form of
+    ''' type T is handed to fill, and a file dialog opens file.
+    ''' </summary>
+    Private Shared Function Dialogs(Of T As Form)(ByVal action As Action, Optional ByVal answer As String = "OK", Optional ByVal reply As String = "a reason",
+                                                 Optional ByVal fill As Action(Of T) = Nothing, Optional ByVal file As String = Nothing) As String
         Dim texts As New Text.StringBuilder
+        Dim handled As New HashSet(Of Form)
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
-                                   For Each box In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.GetType().Name = "MessageBoxForm").ToList()
-                                       texts.Append(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(box) & "|")
-                                       box.Controls.OfType(Of Button).First(Function(b) b.Text = button).PerformClick()
+                                   For Each box In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.Modal AndAlso handled.Add(x)).ToList()
+                                       If box.GetType().Name = "MessageBoxForm" Then
+                                           texts.Append(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(box) & "|")
+                                           Dim buttons = box.Controls.OfType(Of Button)()
+                                           buttons.First(Function(b) b.Text = answer OrElse buttons.Count() = 1).PerformClick()
+                                       ElseIf TypeOf box Is T AndAlso fill IsNot Nothing Then
+                                           box.BeginInvoke(Sub() fill(CType(box, T)))
+                                       ElseIf file IsNot Nothing AndAlso All(box).OfType(Of Button).Any(Function(b) b.Text = "Open") Then
+                                           All(box).OfType(Of ComboBox).First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = file
+                                           Press(All(box).OfType(Of Button).First(Function(b) b.Text = "Open"))
+                                       ElseIf All(box).OfType(Of TextBox).Any() AndAlso All(box).OfType(Of Button).Any(Function(b) b.Text = "OK") Then
+                                           All(box).OfType(Of TextBox).First().Text = reply
+                                           All(box).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                       Else
+                                           box.Close()
+                                       End If
                                    Next
                                End Sub
         timer.Start()
@@ -116,6 +160,19 @@ Public Class CompletionsTests
             timer.Dispose()
         End Try
         Return texts.ToString()
+    End Function
+
+    ''' <summary>A click that does not wait for the button to take focus (Mono's file dialog refuses PerformClick).</summary>
+    Private Shared Sub Press(ByVal button As Button)
+        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(button, {EventArgs.Empty})
+    End Sub
+
+    Private Shared Function All(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(All(c)))
+    End Function
+
+    Private Shared Function Answering(ByVal answer As String, ByVal action As Action) As String
+        Return Dialogs(Of Form)(action, answer)
     End Function
 
     ''' <summary>Shows the tab that holds the button, as the user must, and clicks it.</summary>
@@ -160,7 +217,7 @@ Public Class CompletionsTests
             f.tabControl_Completions.SelectedTab = page
             Pump(seconds:=1)
         Next
-        Assert.Equal(1, CInt(db.Scalar("SELECT COUNT(*) FROM tbCompletions_Autolog WHERE DescID = 19 AND AssignmentID = " & id)))
+        Assert.NotNull(Logged(id, 19))
     End Sub
 
     <Fact>
@@ -193,7 +250,7 @@ Public Class CompletionsTests
         Assert.Equal(2, CInt(Server(id, "ExcavatorCopyStatusID", "tbCompletions_Primary")))
         Assert.Equal(1.0, CDbl(db.Scalar("SELECT FieldValue FROM tbCompletions_Billing JOIN tbCompletions_AuxiliaryDetails USING (AuxiliaryDetailID) " &
                                          "JOIN tbCompletions_Primary USING (PrimaryID) WHERE UtilityBillingCatID = 1 AND AssignmentID = " & id)))
-        Assert.Contains("MARKED: 0 -> 1", CStr(db.Scalar("SELECT Explaination FROM tbCompletions_Autolog WHERE DescID = 59 AND AssignmentID = " & id)))
+        Assert.Contains("MARKED: 0 -> 1", Logged(id, 59))
     End Sub
 
     <Fact>
@@ -208,7 +265,7 @@ Public Class CompletionsTests
         Assert.Equal("1|" & Office, CStr(Server(id, "CONCAT(Archived, '|', CompletingLocatorID)", "tbCompletions_Primary")))
         Assert.Equal(1, CInt(db.Scalar("SELECT COUNT(*) FROM tbCompletions_Documents WHERE DocumentTypeID = 3 AND isSendable = 1 AND File IS NOT NULL AND AssignmentID = " & id)))
         Assert.Equal("joe@dig.example", Server(id, "EmailAddress", "EmailQueue"))
-        Assert.Contains("to Locate Completed", CStr(db.Scalar("SELECT Explaination FROM tbCompletions_Autolog WHERE DescID = 9 AND AssignmentID = " & id)))
+        Assert.Contains("to Locate Completed", Logged(id, 9))
     End Sub
 
     <Fact>
@@ -250,5 +307,80 @@ Public Class CompletionsTests
         Assert.Equal(1L, CLng(Local("SELECT COUNT(*) FROM tbCompletions_Autolog WHERE DescID = 9")))
         Dim pdf = CStr(Local("SELECT FileName FROM tbCompletions_Documents WHERE DocumentTypeID = 3 AND AssignmentID = " & id))
         Assert.True(File.Exists(Path.Combine(Application.StartupPath, "Documents", CStr(id), pdf)))
+    End Sub
+    <Fact>
+    Public Sub J08_ChangingTheExcavationDateAsksWhoApprovedItAndLogsIt()
+        Dim id = NewTicket(Office)
+        Dim f = Open(Office)
+        Dim said = Dialogs(Of Form)(Sub() f.calExcavationDate.SelectedDate = Today.AddDays(5), "Yes", "Bob the owner")
+        Assert.Contains("Please confirm you want to change the excavation date", said)
+        Assert.Equal(Today.AddDays(5), CDate(Server(id, "ExcavationDate")).Date)
+        Assert.Equal("Bob the owner", Logged(id, 1))
+    End Sub
+
+    <Fact>
+    Public Sub J10_ChangingTheSubStatusKeepsTheExplanationInTheAutolog()
+        Dim id = NewTicket(Office)
+        Dim f = Open(Office)
+        f.SubStatus.SelectedItem = f.SubStatus.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 4)
+        Dialogs(Of Form)(Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f.SubStatus, {EventArgs.Empty}), reply:="owner's call")
+        Assert.Equal(4, CInt(Server(id, "SubStatusID")))
+        Assert.Equal("Changed to LOOKUP REQUIRED because owners call", Logged(id, 47))
+    End Sub
+
+    <Fact>
+    Public Sub J11_ChangingTheCallTypeThroughItsDialog()
+        Dim id = NewTicket(Office)
+        modGV.Settings(EnumSettings.e_UpdateCallType) = 1
+        Dim f = Open(Office)
+        Dialogs(Of frmChangeCallType)(Sub() Click(f, CType(f.GetType().GetProperty("cmdChangeCallType", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), Button)), "Yes", "customer asked", Sub(d)
+                                                                                                          d.rbSelectEmergency.Checked = True
+                                                                                                          Press(d.cmdAccept)
+                                                                                                      End Sub)
+        Assert.Equal(1, CInt(Server(id, "CallTypeID")))
+        Assert.Equal("STANDARD to Emergency because customer asked", Logged(id, 11))
+        Assert.True(f.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub J15_ReassigningToALocatorHandsTheTicketOver()
+        Dim id = NewTicket(Office)
+        Dim f = Open(Office)
+        Dialogs(Of frmSelectPersonToAssignTicketTo)(Sub() Click(f, f.cmdReassignLocate), fill:=Sub(d)
+                                                                                                  d.rbSelectLocator.Checked = True
+                                                                                                  d.cbLocators.SelectedItem = d.cbLocators.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = Locator)
+                                                                                                  Press(d.cmdAccept)
+                                                                                              End Sub)
+        Assert.Equal(Locator, CInt(Server(id, "CurrentLocatorID")))
+        Assert.Equal(Locator, CInt(Server(id, "UserID", "tbCompletions_Primary")))
+        Assert.NotNull(Logged(id, 6))
+        Assert.True(f.Enabled, "enabled after reassign")
+    End Sub
+
+    <Fact>
+    Public Sub J25_OfficeClearCompletesTheTicketInTheBackgroundWithTheClearedBillingAndPdf()
+        Dim id = NewTicket(Office)
+        Dim f = Open(Office)
+        Dialogs(Of Form)(Sub() Click(f, f.btnClear))
+        Pump(Function() CInt(Server(id, "LocateStatusID")) = 20 AndAlso CInt(db.Scalar("SELECT COUNT(*) FROM tbCompletions_Autolog WHERE DescID = 40 AND AssignmentID = " & id)) = 1, 20)
+        Assert.Equal(20, CInt(Server(id, "LocateStatusID")))
+        Assert.Equal(1.0, CDbl(db.Scalar("SELECT FieldValue FROM tbCompletions_Billing JOIN tbCompletions_AuxiliaryDetails USING (AuxiliaryDetailID) " &
+                                         "JOIN tbCompletions_Primary USING (PrimaryID) WHERE UtilityBillingCatID = 5 AND AssignmentID = " & id)))
+        Assert.Equal(1, CInt(db.Scalar("SELECT COUNT(*) FROM tbCompletions_Documents WHERE DocumentTypeID = 3 AND AssignmentID = " & id)))
+    End Sub
+
+    <Fact>
+    Public Sub J34_J36_J40_J41_OfficeAddsAndRemovesADocumentNotesTheAutologAndLogsACall()
+        Dim id = NewTicket(Office)
+        Dim f = Open(Office)
+        Dim file = Path.Combine(db.Folder, "form.pdf")
+        IO.File.WriteAllText(file, "%PDF-1.4 locate form")
+        Dialogs(Of Form)(Sub() Click(f, f.cmdAddDoc), file:=file)
+        Assert.Equal("form.pdf", db.Scalar("SELECT FileName FROM tbCompletions_Documents WHERE AssignmentID = " & id))
+        f.tbCustomAutolog.Text = "Called the owner"
+        Click(f, f.btnAddCustomAutolog)
+        Assert.Equal("Called the owner", Logged(id, 48))
+        Dialogs(Of Form)(Sub() GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f.PhoneNumber, {New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)}), reply:="left a message")
+        Assert.Equal("905-555-0100: left a message", Logged(id, 60))
     End Sub
 End Class

@@ -54,13 +54,13 @@ Friend Class DrawingChoice
         SelectedPrimaryID = CurSelectedRows(0).Cells(0).Value
         SelectedDrawingType = CurSelectedDrawingType(0).Index
         DrawingChoiceParent.Activate()
-        ' Hiding ends the modal loop, so the constructor returns to the caller.
-        Me.Hide()
+        ' Closing ends the modal loop, so the constructor returns to the caller.
+        Me.Close()
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         SelectedDrawingType = -1
         SelectedPrimaryID = -1
-        Me.Hide()
+        Me.Close()
     End Sub
 End Class

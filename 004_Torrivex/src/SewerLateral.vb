@@ -3,21 +3,21 @@ Public Class SewerLateral
     Public PrimaryFormSelected As Integer
 
     ''' <summary>
-    ''' Hide keeps the form alive so the caller can read PrimaryFormSelected afterward.
+    ''' A dialog closed after ShowDialog stays alive, so the caller can read PrimaryFormSelected afterward.
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStop.Click
         Me.PrimaryFormSelected = 10
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProceed.Click
         Me.PrimaryFormSelected = 7
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         ' Nothing sets the Integer to 0.
         Me.PrimaryFormSelected = Nothing
-        Me.Hide()
+        Me.Close()
     End Sub
 End Class

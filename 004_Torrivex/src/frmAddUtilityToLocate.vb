@@ -139,7 +139,7 @@ Friend Class frmAddUtilityToLocate
             ' With nothing selected SelectedUtilities gains nothing, yet the dialog still reports
             ' no cancel.
             cancelled = False
-            Hide()
+            Close()
             Exit Sub
         Catch ex As Exception
             If GetDebugMode() = 1 Then
@@ -150,7 +150,7 @@ Friend Class frmAddUtilityToLocate
     End Sub
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         cancelled = True
-        Hide()
+        Close()
     End Sub
 
     ''' <summary>

@@ -36,7 +36,7 @@ Public Class frmChangeCallType
 
     Private Sub cmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExit.Click
         bCancelled = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
 
@@ -114,12 +114,12 @@ Public Class frmChangeCallType
                 If resp = MsgBoxResult.No Then
                     bCancelled = False
                 Else
-                    ' Hide rather than Close keeps the instance and its public fields for the
-                    ' caller to read.
-                    Me.Hide()
+                    ' Closing a dialog shown with ShowDialog keeps the instance and its public
+                    ' fields for the caller to read (a hidden one leaves the caller disabled under Mono).
+                    Me.Close()
                 End If
             Else
-                Me.Hide()
+                Me.Close()
             End If
         Catch ex As Exception
             If CodeConstructionTools.GetDebugMode = 1 Then

@@ -250,9 +250,9 @@ Public Class frmChangeTimes
         NewEndTime = TimeOutResult
 
         Me.DialogResult = Windows.Forms.DialogResult.OK
-        ' Hiding keeps the instance alive, so the caller can read NewStartTime and NewEndTime
-        ' after ShowDialog returns.
-        Me.Hide()
+        ' A dialog closed after ShowDialog stays alive, so the caller can read NewStartTime and
+        ' NewEndTime after ShowDialog returns.
+        Me.Close()
 
     End Sub
 
@@ -262,7 +262,7 @@ Public Class frmChangeTimes
         NewStartTime = OriginalStartTime
         NewEndTime = OriginalEndTime
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
-        Me.Hide()
+        Me.Close()
 
     End Sub
 

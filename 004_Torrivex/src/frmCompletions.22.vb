@@ -157,11 +157,11 @@ Partial Friend Class frmCompletions
                 Exit Sub
             Else
                 ExplanationForChange = frm.GetResult
-                ExplanationForChange = ExplanationForChange.Replace("'", "''")
+                ExplanationForChange = ExplanationForChange.Replace("'", "")
             End If
         End If
 
-        Call CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, 47, "Changed to " & c.name, Now, False)
+        Call CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, 47, "Changed to " & c.name & If(ExplanationForChange = "", "", " because " & ExplanationForChange), Now, False)
         Assignment.SetFieldValue("SubStatusID", c.ID)
         Assignment.Update()
 
@@ -194,7 +194,6 @@ Partial Friend Class frmCompletions
             frm.ShowDialog()
             If frm.Cancelled Then Exit Sub
             ExplanationForChange = frm.GetResult
-            ' Apostrophes are removed here, while the sub status path doubles them.
             ExplanationForChange = ExplanationForChange.Replace("'", "")
 
             Assignment.SetFieldValue("CallTypeID", frmCallType.selectedCallType)

@@ -55,7 +55,7 @@ Public Class frmSelectPersonToAssignTicketTo
     Private Sub cmdExit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdExit.Click
         ' Only this button sets bCancelled. Accept, autodispatch and LSP leave it as it was.
         bCancelled = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub DisableUnusedChoices()
@@ -399,7 +399,7 @@ Public Class frmSelectPersonToAssignTicketTo
 
             ' Reached only when a branch set every output. After an exception, the form stays open
             ' and the outputs may be partly overwritten.
-            Me.Hide()
+            Me.Close()
         Catch ex As Exception
             If GetDebugMode() = 1 Then
                 ReportError(ex, "frmSelectPersonToAssignTicket.cmdAccept_Click : System was unable to complete the operation", "ERROR IN frmSelectPersonToAssignTicket.cmdAccept_Click")
@@ -414,7 +414,7 @@ Public Class frmSelectPersonToAssignTicketTo
         ' caller, not taken from the label shown on the form.
         SelectedUserCategory = guUserCategory.Locator
         SelectedUserID = 0
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub btnToLSP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnToLSP.Click
@@ -423,7 +423,7 @@ Public Class frmSelectPersonToAssignTicketTo
         ' Keep these category values distinct.
         SelectedUserCategory = 20
         SelectedUserID = 0
-        Me.Hide()
+        Me.Close()
     End Sub
 
 End Class
