@@ -783,7 +783,7 @@ Public Class backgroundCompletions
                 cnn.ExecuteNonQuery(updatecmdText)
                 Return True
             End If
-            Dim maxDocID As Object = cnn.SelectScalar("SELECT Max(DocumentID) as maxID FROM tbCompletions_Documents")
+            Dim maxDocID As Object = cnn.SelectScalar("SELECT Max(DocumentID) as maxID FROM tbCompletions_Documents").result
             Dim NewDocID As Long
             If IsDBNull(maxDocID) Then
                 NewDocID = 1

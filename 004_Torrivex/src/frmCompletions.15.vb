@@ -286,7 +286,7 @@ Partial Friend Class frmCompletions
             Dim oMaxDocumentID As Object
             ' New IDs are the table maximum plus one, or 1 on an empty table. For example, a
             ' maximum of 41 gives 42.
-            oMaxDocumentID = cnn.SelectScalar("SELECT Max(DocumentID) as maxID FROM tbCompletions_Documents", True, False)
+            oMaxDocumentID = cnn.SelectScalar("SELECT Max(DocumentID) as maxID FROM tbCompletions_Documents", True, False).result
             Dim lNewID As Long
             If IsDBNull(oMaxDocumentID) Then
                 lNewID = 1
