@@ -111,7 +111,6 @@ Public Class CompletionsTests
         cnn = New VelviDex.SQLiteDB(db.SQLiteConnectionString)
         ' The main menu's full download (frmMain.cmdDownload_0_Click and its worker).
         Assert.True(modUpload.modUpload_BuildLocalDatabase() AndAlso modUpload.modUpload_RefreshAdminTables() AndAlso modUpload.modUpload_GetAssignments(False, Nothing))
-        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Drawings", "emptyDrawing.db"), Path.Combine(Application.StartupPath, "Drawings", "emptyDrawing.db"), True) 'TEMP until core keeps the template
         Return Open(Locator, 1)
     End Function
 
@@ -124,21 +123,24 @@ Public Class CompletionsTests
     End Sub
 
     ''' <summary>
-    ''' Runs action as a user would go through the dialogs it opens: each MsgBox is answered with the button
-    ''' named answer (its text is returned, "|" after each), each input box (frmInput, InputBox) gets reply and OK, and a form of
+    ''' Runs action as a user would go through the dialogs it opens: the MsgBoxes are answered in turn with the
+    ''' buttons answer names ("Yes|No": the last repeats; their texts are returned, "|" after each), each input box (frmInput, InputBox) gets reply and OK, and a form of
     ''' type T is handed to fill, and a file dialog opens file.
     ''' </summary>
     Private Shared Function Dialogs(Of T As Form)(ByVal action As Action, Optional ByVal answer As String = "OK", Optional ByVal reply As String = "a reason",
                                                  Optional ByVal fill As Action(Of T) = Nothing, Optional ByVal file As String = Nothing) As String
         Dim texts As New Text.StringBuilder
         Dim handled As New HashSet(Of Form)
+        Dim answered As Integer = 0
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
                                    For Each box In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.Modal AndAlso handled.Add(x)).ToList()
                                        If box.GetType().Name = "MessageBoxForm" Then
                                            texts.Append(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(box) & "|")
                                            Dim buttons = box.Controls.OfType(Of Button)()
-                                           buttons.First(Function(b) b.Text = answer OrElse buttons.Count() = 1).PerformClick()
+                                           Dim pick = answer.Split("|"c)(Math.Min(answered, answer.Split("|"c).Length - 1))
+                                           answered += 1
+                                           buttons.First(Function(b) b.Text = pick OrElse buttons.Count() = 1).PerformClick()
                                        ElseIf TypeOf box Is T AndAlso fill IsNot Nothing Then
                                            box.BeginInvoke(Sub() fill(CType(box, T)))
                                        ElseIf file IsNot Nothing AndAlso All(box).OfType(Of Button).Any(Function(b) b.Text = "Open") Then
@@ -166,6 +168,11 @@ Public Class CompletionsTests
     Private Shared Sub Press(ByVal button As Button)
         GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(button, {EventArgs.Empty})
     End Sub
+
+    ''' <summary>A button the form declares Protected.</summary>
+    Private Shared Function Hidden(ByVal f As frmCompletions, ByVal name As String) As Button
+        Return CType(f.GetType().GetProperty(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), Button)
+    End Function
 
     Private Shared Function All(ByVal parent As Control) As IEnumerable(Of Control)
         Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(All(c)))
@@ -333,7 +340,7 @@ Public Class CompletionsTests
         Dim id = NewTicket(Office)
         modGV.Settings(EnumSettings.e_UpdateCallType) = 1
         Dim f = Open(Office)
-        Dialogs(Of frmChangeCallType)(Sub() Click(f, CType(f.GetType().GetProperty("cmdChangeCallType", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), Button)), "Yes", "customer asked", Sub(d)
+        Dialogs(Of frmChangeCallType)(Sub() Click(f, Hidden(f, "cmdChangeCallType")), "Yes", "customer asked", Sub(d)
                                                                                                           d.rbSelectEmergency.Checked = True
                                                                                                           Press(d.cmdAccept)
                                                                                                       End Sub)
@@ -382,5 +389,137 @@ Public Class CompletionsTests
         Assert.Equal("Called the owner", Logged(id, 48))
         Dialogs(Of Form)(Sub() GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f.PhoneNumber, {New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)}), reply:="left a message")
         Assert.Equal("905-555-0100: left a message", Logged(id, 60))
+    End Sub
+
+    <Fact>
+    Public Sub J13_J14_AddingAUtilityGivesItsBillingRows_RemovingItDeletesThem()
+        Dim id = NewTicket(Office)
+        db.Execute("INSERT IGNORE INTO tbAdmin_UtilityBillingDetails (UtilityID, UtilityBillingCatID) VALUES (11, 1), (11, 5)")
+        modGV.Settings(EnumSettings.e_VerifyUtilities) = 1
+        Dim f = Open(Office)
+        Dim name = CStr(db.Scalar("SELECT UtilityName FROM tbAdmin_Utilities WHERE UtilityID = 11"))
+        Dialogs(Of frmAddUtilityToLocate)(Sub() Click(f, f.cmdAddUtility), reply:="owner asked", fill:=Sub(d)
+                                                                                                        d.cboCustomer.SelectedItem = d.cboCustomer.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 11)
+                                                                                                        Press(d.cmdAddUtility)
+                                                                                                    End Sub)
+        Dim billing = "SELECT COUNT(*) FROM tbCompletions_Billing JOIN tbCompletions_AuxiliaryDetails USING (AuxiliaryDetailID) JOIN tbCompletions_Primary USING (PrimaryID) WHERE UtilityID = 11 AND AssignmentID = " & id
+        Assert.Equal(CInt(db.Scalar("SELECT COUNT(*) FROM tbAdmin_UtilityBillingDetails WHERE UtilityID = 11")), CInt(db.Scalar(billing)))
+        Assert.Equal(name & ": owner asked", Logged(id, TypeOfLogEntry.UtilityAdded))
+        Assert.True(f.Enabled)
+        Dim row = f.dgvAuxiliaryDetails.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(4).Value) = name)
+        f.dgvAuxiliaryDetails.CurrentCell = row.Cells(4)
+        Assert.Contains("Delete operation completed", Dialogs(Of Form)(Sub() Click(f, f.cmdRemoveUtility), reply:="wrong utility"))
+        Assert.Equal(0, CInt(db.Scalar(billing)))
+        Assert.Equal(name & ": wrong utility", Logged(id, TypeOfLogEntry.UtilityDeleted))
+    End Sub
+
+    <Fact>
+    Public Sub J17_J18_J19_LocatorMarksInTheFieldNeedsAssistanceAndOnGoing()
+        Dim id = NewTicket(Locator)
+        Dim f = OpenAsLocator()
+        Dim status = Function() CLng(Local("SELECT LocateStatusID FROM tbCompletions_Assignments WHERE AssignmentID = " & id))
+        Dialogs(Of Form)(Sub() Click(f, f.cmdMarkAssistanceRequired), reply:="gas main exposed")
+        Assert.Equal(26L, status())
+        Click(f, f.cmdMarkAsInTheField)
+        Assert.Equal(22L, status())
+        f.cmdRecordTimeIn.PerformClick()
+        f.cmdRecordTimeOut.PerformClick()
+        Tick(f, "MARKED")
+        Dim said = Dialogs(Of Form)(Sub() Click(f, f.cmdMarkAsLocateOnGoing), "Yes|No")
+        Assert.True(24L = status(), said)
+        Assert.NotNull(Local("SELECT FileName FROM tbCompletions_Documents WHERE DocumentTypeID = 3 AND AssignmentID = " & id))
+    End Sub
+
+    <Fact>
+    Public Sub J21_J22_OfficeVerifiesTheCompletionInfoAndMarksTheTicketReadyForDispatch()
+        Dim id = NewTicket(Office)
+        modGV.Settings(MySettings.LocateFormEnabled) = 1
+        modGV.Settings(EnumSettings.e_VerifyUtilities) = 1
+        Dim f = Open(Office)
+        Assert.Contains("A utility billing/tracking section is empty", Dialogs(Of Form)(Sub() Click(f, Hidden(f, "cmdVerify")), "No"))
+        Tick(f, "MARKED")
+        Assert.Contains("Completion Info is Valid", Dialogs(Of Form)(Sub() Click(f, Hidden(f, "cmdVerify"))))
+        Click(f, Hidden(f, "cmdMarkAsReadyForDispatch"))
+        Assert.Equal(15, CInt(Server(id, "LocateStatusID")))
+    End Sub
+
+    <Fact>
+    Public Sub J24_OfficeOnGoingArchivesThePrimaryAndOpensANewOne()
+        Dim id = NewTicket(Office)
+        Dim f = Open(Office)
+        Tick(f, "MARKED")
+        Dialogs(Of Form)(Sub() Click(f, f.cmdOfficeCompletionOngoing), "Yes")
+        Assert.Equal("1,0", CStr(db.Scalar("SELECT GROUP_CONCAT(Archived ORDER BY PrimaryID) FROM tbCompletions_Primary WHERE AssignmentID = " & id)))
+        Assert.Equal(24, CInt(Server(id, "LocateStatusID")))
+    End Sub
+
+    <Fact>
+    Public Sub J29_J33_J36_J37_LocatorRemovesADrawingAndManagesItsDocuments()
+        Dim id = NewTicket(Locator)
+        Dim f = OpenAsLocator()
+        Click(f, f.cmdAddPrimaryDrawing)
+        Dim row = f.dgvDrawingDetails.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(6).Value) = "Open")
+        f.dgvDrawingDetails.CurrentCell = row.Cells(5)
+        Dialogs(Of Form)(Sub() Click(f, f.cmdRemoveDrawing))
+        Assert.Equal(0L, CLng(Local("SELECT COUNT(*) FROM tbCompletions_AssignmentDetailDrawings")))
+        Dim photo = Path.Combine(db.Folder, "site.jpg")
+        Using picture As New Drawing.Bitmap(20, 20)
+            picture.Save(photo, Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
+        Dialogs(Of Form)(Sub() Click(f, f.btnAddNonFaxDocument), reply:="site photo", file:=photo)
+        Dim doc = f.dgvDocuments.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Filename").Value) = "site.jpg")
+        CellClick(f.dgvDocuments, doc, f.dgvDocuments.Columns("Send").Index, "CellContentClick", New DataGridViewCellEventArgs(f.dgvDocuments.Columns("Send").Index, doc.Index))
+        Assert.Equal(1L, CLng(Local("SELECT isSendable FROM tbCompletions_Documents WHERE FileName = 'site.jpg'")))
+        CellClick(f.dgvDocuments, doc, 1, "CellMouseUp", New DataGridViewCellMouseEventArgs(1, doc.Index, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)))
+        Assert.NotNull(f.pbPreview.Image)
+        Dialogs(Of Form)(Sub() Click(f, f.cmdRemoveDoc))
+        Assert.Equal(0L, CLng(Local("SELECT COUNT(*) FROM tbCompletions_Documents WHERE FileName = 'site.jpg'")))
+        Assert.False(File.Exists(Path.Combine(Application.StartupPath, "Documents", CStr(id), "site.jpg")))
+    End Sub
+
+    <Fact>
+    Public Sub J45_ClosingSavesTheTicketAndReleasesTheLock()
+        Dim id = NewTicket(Office)
+        Dim f = Open(Office)
+        f.DispatcherRemarks.Text = "closing"
+        f.UpdateInternalRemarks = True
+        f.Close()
+        Assert.Equal("closing", Server(id, "DispatcherRemarks"))
+        Assert.Equal(0, CInt(db.Scalar("SELECT COUNT(*) FROM ProtectedTickets WHERE AssignmentID = " & id)))
+    End Sub
+
+    <Fact>
+    Public Sub J35_LocatorTakesAPhotoWithTheCameraAndItBecomesADocument()
+        Dim id = NewTicket(Locator)
+        Dim f = OpenAsLocator()
+        Dialogs(Of frmCaptureImage)(Sub() Click(f, f.btnTakePicture), reply:="front of house", fill:=Sub(d)
+                                                                                                      Press(d.btnCapture)
+                                                                                                      Press(d.btnOK)
+                                                                                                  End Sub)
+        Assert.Equal("front of house", CStr(Local("SELECT Description FROM tbCompletions_Documents WHERE FileName = 'Picture1.jpg' AND AssignmentID = " & id)))
+        Using picture = Drawing.Image.FromFile(Path.Combine(Application.StartupPath, "Documents", CStr(id), "Picture1.jpg"))
+            Assert.Equal(640, picture.Width)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J38_OfficeQueuesTheTicketToANewEmailAndAFaxWhoseStatusIsLoggedOnTheTicket()
+        Dim id = NewTicket(Office)
+        db.Execute("INSERT INTO tbCompletions_Documents (AssignmentID, Description, FileName, DocumentTypeID, isSendable) VALUES (" & id & ", 'form', 'form.pdf', 2, 1)")
+        modGV.Settings(25) = 1
+        Dim f = Open(Office)
+        f.tabControl_Completions.SelectedTab = f.tpSupplementalDocuments
+        Pump(Function() f.dgvDocuments.Rows.Count > 0, 3)
+        f.rbNewEmail.Checked = True
+        f.tbNewFaxOrEmail.Text = "site@dig.example"
+        Click(f, f.btnAddEmail)
+        Assert.Equal(12, CInt(db.Scalar("SELECT s.Status FROM EmailQueue q JOIN EmailStatus s USING (EmailID) WHERE q.EmailAddress = 'site@dig.example' AND q.AssignmentID = " & id)))
+        Assert.Equal("Email added for site@dig.example", Logged(id, 32))
+        f.Panel1.Visible = True
+        f.tbNewFaxOrEmail.Text = "9055550199"
+        Click(f, f.btnAddFax)
+        Dim fax = CLng(db.Scalar("SELECT FaxID FROM FaxQueue WHERE AssignmentID = " & id))
+        Call New FaxQueue().AddStatus(fax, FaxQueue.FaxStatus.Completed)
+        Assert.NotNull(Logged(id, AutologDesc.Completed))
     End Sub
 End Class

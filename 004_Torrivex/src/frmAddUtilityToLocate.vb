@@ -139,7 +139,7 @@ Friend Class frmAddUtilityToLocate
             ' With nothing selected SelectedUtilities gains nothing, yet the dialog still reports
             ' no cancel.
             cancelled = False
-            Close()
+            DialogResult = DialogResult.OK
             Exit Sub
         Catch ex As Exception
             If GetDebugMode() = 1 Then
@@ -150,14 +150,15 @@ Friend Class frmAddUtilityToLocate
     End Sub
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         cancelled = True
-        Close()
+        DialogResult = DialogResult.Cancel
     End Sub
 
     ''' <summary>
-    ''' Closing the window is always vetoed and routed through Cancel, so the form is only hidden
-    ''' and this instance keeps its fields for the next DefInstance call.
+    ''' Closing the window without Add or Cancel is vetoed and routed through Cancel, which ends the
+    ''' dialog with its result; this instance keeps its fields for the caller.
     ''' </summary>
     Private Sub frmAddUtilityToLocate_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If DialogResult <> DialogResult.None Then Exit Sub
         e.Cancel = True
         cmdCancel.PerformClick()
     End Sub
