@@ -697,12 +697,12 @@ Public Class AdvancedReports
         dt.Columns.Add("Year")
         dt.Rows.Add()
         Try
-            dt.Rows(0)(0) = cnn.SelectScalar(sSqlE)
-            dt.Rows(0)(1) = cnn.SelectScalar(sSqlOC)
-            dt.Rows(0)(2) = cnn.SelectScalar(sSqlFC)
+            dt.Rows(0)(0) = cnn.SelectScalar(sSqlE).result
+            dt.Rows(0)(1) = cnn.SelectScalar(sSqlOC).result
+            dt.Rows(0)(2) = cnn.SelectScalar(sSqlFC).result
             dt.Rows(0)(3) = 0
-            dt.Rows(0)(4) = cnn.SelectScalar(sSqlL)
-            dt.Rows(0)(5) = cnn.SelectScalar(sSqlCX)
+            dt.Rows(0)(4) = cnn.SelectScalar(sSqlL).result
+            dt.Rows(0)(5) = cnn.SelectScalar(sSqlCX).result
             ' Total is the sum of the six count columns. COUNT never returns NULL, so each parse
             ' sees a digit string; example: 3, 5, 2, 0, 10 and 1 give 21.
             dt.Rows(0)(6) = Integer.Parse(dt.Rows(0)(0)) + Integer.Parse(dt.Rows(0)(1)) + Integer.Parse(dt.Rows(0)(2)) + Integer.Parse(dt.Rows(0)(3)) + Integer.Parse(dt.Rows(0)(4)) + Integer.Parse(dt.Rows(0)(5))

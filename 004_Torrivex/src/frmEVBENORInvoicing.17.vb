@@ -539,8 +539,9 @@ Partial Public Class frmEVBENORInvoicing
 
 #Region "Invoice Color"
     Private Sub gridInvoices_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles gridInvoices.CellFormatting
-        ' A RowIndex of -1 is the header row, which has no data cells.
-        If e.RowIndex > -1 Then
+        ' A RowIndex of -1 is the header row, which has no data cells. While the listing is rebound,
+        ' Mono formats the old rows as it removes their columns one by one.
+        If e.RowIndex > -1 AndAlso gridInvoices.Columns.Contains("isInvoiced") Then
             Dim isInvoiced As String = gridInvoices.Rows(e.RowIndex).Cells("isInvoiced").Value
             Dim invoiceNum As String = gridInvoices.Rows(e.RowIndex).Cells(1).Value
             ' Rows with isInvoiced = 1 are shaded pale green. Every other row is set back to the

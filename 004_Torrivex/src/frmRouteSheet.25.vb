@@ -384,6 +384,11 @@ Partial Public Class frmRouteSheet
             Dim utility As ComboItem = CType(args.Utilities.Item(index), ComboItem)
 
             Dim reportTable As DataTable
+            ' Checked on every pass so the folder exists before the builder writes its popup file.
+            If Not IO.Directory.Exists(Application.StartupPath & "\LateReports\") Then
+                IO.Directory.CreateDirectory(Application.StartupPath & "\LateReports\")
+
+            End If
 
             If utility.ID = 26 Then
                 ' ID 26 uses the Soldalia variant. The late export passes True as the fifth
@@ -398,11 +403,6 @@ Partial Public Class frmRouteSheet
                 row.Item("utilityName") = utility.name
                 row.Item("numTickets") = numRecords
             Next
-            ' Checked on every pass so the folder exists before the first export.
-            If Not IO.Directory.Exists(Application.StartupPath & "\LateReports\") Then
-                IO.Directory.CreateDirectory(Application.StartupPath & "\LateReports\")
-
-            End If
             If Not IsNothing(reportTable) Then
 
                 Dim PDFreporter As New ReportDocument
@@ -502,6 +502,10 @@ Partial Public Class frmRouteSheet
             Dim utility As ComboItem = CType(args.Utilities.Item(index), ComboItem)
 
             Dim reportTable As DataTable
+            If Not IO.Directory.Exists(Application.StartupPath & "\LateReports\") Then
+                IO.Directory.CreateDirectory(Application.StartupPath & "\LateReports\")
+
+            End If
 
             If utility.ID = 26 Then
                 reportTable = CreateLacSummarySoldalia(args.StartDate, args.EndDate, -1, utility.ID, False, True, utility.name)
@@ -514,10 +518,6 @@ Partial Public Class frmRouteSheet
                 row.Item("utilityName") = utility.name
                 row.Item("numTickets") = numRecords
             Next
-            If Not IO.Directory.Exists(Application.StartupPath & "\LateReports\") Then
-                IO.Directory.CreateDirectory(Application.StartupPath & "\LateReports\")
-
-            End If
             If Not IsNothing(reportTable) Then
 
                 Dim EXCELreporter As New ReportDocument
