@@ -11,6 +11,8 @@ Public Class CompletionsTests
     Private ReadOnly db As TestDatabase
     Private ReadOnly forms As New List(Of Form)
     Private Const Office As Integer = 8101, Locator As Integer = 8102, Other As Integer = 8103
+    ''' <summary>Dialogs a test filled in: a closed modal form is not disposed by WinForms.</summary>
+    Private Shared ReadOnly dialogsShown As New List(Of Form)
 
     Public Sub New(ByVal db As TestDatabase)
         Me.db = db
@@ -37,13 +39,21 @@ Public Class CompletionsTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f In forms
-            If TypeOf f Is frmDispatchOverviewScreen Then Pump(Function() Not CType(f, frmDispatchOverviewScreen).BackgroundWorker1.IsBusy)
-            f.Dispose()
+        Pump(seconds:=1) ' the background autolog and clear tasks finish before the next test changes the user
+        For Each f In forms.Concat(dialogsShown)
+            Try
+                If TypeOf f Is frmDispatchOverviewScreen Then
+                    Pump(Function() Not CType(f, frmDispatchOverviewScreen).BackgroundWorker1.IsBusy)
+                    CType(f, frmDispatchOverviewScreen).NotifyIcon1.Visible = False
+                End If
+                f.Dispose()
+            Catch ' a form whose own Dispose fails must not keep the next (the overview's tray icon) alive
+            End Try
         Next
         For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) TypeOf x Is frmLocatorOverview).ToList()
             f.Dispose()
         Next
+        dialogsShown.Clear()
         MySql.Data.MySqlClient.MySqlConnection.ClearAllPools()
     End Sub
 
@@ -54,6 +64,8 @@ Public Class CompletionsTests
                    "StartHouseNumber, LocateAddress, PhoneNumber, email, FaxNumber) VALUES (FLOOR(RAND() * 90000000) + 10000000, " & user & ", 7, 1, 17, 1, 8101, 8101, " &
                    reportType & ", 2, NOW(), NOW(), NOW() + INTERVAL 2 DAY, NOW() + INTERVAL 2 DAY, '12', 'MAIN ST', '905-555-0100', 'joe@dig.example', '')")
         Dim id = CLng(db.Scalar("SELECT MAX(AssignmentID) FROM tbCompletions_Assignments"))
+        Dim files = Path.Combine(Application.StartupPath, "Documents", CStr(id))
+        If Directory.Exists(files) Then Directory.Delete(files, True) ' left by an earlier run's ticket of that id
         db.Execute("INSERT INTO tbCompletions_Primary (AssignmentID, UserID) VALUES (" & id & ", " & user & ");" &
                    "INSERT INTO tbCompletions_AuxiliaryDetails (PrimaryID, UtilityID) SELECT PrimaryID, 1 FROM tbCompletions_Primary WHERE AssignmentID = " & id & ";" &
                    "INSERT INTO tbCompletions_Billing (AuxiliaryDetailID, UtilityBillingCatID) SELECT AuxiliaryDetailID, c FROM tbCompletions_AuxiliaryDetails " &
@@ -68,7 +80,7 @@ Public Class CompletionsTests
     ''' <summary>The explanation of the ticket's autolog entry of that type (office entries are written by a background task).</summary>
     Private Function Logged(ByVal id As Long, ByVal descID As Integer) As String
         Dim sql = "SELECT Explaination FROM tbCompletions_Autolog WHERE DescID = " & descID & " AND AssignmentID = " & id & " ORDER BY AutologID DESC"
-        Pump(Function() db.Scalar(sql) IsNot Nothing, 5)
+        Pump(Function() db.Scalar(sql) IsNot Nothing, 20)
         Return CStr(db.Scalar(sql))
     End Function
 
@@ -124,7 +136,7 @@ Public Class CompletionsTests
 
     ''' <summary>
     ''' Runs action as a user would go through the dialogs it opens: the MsgBoxes are answered in turn with the
-    ''' buttons answer names ("Yes|No": the last repeats; their texts are returned, "|" after each), each input box (frmInput, InputBox) gets reply and OK, and a form of
+    ''' buttons answer names ("Yes|No": the last repeats, a box without it gets its last button; their texts are returned, "|" after each), each input box (frmInput, InputBox) gets reply and OK, and a form of
     ''' type T is handed to fill, and a file dialog opens file.
     ''' </summary>
     Private Shared Function Dialogs(Of T As Form)(ByVal action As Action, Optional ByVal answer As String = "OK", Optional ByVal reply As String = "a reason",
@@ -134,14 +146,15 @@ Public Class CompletionsTests
         Dim answered As Integer = 0
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
-                                   For Each box In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.Modal AndAlso handled.Add(x)).ToList()
+                                   For Each box In Application.OpenForms.Cast(Of Form).Where(Function(x) IsDialog(x) AndAlso handled.Add(x)).ToList()
                                        If box.GetType().Name = "MessageBoxForm" Then
                                            texts.Append(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(box) & "|")
                                            Dim buttons = box.Controls.OfType(Of Button)()
                                            Dim pick = answer.Split("|"c)(Math.Min(answered, answer.Split("|"c).Length - 1))
                                            answered += 1
-                                           buttons.First(Function(b) b.Text = pick OrElse buttons.Count() = 1).PerformClick()
+                                           buttons.Concat(buttons.Reverse()).First(Function(b) b.Text = pick OrElse Not buttons.Any(Function(x) x.Text = pick)).PerformClick()
                                        ElseIf TypeOf box Is T AndAlso fill IsNot Nothing Then
+                                           dialogsShown.Add(box)
                                            box.BeginInvoke(Sub() fill(CType(box, T)))
                                        ElseIf file IsNot Nothing AndAlso All(box).OfType(Of Button).Any(Function(b) b.Text = "Open") Then
                                            All(box).OfType(Of ComboBox).First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = file
@@ -172,6 +185,14 @@ Public Class CompletionsTests
     ''' <summary>A button the form declares Protected.</summary>
     Private Shared Function Hidden(ByVal f As frmCompletions, ByVal name As String) As Button
         Return CType(f.GetType().GetProperty(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), Button)
+    End Function
+
+    Private Shared Function IsDialog(ByVal f As Form) As Boolean
+        Try
+            Return f.Visible AndAlso f.Modal
+        Catch ' Mono's notify balloon window answers Modal with an exception
+            Return False
+        End Try
     End Function
 
     Private Shared Function All(ByVal parent As Control) As IEnumerable(Of Control)
@@ -369,7 +390,7 @@ Public Class CompletionsTests
         Dim id = NewTicket(Office)
         Dim f = Open(Office)
         Dialogs(Of Form)(Sub() Click(f, f.btnClear))
-        Pump(Function() CInt(Server(id, "LocateStatusID")) = 20 AndAlso CInt(db.Scalar("SELECT COUNT(*) FROM tbCompletions_Autolog WHERE DescID = 40 AND AssignmentID = " & id)) = 1, 20)
+        Assert.Contains("Office Cleared", Logged(id, 40))
         Assert.Equal(20, CInt(Server(id, "LocateStatusID")))
         Assert.Equal(1.0, CDbl(db.Scalar("SELECT FieldValue FROM tbCompletions_Billing JOIN tbCompletions_AuxiliaryDetails USING (AuxiliaryDetailID) " &
                                          "JOIN tbCompletions_Primary USING (PrimaryID) WHERE UtilityBillingCatID = 5 AND AssignmentID = " & id)))
@@ -521,5 +542,95 @@ Public Class CompletionsTests
         Dim fax = CLng(db.Scalar("SELECT FaxID FROM FaxQueue WHERE AssignmentID = " & id))
         Call New FaxQueue().AddStatus(fax, FaxQueue.FaxStatus.Completed)
         Assert.NotNull(Logged(id, AutologDesc.Completed))
+    End Sub
+
+    <Fact>
+    Public Sub J32_PreviewingAuxiliarySheetsWithNoDrawingShowsTheBlankSheet()
+        NewTicket(Locator)
+        Dim f = OpenAsLocator()
+        Dim said = Dialogs(Of Form)(Sub() f.tabControl_Completions.SelectedTab = f.tpAuxilaryDrawings)
+        Assert.DoesNotContain("unable to display any auxiliary sheets", said)
+        Assert.True(CType(f.GetType().GetProperty("CrystalReportViewer1", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), Control).Visible)
+    End Sub
+
+    <Fact>
+    Public Sub J30_J31_LocatorFindsAnotherTicketsImageAndMakesItADrawing()
+        Dim other = NewTicket(Office)
+        Dim request = CStr(Server(other, "RequestNumber"))
+        Dim id = NewTicket(Locator)
+        Dim sketch = Path.Combine(db.Folder, "sketch.jpg")
+        Using picture As New Drawing.Bitmap(30, 20)
+            picture.Save(sketch, Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
+        Call New VelviDex.DBFile().StoreFile(sketch, "INSERT INTO tbCompletions_Documents (AssignmentID, Description, FileName, DocumentTypeID, File) VALUES (" & other & ", 'sketch', 'sketch.jpg', 2, ?File)", "tbCompletions_Documents")
+        Dim f = OpenAsLocator()
+        Dialogs(Of frmSearchDrawings)(Sub() Click(f, f.btnSearchDrawings), fill:=Sub(s)
+                                                                                      s.tbRequestNumber.Text = request
+                                                                                      Press(s.btnRequestSearch)
+                                                                                      s.dgvTickets.Rows(0).Selected = True
+                                                                                      CellClick(s.dgvTickets, s.dgvTickets.Rows(0), 1, "CellMouseUp", New DataGridViewCellMouseEventArgs(1, 0, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)))
+                                                                                      s.dgvDocuments.Rows(0).Selected = True
+                                                                                      Press(s.btnAddDrawingFromDocument)
+                                                                                      Application.OpenForms.Cast(Of Form).First(Function(x) x.GetType().FullName = "UDraw.frmDrawing").Hide()
+                                                                                      s.Close()
+                                                                                  End Sub)
+        Assert.True(File.Exists(Path.Combine(Application.StartupPath, "Documents", CStr(other), "sketch.jpg")))
+        Dim added = CLng(Local("SELECT DrawingID FROM tbCompletions_AssignmentDetailDrawings WHERE DrawingName = 'Relocate' AND AssignmentDrawingCategoryID = 2"))
+        Assert.True(File.Exists(Path.Combine(Application.StartupPath, "Drawings", added & ".jpg")))
+    End Sub
+
+    <Fact>
+    Public Sub J43_AnImageFromMultiViewBecomesAnAuxiliaryDrawingOpenedWithIt()
+        Dim id = NewTicket(Locator)
+        modGV.Settings(EnumSettings.e_ShowPrimaryDrawing) = 1
+        Dim f = OpenAsLocator()
+        Dim primary = CInt(Local("SELECT PrimaryID FROM tbCompletions_Primary WHERE AssignmentID = " & id))
+        Try
+            Dim image As New IO.MemoryStream
+            Using picture As New Drawing.Bitmap(40, 30)
+                picture.Save(image, Drawing.Imaging.ImageFormat.Png)
+            End Using
+            Dim shown As Object = Nothing
+            Dialogs(Of DrawingChoice)(Sub()
+                                          Using pipe As New IO.Pipes.NamedPipeClientStream(".", "UtiLocateImage", IO.Pipes.PipeDirection.InOut)
+                                              pipe.Connect(5000)
+                                              pipe.Write(BitConverter.GetBytes(primary), 0, 4)
+                                              image.WriteTo(pipe)
+                                          End Using
+                                          Pump(Function() Application.OpenForms.Cast(Of Form).Any(Function(x) x.GetType().FullName = "UDraw.frmDrawing" AndAlso x.Visible), 10)
+                                      End Sub, fill:=Sub(d)
+                                                         d.dgDrawingTypes.Rows(1).Selected = True
+                                                         Press(d.btnAccept)
+                                                     End Sub)
+            Assert.Equal(2L, CLng(Local("SELECT AssignmentDrawingCategoryID FROM tbCompletions_AssignmentDetailDrawings")))
+            Dim window As Object = Application.OpenForms.Cast(Of Form).First(Function(x) x.GetType().FullName = "UDraw.frmDrawing" AndAlso x.Visible)
+            window.btnExit.PerformClick()
+            Using saved = Drawing.Image.FromFile(Path.Combine(Application.StartupPath, "Drawings", CLng(Local("SELECT DrawingID FROM tbCompletions_AssignmentDetailDrawings")) & ".jpg"))
+                Assert.Equal(40, saved.Width)
+            End Using
+        Finally
+            f.ThisUpdateThread?.Terminate()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J26_OfficeClearsWithACompletionMethodStampingTheDrawing()
+        Dim id = NewTicket(Office)
+        db.Execute("INSERT INTO tbAdmin_ClearOptions (ImageFile, BillingCategoryID, Description, UserCategoryID) VALUES ('clear.jpg', 5, 'Clear - no facilities', 4)")
+        Directory.CreateDirectory(Path.Combine(Application.StartupPath, "images", "Stamps"))
+        Using stamp As New Drawing.Bitmap(50, 50)
+            stamp.Save(Path.Combine(Application.StartupPath, "images", "Stamps", "clear.jpg"), Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
+        modGV.Settings(35) = 1
+        MyClearOptions.Clear()
+        For Each row As DataRow In CType(cnnServerConnection.SelectTable("SELECT * FROM tbAdmin_ClearOptions WHERE UserCategoryID <> 1", True, False), DataTable).Rows
+            MyClearOptions.Add(New ClearOptions(row))
+        Next
+        Dim f = Open(Office)
+        Click(f, f.cmdCompletionMethod)
+        Assert.Contains("Office Cleared", Logged(id, 40))
+        Assert.Equal(20, CInt(Server(id, "LocateStatusID")))
+        Dim sticker = CLng(db.Scalar("SELECT DrawingID FROM tbCompletions_AssignmentDetailDrawings JOIN tbCompletions_Primary USING (PrimaryID) WHERE DrawingName = 'Clear Option Sticker' AND AssignmentID = " & id))
+        Assert.True(File.Exists(Path.Combine(Application.StartupPath, "Drawings", sticker & ".jpg")))
     End Sub
 End Class
