@@ -318,7 +318,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J20_J27_LocatorAddsADrawingAndCompletes_StatusBillingAutologAndPdfInTheLocalDatabase()
+    Public Sub J20_J27_J28_J39_LocatorDrawsCompletesAndPrints_StatusBillingAutologAndPdfInTheLocalDatabase()
         Dim id = NewTicket(Locator)
         Dim f = OpenAsLocator()
         f.cmdRecordTimeIn.PerformClick()
@@ -335,6 +335,8 @@ Public Class CompletionsTests
         Assert.Equal(1L, CLng(Local("SELECT COUNT(*) FROM tbCompletions_Autolog WHERE DescID = 9")))
         Dim pdf = CStr(Local("SELECT FileName FROM tbCompletions_Documents WHERE DocumentTypeID = 3 AND AssignmentID = " & id))
         Assert.True(File.Exists(Path.Combine(Application.StartupPath, "Documents", CStr(id), pdf)))
+        Click(f, f.cmdPrintReports)
+        Assert.Equal(1L, CLng(Local("SELECT COUNT(*) FROM tbCompletions_Autolog WHERE DescID = 23")))
     End Sub
     <Fact>
     Public Sub J08_ChangingTheExcavationDateAsksWhoApprovedItAndLogsIt()
@@ -632,5 +634,72 @@ Public Class CompletionsTests
         Assert.Equal(20, CInt(Server(id, "LocateStatusID")))
         Dim sticker = CLng(db.Scalar("SELECT DrawingID FROM tbCompletions_AssignmentDetailDrawings JOIN tbCompletions_Primary USING (PrimaryID) WHERE DrawingName = 'Clear Option Sticker' AND AssignmentID = " & id))
         Assert.True(File.Exists(Path.Combine(Application.StartupPath, "Drawings", sticker & ".jpg")))
+    End Sub
+
+    <Fact>
+    Public Sub J09_OfficeSetsAnAppointmentThroughTheMeetSchedulerAndCancelsIt()
+        Dim id = NewTicket(Office)
+        Dim f = Open(Office)
+        Dim meet = Today.AddDays(1).AddHours(10)
+        Dialogs(Of frmMeetScheduler)(Sub() Click(f, f.cmdAddAppointment), fill:=Sub(d)
+                                                                                    d.txtSelectedDate.Text = CStr(meet)
+                                                                                    Press(d.cmdExit)
+                                                                                End Sub)
+        Assert.Equal(meet, CDate(Server(id, "AppointmentDate")))
+        Assert.NotNull(Logged(id, TypeOfLogEntry.AppointmentSet))
+        Dialogs(Of Form)(Sub() Click(f, f.cmdCancelAppointment), "Yes")
+        Assert.IsType(Of DBNull)(Server(id, "AppointmentDate"))
+        Assert.NotNull(Logged(id, TypeOfLogEntry.AppointmentCanceled))
+    End Sub
+
+    <Fact>
+    Public Sub J46_StandAloneAuxiliaryDrawingIsDrawnSavedAndPreviewed()
+        VelviDex.Settings.AuxiliaryReportFile = "\Reports\AuxiliarySheet.rpt"
+        Dim aux = frmAuxiliaryDrawing.GetInstance()
+        aux.Show()
+        Try
+            Dialogs(Of Form)(Sub() Press(aux.cmdAddAuxiliaryDrawing), reply:="Back yard")
+            Dim row = aux.dgvDrawingDetails.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(6).Value) = "Open")
+            Dim id = CInt(row.Cells(7).Value)
+            aux.dgvDrawingDetails.CurrentCell = row.Cells(6)
+            CellClick(aux.dgvDrawingDetails, row, 6, "CellContentClick", New DataGridViewCellEventArgs(6, row.Index))
+            Dim window As Object = Application.OpenForms.Cast(Of Form).First(Function(x) x.GetType().FullName = "UDraw.frmDrawing" AndAlso x.Visible)
+            window.btnExit.PerformClick()
+            Assert.True(File.Exists(Path.Combine(Application.StartupPath, "Drawings", id & ".jpg")))
+            Assert.Equal("", Dialogs(Of Form)(Sub() aux.TabControl1.SelectedTab = aux.tpDisplayAuxiliaryDrawings))
+            Assert.True(CType(aux.GetType().GetProperty("CrystalReportViewer1", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(aux), Control).Visible)
+        Finally
+            aux.Hide()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J12_OfficeCorrectsARequestNumber_LettersAreRefused()
+        Dim id = NewTicket(Office)
+        db.Execute("UPDATE tbCompletions_Assignments SET CallTypeID = " & CallTypes.NewTickets & " WHERE AssignmentID = " & id)
+        Dim f = Open(Office)
+        Dim rightClick = Sub() GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f.RequestNumber, {New MouseEventArgs(MouseButtons.Right, 1, 1, 1, 0)})
+        Assert.Contains("must contain only numbers", Dialogs(Of Form)(rightClick, reply:="12AB"))
+        Dialogs(Of Form)(rightClick, reply:="31415926")
+        Assert.Equal("31415926", Server(id, "RequestNumber"))
+    End Sub
+
+    <Fact>
+    Public Sub J16_SendingToTheLspQueuesTheStationAndHandsTheTicketOver()
+        Dim id = NewTicket(Office)
+        db.Execute("INSERT IGNORE INTO tbAdmin_LSPSettings (LSPID, Name, isEmail, BillingCategoryID) VALUES (8101, 'EVBENOR LSP', 0, 14);" &
+                   "INSERT INTO tbAdmin_UtilityPolygons (PolygonCode, UtilityID, LSPID) VALUES ('BELL8101', 1, 8101);" &
+                   "INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES (" & id & ", 'BELL8101');" &
+                   "INSERT INTO tbCompletions_Billing (AuxiliaryDetailID, UtilityBillingCatID) SELECT AuxiliaryDetailID, 14 FROM tbCompletions_AuxiliaryDetails JOIN tbCompletions_Primary USING (PrimaryID) WHERE AssignmentID = " & id)
+        modGV.Settings(EnumSettings.e_LspAPI) = 1
+        Dim f = Open(Office)
+        Try
+            Dialogs(Of Form)(Sub() Click(f, f.btnSendToLSP))
+            Assert.Equal("TO BE LOCATED", db.Scalar("SELECT Status FROM LSP_Queue WHERE StationCode = 'BELL8101' AND RequestNumber = '" & CStr(Server(id, "RequestNumber")) & "'"))
+            Assert.Equal(28, CInt(Server(id, "LocateStatusID")))
+            Assert.Contains("Queued TO BE LOCATED to LSP(EVBENOR LSP):BELL8101", Logged(id, 42))
+        Finally
+            db.Execute("DELETE FROM tbAdmin_UtilityPolygons WHERE LSPID = 8101")
+        End Try
     End Sub
 End Class
