@@ -702,4 +702,20 @@ Public Class CompletionsTests
             db.Execute("DELETE FROM tbAdmin_UtilityPolygons WHERE LSPID = 8101")
         End Try
     End Sub
+
+    <Fact>
+    Public Sub J44_ClickingUpdateOfOpensTheRelatedTicket_AnUnknownNumberIsReported()
+        Dim older = NewTicket(Other)
+        Dim request = CStr(Server(older, "RequestNumber"))
+        Dim id = NewTicket(Office)
+        db.Execute("UPDATE tbCompletions_Assignments SET UpdateOf = '" & request & "' WHERE AssignmentID = " & id)
+        Dim f = Open(Office)
+        Dim click = Sub() GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f.UpdateOf, {New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)})
+        Dialogs(Of Form)(click)
+        Dim related = Application.OpenForms.OfType(Of frmCompletions).FirstOrDefault(Function(x) x IsNot f AndAlso x.RequestNumber.Text = request)
+        Assert.NotNull(related)
+        forms.Add(related)
+        f.UpdateOf.Text = "99"
+        Assert.Contains("could not find request number 99", Dialogs(Of Form)(click))
+    End Sub
 End Class
