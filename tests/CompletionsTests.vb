@@ -718,4 +718,26 @@ Public Class CompletionsTests
         f.UpdateOf.Text = "99"
         Assert.Contains("could not find request number 99", Dialogs(Of Form)(click))
     End Sub
+
+    <Fact>
+    Public Sub J06_MultiviewActivityTimesAreEnteredInTheirDialogAndSaved()
+        Dim id = NewTicket(Office)
+        Dim names = {"EM Start Time", "EM End Time", "GPR Start Time", "GPR End Time", "Dimensioned Start Time", "Dimensioned End Time",
+                     "Paperwork Start Time", "Paperwork End Time", "TTC Co-ordinating Start Time", "TTC Co-ordinating End Time"}
+        db.Execute("INSERT IGNORE INTO tbAdmin_PrimaryDetailsCategories VALUES (8101, 'Multiview', 0); INSERT IGNORE INTO tbAdmin_ReportFieldCategories VALUES (8101, 'TEXT');" &
+                   String.Concat(names.Select(Function(n, i) "INSERT IGNORE INTO tbAdmin_PrimaryDetailFields VALUES (" & (8101 + i) & ", 8101, 8101, '" & n & "', 'T" & i & "', " & i & ");")) &
+                   "INSERT INTO tbCompletions_CommonDetails (PrimaryID, CommonDetailsFieldID) SELECT PrimaryID, PrimaryDetailsFieldID FROM tbCompletions_Primary, tbAdmin_PrimaryDetailFields " &
+                   "WHERE PrimaryDetailCategoryID = 8101 AND AssignmentID = " & id)
+        Dim f = Open(Office)
+        f.tabControl_Completions.SelectedTab = f.tpCompletionDetails
+        Pump(seconds:=1)
+        Dim row = f.dgvCommonDetails.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(5).Value) = "EM Start Time")
+        Dialogs(Of frmMultiviewTimes)(Sub() CellClick(f.dgvCommonDetails, row, 6, "CellClick", New DataGridViewCellEventArgs(6, row.Index)), fill:=Sub(d)
+                                                                                                                                                   d.cbEM.Checked = True
+                                                                                                                                                   d.timeEMStart.Value = New Date(2016, 1, 1, 9, 30, 0)
+                                                                                                                                                   Press(d.btnOk)
+                                                                                                                                               End Sub)
+        f.UpdateAssignment()
+        Assert.Equal("09:30 AM", db.Scalar("SELECT FieldValue FROM tbCompletions_CommonDetails JOIN tbCompletions_Primary USING (PrimaryID) WHERE CommonDetailsFieldID = 8101 AND AssignmentID = " & id))
+    End Sub
 End Class

@@ -237,9 +237,9 @@ Partial Friend Class frmCompletions
                     timeDetailsGrid.Rows((e.RowIndex + 8) - offset).Cells(e.ColumnIndex).Value = multiviewTimesForm.TTCCoordStart
                     timeDetailsGrid.Rows((e.RowIndex + 9) - offset).Cells(e.ColumnIndex).Value = multiviewTimesForm.TTCCoordEnd
 
-                    'updates the database and collections
+                    'updates the database and collections of the grid the times sit in
 
-                    Primary.TransferContentsFromGridToSubCollection(dgvPrimaryDetails, modGV.dgvDetailsColumn.ValueDescriptionType, modGV.dgvDetailsColumn.ValueDescription, Primary.primaryDetailsCollection)
+                    Primary.TransferContentsFromGridToSubCollection(timeDetailsGrid, modGV.dgvDetailsColumn.ValueDescriptionType, modGV.dgvDetailsColumn.ValueDescription, If(timeDetailsGrid Is dgvCommonDetails, Primary.commonDetailsCollection, Primary.primaryDetailsCollection))
 
                 End If
 
