@@ -13,6 +13,10 @@ Public Class CompletionsTests
     Private Const Office As Integer = 8101, Locator As Integer = 8102, Other As Integer = 8103
     ''' <summary>Dialogs a test filled in: a closed modal form is not disposed by WinForms.</summary>
     Private Shared ReadOnly dialogsShown As New List(Of Form)
+    ''' <summary>Set while Dialogs answers; otherwise the watchdog closes a box nobody expected and the test fails with its text.</summary>
+    Private Shared inDialogs As Boolean
+    Private ReadOnly unexpected As New List(Of String)
+    Private watchdog As Timer
 
     Public Sub New(ByVal db As TestDatabase)
         Me.db = db
@@ -40,6 +44,7 @@ Public Class CompletionsTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Pump(seconds:=1) ' the background autolog and clear tasks finish before the next test changes the user
+        If watchdog IsNot Nothing Then watchdog.Dispose()
         For Each f In forms.Concat(dialogsShown)
             Try
                 If TypeOf f Is frmDispatchOverviewScreen Then
@@ -55,6 +60,26 @@ Public Class CompletionsTests
         Next
         dialogsShown.Clear()
         MySql.Data.MySqlClient.MySqlConnection.ClearAllPools()
+        If unexpected.Count > 0 Then Throw New Xunit.Sdk.XunitException("a dialog nobody answered was closed: " & String.Join(" / ", unexpected))
+    End Sub
+
+    ''' <summary>Closes a modal box the test did not expect (its last button: No, Cancel or OK) so that the run goes on.</summary>
+    Private Sub StartWatchdog()
+        If watchdog IsNot Nothing Then Return
+        watchdog = New Timer With {.Interval = 3000}
+        AddHandler watchdog.Tick, Sub()
+                                      If inDialogs Then Return
+                                      For Each box In Application.OpenForms.Cast(Of Form).Where(Function(x) IsDialog(x)).ToList()
+                                          If box.GetType().Name = "MessageBoxForm" Then
+                                              unexpected.Add(CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(box)))
+                                              box.Controls.OfType(Of Button)().Last().PerformClick()
+                                          Else
+                                              unexpected.Add(box.Text)
+                                              box.Close()
+                                          End If
+                                      Next
+                                  End Sub
+        watchdog.Start()
     End Sub
 
     ''' <summary>A ticket for user with Bell (1) and its four billing rows; returns its AssignmentID.</summary>
@@ -94,6 +119,7 @@ Public Class CompletionsTests
     ''' </summary>
     Private Function Open(ByVal user As Integer, Optional ByVal category As Integer = 4) As frmCompletions
         UserID = user : UserCategoryID = category : UserName = "Test User"
+        StartWatchdog()
         Dim f As frmCompletions
         If category = 1 Then
             f = New frmCompletions
@@ -168,10 +194,12 @@ Public Class CompletionsTests
                                    Next
                                End Sub
         timer.Start()
+        inDialogs = True
         Try
             action()
             Pump(seconds:=1)
         Finally
+            inDialogs = False
             timer.Dispose()
         End Try
         Return texts.ToString()
@@ -629,6 +657,8 @@ Public Class CompletionsTests
             MyClearOptions.Add(New ClearOptions(row))
         Next
         Dim f = Open(Office)
+        ' the user picks this option (other classes' options may stand first in the list)
+        f.cbCompletionMethod.SelectedItem = f.cbCompletionMethod.Items.Cast(Of ClearOptions).Last(Function(o) o.Description = "Clear - no facilities")
         Click(f, f.cmdCompletionMethod)
         Assert.Contains("Office Cleared", Logged(id, 40))
         Assert.Equal(20, CInt(Server(id, "LocateStatusID")))
