@@ -81,7 +81,7 @@ DocumentsDBPort 3306
 DocumentsDBName $DOCS
 DocumentsDBUsername $DBUSER
 DocumentsDBPassword $PW
-AuxiliaryReportFile \\Reports\\Auxiliary.rpt
+AuxiliaryReportFile \\Reports\\AuxiliarySheet.rpt
 AuxilaryReportImageWidth 700
 AuxilaryReportImageHeight 500
 PrimaryReportImageWidth 700

@@ -977,25 +977,26 @@ INSERT INTO tbAdmin_AssignmentDrawingCategories (AssignmentDrawingCategoryID, Dr
  (5, 'Primary Paper Map RP', 'PrimarySheet.rpt', 700, 500), (7, 'Proceed Primary Sewer', 'PrimarySheet.rpt', 700, 500),
  (8, 'Primary Field Verified Map', 'PrimarySheet.rpt', 700, 500), (9, 'Private With Disclaimer', 'PrimarySheet.rpt', 700, 500),
  (10, 'Stop Primary Sewer', 'PrimarySheet.rpt', 700, 500), (11, 'Aux Sewer', 'AuxiliarySheet.rpt', 700, 500),
+ (13, 'Internal', 'AuxiliarySheet.rpt', 700, 500),
  (14, 'Sketch Basic', 'PrimarySheet.rpt', 700, 500), (15, 'Sketch Expanded', 'PrimarySheet.rpt', 700, 500),
  (16, 'UtiliMap AccuMap SketchMap', 'PrimarySheet.rpt', 700, 500), (21, 'Line', 'PrimarySheet.rpt', 700, 500);
 
 INSERT INTO tbAdmin_Utilities (UtilityID, UtilityName) VALUES
- (1, 'BellCanada'), (2, 'BellAliant'), (3, 'BellHourly'), (4, 'Soldalia'), (5, 'BellToronto'), (6, 'BellFibreToTheHome'),
- (7, 'Bell'), (8, 'AlreTia'), (9, 'SyreRex'), (10, 'Cogeco'), (11, 'EnbridgeGas'), (12, 'MiltonHydro'), (13, 'Enbridge'),
- (14, 'EnbridgePipeline'), (15, 'BlinkCommunications'), (16, 'WellandHydro'), (17, 'UnionGas'), (18, 'UnionGasALACritical'),
- (19, 'TownofNOTL'), (20, 'SyroRen'), (21, 'StCatharinesHydroElectricCommission'), (22, 'StCatharinesCityWatersDepartment'),
- (23, 'BobMelritor'), (24, 'PelhamWater'), (25, 'NiagaraFallsHydro'), (26, 'SoldaliaHydro'), (27, 'NRBN'),
- (28, 'MountainCable'), (29, 'HydroOneHaldimand'), (30, 'HydroOne'), (31, 'HydroNOTL'), (32, 'HamiltonHydro'),
- (33, 'CityOfThorold'), (34, 'CalvilixGas'), (35, 'CalvilixGasToronto'), (36, 'VinelandPower'), (37, 'TownOfSoldaliaTraffic'),
- (38, 'TownOfSoldaliaStorm'), (39, 'TownOfSoldaliaBus'), (40, 'TorontoHydro'), (41, 'SolroVia'), (42, 'Rogers'),
- (43, 'NiagaraWasteWaterManagement'), (44, 'MeltaLioHaldimand'), (45, 'MeltaLio'), (46, 'LorvaLio'), (47, 'HaltonRegionWater'),
- (48, 'HaltonRegionWaste'), (49, 'HaltonRegionTraffic_Oakvile'), (50, 'HaltonRegionTraffic_HaltonHills'),
- (51, 'HaltonRegionTraffic_Burlington'), (52, 'HaltonRegionStreet_Soldalia'), (53, 'HaltonRegionStreet_HaltonHills'),
- (54, 'HaltonRegionStreet_Burlington'), (55, 'HaltonRegionStorm_Soldalia'), (56, 'HaltonRegionStorm_HaltonHills'),
- (57, 'HaltonRegionStorm_Burlington'), (58, 'HaltonRegionFibre_HaltonHills'), (59, 'HaltonRegionFibre_Burlington'),
- (60, 'GrimsbyPower'), (61, 'BurlingtonTraffic'), (62, 'BurlingtonStreet'), (63, 'BurlingtonStorm'), (64, 'BurlingtonFibre'),
- (65, 'BURLINGTONHYDRO');
+ (1, 'CalvilixGas'), (2, 'BellCanada'), (3, 'BellAliant'), (4, 'BellHourly'), (5, 'Cogeco'), (6, 'BellToronto'),
+ (7, 'BellFibreToTheHome'), (8, 'Bell'), (9, 'AlreTia'), (10, 'SyreRex'), (11, 'EnbridgePipeline'),
+ (12, 'MiltonHydro'), (13, 'BlinkCommunications'), (14, 'WellandHydro'), (15, 'UnionGas'), (16, 'UnionGasALACritical'),
+ (17, 'TownofNOTL'), (18, 'SyroRen'), (19, 'StCatharinesHydroElectricCommission'),
+ (20, 'StCatharinesCityWatersDepartment'), (21, 'Rogers'), (22, 'PelhamWater'), (23, 'BobMelritor'),
+ (24, 'NiagaraFallsHydro'), (25, 'NRBN'), (26, 'Soldalia'), (27, 'MountainCable'), (28, 'HydroOneHaldimand'),
+ (29, 'HydroOne'), (30, 'HydroNOTL'), (31, 'HamiltonHydro'), (32, 'CityOfThorold'), (33, 'CalvilixGasToronto'),
+ (34, 'VinelandPower'), (35, 'TownOfSoldaliaTraffic'), (36, 'TownOfSoldaliaStorm'), (37, 'TownOfSoldaliaBus'),
+ (38, 'HaltonRegionWater'), (39, 'HaltonRegionWaste'), (40, 'HaltonRegionTraffic_Oakvile'),
+ (41, 'HaltonRegionTraffic_HaltonHills'), (42, 'HaltonRegionTraffic_Burlington'), (43, 'HaltonRegionStreet_Soldalia'),
+ (44, 'HaltonRegionStreet_HaltonHills'), (45, 'HaltonRegionStreet_Burlington'), (46, 'HaltonRegionStorm_Soldalia'),
+ (47, 'HaltonRegionStorm_HaltonHills'), (48, 'HaltonRegionStorm_Burlington'), (49, 'HaltonRegionFibre_HaltonHills'),
+ (50, 'HaltonRegionFibre_Burlington'), (56, 'BurlingtonTraffic'), (57, 'BurlingtonStreet'), (58, 'BurlingtonStorm'),
+ (59, 'BurlingtonFibre'), (60, 'TorontoHydro'), (61, 'SolroVia'), (62, 'NiagaraWasteWaterManagement'),
+ (63, 'MeltaLioHaldimand'), (64, 'MeltaLio'), (65, 'LorvaLio'), (66, 'GrimsbyPower'), (67, 'BURLINGTONHYDRO');
 -- Every utility gets the marked, S and cleared billing rows.
 INSERT INTO tbAdmin_UtilityBillingDetails (UtilityID, UtilityBillingCatID)
   SELECT UtilityID, UtilityBillingCatID FROM tbAdmin_Utilities, tbAdmin_UtilityBillingCategories WHERE UtilityBillingCatID IN (1, 2, 5);
