@@ -987,7 +987,7 @@ INSERT INTO tbAdmin_Utilities (UtilityID, UtilityName) VALUES
  (12, 'MiltonHydro'), (13, 'BlinkCommunications'), (14, 'WellandHydro'), (15, 'UnionGas'), (16, 'UnionGasALACritical'),
  (17, 'TownofNOTL'), (18, 'SyroRen'), (19, 'StCatharinesHydroElectricCommission'),
  (20, 'StCatharinesCityWatersDepartment'), (21, 'Rogers'), (22, 'PelhamWater'), (23, 'BobMelritor'),
- (24, 'NiagaraFallsHydro'), (25, 'NRBN'), (26, 'Soldalia'), (27, 'MountainCable'), (28, 'HydroOneHaldimand'),
+ (24, 'NiagaraFallsHydro'), (25, 'NRBN'), (26, 'SoldaliaHydro'), (27, 'MountainCable'), (28, 'HydroOneHaldimand'),
  (29, 'HydroOne'), (30, 'HydroNOTL'), (31, 'HamiltonHydro'), (32, 'CityOfThorold'), (33, 'CalvilixGasToronto'),
  (34, 'VinelandPower'), (35, 'TownOfSoldaliaTraffic'), (36, 'TownOfSoldaliaStorm'), (37, 'TownOfSoldaliaBus'),
  (38, 'HaltonRegionWater'), (39, 'HaltonRegionWaste'), (40, 'HaltonRegionTraffic_Oakvile'),
