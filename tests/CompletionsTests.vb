@@ -152,14 +152,6 @@ Public Class CompletionsTests
         Return Open(Locator, 1)
     End Function
 
-    Private Shared Sub Pump(Optional ByVal until As Func(Of Boolean) = Nothing, Optional ByVal seconds As Integer = 10)
-        Dim stopAt = Now.AddSeconds(seconds)
-        Do
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop Until Now > stopAt OrElse (until IsNot Nothing AndAlso until())
-    End Sub
-
     ''' <summary>
     ''' Runs action as a user would go through the dialogs it opens: the MsgBoxes are answered in turn with the
     ''' buttons answer names ("Yes|No": the last repeats, a box without it gets its last button; their texts are returned, "|" after each), each input box (frmInput, InputBox) gets reply and OK, and a form of

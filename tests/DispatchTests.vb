@@ -89,14 +89,6 @@ Public Class DispatchTests
         Return last
     End Function
 
-    Private Shared Sub Pump(Optional ByVal until As Func(Of Boolean) = Nothing, Optional ByVal seconds As Integer = 10)
-        Dim stopAt = Now.AddSeconds(seconds)
-        Do
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop Until Now > stopAt OrElse (until IsNot Nothing AndAlso until())
-    End Sub
-
     ''' <summary>The overview as the main menu opens it (New, Show), on the given tab.</summary>
     Private Shared Function Overview(Optional ByVal tab As String = "tpOverviewScreen") As frmDispatchOverviewScreen
         Dim f As New frmDispatchOverviewScreen
@@ -116,16 +108,6 @@ Public Class DispatchTests
             Row(grid, id).Selected = True
         Next
     End Sub
-
-    ''' <summary>Text of the MsgBox the action raises (answered with its default button), or Nothing.</summary>
-    Private Shared Function MessageOf(ByVal action As Action) As String
-        Dim text As String = Nothing
-        WhenShown(Of Form)(Sub(box)
-                               text = box.Text & ": " & String.Join(" ", box.Controls.Cast(Of Control).Select(Function(c) c.Text))
-                               box.Close()
-                           End Sub, action, "MessageBoxForm")
-        Return text
-    End Function
 
     ''' <summary>Runs action and answers its MsgBox with the button of that text.</summary>
     Private Shared Sub Answer(ByVal button As String, ByVal action As Action)

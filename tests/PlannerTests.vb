@@ -46,24 +46,6 @@ Public Class PlannerTests
         Return db.Scalar("SELECT " & column & " FROM " & table & " WHERE AssignmentID = " & id)
     End Function
 
-    Private Shared Sub Pump(Optional ByVal until As Func(Of Boolean) = Nothing)
-        Dim stopAt = Now.AddSeconds(5)
-        Do
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop Until Now > stopAt OrElse (until IsNot Nothing AndAlso until())
-    End Sub
-
-    ''' <summary>Text of the MsgBox the action raises (closed at once), or Nothing.</summary>
-    Private Shared Function MessageOf(ByVal action As Action) As String
-        Dim text As String = Nothing
-        WhenShown(Of Form)(Sub(box)
-                               text = CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
-                               box.Close()
-                           End Sub, action, "MessageBoxForm")
-        Return text
-    End Function
-
     Private Shared Sub Drop(ByVal target As Control, ByVal data As IDataObject)
         GetType(Control).GetMethod("OnDragDrop", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {New DragEventArgs(data, 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move)})
     End Sub
@@ -88,7 +70,7 @@ Public Class PlannerTests
         view.Show()
         Try
             Dim tile = ListTile(id)
-            Assert.Null(MessageOf(Sub() Drop(LocatorBox(view, 0, "Lars"), tile)))
+            Assert.Null(MessageText(Sub() Drop(LocatorBox(view, 0, "Lars"), tile)))
             Assert.Equal(Today.AddHours(8), CDate(Field(id, "StartDate", "Tasks")))
             Assert.Equal(Today.AddHours(9), CDate(Field(id, "EndDate", "Tasks")))
             Assert.Equal(9302, CInt(Field(id, "CurrentLocatorID")))
@@ -96,13 +78,13 @@ Public Class PlannerTests
             Assert.Equal("Assigned by Olive Office to Lars Locator", CStr(Field(id, "Explaination", "tbCompletions_Autolog")))
             Assert.Contains(tile, LocatorBox(view, 0, "Lars").Controls.Cast(Of Control))
 
-            Assert.Null(MessageOf(Sub() Drop(LocatorBox(view, 1, "Lena"), tile)))
+            Assert.Null(MessageText(Sub() Drop(LocatorBox(view, 1, "Lena"), tile)))
             Assert.Equal(1L, CLng(Field(id, "COUNT(*)", "Tasks")))
             Assert.Equal(9303, CInt(Field(id, "UserID", "Tasks")))
             Assert.Equal(Today.AddDays(1).AddHours(8), CDate(Field(id, "StartDate", "Tasks")))
             Assert.Equal(9303, CInt(Field(id, "CurrentLocatorID")))
 
-            Assert.Null(MessageOf(Sub() Drop(UnassignedTasks.TaskContainer, tile)))
+            Assert.Null(MessageText(Sub() Drop(UnassignedTasks.TaskContainer, tile)))
             Assert.Equal(0L, CLng(Field(id, "COUNT(*)", "Tasks")))
             Assert.Equal(0, CInt(Field(id, "CurrentLocatorID")))
         Finally
@@ -146,7 +128,7 @@ Public Class PlannerTests
             WhenShown(Of EditTaskTimes)(Sub(f)
                                             shown = f.cbStartHour.SelectedItem & " " & f.cbStartAMPM.SelectedItem
                                             f.cbStartAMPM.SelectedItem = "AM" : f.cbEndHour.SelectedItem = 12 : f.cbEndAMPM.SelectedItem = "AM"
-                                            refusal = MessageOf(Sub() f.btnSave.PerformClick())
+                                            refusal = MessageText(Sub() f.btnSave.PerformClick())
                                             f.btnCancel.PerformClick()
                                         End Sub, Sub() tile.EditTimesToolStripMenuItem.PerformClick())
             Assert.Equal("12 PM", shown)
@@ -169,7 +151,7 @@ Public Class PlannerTests
         Dim view As PlannerView = Nothing
         Try
             Dim tile = PlannedTile(id, view, overview)
-            Assert.Null(MessageOf(Sub() tile.ViewTicketToolStripMenuItem.PerformClick()))
+            Assert.Null(MessageText(Sub() tile.ViewTicketToolStripMenuItem.PerformClick()))
             Dim opened = Application.OpenForms.OfType(Of frmCompletions).Single()
             Assert.Equal(CStr(id), CStr(opened.Assignment.GetFieldValue("AssignmentID")))
             opened.Dispose()
@@ -186,7 +168,7 @@ Public Class PlannerTests
         Dim view As New PlannerView(Nothing)
         view.Show()
         Try
-            Assert.Null(MessageOf(Sub() ListTile(source).ToolStripMenuItem4.PerformClick()))
+            Assert.Null(MessageText(Sub() ListTile(source).ToolStripMenuItem4.PerformClick()))
             Dim copy = CLng(db.Scalar("SELECT MAX(AssignmentID) FROM tbCompletions_Assignments"))
             Dim wap = CStr(Field(source, "SubRequestNumber"))
             Assert.StartsWith("PRIV", wap)
@@ -207,7 +189,7 @@ Public Class PlannerTests
         Dim id = NewTicket()
         Dim view As New PlannerView(Nothing)
         view.Show()
-        Assert.Null(MessageOf(Sub() Drop(LocatorBox(view, 0, "Lena"), ListTile(id))))
+        Assert.Null(MessageText(Sub() Drop(LocatorBox(view, 0, "Lena"), ListTile(id))))
         view.Dispose()
         Databases.LocalTimeDB = New VelviDex.SQLiteDB(db.SQLiteConnectionString)
         LocalTimeDB.ExecuteNonQuery(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Database", "timelog.sql")))
@@ -291,7 +273,7 @@ Public Class PlannerTests
             tabs.txtPayrollHours.Text = "1.5"
             tabs.txtPayrollComments.Text = "Truck repair"
             tabs.radioBillable.Checked = True
-            Assert.Contains("Payroll adjustments saved", MessageOf(Sub() tabs.btnPayrollAdjust.PerformClick()))
+            Assert.Contains("Payroll adjustments saved", MessageText(Sub() tabs.btnPayrollAdjust.PerformClick()))
             Dim log = CLng(db.Scalar("SELECT MAX(TimeLogID) FROM TimeLogs WHERE UserID = 9303 AND Comments = 'Truck repair'"))
             Assert.Equal(Today.AddDays(-3).AddHours(12), CDate(db.Scalar("SELECT StartDate FROM TimeLogs WHERE TimeLogID = " & log)))
             Assert.Equal(Today.AddDays(-3).AddHours(13.5), CDate(db.Scalar("SELECT EndDate FROM TimeLogs WHERE TimeLogID = " & log)))
@@ -395,7 +377,7 @@ Public Class PlannerTests
                                            m.cmdExit.PerformClick()
                                        End Sub, Sub() f.cmdAddAppointment.PerformClick())
         Assert.True(f.cmdChangeAppointment.Visible)
-        Assert.Null(MessageOf(Sub() f.cmdSave.PerformClick()))
+        Assert.Null(MessageText(Sub() f.cmdSave.PerformClick()))
         Dim id = CLng(db.Scalar("SELECT MAX(AssignmentID) FROM tbCompletions_Assignments"))
         Assert.Equal("3" & id, CStr(Field(id, "RequestNumber")))
         Assert.Equal(9301, CInt(Field(id, "ExcavatorID")))
@@ -429,7 +411,7 @@ Public Class PlannerTests
         Dim f As New frmPrivateEntryEVBENOR
         f.Show()
         Try
-            Dim text = MessageOf(Sub() f.cmdSave.PerformClick())
+            Dim text = MessageText(Sub() f.cmdSave.PerformClick())
             Assert.Contains("Invalid Customer Details", text)
             Assert.Contains("Invalid Invoice Details", text)
             Assert.True(f.Visible)
@@ -446,7 +428,7 @@ Public Class PlannerTests
         f.cbExcavatorID.SelectedItem = Item(f.cbExcavatorID, 9301)
         f.MetrolinksNum.Text = "ML-77"
         f.Typeofwork.Text = "CATCH BASIN"
-        Assert.Null(MessageOf(Sub() f.cmdSave.PerformClick()))
+        Assert.Null(MessageText(Sub() f.cmdSave.PerformClick()))
         Dim id = CLng(db.Scalar("SELECT MAX(AssignmentID) FROM tbCompletions_Assignments"))
         Assert.Equal("ML-77", CStr(Field(id, "Cyvivo")))
         Assert.Equal("3" & id, CStr(Field(id, "RequestNumber")))
@@ -466,7 +448,7 @@ Public Class PlannerTests
         f.UtilityComboBox.SelectedItem = Item(f.UtilityComboBox, 9301)
         f.bHandDig.Checked = True
         f.bMachineDig.Checked = False
-        Assert.Null(MessageOf(Sub() f.cmdSave.PerformClick()))
+        Assert.Null(MessageText(Sub() f.cmdSave.PerformClick()))
         Assert.Equal(9301, CInt(Field(blank, "ExcavatorID")))
         Assert.Equal(1, CInt(Field(blank, "bHandDig")))
         Assert.Equal(0, CInt(Field(blank, "bMachineDig")))

@@ -20,4 +20,33 @@ Public Module Dialogs
             timer.Dispose()
         End Try
     End Sub
+
+    ''' <summary>Runs the UI's messages until until() holds or seconds have passed.</summary>
+    Public Sub Pump(Optional ByVal until As Func(Of Boolean) = Nothing, Optional ByVal seconds As Integer = 10)
+        Dim stopAt = Now.AddSeconds(seconds)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop Until Now > stopAt OrElse (until IsNot Nothing AndAlso until())
+    End Sub
+
+    ''' <summary>Title and text of the MsgBox the action raises (closed at once), or Nothing.</summary>
+    Public Function MessageOf(ByVal action As Action) As String
+        Dim text As String = Nothing
+        WhenShown(Of Form)(Sub(box)
+                               text = box.Text & ": " & String.Join(" ", box.Controls.Cast(Of Control).Select(Function(c) c.Text))
+                               box.Close()
+                           End Sub, action, "MessageBoxForm")
+        Return text
+    End Function
+
+    ''' <summary>The text of the MsgBox the action raises (Mono's message form keeps it in a field).</summary>
+    Public Function MessageText(ByVal action As Action) As String
+        Dim text As String = Nothing
+        WhenShown(Of Form)(Sub(box)
+                               text = CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
+                               box.Close()
+                           End Sub, action, "MessageBoxForm")
+        Return text
+    End Function
 End Module
