@@ -32,7 +32,8 @@ mariadb -uroot -e "SET GLOBAL sql_mode='NO_ENGINE_SUBSTITUTION'; SET GLOBAL expl
 # The program's password: the one settings.dat already holds, else a new random one.
 PW=""
 if [ -f "$OUT/settings.dat" ]; then
-  PW="$(sed -n 's:.*<OptionName>DBPassword</OptionName><OptionValue>\([^<]*\)</OptionValue>.*:\1:p' "$OUT/settings.dat")"
+  # One line or indented over several (the program rewrites the file when its options are saved).
+  PW="$(tr -d '\r\n' < "$OUT/settings.dat" | sed -n 's:.*<OptionName>DBPassword</OptionName>[[:space:]]*<OptionValue>\([^<]*\)</OptionValue>.*:\1:p')"
 fi
 [ -n "$PW" ] || PW="$(tr -dc 'A-Za-z0-9' </dev/urandom | head -c 20)"
 
