@@ -29,24 +29,6 @@ Public Class AdminTests
         UserID = id : UserCategoryID = category
     End Sub
 
-    Private Shared Sub Pump(Optional ByVal until As Func(Of Boolean) = Nothing, Optional ByVal seconds As Integer = 5)
-        Dim stopAt = Now.AddSeconds(seconds)
-        Do
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop Until Now > stopAt OrElse (until IsNot Nothing AndAlso until())
-    End Sub
-
-    ''' <summary>Title and text of the MsgBox the action raises (closed at once), or Nothing.</summary>
-    Private Shared Function MessageOf(ByVal action As Action) As String
-        Dim text As String = Nothing
-        WhenShown(Of Form)(Sub(box)
-                               text = box.Text & ": " & String.Join(" ", box.Controls.Cast(Of Control).Select(Function(c) c.Text))
-                               box.Close()
-                           End Sub, action, "MessageBoxForm")
-        Return text
-    End Function
-
     ''' <summary>Types value into a grid cell and leaves it, as a user does.</summary>
     Private Shared Sub TypeInto(ByVal grid As DataGridView, ByVal row As Integer, ByVal column As String, ByVal value As String)
         grid.CurrentCell = grid(column, row)
@@ -339,13 +321,23 @@ Public Class AdminTests
         End Try
     End Sub
 
-    ''' <summary>The text of the MsgBox the action raises (Mono's message form keeps it in a field).</summary>
-    Private Shared Function MessageText(ByVal action As Action) As String
-        Dim text As String = Nothing
-        WhenShown(Of Form)(Sub(box)
-                               text = CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
-                               box.Close()
-                           End Sub, action, "MessageBoxForm")
-        Return text
-    End Function
+    <Fact>
+    Public Sub J23_TheFirstCustomerOfANewDatabaseIsAdded()
+        Dim fresh = db.CreateDatabase("fresh")
+        db.LoadSchema(fresh)
+        cnnServerConnection = New VelviDex.MySQLDB(TestDatabase.ConnectionStringFor(fresh))
+        cnn = cnnServerConnection
+        Dim f As New frmCustomers
+        f.Show()
+        Try
+            f.btnAddCustomer.PerformClick()
+            f.txtExcavatorName.Text = "FIRST CUSTOMER"
+            f.chkNone.Checked = True
+            Assert.Null(MessageOf(Sub() f.btnSave.PerformClick()))
+            Assert.Equal("FIRST CUSTOMER", cnn.SelectScalar("SELECT GROUP_CONCAT(ExcavatorName) FROM tbAdmin_Excavators WHERE ExcavatorID > 0", True, False).result)
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
 End Class

@@ -429,8 +429,9 @@ Public Class frmCustomers
             If myResult = MsgBoxResult.Cancel Then closeAction = False
         End If
 
+        ' Close ends the dialog (Dispose would leave the caller disabled under Mono).
         If closeAction Then
-            Dispose()
+            Close()
         End If
     End Sub
 

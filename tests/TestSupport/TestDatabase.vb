@@ -62,13 +62,14 @@ Public Class TestDatabase
 
     ''' <summary>
     ''' Loads the program's schema (004_Torrivex/src/Database: documents.sql, then server.sql) into Name,
-    ''' once a run, with the mariadb client as the schema asks (DELIMITER).
+    ''' once a run, or into another database of CreateDatabase, with the mariadb client as the schema
+    ''' asks (DELIMITER).
     ''' </summary>
-    Public Sub LoadSchema()
-        If schemaLoaded Then Return
+    Public Sub LoadSchema(Optional ByVal database As String = Nothing)
+        If database Is Nothing AndAlso schemaLoaded Then Return
         Dim folder = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "004_Torrivex", "src", "Database"))
         For Each file In {"documents.sql", "server.sql"}
-            Dim start As New ProcessStartInfo("mariadb", "-h" & Server & " -u" & User & " -p" & Password & " " & Name) With {
+            Dim start As New ProcessStartInfo("mariadb", "-h" & Server & " -u" & User & " -p" & Password & " " & If(database, Name)) With {
                 .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardError = True}
             Using p = Process.Start(start)
                 p.StandardInput.Write(IO.File.ReadAllText(Path.Combine(folder, file)))
@@ -78,7 +79,7 @@ Public Class TestDatabase
                 If p.ExitCode <> 0 Then Throw New InvalidOperationException(file & ": " & errors)
             End Using
         Next
-        schemaLoaded = True
+        If database Is Nothing Then schemaLoaded = True
     End Sub
 
     ''' <summary>Runs SQL (several statements allowed) on the test database.</summary>

@@ -917,6 +917,9 @@ INSERT INTO tbLogin_UserCategories (UserCategoyID, Title, AccessLevel, Descripti
 -- account of no category, so it can't log in.
 SET SESSION sql_mode = CONCAT(@@SESSION.sql_mode, ',NO_AUTO_VALUE_ON_ZERO');
 INSERT INTO tbLogin_Users (UserID, UserCategoryID, FirstName, LastName, FirstLog, SystemAccount) VALUES (0, 0, 'Unassigned', '', 0, 1);
+-- ExcavatorID 0 is no customer (the code skips it: ExcavatorID <> 0, > 0); the row also gives a first customer added by
+-- hand the Max(UpdateNum) and Max(ExcavatorID) that frmCustomers counts on.
+INSERT INTO tbAdmin_Excavators (ExcavatorID) VALUES (0);
 
 -- Settings the main menu reads: 12 MD5 passwords (and the change-password button), 34 route sheets, 54 time logger.
 INSERT INTO tbAdmin_Settings (SettingID, SettingValue, Description) VALUES
