@@ -115,15 +115,16 @@ Public Class AdminTests
     <Fact>
     Public Sub J8_BillingRatesOfAUtilityAreShownAndUpdated()
         LogIn(9102, 7)
-        db.Execute("DELETE FROM tbBilling_Rates WHERE UtilityID = 12; INSERT INTO tbBilling_Rates (UtilityID, Type, OneRate) VALUES (12, 'AE', 1), (12, 'E', 2), (12, 'STANDARD', 3), (12, 'PRIORITY', 4)")
+        ' The schema's rows of utility 14, which the screen edits.
+        db.Execute("UPDATE tbBilling_Rates SET OneRate = FIELD(Type, 'AE', 'E', 'STANDARD', 'PRIORITY') WHERE UtilityID = 14")
         Dim f As New frmBillingRates
         f.Show()
         Try
-            PickUtility(f.cbUtility, 12)
+            PickUtility(f.cbUtility, 14)
             Assert.Equal(3.0, CDbl(f.dgvBillingRateGrid.Rows(2).Cells("OneRate").Value))
             f.dgvBillingRateGrid.Rows(2).Cells("OneRate").Value = "12.5"
             Assert.StartsWith("OPERATION SUCCESSFUL", MessageOf(Sub() f.cmdAccept.PerformClick()))
-            Assert.Equal("1|2|4|12.5", CStr(db.Scalar("SELECT GROUP_CONCAT(OneRate ORDER BY OneRate SEPARATOR '|') FROM tbBilling_Rates WHERE UtilityID = 12")))
+            Assert.Equal("1|2|4|12.5", CStr(db.Scalar("SELECT GROUP_CONCAT(OneRate ORDER BY OneRate SEPARATOR '|') FROM tbBilling_Rates WHERE UtilityID = 14")))
         Finally
             f.Dispose()
         End Try

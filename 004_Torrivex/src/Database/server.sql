@@ -1003,6 +1003,12 @@ INSERT INTO tbAdmin_Utilities (UtilityID, UtilityName) VALUES
 -- Every utility gets the marked, S and cleared billing rows.
 INSERT INTO tbAdmin_UtilityBillingDetails (UtilityID, UtilityBillingCatID)
   SELECT UtilityID, UtilityBillingCatID FROM tbAdmin_Utilities, tbAdmin_UtilityBillingCategories WHERE UtilityBillingCatID IN (1, 2, 5);
+-- Every utility's rate rows, at 0: the four rate screens edit these rows and add none (the rate types of frmBillingRates).
+INSERT INTO tbBilling_Rates (UtilityID, Type) SELECT UtilityID, RateType FROM tbAdmin_Utilities,
+  (SELECT 'AE' AS RateType UNION SELECT 'E' UNION SELECT 'STANDARD' UNION SELECT 'PRIORITY') AS RateTypes;
+INSERT INTO tbBilling_HourlyRates (UtilityID) SELECT UtilityID FROM tbAdmin_Utilities;
+INSERT INTO tbBilling_IncentiveRates (UtilityID) SELECT UtilityID FROM tbAdmin_Utilities;
+INSERT INTO tbBilling_HourlyIncentiveRates (UtilityID) SELECT UtilityID FROM tbAdmin_Utilities;
 
 -- Stored procedures ------------------------------------------------------------------------------------------------
 DELIMITER //
