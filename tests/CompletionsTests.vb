@@ -353,6 +353,7 @@ Public Class CompletionsTests
         Assert.Equal(CLng(Locator), CLng(Local("SELECT CompletingLocatorID FROM tbCompletions_Primary WHERE AssignmentID = " & id)))
         Assert.Equal(1.0, CDbl(Local("SELECT FieldValue FROM tbCompletions_Billing WHERE UtilityBillingCatID = 1")))
         Assert.Equal(1L, CLng(Local("SELECT COUNT(*) FROM tbCompletions_Autolog WHERE DescID = 9")))
+        Assert.Equal(1L, CLng(Local("SELECT COUNT(*) FROM tbCompletions_Autolog WHERE DescID = 59")))
         Dim pdf = CStr(Local("SELECT FileName FROM tbCompletions_Documents WHERE DocumentTypeID = 3 AND AssignmentID = " & id))
         Assert.True(File.Exists(Path.Combine(Application.StartupPath, "Documents", CStr(id), pdf)))
         Click(f, f.cmdPrintReports)
