@@ -544,14 +544,6 @@ Err:
                 CreateNewAutolog(CInt(Me.GetFieldValue("AssignmentID")), UserID, 59, autoLogMessage, Now, False)
             End If
             Success = UpdateSubCollection(auxiliaryDetailsCollection)
-            ' Once saved, a billing change is no longer pending: the next save of this loaded ticket
-            ' (completing saves it three times) logs only what changed after this one.
-            For Each tempAuxilary In Me.auxiliaryDetailsCollection
-                For Each tempBillings As Billing In tempAuxilary.billingCollection
-                    tempBillings.Fields.Remove("OriginalValue") : tempBillings.Fields.Add(tempBillings.getValue, "OriginalValue")
-                    tempBillings.Fields.Remove("UPDATED") : tempBillings.Fields.Add(False, "UPDATED")
-                Next
-            Next
             Success = UpdateSubCollection(assignmentDrawingCollection)
 
             ' The result is that of the drawing save alone, because each save overwrites Success.
