@@ -412,4 +412,12 @@ Public Class VelviDexTests
         Assert.Equal(2, Scalar("select Status from tbFTPDownload where Filename = 'b.xml' and RequestNumber = 1001 and CallTypeID = 2"))
         Assert.Equal("OOC Document for <1001>", Scalar("select Description from tbCompletions_Documents where FileName = 'c.jpg' and RequestNumber = 1001"))
     End Sub
+
+    <Fact>
+    Public Sub V36_SelectScalarOfAColumnGivesItsValue()
+        Dim local As New SQLiteDB("Data Source=" & Path.Combine(db.Folder, "scalar.db") & ";Version=3;")
+        local.ExecuteNonQuery("create table if not exists Items (Name text, Qty integer); delete from Items; insert into Items values ('c', 3)")
+        Assert.Equal("a", CStr(server.SelectScalar("Items", "Name", "Qty = 2")))
+        Assert.Equal("c", CStr(local.SelectScalar("Items", "Name", "Qty = 3")))
+    End Sub
 End Class

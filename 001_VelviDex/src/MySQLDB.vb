@@ -471,7 +471,7 @@ Public Class MySQLDB
     End Function
 
     Public Function SelectScalar(Table As String, Column As String, WhereClause As String) As Object Implements IVelviDexDB.SelectScalar
-        Return SelectScalar("Select " & Column & " from " & Table & " where " & WhereClause)
+        Return SelectScalar("Select " & Column & " from " & Table & " where " & WhereClause).result
     End Function
 
     Public Function SelectTable(Table As String, WhereCaluse As String) As DataTable Implements IVelviDexDB.SelectTable

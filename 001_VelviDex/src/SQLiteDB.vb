@@ -428,11 +428,11 @@ Public Class SQLiteDB
 	End Function
 
 	''' <summary>
-	''' Builds "Select Column from Table where WhereClause" and returns the DBResult from the other
-	''' overload.
+	''' Builds "Select Column from Table where WhereClause" and returns the value the other
+	''' overload's DBResult holds.
 	''' </summary>
 	Public Function SelectScalar(ByVal Table As String, ByVal Column As String, ByVal WhereClause As String) As Object Implements IVelviDexDB.SelectScalar
-		Return SelectScalar("Select " & Column & " from " & Table & " where " & WhereClause)
+		Return SelectScalar("Select " & Column & " from " & Table & " where " & WhereClause).result
 	End Function
 
 
