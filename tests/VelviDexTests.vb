@@ -420,4 +420,44 @@ Public Class VelviDexTests
         Assert.Equal("a", CStr(server.SelectScalar("Items", "Name", "Qty = 2")))
         Assert.Equal("c", CStr(local.SelectScalar("Items", "Name", "Qty = 3")))
     End Sub
+
+    <Fact>
+    Public Sub V35_SQLiteWritesNullCellsAsNull()
+        Dim local As New SQLiteDB("Data Source=" & Path.Combine(db.Folder, "nulls.db") & ";Version=3;")
+        local.ExecuteNonQuery("create table if not exists Items (ID integer primary key, Name text, Qty integer, Seen datetime); delete from Items")
+        ' Server rows whose Seen is NULL, copied down as a locator's download copies them.
+        Dim copied As DataTable = server.SelectTable("select * from Items")
+        For Each row As DataRow In copied.Rows
+            Assert.True(local.InsertRow(row, "Items"))
+        Next
+        Assert.True(local.InsertRowWIthKey(server.SelectTable("Items", "Name = 'a'").Rows(0), "Items", "ID") > 0)
+        Dim stored As DataRow = local.SelectTable("Items", "Name = 'b'").Rows(0)
+        stored("Qty") = DBNull.Value
+        Assert.True(local.UpdateWithRow(stored, "Items", "ID"))
+        Assert.Equal(3, CType(local.SelectTable("select * from Items"), DataTable).Rows.Count)
+        Assert.Equal(3L, local.SelectScalar("select count(*) from Items where Seen is null").result)
+        Assert.Equal(1L, local.SelectScalar("select count(*) from Items where Qty is null").result)
+    End Sub
+
+    <Fact>
+    Public Sub V37_TimeLoggerShowsASyncedLogThatHasNoComments()
+        db.LoadSchema()
+        Torrivex.cnnServerConnection = New MySQLDB(db.ConnectionString)
+        Torrivex.cnn = Torrivex.cnnServerConnection
+        Torrivex.LocalTimeDB = New SQLiteDB("Data Source=" & Path.Combine(db.Folder, "v37.db") & ";Version=3;")
+        Torrivex.LocalTimeDB.ExecuteNonQuery(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Database", "timelog.sql")))
+        Torrivex.UserID = 9401
+        ' A travel log as frmTravelAssign writes it: no Comments.
+        db.Execute("INSERT INTO TimeLogs (StartDate, EndDate, Title, RequestNumber, UserID) VALUES (CURDATE() + INTERVAL 9 HOUR, CURDATE() + INTERVAL 10 HOUR, 'TRAVEL', '0', 9401)")
+        Assert.True(Torrivex.DownloadTimeLogDB())
+        Dim errorShown As Boolean
+        Using logger As New Torrivex.frmTimeLogger
+            WhenShown(Of Form)(Sub(box)
+                                   errorShown = True
+                                   box.Close()
+                               End Sub, Sub() logger.Show(), "MessageBoxForm")
+            Assert.False(errorShown)
+            Assert.Equal("TRAVEL", CType(logger.FlowLayoutPanel1.Controls(0), Torrivex.Day).TimeContainer.Controls.OfType(Of Torrivex.TimeLog).Single().Title)
+        End Using
+    End Sub
 End Class

@@ -329,9 +329,8 @@ Public Class SQLiteDB
 					sql &= col.ColumnName & ","
 					Dim paramName As String = "@p" & values.Count
 					sql2 &= paramName & ","
-					' Null cells are stored as an empty string, not as SQL null.
 					If IsDBNull(row(col.ColumnName)) Then
-						values.Add(paramName, String.Empty)
+						values.Add(paramName, DBNull.Value)
 					ElseIf col.DataType Is Type.GetType("System.DateTime") Then
 						values.Add(paramName, ConvertDateAndTime(row(col.ColumnName)))
 					ElseIf col.DataType Is Type.GetType("System.String") Then
@@ -366,9 +365,7 @@ Public Class SQLiteDB
 	End Function
 
 	''' <summary>
-	''' Same insert as InsertRow, but returns the new rowid, or -1 on failure. A null cell in a
-	''' column that is neither String nor DateTime becomes an empty string through the
-	''' concatenation.
+	''' Same insert as InsertRow, but returns the new rowid, or -1 on failure.
 	''' </summary>
 	Function InsertRowWIthKey(ByVal row As DataRow, ByVal Table As String, Optional ByVal IgnorethisPrimaryKey As String = "") As Long Implements IVelviDexDB.InsertRowWIthKey
 
@@ -393,7 +390,9 @@ Public Class SQLiteDB
 					sql &= col.ColumnName & ","
 					Dim paramName As String = "@p" & values.Count
 					sql2 &= paramName & ","
-					If col.DataType Is Type.GetType("System.DateTime") Then
+					If IsDBNull(row(col.ColumnName)) Then
+						values.Add(paramName, DBNull.Value)
+					ElseIf col.DataType Is Type.GetType("System.DateTime") Then
 						values.Add(paramName, ConvertDateAndTime(row(col.ColumnName)))
 					ElseIf col.DataType Is Type.GetType("System.String") AndAlso Not IsDBNull(row(col.ColumnName)) Then
 						values.Add(paramName, CStr(row(col.ColumnName)))
@@ -451,7 +450,7 @@ Public Class SQLiteDB
 				If col.ColumnName <> IgnoreField Then
 					If col.ColumnName <> PrimaryKeyName Then
 						Dim paramName As String = "@p" & values.Count
-						If col.DataType Is Type.GetType("System.DateTime") Then
+						If col.DataType Is Type.GetType("System.DateTime") OrElse IsDBNull(row(col.ColumnName)) Then
 							If IsDBNull(row(col.ColumnName)) Then
 								UpdateSql = UpdateSql & col.ColumnName & "=null,"
 							Else

@@ -26,7 +26,7 @@ Public Class TimeLog
             Title = TimeLogDataRow("Title")
             SetStartDate(TimeLogDataRow("StartDate"))
             SetEndDate(TimeLogDataRow("EndDate"))
-            Comments = TimeLogDataRow("Comments")
+            Comments = "" & TimeLogDataRow("Comments")
             RequestNumber = TimeLogDataRow("RequestNumber")
             _MyDate = TimeManager.MyDay.MyDate
             MyTimeManager = TimeManager
