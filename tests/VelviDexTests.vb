@@ -355,6 +355,12 @@ Public Class VelviDexTests
             Assert.EndsWith(" | copied", list.Items(0).text)
             Assert.Same(Drawing.Brushes.Red, list.Items(0).colour)
             Assert.EndsWith(" | done", list.Items(1).ToString())
+            ' The list box's own items are the ones it paints, each line in its brush.
+            Assert.Equal(2, CType(list, ListBox).Items.Count)
+            Using shot As New Drawing.Bitmap(list.Width, list.Height)
+                list.DrawToBitmap(shot, list.ClientRectangle)
+                Assert.Contains(Drawing.Color.Red.ToArgb(), From x In Enumerable.Range(0, shot.Width) From y In Enumerable.Range(0, list.ItemHeight) Select shot.GetPixel(x, y).ToArgb())
+            End Using
         End Using
     End Sub
 

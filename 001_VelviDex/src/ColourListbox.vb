@@ -11,9 +11,13 @@ Public Class ColourListbox
     Inherits ListBox
     Sub New()
         MyBase.New()
-        ' The collection wraps this list box, so entries added through it land in the base list.
-        classItems = New Items(Me)
+        ' The list box's own collection (CreateItemCollection), so entries added through it are the ones painted.
+        classItems = MyBase.Items
+        DrawMode = DrawMode.OwnerDrawFixed
     End Sub
+    Protected Overrides Function CreateItemCollection() As ObjectCollection
+        Return New Items(Me)
+    End Function
     Private classItems As Items
     Protected Overrides Sub RefreshItem(ByVal index As Integer)
         MyBase.RefreshItem(index)
