@@ -41,9 +41,9 @@ Public Class VelviDexTests
         Return GetType(Settings).Assembly.GetType("VelviDex.My.MySettings").GetProperty("Default").GetValue(Nothing)
     End Function
 
-    Private Sub PointMySettings()
+    Private Sub PointMySettings(Optional ByVal database As String = Nothing)
         Dim s = VelviDexMySettings()
-        s("DBServer") = TestDatabase.Server : s("DBPort") = "3306" : s("DBName") = libs
+        s("DBServer") = TestDatabase.Server : s("DBPort") = "3306" : s("DBName") = If(database, libs)
         s("DBUsername") = TestDatabase.User : s("DBPassword") = TestDatabase.Password
     End Sub
 
@@ -408,15 +408,14 @@ Public Class VelviDexTests
 
     <Fact>
     Public Sub V32_DownloadNotifiersWriteTheirRows()
-        Exec("CREATE TABLE IF NOT EXISTS tbFTPDownload (FileID INT AUTO_INCREMENT PRIMARY KEY, DateDownload DATETIME NULL, Filename VARCHAR(255), RequestNumber INT NULL, CallTypeID INT NULL, Status INT, FileTypeID INT);" &
-             "CREATE TABLE IF NOT EXISTS tbCompletions_Documents (DocumentID INT AUTO_INCREMENT PRIMARY KEY, AssignmentID INT, Date DATETIME NULL, Description VARCHAR(255), FileName VARCHAR(255), DocumentTypeID INT, RequestNumber INT)")
-        PointMySettings()
+        db.LoadSchema()
+        PointMySettings(db.Name)
         NotificationFactory.getNotifyDownload(3).Notify("a.xml")
         NotificationFactory.getNotifyFTPProcess(3, 1001, 2).Notify("b.xml")
-        NotificationFactory.getNotifyImageDL(1001).Notify("c.jpg")
-        Assert.Equal(1, Scalar("select Status from tbFTPDownload where Filename = 'a.xml' and FileTypeID = 3"))
-        Assert.Equal(2, Scalar("select Status from tbFTPDownload where Filename = 'b.xml' and RequestNumber = 1001 and CallTypeID = 2"))
-        Assert.Equal("OOC Document for <1001>", Scalar("select Description from tbCompletions_Documents where FileName = 'c.jpg' and RequestNumber = 1001"))
+        WhenShown(Of Form)(Sub(box) box.Close(), Sub() NotificationFactory.getNotifyImageDL(1001).Notify("c.jpg"), "MessageBoxForm")
+        Assert.Equal(1, db.Scalar("select Status from tbFTPDownload where Filename = 'a.xml' and FileTypeID = 3"))
+        Assert.Equal(2, db.Scalar("select Status from tbFTPDownload where Filename = 'b.xml' and RequestNumber = 1001 and CallTypeID = 2"))
+        Assert.Equal("OOC Document for <1001>", db.Scalar("select Description from tbCompletions_Documents where FileName = 'c.jpg' and RequestNumber = 1001"))
     End Sub
 
     <Fact>
