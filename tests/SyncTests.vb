@@ -98,6 +98,9 @@ Public Class SyncTests
     <Fact>
     Public Sub J17_DownloadBuildsTheLocalDatabaseInServerOrderAndCopiesTheLocatorsTickets()
         Dim first = NewTicket(), second = NewTicket()
+        Dim map = Path.Combine(db.Folder, "map.pdf")
+        File.WriteAllText(map, "map")
+        Call New VelviDex.DBFile().StoreFile(map, "INSERT INTO tbCompletions_Documents (AssignmentID, FileName, DocumentTypeID, File) VALUES (" & first & ", 'map.pdf', 1, ?File)", "tbCompletions_Documents")
         Download()
         Assert.Contains("total of 2 assignments", menu.txtServerConnectionStatus.Text)
         Assert.Equal(2L, Local("select count(*) from tbCompletions_Assignments where AssignmentID in (" & first & "," & second & ")"))
@@ -109,6 +112,7 @@ Public Class SyncTests
             "and TABLE_NAME = 'tbCompletions_Assignments' order by ORDINAL_POSITION").Tables(0), DataTable).Rows.Cast(Of DataRow).Select(Function(r) r(0)))
         Assert.Equal(serverOrder, String.Join(",", CType(cnn.SelectTable("pragma table_info(tbCompletions_Assignments)", True, False), DataTable).Rows.Cast(Of DataRow).Select(Function(r) r("name"))))
         Assert.Equal("File", CType(cnn.SelectTable("pragma table_info(tbCompletions_Documents)", True, False), DataTable).Rows.Cast(Of DataRow).Last()("name"))
+        Assert.Equal("map.pdf", Local("select FileName from tbCompletions_Documents where AssignmentID = " & first))
         Assert.True(CLng(db.Scalar("select count(*) from tbTracking_Downloads where UserID = 8501")) > 0)
     End Sub
 

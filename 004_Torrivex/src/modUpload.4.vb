@@ -78,10 +78,10 @@ Partial Module modUpload
 
                 'this is specific to documents because we are not transferring the binary data. 
                 If TableName = "tbCompletions_Documents" Then
-                    ' The local table takes two more values than the server query returns: null for
-                    ' its Date column and an empty string for its binary File column, which must be
-                    ' the last column locally, because the file contents are not downloaded.
-                    sql &= ",null,'')"
+                    ' The local table takes one more value than the server query returns: an empty
+                    ' string for its binary File column, which must be the last column locally,
+                    ' because the file contents are not downloaded.
+                    sql &= ",'')"
                 Else
                     sql &= ")"
                 End If

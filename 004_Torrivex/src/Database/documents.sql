@@ -1,6 +1,6 @@
 -- Torrivex documents database (MariaDB/MySQL): the files the program stores compressed (VelviDex.DBFile) and reads back.
 -- Load into an empty database:  mariadb torrivex_docs < documents.sql
--- A locator's local copy of tbCompletions_Documents takes the first nine columns in this order, then Date, and File last.
+-- A locator's local copy of tbCompletions_Documents takes the first nine columns in this order and File last (not Date).
 CREATE TABLE tbCompletions_Documents (
   DocumentID INT NOT NULL AUTO_INCREMENT PRIMARY KEY,
   AssignmentID INT NOT NULL DEFAULT 0,
