@@ -13,6 +13,7 @@ Public Class PatchControlTests
 
     Public Sub New(ByVal db As TestDatabase)
         Me.db = db
+        db.LoadSchema()
         folder = Directory.CreateDirectory(Path.Combine(db.Folder, "patch_" & Guid.NewGuid().ToString("N").Substring(0, 6))).FullName
         Dim output = Path.GetDirectoryName(GetType(PatchControlTests).Assembly.Location)
         For Each file In Directory.GetFiles(output, "*.dll").Concat(Directory.GetFiles(output, "PatchControl.exe*"))
@@ -60,11 +61,28 @@ Public Class PatchControlTests
 
     <Fact>
     Public Sub P2_P3_RecordsTheUpdateForTheLastUser()
-        db.Execute("CREATE TABLE IF NOT EXISTS AutoUpdateLog (ID INT AUTO_INCREMENT PRIMARY KEY, UserID INT, ComputerName VARCHAR(100), Version VARCHAR(20), ApplicationID INT)")
         db.PointSettings(Nothing, Path.Combine(folder, "settings.dat")).Save()
         db.PointSettings()
         IO.File.WriteAllText(Path.Combine(folder, "localSettings.dat"), "<U2><ConfigValues><OptionName>LastUserID</OptionName><OptionValue>12</OptionValue></ConfigValues></U2>")
         RunPatchControl("999999", "1", Path.Combine(folder, "Torrivex.exe"), "True", "2.0.0")
         Assert.Equal(Environment.MachineName, db.Scalar("select ComputerName from AutoUpdateLog where UserID = 12 and Version = '2.0.0' and ApplicationID = 1"))
+    End Sub
+
+    <Fact>
+    Public Sub P4_TheUpdateStartsPatchControlWhichAppliesThePatchAndRestartsTheProgram()
+        Dim restart = Process.GetCurrentProcess().ProcessName & ".exe"
+        IO.File.Copy(GetType(MarkerProgram).Assembly.Location, Path.Combine(folder, restart))
+        MySqlHelper.ExecuteNonQuery(db.ConnectionString, "INSERT INTO AutoUpdate (VersionNumber, Patch) VALUES ('9.0.0', @Patch)", New MySqlParameter("@Patch", IO.File.ReadAllBytes(Path.Combine(folder, "Patch1.zip"))))
+        Try
+            Assert.True(New VelviDex.AutoUpdate().UpdateMe(folder, "1.0.0"))
+        Finally
+            db.Execute("DELETE FROM AutoUpdate")
+        End Try
+        Dim ran = Path.Combine(folder, "ran.txt")
+        Pump(Function() IO.File.Exists(ran) AndAlso IO.File.ReadAllText(ran).Contains(restart), 90)
+        Application.OpenForms.OfType(Of VelviDex.AutoPatch)().Single().Close()
+        Assert.Contains(restart, IO.File.ReadAllText(ran))
+        Assert.Equal("version 2", IO.File.ReadAllText(Path.Combine(folder, "docs", "readme.txt")))
+        Assert.False(IO.File.Exists(Path.Combine(folder, "Patch1.zip")))
     End Sub
 End Class

@@ -80,8 +80,9 @@ Public Class AutoUpdate
             form.lblStatus.Text = "Download Complete"
 
             Dim p As Process = Process.GetCurrentProcess
-            taskManager = """" & p.Id & """" & " " & """" & LocalPath & """" & " " & """" & ApplicationStartupPath & "\" & p.ProcessName & ".exe" & """" & " " & """" & RestartProgram & """" & " " & """" & UpdateDataSet.Tables(0).Rows(UpdateDataSet.Tables(0).Rows.Count - 1).Item("VersionNumber") & """"
-            Process.Start(ApplicationStartupPath & "\" & "PatchControl.exe", taskManager)
+            ' Path.Combine, not "\": under Mono a program started by a "\" path misses its .exe.config.
+            taskManager = """" & p.Id & """" & " " & """" & LocalPath & """" & " " & """" & IO.Path.Combine(ApplicationStartupPath, p.ProcessName & ".exe") & """" & " " & """" & RestartProgram & """" & " " & """" & UpdateDataSet.Tables(0).Rows(UpdateDataSet.Tables(0).Rows.Count - 1).Item("VersionNumber") & """"
+            Process.Start(IO.Path.Combine(ApplicationStartupPath, "PatchControl.exe"), taskManager)
             Return True
         Catch ex As Exception
             Return False
