@@ -118,4 +118,17 @@ Public Class ReportingModuleTests
         Assert.Equal(reports, CStr(Settings.DBName))
         db.PointSettings(reports)
     End Sub
+
+    <Fact>
+    Public Sub R8_TheScreenThatAskedForTheReportIsEnabledAfterItsParameters()
+        Dim screen As New Form
+        screen.Show()
+        Try
+            WhenShown(Of ParameterForm)(AddressOf FillIn, Sub() Factory.GetParametersWinForm(SalesReport()).getParameterValues())
+            Assert.True(screen.Enabled)
+        Finally
+            screen.Dispose()
+        End Try
+    End Sub
+
 End Class

@@ -58,7 +58,7 @@ Public Class ParameterForm
 
     Private Sub btnDone_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDone.Click
         Try
-            ' With no controls in Group, Successfull stays False and the form never hides.
+            ' With no controls in Group, Successfull stays False and the form never closes.
             For Each control As Control In Group.Controls
                 Select Case GetControltype(control)
                     Case Parameter.TypeofParam.PDate
@@ -105,9 +105,10 @@ Public Class ParameterForm
                 End Select
 
             Next
-            ' Hidden, not disposed, so Successfull and the filled parameters can still be read
+            ' Closed, not hidden (a hidden modal dialog leaves its owner disabled under Mono); Close
+            ' does not dispose a dialog, so Successfull and the filled parameters can still be read
             ' afterwards.
-            If Successfull Then Me.Hide()
+            If Successfull Then Me.Close()
 
         Catch ex As Exception
             If GetDebugMode() = 1 Then
