@@ -131,4 +131,14 @@ Public Class ReportingModuleTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub R9_AReportRowAddedWithoutItsTemplateLeavesItsCategoryListed()
+        db.LoadSchema()
+        db.Execute("INSERT IGNORE INTO tbReports (ReportID, Name, Query, File, FileBytes) VALUES (7201, 'With72', 'select 1', 'with72.rpt', 'template');" &
+                   "INSERT IGNORE INTO tbReports (ReportID, Name, Query, File) VALUES (7202, 'Without72', 'select 1', 'without72.rpt');" &
+                   "INSERT IGNORE INTO tbReport_Categories VALUES (7201, 72, 1), (7202, 72, 1)")
+        Dim list As Collection = Nothing
+        WhenShown(Of frmBugForm)(Sub(f) f.Close(), Sub() list = New ReportSource(New MySQLDB(db.ConnectionString)).GetList(72, 1))
+        Assert.Equal(2, list.Count)
+    End Sub
 End Class
