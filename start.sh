@@ -62,6 +62,9 @@ if [ ! -f "$OUT/Torrivex.exe" ]; then
   fi
 fi
 
+# The updater the program starts at an update (AutoUpdate) stands beside it, with its config.
+cp -u "$ROOT/002_PatchControl/src/bin/Debug/net48/"PatchControl.exe* "$OUT/"
+
 # settings.dat (VelviDex.Settings' XML): both databases on this machine.
 if [ ! -f "$OUT/settings.dat" ]; then
   {
