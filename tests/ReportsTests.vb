@@ -427,4 +427,13 @@ INSERT IGNORE INTO LACAreas (LACAreaID, ColName) VALUES (7101, 'Hamilton LAC'), 
         Assert.NotNull(report)
         If job = "R3f" Then Assert.Equal(report.Rows(0)("Total"), CStr(Enumerable.Range(0, 6).Sum(Function(i) CInt(report.Rows(0)(i)))))
     End Sub
+
+    <Fact>
+    Public Sub RS29_RouteSheetListsEveryUtilityWithTheDateOfItsLateFile()
+        Directory.CreateDirectory(late)
+        File.WriteAllText(Path.Combine(late, "Late_MiltonHydro.pdf"), "")
+        Dim f = Open(Of frmRouteSheet)()
+        Assert.Equal(CInt(db.Scalar("SELECT COUNT(*) FROM tbAdmin_Utilities")), f.fgLateUtilities.Rows.Count)
+        Assert.NotNull(f.fgLateUtilities.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells(0).Value) = 12).Cells(2).Value)
+    End Sub
 End Class

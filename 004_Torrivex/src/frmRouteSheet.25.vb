@@ -323,17 +323,17 @@ Partial Public Class frmRouteSheet
                     Dim lmodify As Date = IO.File.GetLastWriteTime(Application.StartupPath & "\LateReports\Late_" & UtilityName & ".pdf")
 
                     ' The row just added is the last row, so its date cells are filled here.
-                    fgLateUtilities.Rows(fgLateUtilities.Rows.GetLastRow(DataGridViewElementStates.None)).Cells(2).Value = lmodify
+                    fgLateUtilities.Rows(fgLateUtilities.Rows.Count - 1).Cells(2).Value = lmodify
 
                 End If
                 If IO.File.Exists(Application.StartupPath & "\LateReports\Details_" & UtilityName & ".xls") Then
                     Dim lmodify As Date = IO.File.GetLastWriteTime(Application.StartupPath & "\LateReports\Details_" & UtilityName & ".xls")
-                    fgLateUtilities.Rows(fgLateUtilities.Rows.GetLastRow(DataGridViewElementStates.None)).Cells(3).Value = lmodify
+                    fgLateUtilities.Rows(fgLateUtilities.Rows.Count - 1).Cells(3).Value = lmodify
 
                 End If
                 If IO.File.Exists(Application.StartupPath & "\LateReports\Popup_" & UtilityName & ".txt") Then
                     Dim lmodify As Date = IO.File.GetLastWriteTime(Application.StartupPath & "\LateReports\Popup_" & UtilityName & ".txt")
-                    fgLateUtilities.Rows(fgLateUtilities.Rows.GetLastRow(DataGridViewElementStates.None)).Cells(4).Value = lmodify
+                    fgLateUtilities.Rows(fgLateUtilities.Rows.Count - 1).Cells(4).Value = lmodify
 
                 End If
 
