@@ -436,4 +436,17 @@ INSERT IGNORE INTO LACAreas (LACAreaID, ColName) VALUES (7101, 'Hamilton LAC'), 
         Assert.Equal(CInt(db.Scalar("SELECT COUNT(*) FROM tbAdmin_Utilities")), f.fgLateUtilities.Rows.Count)
         Assert.NotNull(f.fgLateUtilities.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells(0).Value) = 12).Cells(2).Value)
     End Sub
+
+    <Fact>
+    Public Sub DC1_DamagesReportGivesLacUnitsToEveryUtility()
+        Dim f = Open(Of frmRouteSheet)()
+        Press(f, "btnDamagesCompliance")
+        Dim d = Application.OpenForms.OfType(Of frmDamageComplianceReport).First()
+        d.calStartDate.SelectedDate = #3/1/2019#
+        d.calEndDate.SelectedDate = #3/8/2019#
+        d.btnStartReport.PerformClick()
+        Dim milton = d.dgvReportDetails.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) = "MiltonHydro")
+        Pump(Function() CInt(milton.Cells(2).Value) > 0 AndAlso Not d.threadGetLACUnits.IsBusy, 15)
+        Assert.Equal(2, CInt(milton.Cells(2).Value))
+    End Sub
 End Class

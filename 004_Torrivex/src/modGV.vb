@@ -617,6 +617,8 @@ Public Module modGV
         LorvaLio = 65
         GrimsbyPower = 66
         BURLINGTONHYDRO = 67
+        AlreTiaGas = 96
+        BellTelephone = 97
     End Enum
 
 End Module

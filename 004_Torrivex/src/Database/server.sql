@@ -999,7 +999,8 @@ INSERT INTO tbAdmin_Utilities (UtilityID, UtilityName) VALUES
  (47, 'HaltonRegionStorm_HaltonHills'), (48, 'HaltonRegionStorm_Burlington'), (49, 'HaltonRegionFibre_HaltonHills'),
  (50, 'HaltonRegionFibre_Burlington'), (56, 'BurlingtonTraffic'), (57, 'BurlingtonStreet'), (58, 'BurlingtonStorm'),
  (59, 'BurlingtonFibre'), (60, 'TorontoHydro'), (61, 'SolroVia'), (62, 'NiagaraWasteWaterManagement'),
- (63, 'MeltaLioHaldimand'), (64, 'MeltaLio'), (65, 'LorvaLio'), (66, 'GrimsbyPower'), (67, 'BURLINGTONHYDRO');
+ (63, 'MeltaLioHaldimand'), (64, 'MeltaLio'), (65, 'LorvaLio'), (66, 'GrimsbyPower'), (67, 'BURLINGTONHYDRO'),
+ (96, 'AlreTiaGas'), (97, 'BellTelephone');
 -- Every utility gets the marked, S and cleared billing rows.
 INSERT INTO tbAdmin_UtilityBillingDetails (UtilityID, UtilityBillingCatID)
   SELECT UtilityID, UtilityBillingCatID FROM tbAdmin_Utilities, tbAdmin_UtilityBillingCategories WHERE UtilityBillingCatID IN (1, 2, 5);
