@@ -148,7 +148,7 @@ INSERT IGNORE INTO LACAreas (LACAreaID, ColName) VALUES (7101, 'Hamilton LAC'), 
     <InlineData("RS17", "Button3", "", 0, "RequestNumber", "20197105")>
     <InlineData("RS18", "Button1", "", 12, "RequestNumber", "20197101,20197103,20197105")>
     <InlineData("RS19", "Button4", "", 39, "RequestNumber", "20197107")>
-    <InlineData("RS22", "Button5", "", 12, "Created", "3")>
+    <InlineData("RS22", "Button5", "", 12, "Created", "4")>
     <InlineData("RS23", "btnDegreeLateness", "", 12, "OneTwo", "1")>
     <InlineData("RS24", "Button8", "", 0, "RequestNumber", "20197101,20197105,20197101,20197103,20197105,20197107")>
     <InlineData("RS26", "Button9", "", 0, "RequestNumber", "20197107")>

@@ -45,8 +45,8 @@ Partial Public Class frmRouteSheet
             ' COUNT with no GROUP BY returns exactly one row, even when nothing matches, so
             ' Rows(0) exists whenever the query succeeds.
             dr = CompTickets.NewRow
-            dr(0) = dtTickets.Rows(0)("Requests")
-            dr(1) = MainTable.Rows(0)("Requests")
+            dr(0) = MainTable.Rows(0)("Requests")
+            dr(1) = dtTickets.Rows(0)("Requests")
             dr(2) = StartDate.ToString("MMMM d yyyy") & " to " & EndDate.ToString("MMMM d yyyy")
             dr(3) = UtilityName
             CompTickets.Rows.Add(dr)
