@@ -449,4 +449,17 @@ INSERT IGNORE INTO LACAreas (LACAreaID, ColName) VALUES (7101, 'Hamilton LAC'), 
         Pump(Function() CInt(milton.Cells(2).Value) > 0 AndAlso Not d.threadGetLACUnits.IsBusy, 15)
         Assert.Equal(2, CInt(milton.Cells(2).Value))
     End Sub
+
+    <Fact>
+    Public Sub RS3_RS25_LacReportsShowTheTimeOfCompletion()
+        Dim f = Open(Of frmRouteSheet)()
+        Pick(f.cbUtility, 12)
+        Press(f, "cmdCreateLACReport")
+        Dim times = {#10:00:00 AM#, #11:00:00 AM#, #12:00:00 PM#}.Select(Function(t) FormatDateTime(t, DateFormat.ShortTime))
+        Assert.Equal(String.Join(",", times), Column(Shown(f), "TimeCompleted"))
+        Press(f, "btnNewBellLAC")
+        Dim lac As New DataSet
+        lac.ReadXml(Path.Combine(db.Folder, "BellWeeklyLacReport.xml"))
+        Assert.Equal(times.First(), Column(lac.Tables(0), "TimeCompleted"))
+    End Sub
 End Class

@@ -143,7 +143,7 @@ Partial Public Class frmRouteSheet
                     End If
                     dr3("NumOfUtilities") = NumberOfUtilities
                     If IsDBNull(dr3("DateCompleted")) = False Then
-                        Dim completedtime As DateTime = CType(dr3("DateCompleted"), Date)
+                        Dim completedtime As DateTime = lastCompletedDate
                         dr3("TimeCompleted") = FormatDateTime(completedtime, DateFormat.ShortTime)
                     Else
                         dr3("TimeCompleted") = String.Empty
@@ -480,7 +480,7 @@ Partial Public Class frmRouteSheet
                 End If
                 dr3("NumOfUtilities") = NumberOfUtilities
                 If IsDBNull(dr3("DateCompleted")) = False Then
-                    Dim tempcompletedate As DateTime = CType(dr3("DateCompleted"), Date)
+                    Dim tempcompletedate As DateTime = lastCompletedDate
                     dr3("TimeCompleted") = FormatDateTime(tempcompletedate, DateFormat.ShortTime)
                 Else
                     dr3("TimeCompleted") = String.Empty

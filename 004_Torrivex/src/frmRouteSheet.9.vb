@@ -225,7 +225,7 @@ Partial Public Class frmRouteSheet
                         TempDataRow("NumOfUtilities") = NumberUtilities
 
                         If Not IsDBNull(TempDataRow("DateCompleted")) Then
-                            FirstCompletedDate = CType(TempDataRow("DateCompleted"), DateTime)
+                            FirstCompletedDate = TempDateComplete
                             TempDataRow("TimeCompleted") = FormatDateTime(FirstCompletedDate, DateFormat.ShortTime)
                         Else
                             TempDataRow("TimeCompleted") = String.Empty
@@ -611,7 +611,7 @@ Partial Public Class frmRouteSheet
                     TempDataRow("NumOfUtilities") = NumberUtilities
 
                     If Not IsDBNull(TempDataRow("DateCompleted")) Then
-                        FirstCompletedDate = CType(TempDataRow("DateCompleted"), DateTime)
+                        FirstCompletedDate = TempDateComplete
                         TempDataRow("TimeCompleted") = FormatDateTime(FirstCompletedDate, DateFormat.ShortTime)
                     Else
                         TempDataRow("TimeCompleted") = String.Empty
