@@ -462,4 +462,16 @@ INSERT IGNORE INTO LACAreas (LACAreaID, ColName) VALUES (7101, 'Hamilton LAC'), 
         lac.ReadXml(Path.Combine(db.Folder, "BellWeeklyLacReport.xml"))
         Assert.Equal(times.First(), Column(lac.Tables(0), "TimeCompleted"))
     End Sub
+
+    <Fact>
+    Public Sub GoodNightReportTicksReceivedAndProcessed()
+        db.Execute("INSERT IGNORE INTO tbGoodNightFile (FileID, Filename, StationCode, DateFromFile) VALUES (7101, 'gn7101.txt', 'MILT01', SUBDATE(NOW(), 1));" &
+                   "INSERT INTO tbGoodNightRequest (RequestID, FileID, RequestNumber, FileReceived, FileProcessed) VALUES (71001, 7101, '20197101', 1, 1)")
+        Dim f As New frmGoodNightReports
+        f.Show()
+        Pump(seconds:=1)
+        f.cbFilterStation.SelectedItem = f.cbFilterStation.Items.Cast(Of ComboItem).First(Function(i) i.name = "MILT01")
+        Dim row = f.dgvGoodNightRequest.Rows(0)
+        Assert.Equal(Of Object)({True, True}, {row.Cells("FileReceived").FormattedValue, row.Cells("FileProcessed").FormattedValue})
+    End Sub
 End Class

@@ -662,8 +662,8 @@ CREATE TABLE tbGoodNightRequest (
   RequestID INT NOT NULL DEFAULT 0,
   FileID INT NOT NULL DEFAULT 0,
   RequestNumber VARCHAR(50) NOT NULL DEFAULT '',
-  FileReceived TINYINT NOT NULL DEFAULT 0,
-  FileProcessed TINYINT NOT NULL DEFAULT 0
+  FileReceived TINYINT(1) NOT NULL DEFAULT 0,
+  FileProcessed TINYINT(1) NOT NULL DEFAULT 0
 );
 
 -- Dispatch areas -----------------------------------------------------------------------------------------------
