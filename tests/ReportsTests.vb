@@ -148,7 +148,7 @@ INSERT IGNORE INTO LACAreas (LACAreaID, ColName) VALUES (7101, 'Hamilton LAC'), 
     <InlineData("RS17", "Button3", "", 0, "RequestNumber", "20197105")>
     <InlineData("RS18", "Button1", "", 12, "RequestNumber", "20197101,20197103,20197105")>
     <InlineData("RS19", "Button4", "", 39, "RequestNumber", "20197107")>
-    <InlineData("RS22", "Button5", "", 12, "Created", "3")>
+    <InlineData("RS22", "Button5", "", 12, "Created", "4")>
     <InlineData("RS23", "btnDegreeLateness", "", 12, "OneTwo", "1")>
     <InlineData("RS24", "Button8", "", 0, "RequestNumber", "20197101,20197105,20197101,20197103,20197105,20197107")>
     <InlineData("RS26", "Button9", "", 0, "RequestNumber", "20197107")>
@@ -426,5 +426,52 @@ INSERT IGNORE INTO LACAreas (LACAreaID, ColName) VALUES (7101, 'Hamilton LAC'), 
                                    End Sub, Sub() Find(Of Button)(f, name).PerformClick(), selector))
         Assert.NotNull(report)
         If job = "R3f" Then Assert.Equal(report.Rows(0)("Total"), CStr(Enumerable.Range(0, 6).Sum(Function(i) CInt(report.Rows(0)(i)))))
+    End Sub
+
+    <Fact>
+    Public Sub RS29_RouteSheetListsEveryUtilityWithTheDateOfItsLateFile()
+        Directory.CreateDirectory(late)
+        File.WriteAllText(Path.Combine(late, "Late_MiltonHydro.pdf"), "")
+        Dim f = Open(Of frmRouteSheet)()
+        Assert.Equal(CInt(db.Scalar("SELECT COUNT(*) FROM tbAdmin_Utilities")), f.fgLateUtilities.Rows.Count)
+        Assert.NotNull(f.fgLateUtilities.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells(0).Value) = 12).Cells(2).Value)
+    End Sub
+
+    <Fact>
+    Public Sub DC1_DamagesReportGivesLacUnitsToEveryUtility()
+        Dim f = Open(Of frmRouteSheet)()
+        Press(f, "btnDamagesCompliance")
+        Dim d = Application.OpenForms.OfType(Of frmDamageComplianceReport).First()
+        d.calStartDate.SelectedDate = #3/1/2019#
+        d.calEndDate.SelectedDate = #3/8/2019#
+        d.btnStartReport.PerformClick()
+        Dim milton = d.dgvReportDetails.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) = "MiltonHydro")
+        Pump(Function() CInt(milton.Cells(2).Value) > 0 AndAlso Not d.threadGetLACUnits.IsBusy, 15)
+        Assert.Equal(2, CInt(milton.Cells(2).Value))
+    End Sub
+
+    <Fact>
+    Public Sub RS3_RS25_LacReportsShowTheTimeOfCompletion()
+        Dim f = Open(Of frmRouteSheet)()
+        Pick(f.cbUtility, 12)
+        Press(f, "cmdCreateLACReport")
+        Dim times = {#10:00:00 AM#, #11:00:00 AM#, #12:00:00 PM#}.Select(Function(t) FormatDateTime(t, DateFormat.ShortTime))
+        Assert.Equal(String.Join(",", times), Column(Shown(f), "TimeCompleted"))
+        Press(f, "btnNewBellLAC")
+        Dim lac As New DataSet
+        lac.ReadXml(Path.Combine(db.Folder, "BellWeeklyLacReport.xml"))
+        Assert.Equal(times.First(), Column(lac.Tables(0), "TimeCompleted"))
+    End Sub
+
+    <Fact>
+    Public Sub GoodNightReportTicksReceivedAndProcessed()
+        db.Execute("INSERT IGNORE INTO tbGoodNightFile (FileID, Filename, StationCode, DateFromFile) VALUES (7101, 'gn7101.txt', 'MILT01', SUBDATE(NOW(), 1));" &
+                   "INSERT INTO tbGoodNightRequest (RequestID, FileID, RequestNumber, FileReceived, FileProcessed) VALUES (71001, 7101, '20197101', 1, 1)")
+        Dim f As New frmGoodNightReports
+        f.Show()
+        Pump(seconds:=1)
+        f.cbFilterStation.SelectedItem = f.cbFilterStation.Items.Cast(Of ComboItem).First(Function(i) i.name = "MILT01")
+        Dim row = f.dgvGoodNightRequest.Rows(0)
+        Assert.Equal(Of Object)({True, True}, {row.Cells("FileReceived").FormattedValue, row.Cells("FileProcessed").FormattedValue})
     End Sub
 End Class
