@@ -763,4 +763,18 @@ Public Class CompletionsTests
         f.UpdateAssignment()
         Assert.Equal("09:30 AM", db.Scalar("SELECT FieldValue FROM tbCompletions_CommonDetails JOIN tbCompletions_Primary USING (PrimaryID) WHERE CommonDetailsFieldID = 8101 AND AssignmentID = " & id))
     End Sub
+
+    <Fact>
+    Public Sub J02_OneClickOnAnotherTicketOfTheListShowsIt()
+        NewTicket(Office) : NewTicket(Office)
+        Dim f = Open(Office)
+        Dim grid = f.dgvNavigationSideBar
+        Dim other = grid.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) <> f.RequestNumber.Text)
+        ' A user's click: Mono's grid raises CellClick from the mouse, before it moves the selection.
+        Dim at = grid.GetCellDisplayRectangle(1, other.Index, False)
+        For Each name In {"OnMouseDown", "OnMouseUp"}
+            GetType(Control).GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(grid, {New MouseEventArgs(MouseButtons.Left, 1, at.X + 5, at.Y + 5, 0)})
+        Next
+        Assert.Equal(CStr(other.Cells(1).Value), f.RequestNumber.Text)
+    End Sub
 End Class

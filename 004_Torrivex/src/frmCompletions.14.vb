@@ -33,9 +33,11 @@ Partial Friend Class frmCompletions
             If dgvNavigationSideBar.RowCount = 0 Then Exit Sub
             Cursor = Cursors.WaitCursor
             With dgvNavigationSideBar
-                ' Column 0 must hold the assignment ID and column 2 the primary ID.
-                Dim assignmentID As Long = .SelectedRows(0).Cells(0).Value
-                Dim PrimaryID As Integer = .SelectedRows(0).Cells(2).Value
+                ' Column 0 must hold the assignment ID and column 2 the primary ID. Mono raises CellClick before
+                ' it moves the selection, so the clicked row is read; MultiView passes Nothing for the selected row.
+                Dim clicked As DataGridViewRow = If(e Is Nothing OrElse e.RowIndex < 0, .SelectedRows(0), .Rows(e.RowIndex))
+                Dim assignmentID As Long = clicked.Cells(0).Value
+                Dim PrimaryID As Integer = clicked.Cells(2).Value
                 If Not (Assignment Is Nothing) And Not (Primary Is Nothing) Then
                     Dim updateRequired As Boolean = True
                     ' Only category 1 users or the ticket owner save the current ticket before
