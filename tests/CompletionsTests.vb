@@ -777,4 +777,18 @@ Public Class CompletionsTests
         Next
         Assert.Equal(CStr(other.Cells(1).Value), f.RequestNumber.Text)
     End Sub
+
+    <Fact>
+    Public Sub J26_CreateAuxiliaryDrawingAddsTheDrawingWithoutAnErrorForm()
+        VelviDex.CodeConstructionTools.DebugMode = VelviDex.CodeConstructionTools.DebugModeTypes.reportError ' the program's own mode
+        Dim aux As New frmAuxiliaryDrawing ' as the main menu's Create Auxiliary Drawing opens it the first time
+        forms.Add(aux)
+        aux.Show()
+        Dim shown As String = Nothing
+        Dialogs(Of VelviDex.frmBugForm)(Sub() Press(aux.cmdAddAuxiliaryDrawing), reply:="Side yard", fill:=Sub(b)
+                                                                                                         shown = b.preMesg
+                                                                                                         b.Close()
+                                                                                                     End Sub)
+        Assert.Null(shown)
+    End Sub
 End Class

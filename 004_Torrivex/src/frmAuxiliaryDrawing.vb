@@ -159,7 +159,7 @@ Friend Class frmAuxiliaryDrawing
                 Next
                 catCount += 1
             Next
-            grid.Columns.Item(1).Width = 0  'Hide these columns
+            grid.Columns.Item(1).Visible = False  'Hide these columns
             grid.Columns.Item(2).AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells    'Format the width of the data grid
             grid.Columns.Item(1).ReadOnly = True
             grid.Columns.Item(2).ReadOnly = True

@@ -377,7 +377,7 @@ Partial Friend Class frmCompletions
                 categoryCounter += 1
             Next
 
-            grid.Columns(1).Width = 0
+            grid.Columns(1).Visible = False
             grid.Columns(2).AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
             grid.Columns(1).ReadOnly = True
             If grid.Name = "dgvCommonDetails" Then
