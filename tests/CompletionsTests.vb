@@ -791,4 +791,22 @@ Public Class CompletionsTests
                                                                                                      End Sub)
         Assert.Null(shown)
     End Sub
+
+    <Fact>
+    Public Sub TheGisButtonSendsTheTicketToTheViewerThatSettingsDatNames()
+        Dim id = NewTicket(Office)
+        db.Execute("UPDATE tbCompletions_Assignments SET Latitude = 43.25, Longitude = -79.875 WHERE AssignmentID = " & id)
+        Dim file = Path.Combine(db.Folder, "gis.dat")
+        IO.File.WriteAllText(file, "<DocumentElement><ConfigValues><OptionName>GIS</OptionName><OptionValue>MultiView</OptionValue></ConfigValues></DocumentElement>")
+        AppSettings = New LocalSettings(file) ' as Sub Main loads settings.dat
+        db.PointSettings()
+        modGV.Settings(EnumSettings.e_Kml) = 1
+        Dim f = Open(Office)
+        Using viewer As New IO.Pipes.NamedPipeServerStream("LACMultiViewerNamedPipe")
+            Dim connected = viewer.WaitForConnectionAsync()
+            Click(f, f.btnKMLMap)
+            Assert.True(connected.Wait(5000))
+            Assert.Equal("point,43.25,-79.875,1000," & f.PrimaryID.Text, New StreamString(viewer).ReadString())
+        End Using
+    End Sub
 End Class
