@@ -188,4 +188,59 @@ Public Class StartMenuTests
             CloseAll()
         End Try
     End Sub
+
+    ''' <summary>A click as the mouse gives it: posted to the window, so it runs from the application's message loop.</summary>
+    Private Shared Sub UserClick(ByVal target As Control)
+        Dim msg = GetType(Control).Assembly.GetType("System.Windows.Forms.Msg")
+        Dim post = GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUI").GetMethod("PostMessage", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public, Nothing, {GetType(IntPtr), msg, GetType(IntPtr), GetType(IntPtr)}, Nothing)
+        post.Invoke(Nothing, {target.Handle, [Enum].ToObject(msg, &H201), New IntPtr(1), New IntPtr(5 << 16 Or 5)}) ' WM_LBUTTONDOWN
+        post.Invoke(Nothing, {target.Handle, [Enum].ToObject(msg, &H202), IntPtr.Zero, New IntPtr(5 << 16 Or 5)}) ' WM_LBUTTONUP
+    End Sub
+
+    <Fact>
+    Public Sub AMistakeAHandlerLetsThroughShowsTheErrorFormAndTheProgramCarriesOn()
+        ' Sub Main reads settings.dat beside the program, here the test runner.
+        Dim saved = db.PointSettings(file:=IO.Path.Combine(Application.StartupPath, "settings.dat"))
+        VelviDex.Settings.DBLocalServer = "\" & db.Name & ".db"
+        saved.Save()
+        VelviDex.CodeConstructionTools.DebugMode = VelviDex.CodeConstructionTools.DebugModeTypes.reportError ' the program's own mode
+        Dim shown As String = Nothing, carriedOn As Boolean, stage As Integer, tabs As frmTimeLogTabs = Nothing
+        Dim start As New Timer With {.Interval = 500}
+        AddHandler start.Tick, Sub()
+                                   Dim bug = Application.OpenForms.OfType(Of VelviDex.frmBugForm).FirstOrDefault()
+                                   If bug IsNot Nothing Then
+                                       shown = bug.preMesg
+                                       bug.Close()
+                                       Return
+                                   End If
+                                   stage += 1
+                                   If stage = 1 Then
+                                       start.Stop()
+                                       Dim login = frmLogin.DefInstance
+                                       login.cbUsers.SelectedItem = login.cbUsers.Items.Cast(Of ComboItem).First(Function(i) CInt(i.ID) = 9401)
+                                       login.txtPassword.Text = "Super4pass"
+                                       Answering(Sub() login.cmdLogin.PerformClick())
+                                       tabs = New frmTimeLogTabs ' as the dispatch overview opens it
+                                       tabs.Show()
+                                       tabs.dgvUnassignedTravel.ClearSelection()
+                                       UserClick(tabs.btnTravelAssign) ' Assign with no row chosen, run from Application.Run's loop
+                                       start.Start()
+                                   ElseIf stage = 4 Then
+                                       carriedOn = tabs.Visible AndAlso frmMain.DefInstance.Visible
+                                       CloseAll() ' the login form too, which ends Application.Run
+                                   End If
+                               End Sub
+        Try
+            start.Start()
+            modStartup.Main()
+        Finally
+            start.Dispose()
+            CloseAll()
+            For Each name In {"settings.dat", "settings.xsd", "Errors.log"}
+                IO.File.Delete(IO.Path.Combine(Application.StartupPath, name))
+            Next
+        End Try
+        Assert.Equal("System was unable to complete the operation", shown)
+        Assert.True(carriedOn)
+    End Sub
 End Class

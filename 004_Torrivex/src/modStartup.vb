@@ -29,6 +29,9 @@ Module modStartup
         cnn = New SQLiteDB(GetConnectionString(1))
         ConnectedToServer = modStartup_ConnectToServerDatabase()
 
+        ' Under Mono an exception out of an event handler ends Application.Run; it is shown as ReportError shows
+        ' errors and the program carries on, as under Windows Forms.
+        AddHandler Application.ThreadException, Sub(sender, e) If CodeConstructionTools.GetDebugMode() = 1 Then CodeConstructionTools.ReportError(e.Exception, "System was unable to complete the operation", "ERROR")
         Application.Run(frmLogin.DefInstance)
     End Sub
 
