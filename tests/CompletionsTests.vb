@@ -763,4 +763,50 @@ Public Class CompletionsTests
         f.UpdateAssignment()
         Assert.Equal("09:30 AM", db.Scalar("SELECT FieldValue FROM tbCompletions_CommonDetails JOIN tbCompletions_Primary USING (PrimaryID) WHERE CommonDetailsFieldID = 8101 AND AssignmentID = " & id))
     End Sub
+
+    <Fact>
+    Public Sub J02_OneClickOnAnotherTicketOfTheListShowsIt()
+        NewTicket(Office) : NewTicket(Office)
+        Dim f = Open(Office)
+        Dim grid = f.dgvNavigationSideBar
+        Dim other = grid.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) <> f.RequestNumber.Text)
+        ' A user's click: Mono's grid raises CellClick from the mouse, before it moves the selection.
+        Dim at = grid.GetCellDisplayRectangle(1, other.Index, False)
+        For Each name In {"OnMouseDown", "OnMouseUp"}
+            GetType(Control).GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(grid, {New MouseEventArgs(MouseButtons.Left, 1, at.X + 5, at.Y + 5, 0)})
+        Next
+        Assert.Equal(CStr(other.Cells(1).Value), f.RequestNumber.Text)
+    End Sub
+
+    <Fact>
+    Public Sub J26_CreateAuxiliaryDrawingAddsTheDrawingWithoutAnErrorForm()
+        VelviDex.CodeConstructionTools.DebugMode = VelviDex.CodeConstructionTools.DebugModeTypes.reportError ' the program's own mode
+        Dim aux As New frmAuxiliaryDrawing ' as the main menu's Create Auxiliary Drawing opens it the first time
+        forms.Add(aux)
+        aux.Show()
+        Dim shown As String = Nothing
+        Dialogs(Of VelviDex.frmBugForm)(Sub() Press(aux.cmdAddAuxiliaryDrawing), reply:="Side yard", fill:=Sub(b)
+                                                                                                         shown = b.preMesg
+                                                                                                         b.Close()
+                                                                                                     End Sub)
+        Assert.Null(shown)
+    End Sub
+
+    <Fact>
+    Public Sub TheGisButtonSendsTheTicketToTheViewerThatSettingsDatNames()
+        Dim id = NewTicket(Office)
+        db.Execute("UPDATE tbCompletions_Assignments SET Latitude = 43.25, Longitude = -79.875 WHERE AssignmentID = " & id)
+        Dim file = Path.Combine(db.Folder, "gis.dat")
+        IO.File.WriteAllText(file, "<DocumentElement><ConfigValues><OptionName>GIS</OptionName><OptionValue>MultiView</OptionValue></ConfigValues></DocumentElement>")
+        AppSettings = New LocalSettings(file) ' as Sub Main loads settings.dat
+        db.PointSettings()
+        modGV.Settings(EnumSettings.e_Kml) = 1
+        Dim f = Open(Office)
+        Using viewer As New IO.Pipes.NamedPipeServerStream("LACMultiViewerNamedPipe")
+            Dim connected = viewer.WaitForConnectionAsync()
+            Click(f, f.btnKMLMap)
+            Assert.True(connected.Wait(5000))
+            Assert.Equal("point,43.25,-79.875,1000," & f.PrimaryID.Text, New StreamString(viewer).ReadString())
+        End Using
+    End Sub
 End Class
