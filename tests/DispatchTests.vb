@@ -837,4 +837,28 @@ Public Class DispatchTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub D3_TicketsGivenToMyselfThenNoOneStayInTheQueues()
+        Dim ticket = NewTicket()
+        Dim f = Overview()
+        Try
+            SelectOnly(f.dgvOverviewScreen, ticket)
+            AssignTo(f, Sub(d)
+                            d.rbSelectYourself.Checked = True
+                            d.cmdAccept.PerformClick()
+                        End Sub)
+            f.tcOverviewScreen.SelectedTab = f.tcOverviewScreen.TabPages("tpYourTickets_UnProcessed")
+            Assert.Equal("ROC, NOC/ MULTI-SERVE", Row(f.dgvYourTickets_Unprocessed, ticket)?.Cells("Status").Value)
+            SelectOnly(f.dgvYourTickets_Unprocessed, ticket)
+            WhenShown(Of frmSelectPersonToAssignTicketTo)(Sub(d)
+                                                              d.rbNoone.Checked = True
+                                                              d.cmdAccept.PerformClick()
+                                                          End Sub, Sub() f.cmdUnassignLocate.PerformClick())
+            f.tcOverviewScreen.SelectedTab = f.tcOverviewScreen.TabPages("tpOverviewScreen")
+            Assert.Equal("SENT TO REVIEW", Row(f.dgvOverviewScreen, ticket)?.Cells("Status").Value)
+        Finally
+            Done(f)
+        End Try
+    End Sub
+
 End Class
