@@ -861,4 +861,17 @@ Public Class DispatchTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub D16_AFaxTheProgramQueuedShowsInFaxMaintenance()
+        Dim ticket = NewTicket()
+        Dim queue As New FaxQueue
+        queue.AddStatus(queue.AddFax(CLng(Field(ticket, "PrimaryID", "tbCompletions_Primary")), "9055551234", ticket), FaxQueue.FaxStatus.NOPDFs)
+        Dim f = Overview("tpFax")
+        Try
+            Assert.Equal("Construction Locate", Row(f.dgvFax, ticket)?.Cells("ThirdParty").Value)
+        Finally
+            Done(f)
+        End Try
+    End Sub
+
 End Class

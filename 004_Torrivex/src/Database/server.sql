@@ -538,7 +538,7 @@ CREATE TABLE FaxQueue (
   Priority INT NOT NULL DEFAULT 0,
   StatusID INT NOT NULL DEFAULT 1,
   Attempts INT NOT NULL DEFAULT 0,
-  ThirdPartyID INT NOT NULL DEFAULT 0
+  ThirdPartyID INT NOT NULL DEFAULT 1
 );
 
 CREATE TABLE FaxStatus (
@@ -954,6 +954,9 @@ INSERT INTO tbAdmin_RequesterType (RequesterTypeID, RequesterTypeDesc) VALUES
 
 INSERT INTO tbAdmin_ExcavatorCopyStatus (ExcavatorCopyStatusID, ExcavatorCopyStatus) VALUES
  (1, 'NONE'), (2, 'LEFT ON SITE'), (3, 'COMING'), (4, 'IN MAILBOX');
+
+-- The program's own faxes are construction locates (ConstructionType.Construction_Locate, FaxQueue's default).
+INSERT INTO ThirdParty (ID, Description) VALUES (1, 'Construction Locate');
 
 INSERT INTO tbAdmin_AutologDesc (AutologDescID, AutologDesc) VALUES
  (1, 'Start date revised'), (4, 'Document added'), (6, 'Assigned'), (9, 'Status changed'), (11, 'Call type changed'),
