@@ -874,4 +874,18 @@ Public Class DispatchTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub D17_FaxCheckShowsTheDayChosen()
+        Dim ticket = NewTicket()
+        db.Execute("UPDATE tbCompletions_Assignments SET FaxNumber = '9055551234' WHERE AssignmentID = " & ticket & ";" &
+                   "UPDATE tbCompletions_Primary SET DateCompleted = CURDATE() - INTERVAL 3 DAY + INTERVAL 10 HOUR WHERE AssignmentID = " & ticket)
+        Dim f = Overview("tpFaxCheck")
+        Try
+            f.dateFaxCheck.Value = Today.AddDays(-3)
+            Assert.NotNull(Row(f.dgvFaxCheck, ticket))
+        Finally
+            Done(f)
+        End Try
+    End Sub
+
 End Class

@@ -188,7 +188,7 @@ Partial Public Class frmDispatchOverviewScreen
         End Try
     End Sub
 
-    Private Sub dateFaxCheck_CloseUp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dateFaxCheck.CloseUp
+    Private Sub dateFaxCheck_CloseUp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dateFaxCheck.CloseUp, dateFaxCheck.ValueChanged
         DontReorderColumns = True
         PopulateFaxCheck()
         DontReorderColumns = False
