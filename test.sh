@@ -5,7 +5,12 @@ set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build Torrivex.slnx
 export MONO_IOMAP=all
-runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net452/xunit.console.exe"
+# The tests' Application.StartupPath is the runner's folder: a copy of the runner in tests/bin keeps the files they
+# write there out of the package cache, and apart for each checkout.
+cache="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net452"
+mkdir -p tests/bin/runner
+cp "$cache"/*.exe "$cache"/*.dll "$cache"/*.config tests/bin/runner/
+runner=tests/bin/runner/xunit.console.exe
 log=$(mktemp)
 status=0
 xvfb-run -a mono "$runner" tests/bin/Debug/net48/Tests.exe -noshadow "$@" 2>&1 | tee "$log" || status=$?
