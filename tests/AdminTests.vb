@@ -341,4 +341,19 @@ Public Class AdminTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub J12_RemoveRightAfterAddTakesBackTheHolidayAdded()
+        db.Execute("INSERT INTO tbAdmin_Holidays (Name, HolidayDate) VALUES ('Canada Day', '2033-07-01'), ('Labour Day', '2033-09-05')")
+        Dim f As New frmHolidayTracker
+        f.Show()
+        f.calHolidays.SelectedDate = New Date(2033, 1, 3)
+        f.tbAddHoliday.Text = "Typo Day"
+        f.btnAddHoliday.PerformClick()
+        f.btnDelete.PerformClick()
+        Dim shown = f.dgvHolidays.Rows.Cast(Of DataGridViewRow).Where(Function(r) CDate(r.Cells(1).Value).Year = 2033).Select(Function(r) CStr(r.Cells(0).Value))
+        Assert.Equal({"Canada Day", "Labour Day"}, shown)
+        f.btnSaveAndExit.PerformClick()
+        Assert.Equal("Canada Day,Labour Day", CStr(db.Scalar("SELECT GROUP_CONCAT(Name ORDER BY HolidayDate) FROM tbAdmin_Holidays WHERE YEAR(HolidayDate) = 2033")))
+    End Sub
+
 End Class

@@ -26,8 +26,10 @@ Public Class frmHolidayTracker
             row.Item(2) = -1
             data.Rows.Add(row)
             dgvHolidays.ClearSelection()
-            dgvHolidays.FirstDisplayedScrollingRowIndex = dgvHolidays.Rows.Count() - 1
-            dgvHolidays.Rows(dgvHolidays.Rows.Count() - 1).Selected = True
+            ' The grid is sorted by date, so the added row is found by its data row.
+            Dim added As DataGridViewRow = dgvHolidays.Rows.Cast(Of DataGridViewRow).First(Function(r) r.DataBoundItem.Row Is row)
+            dgvHolidays.FirstDisplayedScrollingRowIndex = added.Index
+            added.Selected = True
 
             ' Kept as a ready-made VALUES tuple so that Save can join the tuples with commas.
             listOfSQLToAdd.Add("(" & QuoteText(tbAddHoliday.Text) & ", """ & (cnnServerConnection.ConvertDateOnly(calHolidays.SelectedDate)) & """)")
@@ -55,7 +57,8 @@ Public Class frmHolidayTracker
         ' Rows are collected first because removing them while looping over SelectedRows would
         ' change that collection.
         For i As Integer = 0 To rowsToRemove.Count - 1
-            dgvHolidays.Rows.Remove(rowsToRemove(i))
+            ' Mono's Rows.Remove leaves the bound row in the table, and the grid then shows another.
+            data.Rows.Remove(rowsToRemove(i).DataBoundItem.Row)
         Next
         rowsToRemove.Clear()
     End Sub
