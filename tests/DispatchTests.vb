@@ -888,4 +888,31 @@ Public Class DispatchTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub O2_APrivateEnteredInTheFieldFillsABlankTicketOfTheReadmesStep()
+        Dim readme = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "README.md"))
+        db.Execute(Text.RegularExpressions.Regex.Match(readme, "INSERT INTO tbCompletions_Assignments \(ExcavatorID[^""]*").Value)
+        LogIn(9003, 1, "Liz Locator")
+        File.Delete(db.SQLitePath)
+        cnn = New VelviDex.SQLiteDB(db.SQLiteConnectionString)
+        Assert.True(modUpload_BuildLocalDatabase() AndAlso modUpload_RefreshAdminTables() AndAlso modUpload_GetAssignments(True, Nothing))
+        Dim f As New frmLocatorOverview
+        f.Show()
+        Try
+            f.btnNewPrivate.PerformClick()
+            Dim entry = Application.OpenForms.OfType(Of frmPrivateField).Single()
+            entry.cbExcavatorID.SelectedItem = entry.cbExcavatorID.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 9001)
+            entry.cbRegion.SelectedItem = entry.cbRegion.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 1)
+            entry.cbSubRegion.SelectedItem = entry.cbSubRegion.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 1)
+            entry.UtilityComboBox.SelectedItem = entry.UtilityComboBox.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 8)
+            entry.StreetName.Text = "CANAL RD"
+            entry.cmdSave.PerformClick()
+            Assert.True(entry.IsDisposed)
+            Dim filled = CLng(cnn.SelectScalar("select AssignmentID from tbCompletions_Assignments where LocateAddress = 'CANAL RD'", True, False))
+            Assert.Equal("3" & filled, Row(f.dgvOutstandingWork, filled)?.Cells("RequestNum").Value)
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
 End Class
