@@ -837,4 +837,82 @@ Public Class DispatchTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub D3_TicketsGivenToMyselfThenNoOneStayInTheQueues()
+        Dim ticket = NewTicket()
+        Dim f = Overview()
+        Try
+            SelectOnly(f.dgvOverviewScreen, ticket)
+            AssignTo(f, Sub(d)
+                            d.rbSelectYourself.Checked = True
+                            d.cmdAccept.PerformClick()
+                        End Sub)
+            f.tcOverviewScreen.SelectedTab = f.tcOverviewScreen.TabPages("tpYourTickets_UnProcessed")
+            Assert.Equal("ROC, NOC/ MULTI-SERVE", Row(f.dgvYourTickets_Unprocessed, ticket)?.Cells("Status").Value)
+            SelectOnly(f.dgvYourTickets_Unprocessed, ticket)
+            WhenShown(Of frmSelectPersonToAssignTicketTo)(Sub(d)
+                                                              d.rbNoone.Checked = True
+                                                              d.cmdAccept.PerformClick()
+                                                          End Sub, Sub() f.cmdUnassignLocate.PerformClick())
+            f.tcOverviewScreen.SelectedTab = f.tcOverviewScreen.TabPages("tpOverviewScreen")
+            Assert.Equal("SENT TO REVIEW", Row(f.dgvOverviewScreen, ticket)?.Cells("Status").Value)
+        Finally
+            Done(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub D16_AFaxTheProgramQueuedShowsInFaxMaintenance()
+        Dim ticket = NewTicket()
+        Dim queue As New FaxQueue
+        queue.AddStatus(queue.AddFax(CLng(Field(ticket, "PrimaryID", "tbCompletions_Primary")), "9055551234", ticket), FaxQueue.FaxStatus.NOPDFs)
+        Dim f = Overview("tpFax")
+        Try
+            Assert.Equal("Construction Locate", Row(f.dgvFax, ticket)?.Cells("ThirdParty").Value)
+        Finally
+            Done(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub D17_FaxCheckShowsTheDayChosen()
+        Dim ticket = NewTicket()
+        db.Execute("UPDATE tbCompletions_Assignments SET FaxNumber = '9055551234' WHERE AssignmentID = " & ticket & ";" &
+                   "UPDATE tbCompletions_Primary SET DateCompleted = CURDATE() - INTERVAL 3 DAY + INTERVAL 10 HOUR WHERE AssignmentID = " & ticket)
+        Dim f = Overview("tpFaxCheck")
+        Try
+            f.dateFaxCheck.Value = Today.AddDays(-3)
+            Assert.NotNull(Row(f.dgvFaxCheck, ticket))
+        Finally
+            Done(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub O2_APrivateEnteredInTheFieldFillsABlankTicketOfTheReadmesStep()
+        Dim readme = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "README.md"))
+        db.Execute(Text.RegularExpressions.Regex.Match(readme, "INSERT INTO tbCompletions_Assignments \(ExcavatorID[^""]*").Value)
+        LogIn(9003, 1, "Liz Locator")
+        File.Delete(db.SQLitePath)
+        cnn = New VelviDex.SQLiteDB(db.SQLiteConnectionString)
+        Assert.True(modUpload_BuildLocalDatabase() AndAlso modUpload_RefreshAdminTables() AndAlso modUpload_GetAssignments(True, Nothing))
+        Dim f As New frmLocatorOverview
+        f.Show()
+        Try
+            f.btnNewPrivate.PerformClick()
+            Dim entry = Application.OpenForms.OfType(Of frmPrivateField).Single()
+            entry.cbExcavatorID.SelectedItem = entry.cbExcavatorID.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 9001)
+            entry.cbRegion.SelectedItem = entry.cbRegion.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 1)
+            entry.cbSubRegion.SelectedItem = entry.cbSubRegion.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 1)
+            entry.UtilityComboBox.SelectedItem = entry.UtilityComboBox.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 8)
+            entry.StreetName.Text = "CANAL RD"
+            entry.cmdSave.PerformClick()
+            Assert.True(entry.IsDisposed)
+            Dim filled = CLng(cnn.SelectScalar("select AssignmentID from tbCompletions_Assignments where LocateAddress = 'CANAL RD'", True, False))
+            Assert.Equal("3" & filled, Row(f.dgvOutstandingWork, filled)?.Cells("RequestNum").Value)
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
 End Class

@@ -538,7 +538,7 @@ CREATE TABLE FaxQueue (
   Priority INT NOT NULL DEFAULT 0,
   StatusID INT NOT NULL DEFAULT 1,
   Attempts INT NOT NULL DEFAULT 0,
-  ThirdPartyID INT NOT NULL DEFAULT 0
+  ThirdPartyID INT NOT NULL DEFAULT 1
 );
 
 CREATE TABLE FaxStatus (
@@ -929,7 +929,8 @@ INSERT INTO tbAdmin_LocateStatus (LocateStatusID, LocateStatusDesc) VALUES
  (12, 'NO SHOW'), (13, 'IN PREP'), (14, 'NOT STARTED'), (15, 'READY FOR DISPATCHING'), (16, 'DISPATCHED TO LEADHAND'),
  (17, 'DISPATCHED TO LOCATOR'), (18, 'DIG COMPLETED'), (19, 'PROJECT FINISHED'), (20, 'LOCATE COMPLETED'), (21, 'ON HOLD'),
  (22, 'IN THE FIELD'), (23, 'PROJECT ON GOING'), (24, 'LOCATE ON GOING'), (25, 'OFFICE CANCELLED'), (26, 'ASSISTANCE NEEDED'),
- (27, 'ARCHIVED'), (31, 'PENDING'), (32, 'PROCESSED'), (33, 'AVAILABLE'), (34, 'OUTSOURCED'), (35, 'RETURN TO DISPATCH'),
+ (27, 'ARCHIVED'), (28, 'SENT TO LSP'), (29, 'ROC, NOC/ MULTI-SERVE'), (30, 'SENT TO REVIEW'),
+ (31, 'PENDING'), (32, 'PROCESSED'), (33, 'AVAILABLE'), (34, 'OUTSOURCED'), (35, 'RETURN TO DISPATCH'),
  (36, 'OOC JEOPARDY'), (37, 'COMPLETED PENDING'), (38, 'KL'), (39, 'CLEAR'), (40, 'CLEAR NO SKETCH'),
  (41, 'COMPLETED WITHOUT PICKUP CONFIRMATION CALL'), (42, 'COMPLETED WITHOUT WASTE DOCUMENTATION'), (43, 'MAINTENANCE ONLY'),
  (44, 'LOCATE ASSIGNED TO RALSARIX'), (45, 'RALSARIX ASSIGN TO LOCATOR'), (46, 'RALSARIX ASSIGN TO LOCATOR SPOTTER'),
@@ -953,6 +954,9 @@ INSERT INTO tbAdmin_RequesterType (RequesterTypeID, RequesterTypeDesc) VALUES
 
 INSERT INTO tbAdmin_ExcavatorCopyStatus (ExcavatorCopyStatusID, ExcavatorCopyStatus) VALUES
  (1, 'NONE'), (2, 'LEFT ON SITE'), (3, 'COMING'), (4, 'IN MAILBOX');
+
+-- The program's own faxes are construction locates (ConstructionType.Construction_Locate, FaxQueue's default).
+INSERT INTO ThirdParty (ID, Description) VALUES (1, 'Construction Locate');
 
 INSERT INTO tbAdmin_AutologDesc (AutologDescID, AutologDesc) VALUES
  (1, 'Start date revised'), (4, 'Document added'), (6, 'Assigned'), (9, 'Status changed'), (11, 'Call type changed'),
