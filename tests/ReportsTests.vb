@@ -347,7 +347,10 @@ INSERT IGNORE INTO LACAreas (LACAreaID, ColName) VALUES (7101, 'Hamilton LAC'), 
         d.calStartDate.SelectedDate = #3/1/2019#
         d.calEndDate.SelectedDate = #3/8/2019#
         d.btnStartReport.PerformClick()
-        Pump(seconds:=15)
+        ' Every utility gets its LAC units, those of ids 96 and 97 too (the second worker then runs).
+        Dim milton = d.dgvReportDetails.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) = "MiltonHydro")
+        Pump(Function() CInt(milton.Cells(2).Value) > 0 AndAlso Not d.threadGetLACUnits.IsBusy, 15)
+        Assert.Equal(2, CInt(milton.Cells(2).Value))
         Dim first = d.dgvReportDetails.Rows(0)
         first.Cells(2).Value = "2000"
         first.Cells(3).Value = "3"
@@ -435,19 +438,6 @@ INSERT IGNORE INTO LACAreas (LACAreaID, ColName) VALUES (7101, 'Hamilton LAC'), 
         Dim f = Open(Of frmRouteSheet)()
         Assert.Equal(CInt(db.Scalar("SELECT COUNT(*) FROM tbAdmin_Utilities")), f.fgLateUtilities.Rows.Count)
         Assert.NotNull(f.fgLateUtilities.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells(0).Value) = 12).Cells(2).Value)
-    End Sub
-
-    <Fact>
-    Public Sub DC1_DamagesReportGivesLacUnitsToEveryUtility()
-        Dim f = Open(Of frmRouteSheet)()
-        Press(f, "btnDamagesCompliance")
-        Dim d = Application.OpenForms.OfType(Of frmDamageComplianceReport).First()
-        d.calStartDate.SelectedDate = #3/1/2019#
-        d.calEndDate.SelectedDate = #3/8/2019#
-        d.btnStartReport.PerformClick()
-        Dim milton = d.dgvReportDetails.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) = "MiltonHydro")
-        Pump(Function() CInt(milton.Cells(2).Value) > 0 AndAlso Not d.threadGetLACUnits.IsBusy, 15)
-        Assert.Equal(2, CInt(milton.Cells(2).Value))
     End Sub
 
     <Fact>
