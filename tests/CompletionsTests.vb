@@ -176,7 +176,7 @@ Public Class CompletionsTests
                                            box.BeginInvoke(Sub() fill(CType(box, T)))
                                        ElseIf file IsNot Nothing AndAlso All(box).OfType(Of Button).Any(Function(b) b.Text = "Open") Then
                                            All(box).OfType(Of ComboBox).First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = file
-                                           Press(All(box).OfType(Of Button).First(Function(b) b.Text = "Open"))
+                                           box.BeginInvoke(Sub() Press(All(box).OfType(Of Button).First(Function(b) b.Text = "Open")))
                                        ElseIf All(box).OfType(Of TextBox).Any() AndAlso All(box).OfType(Of Button).Any(Function(b) b.Text = "OK") Then
                                            All(box).OfType(Of TextBox).First().Text = reply
                                            All(box).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
@@ -185,6 +185,8 @@ Public Class CompletionsTests
                                        End If
                                    Next
                                End Sub
+        ' Mono's file dialog opens on the Desktop folder and stops at a message box where there is none.
+        If file IsNot Nothing Then Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
         timer.Start()
         inDialogs = True
         Try
