@@ -43,10 +43,7 @@ Public Class PatchControlTests
             Assert.True(p.WaitForExit(90000), "PatchControl did not finish")
         End Using
         Dim ran = Path.Combine(folder, "ran.txt")
-        For i = 1 To 100
-            If IO.File.Exists(ran) AndAlso IO.File.ReadAllText(ran).Contains("Torrivex.exe") Then Exit For
-            Threading.Thread.Sleep(200)
-        Next
+        Pump(Function() IO.File.Exists(ran) AndAlso IO.File.ReadAllText(ran).Contains("Torrivex.exe"), 20)
         Return IO.File.ReadAllText(ran)
     End Function
 

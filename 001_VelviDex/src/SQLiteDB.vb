@@ -394,7 +394,7 @@ Public Class SQLiteDB
 						values.Add(paramName, DBNull.Value)
 					ElseIf col.DataType Is Type.GetType("System.DateTime") Then
 						values.Add(paramName, ConvertDateAndTime(row(col.ColumnName)))
-					ElseIf col.DataType Is Type.GetType("System.String") AndAlso Not IsDBNull(row(col.ColumnName)) Then
+					ElseIf col.DataType Is Type.GetType("System.String") Then
 						values.Add(paramName, CStr(row(col.ColumnName)))
 					Else
 						values.Add(paramName, String.Empty & row(col.ColumnName))
@@ -458,7 +458,7 @@ Public Class SQLiteDB
 								values.Add(paramName, ConvertDateAndTime(row(col.ColumnName)))
 							End If
 
-						ElseIf col.DataType Is Type.GetType("System.String") AndAlso Not IsDBNull(row(col.ColumnName)) Then
+						ElseIf col.DataType Is Type.GetType("System.String") Then
 							UpdateSql = UpdateSql & col.ColumnName & "=" & paramName & ","
 							values.Add(paramName, CStr(row(col.ColumnName)))
 						Else
