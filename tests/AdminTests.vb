@@ -107,11 +107,6 @@ Public Class AdminTests
         End Try
     End Sub
 
-    ''' <summary>Picks the utility in the form's list, as a user does.</summary>
-    Private Shared Sub PickUtility(ByVal list As ComboBox, ByVal id As Integer)
-        list.SelectedItem = list.Items.Cast(Of ComboItem).First(Function(i) CInt(i.ID) = id)
-    End Sub
-
     <Fact>
     Public Sub J8_BillingRatesOfAUtilityAreShownAndUpdated()
         LogIn(9102, 7)
@@ -120,7 +115,7 @@ Public Class AdminTests
         Dim f As New frmBillingRates
         f.Show()
         Try
-            PickUtility(f.cbUtility, 14)
+            Pick(f.cbUtility, 14)
             Assert.Equal(3.0, CDbl(f.dgvBillingRateGrid.Rows(2).Cells("OneRate").Value))
             f.dgvBillingRateGrid.Rows(2).Cells("OneRate").Value = "12.5"
             Assert.StartsWith("OPERATION SUCCESSFUL", MessageOf(Sub() f.cmdAccept.PerformClick()))
@@ -137,7 +132,7 @@ Public Class AdminTests
         Dim f As New frmBillingRatesHourly
         f.Show()
         Try
-            PickUtility(f.cbUtility, 12)
+            Pick(f.cbUtility, 12)
             Assert.Equal(80.0, CDbl(f.dgvBillingRateGrid.Rows(0).Cells("Rate").Value))
             f.dgvBillingRateGrid.Rows(0).Cells("Rate").Value = "92.75"
             Assert.StartsWith("OPERATION SUCCESSFUL", MessageOf(Sub() f.cmdAccept.PerformClick()))
@@ -307,7 +302,7 @@ Public Class AdminTests
         Dim f As New frmCustomers
         f.Show()
         Try
-            f.cbCustomers.SelectedItem = f.cbCustomers.Items.Cast(Of ComboItem).First(Function(i) CInt(i.ID) = id)
+            Pick(f.cbCustomers, id)
             f.btnEdit.PerformClick()
             f.txtExcavatorName.Text = "J23 NEW NAME"
             f.btnSave.PerformClick()

@@ -375,7 +375,7 @@ Public Class CompletionsTests
     Public Sub J10_ChangingTheSubStatusKeepsTheExplanationInTheAutolog()
         Dim id = NewTicket(Office)
         Dim f = Open(Office)
-        f.SubStatus.SelectedItem = f.SubStatus.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 4)
+        Pick(f.SubStatus, 4)
         Dialogs(Of Form)(Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f.SubStatus, {EventArgs.Empty}), reply:="owner's call")
         Assert.Equal(4, CInt(Server(id, "SubStatusID")))
         Assert.Equal("Changed to LOOKUP REQUIRED because owners call", Logged(id, 47))
@@ -401,7 +401,7 @@ Public Class CompletionsTests
         Dim f = Open(Office)
         Dialogs(Of frmSelectPersonToAssignTicketTo)(Sub() Click(f, f.cmdReassignLocate), fill:=Sub(d)
                                                                                                   d.rbSelectLocator.Checked = True
-                                                                                                  d.cbLocators.SelectedItem = d.cbLocators.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = Locator)
+                                                                                                  Pick(d.cbLocators, Locator)
                                                                                                   Press(d.cmdAccept)
                                                                                               End Sub)
         Assert.Equal(Locator, CInt(Server(id, "CurrentLocatorID")))

@@ -149,7 +149,7 @@ Public Class DispatchTests
             SelectOnly(f.dgvOverviewScreen, ticket)
             AssignTo(f, Sub(d)
                             d.rbSelectLocator.Checked = True
-                            d.cbLocators.SelectedItem = d.cbLocators.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 9003)
+                            Pick(d.cbLocators, 9003)
                             d.cmdAccept.PerformClick()
                         End Sub)
             Assert.Equal(9003, CInt(Field(ticket, "CurrentLocatorID")))
@@ -216,7 +216,7 @@ Public Class DispatchTests
             Assert.NotNull(Row(f.dgvSearch1, ticket))
             Assert.Equal("THERE WERE " & f.dgvSearch1.Rows.Count & " MATCHES TO YOUR SEARCH CRITERIA", f.txtSearchResultsFeedback.Text)
             db.Execute("UPDATE tbCompletions_Assignments SET CurrentLocatorID = 9004 WHERE AssignmentID = " & ticket)
-            f.cbSearchLocator.SelectedItem = f.cbSearchLocator.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 9004)
+            Pick(f.cbSearchLocator, 9004)
             f.cmdSearchForLocatorOrLeadHand.PerformClick()
             Assert.NotNull(Row(f.dgvSearch1, ticket))
             Assert.Null(Row(f.dgvSearch1, other))
@@ -359,7 +359,7 @@ Public Class DispatchTests
         db.Execute("UPDATE tbCompletions_Assignments SET CurrentLocatorID = 9004 WHERE AssignmentID = " & mine)
         Dim f = Overview("tpActive")
         Try
-            f.cbUsers.SelectedItem = f.cbUsers.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 9004)
+            Pick(f.cbUsers, 9004)
             f.chkUsers.Checked = True
             Assert.NotNull(Row(f.dgvActiveTickets, mine))
             Assert.Null(Row(f.dgvActiveTickets, other))
@@ -378,7 +378,7 @@ Public Class DispatchTests
         Dim f As New frmAutoDispatchNNX
         f.Show()
         Try
-            f.cbArea.SelectedItem = f.cbArea.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 9001)
+            Pick(f.cbArea, 9001)
             f.lbNNX2.SelectedItem = f.lbNNX2.Items.Cast(Of ComboItem).First(Function(c) c.name = nnx)
             f.btnAddToAssigned.PerformClick()
             Assert.Equal(9001, CInt(db.Scalar("SELECT AreaID FROM DispatchNNX WHERE NNX = '" & nnx & "'")))
@@ -420,7 +420,7 @@ Public Class DispatchTests
         f.Show()
         Try
             Dim combo = f.autopanel.Controls.OfType(Of ComboBox).First(Function(c) CInt(c.Tag) = id)
-            combo.SelectedItem = combo.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 9002)
+            Pick(combo, 9002)
             f.btnSave.PerformClick()
             Assert.Equal("9002/1", db.Scalar("SELECT CONCAT(LeadhandID, '/', IsNew) FROM DispatchLookup WHERE ID = " & id))
         Finally
@@ -623,7 +623,7 @@ Public Class DispatchTests
         f.Show()
         Try
             SelectOnly(f.dgvLocatesToAssign, ticket)
-            f.cbTeamMembers.SelectedItem = f.cbTeamMembers.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 9004)
+            Pick(f.cbTeamMembers, 9004)
             f.cmdQuickAssign.PerformClick()
             Assert.Equal("9004/17", db.Scalar("SELECT CONCAT(CurrentLocatorID, '/', LocateStatusID) FROM tbCompletions_Assignments WHERE AssignmentID = " & ticket))
             Assert.StartsWith("6/9002:Lead Hand Quick Assignment by Lee Leadhand", Autologs(ticket))
@@ -901,10 +901,10 @@ Public Class DispatchTests
         Try
             f.btnNewPrivate.PerformClick()
             Dim entry = Application.OpenForms.OfType(Of frmPrivateField).Single()
-            entry.cbExcavatorID.SelectedItem = entry.cbExcavatorID.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 9001)
-            entry.cbRegion.SelectedItem = entry.cbRegion.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 1)
-            entry.cbSubRegion.SelectedItem = entry.cbSubRegion.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 1)
-            entry.UtilityComboBox.SelectedItem = entry.UtilityComboBox.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 8)
+            Pick(entry.cbExcavatorID, 9001)
+            Pick(entry.cbRegion, 1)
+            Pick(entry.cbSubRegion, 1)
+            Pick(entry.UtilityComboBox, 8)
             entry.StreetName.Text = "CANAL RD"
             entry.cmdSave.PerformClick()
             Assert.True(entry.IsDisposed)

@@ -115,10 +115,6 @@ INSERT IGNORE INTO LACAreas (LACAreaID, ColName) VALUES (7101, 'Hamilton LAC'), 
         Return String.Join(",", table.Rows.Cast(Of DataRow).Select(Function(r) Convert.ToString(r(name)).Trim()))
     End Function
 
-    Private Shared Sub Pick(ByVal combo As ComboBox, ByVal id As Integer)
-        combo.SelectedItem = combo.Items.Cast(Of ComboItem).First(Function(i) CInt(i.ID) = id)
-    End Sub
-
     Private Shared Sub SelectRows(ByVal grid As DataGridView, ByVal ParamArray ids() As Integer)
         grid.ClearSelection()
         For Each r As DataGridViewRow In grid.Rows
@@ -180,7 +176,7 @@ INSERT IGNORE INTO LACAreas (LACAreaID, ColName) VALUES (7101, 'Hamilton LAC'), 
     Public Sub RS1_SpecificLocatorRouteSheetAndBillingOfBellSummaryCountLastRow()
         Dim f = Open(Of frmRouteSheet)()
         f.rbSelectedLocator.Checked = True
-        f.cbSpecificLocator.SelectedItem = f.cbSpecificLocator.Items.Cast(Of ComboItem).First(Function(i) CInt(i.ID) = 7103)
+        Pick(f.cbSpecificLocator, 7103)
         f.radHamilton.Checked = True
         Press(f, "cmdCreateRouteSheet")
         Assert.Equal("20197106-71006", Column(Shown(f), "RequestNumber"))

@@ -43,7 +43,7 @@ Public Class StartMenuTests
     Private Function LogIn(ByVal id As Integer, ByVal password As String) As String
         Dim form As New frmLogin
         form.Show()
-        form.cbUsers.SelectedItem = form.cbUsers.Items.Cast(Of ComboItem).First(Function(i) CInt(i.ID) = id)
+        Pick(form.cbUsers, id)
         form.txtPassword.Text = password
         Return Answering(Sub() form.cmdLogin.PerformClick())
     End Function
@@ -217,7 +217,7 @@ Public Class StartMenuTests
                                    If stage = 1 Then
                                        start.Stop()
                                        Dim login = frmLogin.DefInstance
-                                       login.cbUsers.SelectedItem = login.cbUsers.Items.Cast(Of ComboItem).First(Function(i) CInt(i.ID) = 9401)
+                                       Pick(login.cbUsers, 9401)
                                        login.txtPassword.Text = "Super4pass"
                                        Answering(Sub() login.cmdLogin.PerformClick())
                                        tabs = New frmTimeLogTabs ' as the dispatch overview opens it

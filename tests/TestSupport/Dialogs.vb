@@ -49,4 +49,9 @@ Public Module Dialogs
                            End Sub, action, "MessageBoxForm")
         Return text
     End Function
+
+    ''' <summary>Chooses the entry with that ID in a list of ComboItems, as a user does.</summary>
+    Public Sub Pick(ByVal combo As ComboBox, ByVal id As Integer)
+        combo.SelectedItem = combo.Items.Cast(Of Torrivex.ComboItem).First(Function(i) CInt(i.ID) = id)
+    End Sub
 End Module
