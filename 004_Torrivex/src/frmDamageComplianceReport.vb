@@ -30,8 +30,8 @@ Public Class frmDamageComplianceReport
         calStartDate.SelectedDate = Now
         calEndDate.SelectedDate = Now
         ' The enum values double as the UtilityID values used in the queries, because
-        ' CalculateUnits receives them as integers.
-        Utilities = System.Enum.GetValues(GetType(modGV.Utilities))
+        ' CalculateUnits receives them as integers. A value with several names is one utility.
+        Utilities = CType(System.Enum.GetValues(GetType(modGV.Utilities)), modGV.Utilities()).Distinct().ToArray()
         ' Sorting by name here fixes the grid row order that UtilityRow records.
         Utilities = InsertionSort(Utilities)
     End Sub
@@ -206,9 +206,9 @@ Public Class frmDamageComplianceReport
         ' Utilities was already sorted on load, so this leaves the order unchanged.
         Utilities = InsertionSort(Utilities)
         For Each utilityItem As modGV.Utilities In Utilities
-            ' The listed utilities are not counted here. Their rows keep what the first worker
-            ' wrote, or zero.
-            If utilityItem <> modGV.Utilities.AlreTia And utilityItem <> modGV.Utilities.BellFibreToTheHome And utilityItem <> modGV.Utilities.CalvilixGasToronto And utilityItem <> modGV.Utilities.SolroVia And utilityItem <> modGV.Utilities.SyroRen And utilityItem <> modGV.Utilities.CalvilixGas Then
+            ' The six utilities the first worker counted are not counted here. Their rows keep
+            ' what the first worker wrote.
+            If utilityItem <> 11 And utilityItem <> 1 And utilityItem <> 97 And utilityItem <> 96 And utilityItem <> 23 And utilityItem <> 4 Then
                 CalculateUnits(utilityItem)
             End If
         Next
