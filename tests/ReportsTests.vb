@@ -347,6 +347,9 @@ INSERT IGNORE INTO LACAreas (LACAreaID, ColName) VALUES (7101, 'Hamilton LAC'), 
         Dim milton = d.dgvReportDetails.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) = "MiltonHydro")
         Pump(Function() CInt(milton.Cells(2).Value) > 0 AndAlso Not d.threadGetLACUnits.IsBusy, 15)
         Assert.Equal(2, CInt(milton.Cells(2).Value))
+        ' Each utility is one row, counted once: the Total row is the sum of the others.
+        Dim rows = d.dgvReportDetails.Rows.Cast(Of DataGridViewRow).ToList()
+        Assert.Equal(rows.Take(rows.Count - 1).Sum(Function(r) CInt(r.Cells(2).Value)), CInt(rows.Last().Cells(2).Value))
         Dim first = d.dgvReportDetails.Rows(0)
         first.Cells(2).Value = "2000"
         first.Cells(3).Value = "3"
@@ -437,16 +440,21 @@ INSERT IGNORE INTO LACAreas (LACAreaID, ColName) VALUES (7101, 'Hamilton LAC'), 
     End Sub
 
     <Fact>
-    Public Sub RS3_RS25_LacReportsShowTheTimeOfCompletion()
+    Public Sub RS3_RS25_LacReportsShowTheTimeOfCompletionAndTheHoursOnPremise()
         Dim f = Open(Of frmRouteSheet)()
         Pick(f.cbUtility, 12)
         Press(f, "cmdCreateLACReport")
         Dim times = {#10:00:00 AM#, #11:00:00 AM#, #12:00:00 PM#}.Select(Function(t) FormatDateTime(t, DateFormat.ShortTime))
         Assert.Equal(String.Join(",", times), Column(Shown(f), "TimeCompleted"))
+        Assert.Equal("0.5,0.75,1", Column(Shown(f), "OnPremise"))
+        Pick(f.cbUtility, 26)
+        Press(f, "cmdCreateLACReport")
+        Assert.Equal("1", Column(Shown(f), "OnPremise"))
         Press(f, "btnNewBellLAC")
         Dim lac As New DataSet
         lac.ReadXml(Path.Combine(db.Folder, "BellWeeklyLacReport.xml"))
         Assert.Equal(times.First(), Column(lac.Tables(0), "TimeCompleted"))
+        Assert.Equal("0.5", Column(lac.Tables(0), "OnPremise"))
     End Sub
 
     <Fact>

@@ -292,7 +292,8 @@ Partial Public Class frmRouteSheet
                 dr3("WorkBeginDate") = FormatDateTime(CDate(dt1Temp3.Rows(rownumber).Item("OriginalExcavationDate")), DateFormat.ShortDate)
                 dr3("CreateDate") = FormatDateTime(CDate(dt1Temp3.Rows(rownumber).Item("CallDate")), DateFormat.ShortDate)
                 dr3("RenegotiatedDate") = FormatDateTime(CDate(dt1Temp3.Rows(rownumber).Item("ExcavationDate")), DateFormat.ShortDate)
-                dr3("OnPremise") = dt1Temp3.Rows(rownumber).Item("Timeout")
+                dr3("TimeIn") = dt1Temp3.Rows(rownumber).Item("TimeIn")
+                dr3("Timeout") = dt1Temp3.Rows(rownumber).Item("Timeout")
                 If IsDBNull(dt1Temp3.Rows(rownumber).Item("TimeIn")) = False Then
                     dr3("ArriveTime") = FormatDateTime(CDate(dt1Temp3.Rows(rownumber).Item("TimeIn")), DateFormat.GeneralDate)
                 Else

@@ -336,7 +336,8 @@ Partial Public Class frmRouteSheet
                 drPrimary("WorkBeginDate") = FormatDateTime(CDate(rowPrimary("OriginalExcavationDate")), DateFormat.ShortDate)
                 drPrimary("CreateDate") = FormatDateTime(CDate(rowPrimary("CallDate")), DateFormat.ShortDate)
                 drPrimary("RenegotiatedDate") = FormatDateTime(CDate(rowPrimary("ExcavationDate")), DateFormat.ShortDate)
-                drPrimary("OnPremise") = rowPrimary("Timeout")
+                drPrimary("TimeIn") = rowPrimary("TimeIn")
+                drPrimary("Timeout") = rowPrimary("Timeout")
                 If Not IsDBNull(rowPrimary("TimeIn")) Then
                     drPrimary("ArriveTime") = FormatDateTime(CDate(rowPrimary("TimeIn")), DateFormat.GeneralDate)
                 Else

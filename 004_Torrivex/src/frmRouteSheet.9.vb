@@ -411,7 +411,8 @@ Partial Public Class frmRouteSheet
                 TempDataRow("CreateDate") = CType(TempReadRow("CallDate"), Date).ToString("yyyy-MM-dd")
                 TempDataRow("RenegotiatedDate") = CType(TempReadRow("ExcavationDate"), Date).ToString("yyyy-MM-dd")
 
-                TempDataRow("OnPremise") = TempReadRow("Timeout")
+                TempDataRow("TimeIn") = TempReadRow("TimeIn")
+                TempDataRow("Timeout") = TempReadRow("Timeout")
                 If Not IsDBNull(TempReadRow("TimeIn")) Then
                     TempDataRow("ArriveTime") = FormatDateTime(CType(TempReadRow("TimeIn"), DateTime), DateFormat.GeneralDate)
                 Else
