@@ -889,14 +889,15 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub O2_APrivateEnteredInTheFieldFillsABlankTicketOfTheReadmesStep()
+    Public Sub O2_APrivateEnteredInTheFieldFillsABlankTicketOfTheReadmesStepAndTheOfficeFindsItAfterTheUpload()
         Dim readme = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "README.md"))
         db.Execute(Text.RegularExpressions.Regex.Match(readme, "INSERT INTO tbCompletions_Assignments \(ExcavatorID[^""]*").Value)
         LogIn(9003, 1, "Liz Locator")
-        File.Delete(db.SQLitePath)
-        cnn = New VelviDex.SQLiteDB(db.SQLiteConnectionString)
+        VelviDex.Settings.DBLocalServer = "\field_private.db" ' beside the program, where the upload archives it from
+        File.Delete(Application.StartupPath & VelviDex.Settings.DBLocalServer)
+        cnn = New VelviDex.SQLiteDB(GetConnectionString(1))
         Assert.True(modUpload_BuildLocalDatabase() AndAlso modUpload_RefreshAdminTables() AndAlso modUpload_GetAssignments(True, Nothing))
-        Dim f As New frmLocatorOverview
+        Dim f As New frmLocatorOverview, filled As Long
         f.Show()
         Try
             f.btnNewPrivate.PerformClick()
@@ -908,10 +909,22 @@ Public Class DispatchTests
             entry.StreetName.Text = "CANAL RD"
             entry.cmdSave.PerformClick()
             Assert.True(entry.IsDisposed)
-            Dim filled = CLng(cnn.SelectScalar("select AssignmentID from tbCompletions_Assignments where LocateAddress = 'CANAL RD'", True, False))
+            filled = CLng(cnn.SelectScalar("select AssignmentID from tbCompletions_Assignments where LocateAddress = 'CANAL RD'", True, False))
             Assert.Equal("3" & filled, Row(f.dgvOutstandingWork, filled)?.Cells("RequestNum").Value)
+            Assert.True(modUpload_PutAssignments())
         Finally
             f.Dispose()
+        End Try
+        cnn = cnnServerConnection
+        LogIn(9001, 4, "Dana Dispatcher")
+        modGV.Settings.Remove(37) ' dispatch areas are off on a new site, as for the office's own privates
+        Dim office = Overview("tpSearchScreen")
+        Try
+            office.txtSearchRequestNum.Text = "3" & filled
+            Assert.Null(MessageText(Sub() office.cmdRequestNumSearch.PerformClick()))
+            Assert.NotNull(Row(office.dgvSearch1, filled))
+        Finally
+            Done(office)
         End Try
     End Sub
 
