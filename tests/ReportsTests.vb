@@ -38,7 +38,8 @@ Public Class ReportsTests
 
     ''' <summary>
     ''' Tickets 20197101-20197108 of 1-7 March 2019 (7104 still open, 7108 cancelled; 7103 in Niagara; 7106 by a second locator),
-    ''' their utilities, billing rows, polygons and rates.
+    ''' 20197109-20197110 of 2-3 April 2019 (7109, the last, on one SoldaliaHydro line; 7110 for the Bell utilities 2, 4, 6 and
+    ''' Bell Toronto's LAC utility 98), their utilities, billing rows, polygons and rates.
     ''' </summary>
     Private Const Data As String = "INSERT IGNORE INTO tbLogin_Users (UserID, EmployeeID, UserCategoryID, FirstName, LastName) VALUES (7100, 500, 4, 'Sam', 'Super'), (7101, 501, 1, 'Lou', 'Locator'), (7102, 502, 2, 'Lea', 'Lead'), (7103, 503, 1, 'Zoe', 'Zimmer');
 INSERT IGNORE INTO tbAdmin_Excavators (ExcavatorID, ExcavatorName) VALUES (7101, 'Acme Digging'), (28092, 'Linkline');
@@ -54,7 +55,13 @@ REPLACE INTO tbBilling_Rates (UtilityID, Type, OneRate, TwoRate, ThreeRate, Four
 REPLACE INTO tbBilling_IncentiveRates (UtilityID, OneRate, TwoRate, ThreeRate, FourRate, FiveRate, OfficeClear, OneRateRural, OfficeClearRural, OneRateProject) VALUES (12, 5, 4, 3, 2, 1, 0.5, 6, 0.75, 7), (15, 6, 5, 4, 3, 2, 0.6, 7, 0.8, 8), (26, 4, 3, 2, 1, 1, 0.4, 5, 0.5, 6), (31, 3, 2, 1, 1, 1, 0.3, 4, 0.4, 5), (5, 2, 2, 1, 1, 1, 0.2, 3, 0.3, 4), (4, 1, 1, 1, 1, 1, 0.1, 1, 0.1, 1);
 REPLACE INTO tbBilling_HourlyRates VALUES (23, 40); INSERT INTO tbCompletions_Autolog (AssignmentID, UserID, DescID, Explaination) VALUES (71001, 7101, 2, 'BELL marked');
 INSERT IGNORE INTO IncentiveMapReferences (MapReference, isRural) VALUES ('H7101', 0);
-INSERT IGNORE INTO LACAreas (LACAreaID, ColName) VALUES (7101, 'Hamilton LAC'), (7102, 'Niagara LAC'); INSERT IGNORE INTO LACAreaUtilities VALUES (7101, 12), (7101, 31), (7102, 15);"
+INSERT IGNORE INTO LACAreas (LACAreaID, ColName) VALUES (7101, 'Hamilton LAC'), (7102, 'Niagara LAC'); INSERT IGNORE INTO LACAreaUtilities VALUES (7101, 12), (7101, 31), (7102, 15);
+INSERT IGNORE INTO tbAdmin_Utilities (UtilityID, UtilityName) VALUES (98, 'BellTorontoLAC');
+INSERT INTO tbCompletions_Assignments (AssignmentID, RequestNumber, CurrentLocatorID, CallTypeID, LocateTypeID, LocateStatusID, RegionID, SubRegionID, AreaID, ExcavatorID, EntryDate, CallDate, TransmitDate, OriginalExcavationDate, ExcavationDate, LocateAddress, LocateSubRegionName, LocateSubDivision, MapReference, Latitude, Longitude, bHandDig) VALUES (71009, '20197109', 7101, 7, 1, 20, 1, 1, 7101, 7101, '2019-04-01 08:00', '2019-04-01 08:00', '2019-04-01 08:00', '2019-04-04', '2019-04-04', '12 Elm St', 'Hamilton', 'West', 'H7101', 43.25, -79.87, 0), (71010, '20197110', 7101, 7, 1, 20, 1, 1, 7101, 7101, '2019-04-01 09:00', '2019-04-01 09:00', '2019-04-01 09:00', '2019-04-04', '2019-04-04', '14 Elm St', 'Hamilton', 'West', 'H7101', 43.25, -79.87, 0);
+INSERT INTO tbCompletions_Primary (PrimaryID, AssignmentID, CompletingLocatorID, DateCompleted, TimeIn, TimeOut) VALUES (71009, 71009, 7101, '2019-04-03 13:00', '2019-04-03 12:30', '2019-04-03 13:15'), (71010, 71010, 7101, '2019-04-02 15:00', '2019-04-02 14:00', '2019-04-02 15:30');
+INSERT INTO tbCompletions_AuxiliaryDetails (AuxiliaryDetailID, PrimaryID, UtilityID) VALUES (71022, 71009, 26), (71023, 71010, 2), (71024, 71010, 4), (71025, 71010, 6), (71026, 71010, 98);
+INSERT INTO tbCompletions_Billing (UtilityBillingCatID, AuxiliaryDetailID, FieldValue) VALUES (2, 71022, 1), (2, 71023, 1), (2, 71024, 1), (2, 71025, 1), (2, 71026, 1);
+INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES (71009, 'SOLD01'), (71010, 'BELL01');"
 
     ''' <summary>Runs the action, answering each MsgBox it raises (with the button named answer, else closing it); returns their texts.</summary>
     Private Shared Function Messages(ByVal action As Action, Optional ByVal answer As String = Nothing) As List(Of String)
@@ -84,13 +91,13 @@ INSERT IGNORE INTO LACAreas (LACAreaID, ColName) VALUES (7101, 'Hamilton LAC'), 
         Return AllControls(f).OfType(Of T)().First(Function(c) c.Name = name)
     End Function
 
-    ''' <summary>Opens the form as the program does and sets its calendars to 1-8 March 2019.</summary>
-    Private Shared Function Open(Of T As {Form, New})() As T
+    ''' <summary>Opens the form as the program does and sets its calendars to 1-8 March 2019 (or of the month given).</summary>
+    Private Shared Function Open(Of T As {Form, New})(Optional ByVal month As Integer = 3) As T
         Dim f As New T
         f.Show()
         Pump(seconds:=1)
-        Find(Of ComponentGo.Calendars.Calendar)(f, "calStartDate").SelectedDate = #3/1/2019#
-        Find(Of ComponentGo.Calendars.Calendar)(f, "calEndDate").SelectedDate = #3/8/2019#
+        Find(Of ComponentGo.Calendars.Calendar)(f, "calStartDate").SelectedDate = New Date(2019, month, 1)
+        Find(Of ComponentGo.Calendars.Calendar)(f, "calEndDate").SelectedDate = New Date(2019, month, 8)
         Return f
     End Function
 
@@ -313,6 +320,31 @@ INSERT IGNORE INTO LACAreas (LACAreaID, ColName) VALUES (7101, 'Hamilton LAC'), 
     End Sub
 
     <Fact>
+    Public Sub EI1_LacOutputsOfSoldaliaAndBellShowEachTicketsTimeOfCompletionAndHoursOnPremise()
+        Dim f = Open(Of frmEVBENORInvoicing)(month:=4)
+        SelectRows(f.fgLateUtilities, 26, 2, 6)
+        Messages(Sub()
+                     f.Button2.PerformClick()
+                     Pump(Function() f.lblLacDetails.Text = "Reports complete", 60)
+                 End Sub)
+        ' EI2_EI3 opens the latest SoldaliaHydro invoice, of March.
+        db.Execute("DELETE FROM InvoiceReports WHERE EndDate >= '2019-04-01'")
+        Dim lacCsv = Function(pattern As String, ticket As String)
+                         Dim lines = File.ReadAllLines(Directory.GetFiles(late, pattern).Single())
+                         Dim row = lines.First(Function(l) l.Contains("""" & ticket & """")).Split(","c)
+                         Return String.Join("|", {"TimeCompleted", "OnPremise"}.Select(Function(c) row(Array.IndexOf(lines(0).Split(","c), c)).Trim(""""c)))
+                     End Function
+        Dim bell = FormatDateTime(#3:00:00 PM#, DateFormat.ShortTime) & "|1.5"
+        Assert.Equal(FormatDateTime(#1:00:00 PM#, DateFormat.ShortTime) & "|0.75", lacCsv("LAC*Soldalia*.csv", "20197109"))
+        Assert.Equal(bell, lacCsv("LAC*BellCanada.csv", "20197110"))
+        For Each weekly In {"BellWeeklyLacReport.xml", "BellTorontoWeeklyLacReport.xml"}
+            Dim lac As New DataSet
+            lac.ReadXml(Path.Combine(db.Folder, weekly))
+            Assert.Equal(bell, Column(lac.Tables(0), "TimeCompleted") & "|" & Column(lac.Tables(0), "OnPremise"))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub EI2_EI3_StoredInvoiceOpensAndMarksItsTicketsInvoicedThenUndoes()
         Dim f = Open(Of frmEVBENORInvoicing)()
         If f.gridInvoices.Rows.Count = 0 Then
@@ -391,7 +423,7 @@ INSERT IGNORE INTO LACAreas (LACAreaID, ColName) VALUES (7101, 'Hamilton LAC'), 
                                        Find(Of Button)(p, "btnDone").PerformClick()
                                    End Sub, Sub() report.PerformClick(), "ParameterForm")
         Pump(Function() Application.OpenForms.Cast(Of Form).Any(Function(x) x.GetType().Name = "CrystalReportForm"), 5)
-        Assert.Equal("20197105,20197106,20197107", Column(Shown(Application.OpenForms.Cast(Of Form).First(Function(x) x.GetType().Name = "CrystalReportForm")), "RequestNumber"))
+        Assert.Equal("20197105,20197106,20197107,20197109,20197110", Column(Shown(Application.OpenForms.Cast(Of Form).First(Function(x) x.GetType().Name = "CrystalReportForm")), "RequestNumber"))
     End Sub
 
     <Theory>
@@ -447,14 +479,16 @@ INSERT IGNORE INTO LACAreas (LACAreaID, ColName) VALUES (7101, 'Hamilton LAC'), 
         Dim times = {#10:00:00 AM#, #11:00:00 AM#, #12:00:00 PM#}.Select(Function(t) FormatDateTime(t, DateFormat.ShortTime))
         Assert.Equal(String.Join(",", times), Column(Shown(f), "TimeCompleted"))
         Assert.Equal("0.5,0.75,1", Column(Shown(f), "OnPremise"))
-        Pick(f.cbUtility, 26)
-        Press(f, "cmdCreateLACReport")
-        Assert.Equal("1", Column(Shown(f), "OnPremise"))
         Press(f, "btnNewBellLAC")
         Dim lac As New DataSet
         lac.ReadXml(Path.Combine(db.Folder, "BellWeeklyLacReport.xml"))
         Assert.Equal(times.First(), Column(lac.Tables(0), "TimeCompleted"))
         Assert.Equal("0.5", Column(lac.Tables(0), "OnPremise"))
+        ' SoldaliaHydro's own builder, in April: its one ticket is the query's last row.
+        Dim april = Open(Of frmRouteSheet)(month:=4)
+        Pick(april.cbUtility, 26)
+        Press(april, "cmdCreateLACReport")
+        Assert.Equal("20197109|" & FormatDateTime(#1:00:00 PM#, DateFormat.ShortTime) & "|0.75", String.Join("|", {"RequestNum", "TimeCompleted", "OnPremise"}.Select(Function(c) Column(Shown(april), c))))
     End Sub
 
     <Fact>

@@ -119,9 +119,9 @@ Partial Public Class frmEVBENORInvoicing
             ' Rows arrive ordered by DateCompleted then RequestNumber, so one ticket's rows are
             ' adjacent. Each pass first finishes the row built on the previous pass, then starts a
             ' new row from locFirstRow, and the inner loop reads the rest of that ticket's rows.
-            ' The loop stops once the selector reaches the last index. The row still pending at
-            ' that point is finished after the loop.
-            Do While locLastRowSelector < locTicketDataTable.Rows.Count - 1
+            ' The loop stops once every row has been read. The row still pending at that point is
+            ' finished after the loop.
+            Do While locLastRowSelector < locTicketDataTable.Rows.Count
                 ' This is Nothing on the first pass, because no ticket has been read yet. The
                 ' block must run before the fields below are reassigned: CallTypeID,
                 ' WorkBeginDate, RevisedWorkBeginDate and locNewRequestNum still hold the previous
@@ -161,7 +161,6 @@ Partial Public Class frmEVBENORInvoicing
                         InvoicingRows.Item("NumOfUtilities") = utilitiesCount
 
                         If Not IsDBNull(InvoicingRows.Item("DateCompleted")) Then
-                            CompletedDate = InvoicingRows.Item("DateCompleted")
                             InvoicingRows.Item("TimeCompleted") = FormatDateTime(CompletedDate, DateFormat.ShortTime)
                         Else
                             InvoicingRows.Item("TimeCompleted") = String.Empty
@@ -325,7 +324,8 @@ Partial Public Class frmEVBENORInvoicing
                 InvoicingRows.Item("WorkBeginDate") = FormatDateTime(locFirstRow.Item("OriginalExcavationDate"), DateFormat.ShortDate)
                 InvoicingRows.Item("CreateDate") = FormatDateTime(locFirstRow.Item("CallDate"), DateFormat.ShortDate)
                 InvoicingRows.Item("RenegotiatedDate") = FormatDateTime(locFirstRow.Item("ExcavationDate"), DateFormat.ShortDate)
-                InvoicingRows.Item("OnPremise") = locFirstRow.Item("Timeout")
+                InvoicingRows.Item("TimeIn") = locFirstRow.Item("TimeIn")
+                InvoicingRows.Item("Timeout") = locFirstRow.Item("Timeout")
                 If Not IsDBNull(locFirstRow.Item("TimeIn")) Then
                     InvoicingRows.Item("ArriveTime") = FormatDateTime(locFirstRow.Item("TimeIn"), DateFormat.GeneralDate)
                 Else
@@ -416,7 +416,7 @@ Partial Public Class frmEVBENORInvoicing
                 locNewCompletedDate = locFirstRow.Item("DateCompleted")
                 locNewRequestNum = locFirstRow.Item("RequestNumber")
 
-                Do While locLastRowSelector < locTicketDataTable.Rows.Count - 1 AndAlso (locFirstRow.Item("CompletingLocatorID") = locNewLocatorID _
+                Do While locLastRowSelector < locTicketDataTable.Rows.Count AndAlso (locFirstRow.Item("CompletingLocatorID") = locNewLocatorID _
                 AndAlso (locFirstRow.Item("DateCompleted") = locNewCompletedDate) _
                 AndAlso (locFirstRow.Item("RequestNumber") = locNewRequestNum))
                     'Result condition
@@ -492,12 +492,12 @@ Partial Public Class frmEVBENORInvoicing
 
                     locLastRowSelector = locLastRowSelector + 1
                     ' When the inner loop ends, locFirstRow is the first row of the next ticket.
-                    locFirstRow = locTicketDataTable.Rows(locLastRowSelector)
+                    If locLastRowSelector < locTicketDataTable.Rows.Count Then locFirstRow = locTicketDataTable.Rows(locLastRowSelector)
                 Loop
             Loop
 
             ' This finishes the ticket still pending when the main loop ends. InvoicingRows is
-            ' Nothing when the query returned no rows or only one.
+            ' Nothing when the query returned no rows.
             If InvoicingRows Is Nothing Then
             ElseIf Not utilitiesCounter = 0 Or Not prevCharged = False Then
                 Dim utilitiesCount As Integer = 0
@@ -529,7 +529,6 @@ Partial Public Class frmEVBENORInvoicing
                 InvoicingRows.Item("NumOfUtilities") = utilitiesCount
 
                 If Not IsDBNull(InvoicingRows.Item("DateCompleted")) Then
-                    CompletedDate = InvoicingRows.Item("DateCompleted")
                     InvoicingRows.Item("TimeCompleted") = FormatDateTime(CompletedDate, DateFormat.ShortTime)
                 Else
                     InvoicingRows.Item("TimeCompleted") = String.Empty

@@ -221,7 +221,7 @@ Partial Public Class frmEVBENORInvoicing
 
 
                     If Not IsDBNull(record("DateCompleted")) Then
-                        s_dateComplete = record("DateCompleted")
+                        s_dateComplete = dtCompletion_1
                         record("TimeCompleted") = (FormatDateTime(s_dateComplete, DateFormat.ShortTime))
                     Else
                         record("TimeCompleted") = String.Empty
@@ -398,8 +398,8 @@ Partial Public Class frmEVBENORInvoicing
                 record("LocatorID") = ct("CompletingLocatorID")
 
 
-                ' The full completion time is kept here for InvoiceYear and InvoiceMonth. The
-                ' column below keeps only the short date.
+                ' The full completion time is kept here for InvoiceYear, InvoiceMonth and
+                ' TimeCompleted. The column below keeps only the short date.
                 dtCompletion_1 = ct("DateCompleted")
                 record("DateCompleted") = FormatDateTime(ct("DateCompleted"), DateFormat.ShortDate)
                 record("LocArea") = "HN01"
@@ -414,7 +414,8 @@ Partial Public Class frmEVBENORInvoicing
                 record("CreateDate") = CDate(ct("CallDate")).ToString("yyyy-MM-dd")
                 record("RenegotiatedDate") = CDate(ct("ExcavationDate")).ToString("yyyy-MM-dd")
 
-                record("OnPremise") = ct("Timeout")
+                record("TimeIn") = ct("TimeIn")
+                record("Timeout") = ct("Timeout")
 
                 If Not IsDBNull(ct("TimeIn")) Then
                     record("ArriveTime") = FormatDateTime(ct("TimeIn"), DateFormat.GeneralDate)
@@ -612,7 +613,7 @@ Partial Public Class frmEVBENORInvoicing
                 record("NumOfUtilities") = Additionalcharges
 
                 If Not IsDBNull(record("DateCompleted")) Then
-                    s_dateComplete = record("DateCompleted")
+                    s_dateComplete = dtCompletion_1
                     record("TimeCompleted") = (FormatDateTime(s_dateComplete, DateFormat.ShortTime))
                 Else
                     record("TimeCompleted") = String.Empty

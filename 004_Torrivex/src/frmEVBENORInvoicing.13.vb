@@ -182,7 +182,7 @@ Partial Public Class frmEVBENORInvoicing
                     r1("NumOfUtilities") = EffectiveNumUtils
 
                     If IsDBNull(r1("DateCompleted")) = False Then
-                        Dim completeddate As Date = CDate(r1("DateCompleted"))
+                        Dim completeddate As Date = currentDateCompleted
                         r1("TimeCompleted") = FormatDateTime(completeddate, DateFormat.ShortTime)
                     Else
                         r1("TimeCompleted") = String.Empty
@@ -331,9 +331,8 @@ Partial Public Class frmEVBENORInvoicing
                 r1("WorkBeginDate") = CDate(r("OriginalExcavationDate")).ToString("yyyy-MM-dd")
                 r1("CreateDate") = CDate(r("CallDate")).ToString("yyyy-MM-dd")
                 r1("RenegotiatedDate") = CDate(r("ExcavationDate")).ToString("yyyy-MM-dd")
-                ' Holds the raw Timeout only until the ticket is closed, when it becomes hours
-                ' or is blanked.
-                r1("OnPremise") = r("Timeout")
+                r1("TimeIn") = r("TimeIn")
+                r1("Timeout") = r("Timeout")
                 If IsDBNull(r("TimeIn")) = False Then
                     r1("ArriveTime") = FormatDateTime(CDate(r("TimeIn")), DateFormat.GeneralDate)
                 Else
@@ -506,7 +505,7 @@ Partial Public Class frmEVBENORInvoicing
                 r1("NumOfUtilities") = EffectiveNumUtils
 
                 If IsDBNull(r1("DateCompleted")) = False Then
-                    Dim completeddate As Date = CDate(r1("DateCompleted"))
+                    Dim completeddate As Date = currentDateCompleted
                     r1("TimeCompleted") = FormatDateTime(completeddate, DateFormat.ShortTime)
                 Else
                     r1("TimeCompleted") = String.Empty

@@ -180,7 +180,6 @@ Partial Public Class frmEVBENORInvoicing
                         previousTicket("NumOfUtilities") = incModCharge
 
                         If Not IsDBNull(previousTicket("DateCompleted")) Then
-                            dateCompleted = previousTicket("DateCompleted")
                             previousTicket("TimeCompleted") = FormatDateTime(dateCompleted, DateFormat.ShortTime)
                         Else
                             previousTicket("TimeCompleted") = String.Empty
@@ -338,7 +337,8 @@ Partial Public Class frmEVBENORInvoicing
                 previousTicket("WorkBeginDate") = FormatDateTime(currentTicket("OriginalExcavationDate"), DateFormat.ShortDate)
                 previousTicket("CreateDate") = FormatDateTime(currentTicket("CallDate"), DateFormat.ShortDate)
                 previousTicket("RenegotiatedDate") = FormatDateTime(currentTicket("ExcavationDate"), DateFormat.ShortDate)
-                previousTicket("OnPremise") = currentTicket("Timeout")
+                previousTicket("TimeIn") = currentTicket("TimeIn")
+                previousTicket("Timeout") = currentTicket("Timeout")
                 If Not IsDBNull(currentTicket("TimeIn")) Then
                     previousTicket("ArriveTime") = FormatDateTime(currentTicket("TimeIn"), DateFormat.GeneralDate)
                 Else
@@ -547,7 +547,6 @@ Partial Public Class frmEVBENORInvoicing
                     End If
                     previousTicket("NumOfUtilities") = incModCharge
                     If Not IsDBNull(previousTicket("DateCompleted")) Then
-                        dateCompleted = previousTicket("DateCompleted")
                         previousTicket("TimeCompleted") = FormatDateTime(dateCompleted, DateFormat.ShortTime)
                     Else
                         previousTicket("TimeCompleted") = String.Empty

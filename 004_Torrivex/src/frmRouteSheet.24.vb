@@ -149,7 +149,7 @@ Partial Public Class frmRouteSheet
             End If
             ' Each pass first finishes the ticket built on the previous pass, if any, then starts
             ' a new one from rowPrimary.
-            While remCount < DT.Rows.Count - 1
+            While remCount < DT.Rows.Count
                 ' A ticket is written and counted only if it had billed units for the requested
                 ' utility or was marked previously charged. Tickets with neither are dropped from
                 ' both the table and every total.
@@ -189,7 +189,7 @@ Partial Public Class frmRouteSheet
 
                     drPrimary("NumOfUtilities") = numOfUtilities
                     If Not IsDBNull(drPrimary("DateCompleted")) Then
-                        Dim completion As Date = drPrimary("DateCompleted")
+                        Dim completion As Date = currentCompletionDate
                         drPrimary("TimeCompleted") = FormatDateTime(completion, DateFormat.ShortTime)
                     Else
                         drPrimary("TimeCompleted") = String.Empty
@@ -434,7 +434,7 @@ Partial Public Class frmRouteSheet
                 ' number all match the current ticket, so rows of one ticket must arrive next to
                 ' each other. Two completions of the same request at different times become two
                 ' separate report rows.
-                While remCount < DT.Rows.Count - 1 AndAlso rowPrimary("CompletingLocatorID") = currentLocatorID AndAlso rowPrimary("DateCompleted") = currentCompletionDate AndAlso rowPrimary("RequestNumber") = lastRequestNum
+                While remCount < DT.Rows.Count AndAlso rowPrimary("CompletingLocatorID") = currentLocatorID AndAlso rowPrimary("DateCompleted") = currentCompletionDate AndAlso rowPrimary("RequestNumber") = lastRequestNum
                     ' Billing units, flags and the report-wide sums come only from rows of the
                     ' requested utility. Rows of other utilities affect only utilcheck.
                     If utilityID = rowPrimary("UtilityID") Then
@@ -505,7 +505,7 @@ Partial Public Class frmRouteSheet
                     remCount = remCount + 1
 
                     ' When the inner loop ends, rowPrimary is the first row of the next ticket.
-                    rowPrimary = DT.Rows(remCount) 'adds to primary row so had to move there
+                    If remCount < DT.Rows.Count Then rowPrimary = DT.Rows(remCount) 'adds to primary row so had to move there
                 End While
             End While
             ' This finishes the last ticket, which the loop leaves open. Unlike the in-loop block,
@@ -544,7 +544,7 @@ Partial Public Class frmRouteSheet
                 drPrimary("NumOfUtilities") = totalNumUtilities
 
                 If Not IsDBNull(drPrimary("DateCompleted")) Then
-                    Dim completion As Date = drPrimary("DateCompleted")
+                    Dim completion As Date = currentCompletionDate
                     drPrimary("TimeCompleted") = FormatDateTime(completion, DateFormat.ShortTime)
                 Else
                     drPrimary("TimeCompleted") = String.Empty
