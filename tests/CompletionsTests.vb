@@ -445,6 +445,7 @@ Public Class CompletionsTests
         Dim f = Open(Office)
         Dim name = CStr(db.Scalar("SELECT UtilityName FROM tbAdmin_Utilities WHERE UtilityID = 11"))
         Dialogs(Of frmAddUtilityToLocate)(Sub() Click(f, f.cmdAddUtility), reply:="owner asked", fill:=Sub(d)
+                                                                                                        d.cboCustomer.ClearSelected()
                                                                                                         d.cboCustomer.SelectedItem = d.cboCustomer.Items.Cast(Of ComboItem).First(Function(c) CInt(c.ID) = 11)
                                                                                                         Press(d.cmdAddUtility)
                                                                                                     End Sub)
