@@ -305,14 +305,19 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
         Assert.Contains("""" & ticket & """", String.Join(vbLf, lines))
     End Sub
 
-    <Fact>
-    Public Sub EI1_EI4_InvoicingRunStoresEachUtilitysFilesAndListsThem()
-        Dim f = Open(Of frmEVBENORInvoicing)()
-        SelectRows(f.fgLateUtilities, 12, 26)
+    ''' <summary>Presses EVBENOR Billing for the selected utilities and waits for the run, closing its message boxes.</summary>
+    Private Shared Sub RunInvoicing(ByVal f As frmEVBENORInvoicing)
         Messages(Sub()
                      f.Button2.PerformClick()
                      Pump(Function() f.lblLacDetails.Text = "Reports complete", 60)
                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EI1_EI4_InvoicingRunStoresEachUtilitysFilesAndListsThem()
+        Dim f = Open(Of frmEVBENORInvoicing)()
+        SelectRows(f.fgLateUtilities, 12, 26)
+        RunInvoicing(f)
         Dim stored = db.Scalar("SELECT GROUP_CONCAT(CONCAT_WS(':', Utilities, InvoiceFileName <> '', LACFileName <> '', LateFileName <> '', PopupFileName <> '', ComplianceFileName <> '') ORDER BY Utilities) FROM (SELECT * FROM InvoiceReports WHERE InvoiceFileName <> '' ORDER BY InvoiceID DESC LIMIT 2) x")
         Assert.Equal("12:1:1:1:1:1,26:1:1:1:1:1", stored)
         Assert.Equal(CInt(db.Scalar("SELECT COUNT(*) FROM InvoiceReports")), f.gridInvoices.Rows.Count)
@@ -323,10 +328,7 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
     Public Sub EI1_LacOutputsOfSoldaliaAndBellShowEachTicketsTimeOfCompletionAndHoursOnPremise()
         Dim f = Open(Of frmEVBENORInvoicing)(month:=4)
         SelectRows(f.fgLateUtilities, 26, 2, 6)
-        Messages(Sub()
-                     f.Button2.PerformClick()
-                     Pump(Function() f.lblLacDetails.Text = "Reports complete", 60)
-                 End Sub)
+        RunInvoicing(f)
         ' EI2_EI3 opens the latest SoldaliaHydro invoice, of March.
         db.Execute("DELETE FROM InvoiceReports WHERE EndDate >= '2019-04-01'")
         Dim lacCsv = Function(pattern As String, ticket As String)
@@ -349,10 +351,7 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
         Dim f = Open(Of frmEVBENORInvoicing)()
         If f.gridInvoices.Rows.Count = 0 Then
             SelectRows(f.fgLateUtilities, 26)
-            Messages(Sub()
-                         f.Button2.PerformClick()
-                         Pump(Function() f.lblLacDetails.Text = "Reports complete", 60)
-                     End Sub)
+            RunInvoicing(f)
         End If
         Dim row = f.gridInvoices.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Utility").Value) = "26")
         Dim grid = f.gridInvoices
