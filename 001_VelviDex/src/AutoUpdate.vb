@@ -35,13 +35,14 @@ Public Class AutoUpdate
     Public Function UpdateMe(ByVal ApplicationStartupPath As String, ByVal ApplicationVersion As String, Optional ByVal RestartProgram As Boolean = True) As Boolean
 
         Dim ConnectionOREADER As New MySqlConnection("Server=" & Settings.DBServer & ";Port=" & Settings.DBPort & ";Database=" & Settings.DBName & ";Uid=" & Settings.DBUsername & ";Pwd=" & Settings.DBPassword & ";" & "Connect Timeout=7;")
+        Dim form As AutoPatch = Nothing
         Try
             Dim UpdateDataAdapter As MySqlDataAdapter
             Dim taskManager As String
             Dim LocalPath As Integer
             Dim UpdateDataSet As DataSet
 
-            Dim form As New AutoPatch
+            form = New AutoPatch
             form.Show()
             form.lblStatus.Text = "Searching Database For New Patches"
             Me.PatchControlPatch(ApplicationStartupPath)
@@ -64,6 +65,7 @@ Public Class AutoUpdate
             UpdateDataAdapter.Fill(UpdateDataSet)
             form.lblStatus.Text = "Downloading " & UpdateDataSet.Tables(0).Rows.Count & " New Patches"
             If UpdateDataSet.Tables(0).Rows.Count = 0 Then
+                form.Dispose()
                 Return False
             End If
 
@@ -71,10 +73,10 @@ Public Class AutoUpdate
             For Each row As DataRow In UpdateDataSet.Tables(0).Rows
                 LocalPath += 1
                 Dim ByteArr As Byte()
-                Dim fsnew As IO.FileStream = New IO.FileStream(ApplicationStartupPath & "\Patch" & LocalPath & ".zip", IO.FileMode.Create, IO.FileAccess.Write)
-                ByteArr = CType(row.Item("Patch"), Byte())
-                fsnew.Write(ByteArr, 0, ByteArr.Length)
-                fsnew.Close()
+                Using fsnew As IO.FileStream = New IO.FileStream(ApplicationStartupPath & "\Patch" & LocalPath & ".zip", IO.FileMode.Create, IO.FileAccess.Write)
+                    ByteArr = CType(row.Item("Patch"), Byte())
+                    fsnew.Write(ByteArr, 0, ByteArr.Length)
+                End Using
                 form.ProgressBar1.Increment(100 / CInt(UpdateDataSet.Tables(0).Rows.Count))
             Next
             form.lblStatus.Text = "Download Complete"
@@ -85,6 +87,10 @@ Public Class AutoUpdate
             Process.Start(IO.Path.Combine(ApplicationStartupPath, "PatchControl.exe"), taskManager)
             Return True
         Catch ex As Exception
+            If form IsNot Nothing Then form.Dispose()
+            If GetDebugMode() = DebugLevel.Debug Then
+                ReportError(ex, "AutoUpdate.UpdateMe(): System was unable to complete the operation", "ERROR IN AutoUpdate.UpdateMe()" & ex.StackTrace)
+            End If
             Return False
         Finally
             ConnectionOREADER.Close()
