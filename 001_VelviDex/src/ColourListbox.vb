@@ -67,7 +67,7 @@ Public Class Items
         ' The brush is built from ForeColor at the time of adding. Changing ForeColor later does
         ' not recolour entries that already exist.
         Dim Litem As New SeldenorItem(item, New SolidBrush(classListbox.ForeColor))
-        MyBase.Add(Litem)
+        Return MyBase.Add(Litem)
     End Function
 
 End Class
