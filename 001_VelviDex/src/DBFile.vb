@@ -41,7 +41,7 @@ Public Class DBFile
         Catch ex As Exception
             Return False
         Finally
-
+            myconn.Close()
         End Try
     End Function
 
@@ -71,7 +71,7 @@ Public Class DBFile
         Catch ex As Exception
             Return False
         Finally
-
+            myconn.Close()
         End Try
     End Function
 
@@ -81,8 +81,8 @@ Public Class DBFile
     ''' </summary>
     ''' <returns>boolean</returns>
     Function RetrieveFile(ByVal NewFilePath As String, ByVal Query As String) As Boolean
+        Dim myConn As New MySqlConnection
         Try
-            Dim myConn As New MySqlConnection
             Dim mycmd As New MySqlCommand
             myConn.ConnectionString = "Server=" & Settings.DocumentsDBServer & ";Port=" & Settings.DocumentsDBPort & ";Database=" & Settings.DocumentsDBName & ";Uid=" & Settings.DocumentsDBUsername & ";Pwd=" & Settings.DocumentsDBPassword & ";Connect Timeout=60;pooling=true;"
             Dim myQuery As String = Query
@@ -105,6 +105,7 @@ Public Class DBFile
             End If
             Return False
         Finally
+            myConn.Close()
         End Try
     End Function
 
@@ -113,8 +114,8 @@ Public Class DBFile
     ''' </summary>
     ''' <returns>byte array (NULL if failed)</returns>
     Function RetrieveFile(ByVal Query As String) As Byte()
+        Dim myConn As New MySqlConnection
         Try
-            Dim myConn As New MySqlConnection
             Dim mycmd As New MySqlCommand
             myConn.ConnectionString = "Server=" & Settings.DocumentsDBServer & ";Port=" & Settings.DocumentsDBPort & ";Database=" & Settings.DocumentsDBName & ";Uid=" & Settings.DocumentsDBUsername & ";Pwd=" & Settings.DocumentsDBPassword & ";Connect Timeout=60;pooling=true;"
             Dim myQuery As String = Query
@@ -129,6 +130,7 @@ Public Class DBFile
         Catch ex As Exception
             Return Nothing
         Finally
+            myConn.Close()
         End Try
     End Function
 End Class
