@@ -19,11 +19,11 @@ Public Class NotifyEmail : Implements INotification
     End Sub
 
     Public Sub Notify(Message As String) Implements INotification.Notify
+        Dim Email As MailMessage = Nothing
+        Dim MailClient As SmtpClient = Nothing
         Try
 
 
-            Dim Email As MailMessage
-            Dim MailClient As SmtpClient
 
             Email = New MailMessage
             Email.From = New MailAddress("UtiLocate FTP 2 <" & My.Settings.EmailFromAddress & ">")
@@ -54,6 +54,9 @@ Public Class NotifyEmail : Implements INotification
             ' displayed.
             CodeConstructionTools.ChangeNotification(NotificationFactory.getNotifySound(My.Settings.Sound))
             CodeConstructionTools.DisplayError(ex, "Notify: System was unable to complete the operation")
+        Finally
+            If MailClient IsNot Nothing Then MailClient.Dispose()
+            If Email IsNot Nothing Then Email.Dispose()
         End Try
     End Sub
 End Class
