@@ -38,7 +38,10 @@ Public Class Setting
             p1.value = bool
             Return p1.value
         End If
-        Return p1.value
+        If IsNumeric(p1.value) Then
+            Return p1.value
+        End If
+        Return False
     End Operator
 
     Public Shared Widening Operator CType(ByVal p1 As Setting) As Integer
@@ -69,7 +72,7 @@ Public Class Setting
 
     Public Shared Operator =(ByVal MySQLres As Setting, ByVal number As Integer) As Boolean
         If IsNumeric(MySQLres.value) Then
-            If Integer.Parse(MySQLres.value) = number Then
+            If CDbl(MySQLres.value) = number Then
                 Return True
             End If
         End If
@@ -80,7 +83,7 @@ Public Class Setting
     ''' </summary>
     Public Shared Operator <>(ByVal MySQLres As Setting, ByVal number As Integer) As Boolean
         If IsNumeric(MySQLres.value) Then
-            If Integer.Parse(MySQLres.value) = number Then
+            If CDbl(MySQLres.value) = number Then
                 Return False
             End If
         End If
