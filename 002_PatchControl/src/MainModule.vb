@@ -73,10 +73,10 @@ Friend Class MainModule
                 exitCode = 20 / dt.Rows.Count
                 PatchForm.ProgressBar1.Increment(exitCode)
             Next
-            File.Delete(programs)
             PatchForm.ProgressBar1.Value = 70
         Catch
         End Try
+        File.Delete(programs)
     End Sub
 
     Public Shared Sub ExtractArchive(ByVal zipFilename As String, ByVal ExtractDir As String)
@@ -126,6 +126,7 @@ Friend Class MainModule
                 zipEntry = zi.GetNextEntry()
             Catch exGetNextEntry As Exception
                 zipEntry = Nothing
+                Throw
             End Try
 
         End While
