@@ -27,6 +27,7 @@ Public Class CrystalDesktopView
             Dim table As DataTable = New DataTable
             table = CType(_DB.SelectTable(report.Query, True, False), DataTable)
 
+            If Not IsNothing(table) Then
             table.TableName = report.QueryName
             ' The final table name is "Parameters", replacing QueryName. The template's data
             ' source must use that name.
@@ -36,6 +37,7 @@ Public Class CrystalDesktopView
             For Each row As DataRow In table.Rows
                 row.Item("SubTitle") = report.SubTitle
             Next
+            End If
 
             Dim rpt As New CrystalReportForm
             If Not IsNothing(table) Then
@@ -43,9 +45,10 @@ Public Class CrystalDesktopView
                 Dim DOC As New CrystalDecisions.CrystalReports.Engine.ReportDocument
                 ' FileMode.Create replaces any file at FilePath. The bytes must be written and the
                 ' stream closed before DOC.Load reads that path.
-                Dim fsReport As New IO.FileStream(report.FilePath, IO.FileMode.Create, IO.FileAccess.Write)
+                Using fsReport As New IO.FileStream(report.FilePath, IO.FileMode.Create, IO.FileAccess.Write)
                 fsReport.Write(report.FileBytes, 0, report.FileBytes.Length)
                 fsReport.Close()
+                End Using
                 DOC.Load(report.FilePath)
                 DOC.SetDataSource(table)
                 rpt.CrystalReportViewer1.DisplayToolbar = True
@@ -55,7 +58,7 @@ Public Class CrystalDesktopView
                 rpt.Show()
             Else
                 MsgBox("The system was unable to find any auxilary drawings for this locate." & vbCrLf & "Either none exist yet or there is an error accessing the database. ", MsgBoxStyle.Exclamation, "UNABLE TO ACCESS AUXILIARY SHEETS")
-                CrystalReportViewer1.Visible = False
+                rpt.CrystalReportViewer1.Visible = False
             End If
             Return True
         Catch ex As Exception
