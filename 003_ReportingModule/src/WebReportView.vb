@@ -81,6 +81,7 @@ Implements IReportBehaviour
 
         Dim ODBCConn As Odbc.OdbcConnection = New OdbcConnection(ODBCCconnectionString)
         ODBCConn.Open()
+        Try
 
 
         Dim ODBCCommand As New OdbcCommand
@@ -98,7 +99,9 @@ Implements IReportBehaviour
         CreateSubDirectory(ServerRoot, SessionID)
 
         reportSet.WriteXml(ServerRoot & SessionID & "\" & report.File & ".xml")
-        ODBCConn.Close()
+        Finally
+            ODBCConn.Close()
+        End Try
         Return True
     End Function
 
