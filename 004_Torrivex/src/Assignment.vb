@@ -97,7 +97,7 @@ Friend Class Assignment
 
         If UserCategoryID = 1 Then
             LoadSubCollection(AssignmentID, "tbCompletions_Documents", "AssignmentID", "DocumentID", "SupplementalDocument", docCollection, Nothing, Nothing)
-            If UpdateOf <> "" Then
+            If UpdateOf <> "" And UpdateOfID <> 0 Then
                 LoadSubCollection(UpdateOfID, "tbCompletions_Documents", "AssignmentID", "DocumentID", "SupplementalDocument", docCollection, Nothing, Nothing)
             End If
         Else
@@ -150,16 +150,16 @@ Friend Class Assignment
 
     ''' <summary>
     ''' Writes the assignment fields only when UPDATED is set, then always saves the primaries. The
-    ''' value returned is the result of the primaries' save.
+    ''' value returned is False if either save fails.
     ''' </summary>
     Public Overrides Function Update() As Boolean
         Try
-            Dim status As Boolean
+            Dim status As Boolean = True
             '// Are there any normal field values to update?
             If GetFieldValue("UPDATED") Then status = UpdateFieldColectionFromTable("tbCompletions_Assignments", "AssignmentID", Fields)
 
             '// Update the subclass collection
-            status = UpdateSubCollection(primaryCollection)
+            status = UpdateSubCollection(primaryCollection) And status
             Return status
 
         Catch ex As Exception
