@@ -293,7 +293,7 @@ Friend Class AssignmentDrawingsLocatingFor
         '// Make sure the "Fields" Collection is empty
         Fields = New Collection
 
-        Dim status As Boolean = LoadFieldColectionFromTable(ID, "tbCompletions_AssignmentDetailDrawingsLocatingFor", "tbCompletions_AssignmentDetailDrawingsLocatingForID", Fields)
+        Dim status As Boolean = LoadFieldColectionFromTable(ID, "tbCompletions_AssignmentDetailDrawingsLocatingFor", "LocatingForID", Fields)
         Return status
 
 L0:
@@ -308,13 +308,13 @@ L0:
         Dim status As Boolean
 
         If GetFieldValue("UPDATED") Then
-            status = UpdateFieldColectionFromTable("tbCompletions_AssignmentDetailDrawingsLocatingFor", "DrawingLocatingForID", Fields)
+            status = UpdateFieldColectionFromTable("tbCompletions_AssignmentDetailDrawingsLocatingFor", "LocatingForID", Fields)
         Else
             status = True
         End If
 
         '//there are no sub des to update
-        Return True
+        Return status
 
 L0:
         MsgBox("Unable to update drawing record.  Changes are not saved.", MsgBoxStyle.Critical, "ERROR UPDATING RECORD")
