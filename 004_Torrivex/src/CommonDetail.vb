@@ -94,7 +94,7 @@ Friend Class CommonDetail
             ' Each call starts a fresh collection. No OriginalValue snapshot is taken, unlike
             ' Billing.
             Fields = New Collection()
-            Call LoadFieldColectionFromSQL2(data, i, " tbCompletions_CommonDetails.CommonDetailID", Fields)
+            Return LoadFieldColectionFromSQL2(data, i, " tbCompletions_CommonDetails.CommonDetailID", Fields)
         Catch ex As Exception
             MsgBox("Error Looking up record for given primary detailID" & vbNewLine & Err.Description, MsgBoxStyle.Critical, "ERROR LOADING DATA")
         End Try
@@ -105,7 +105,7 @@ Friend Class CommonDetail
         ' Writes only when a value has changed, and then saves the FieldValue column only,
         ' keyed by CommonDetailID.
         If GetFieldValue("UPDATED") Then
-            Call UpdateFieldColectionFromSQL(" select tbCompletions_CommonDetails.CommonDetailID, tbCompletions_CommonDetails.FieldValue from tbCompletions_CommonDetails ", "tbCompletions_CommonDetails", "CommonDetailID", Me.Fields)
+            Return UpdateFieldColectionFromSQL(" select tbCompletions_CommonDetails.CommonDetailID, tbCompletions_CommonDetails.FieldValue from tbCompletions_CommonDetails ", "tbCompletions_CommonDetails", "CommonDetailID", Me.Fields)
         Else
             Return True
         End If
