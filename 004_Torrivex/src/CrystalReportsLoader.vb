@@ -10,7 +10,9 @@ Public Class CrystalReportsLoader
     ''' </summary>
     Public Sub Run(ByVal thisThread As BackgroundWorker)
         System.Threading.Thread.CurrentThread.Priority = Threading.ThreadPriority.Lowest
-        Dim rpt As New ReportDocument
-        rpt.Load(Application.StartupPath & "\Reports\OOCPrintout.rpt")
+        Using rpt As New ReportDocument
+            rpt.Load(Application.StartupPath & "\Reports\OOCPrintout.rpt")
+            rpt.Close()
+        End Using
     End Sub
 End Class
