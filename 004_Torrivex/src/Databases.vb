@@ -75,16 +75,22 @@ Module Databases
                     Throw New Exception
                 End If
 
+                ' Link the local row to its server log at once and mark it changed, so a later
+                ' failure is finished by the update pass instead of inserting the log again.
+                LocalTimeDB.ExecuteNonQuery("update TimeLogs set ServerID=" & ServerID & ", isFieldCreated = 0, isFieldChanged = 1 where LocalID=" & row.Item("TimeLogID"))
+
 
                 ' Service items are read by local ID but written under the new server ID.
                 Dim ServiceItemsDT As Data.DataTable = LocalTimeDB.SelectTable("Select * from TimeLog_ServiceItems where LocalID=" & row.Item("TimeLogID"), True, False)
                 For Each ServiceItemRow As Data.DataRow In ServiceItemsDT.Rows
-                    cnnServerConnection.ExecuteNonQuery("Insert into TimeLog_ServiceItems (TimeLogID,ServiceItemID) values (" & ServerID & "," & ServiceItemRow.Item("ServiceItemID") & ")")
+                    If cnnServerConnection.ExecuteNonQuery("Insert into TimeLog_ServiceItems (TimeLogID,ServiceItemID) values (" & ServerID & "," & ServiceItemRow.Item("ServiceItemID") & ")") = False Then
+                        Throw New Exception
+                    End If
                 Next
 
-                ' The created flag is cleared only after the log's items are sent, so a log whose
-                ' upload throws stays flagged.
-                LocalTimeDB.ExecuteNonQuery("update TimeLogs set ServerID=" & ServerID & ", isFieldCreated = 0 where LocalID=" & row.Item("TimeLogID"))
+                ' The changed flag is cleared only after the log's items are sent, so a log whose
+                ' upload throws stays flagged for the update pass.
+                LocalTimeDB.ExecuteNonQuery("update TimeLogs set isFieldChanged = 0 where LocalID=" & row.Item("TimeLogID"))
 
             Next
             Return True
