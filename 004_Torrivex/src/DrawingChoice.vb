@@ -50,6 +50,7 @@ Friend Class DrawingChoice
 
     Private Sub btnAccept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAccept.Click
         Dim CurSelectedRows As DataGridViewSelectedRowCollection = dgTickets.SelectedRows
+        If CurSelectedRows.Count = 0 Then Exit Sub
         Dim CurSelectedDrawingType As DataGridViewSelectedRowCollection = dgDrawingTypes.SelectedRows
         SelectedPrimaryID = CurSelectedRows(0).Cells(0).Value
         SelectedDrawingType = CurSelectedDrawingType(0).Index
