@@ -20,7 +20,9 @@ Friend Class ESRIonline
         ' PointToScreen gives the browser's position on the screen.
         Dim p As Point = Me.PointToScreen(WebBrowser1.Location)
         gd.CopyFromScreen(p.X, p.Y, 0, 0, img.Size)
+        gd.Dispose()
         System.Windows.Forms.Clipboard.SetImage(img)
+        img.Dispose()
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
@@ -31,6 +33,8 @@ Friend Class ESRIonline
             Dim p As Point = Me.PointToScreen(WebBrowser1.Location)
             gd.CopyFromScreen(p.X, p.Y, 0, 0, img.Size)
             img.Save(Application.StartupPath & "\" & "test.png")
+            gd.Dispose()
+            img.Dispose()
 
             ' frmComplete must be assigned before this button is used.
             frmComplete.AddESRIImagetoDocuments(True, "test.png", Application.StartupPath & "\" & "test.png")
