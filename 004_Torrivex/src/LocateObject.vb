@@ -95,11 +95,11 @@ Friend MustInherit Class LocateObject
             If ctrl.Name = "txtFullAddress" Then
                 Try
                     ' "123 Main St" gives StartHouseNumber "123" and LocateAddress "Main St".
-                    ' With no space, StartHouseNumber still gets the whole text, and Remove
-                    ' throws before LocateAddress is set.
+                    ' With no space, StartHouseNumber gets the whole text and LocateAddress
+                    ' is set to an empty string.
                     Dim temp As String() = ctrl.Text.Split(" ")
                     SetFieldValue("StartHouseNumber", temp(0))
-                    SetFieldValue("LocateAddress", ctrl.Text.Remove(0, temp(0).Length + 1))
+                    SetFieldValue("LocateAddress", If(temp.Length > 1, ctrl.Text.Remove(0, temp(0).Length + 1), String.Empty))
                 Catch ex As Exception
                 End Try
             End If
@@ -112,7 +112,7 @@ Friend MustInherit Class LocateObject
                 If DoesFieldExist(ctrl.Name) Then SetFieldValue(ctrl.Name, CInt(chk.Checked))
             ElseIf ctrl.GetType().FullName = "System.Windows.Forms.GroupBox" Or ctrl.GetType().FullName = "System.Windows.Forms.Panel" Then
                 'recursively call so we can handle panels/subpanels/subgroupbox
-                TransferContentsFromGroupBox(ctrl)
+                TransferPrivatesContentsFromGroupBox(ctrl)
             End If
         Next
     End Function
