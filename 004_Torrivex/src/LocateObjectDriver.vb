@@ -106,6 +106,7 @@ ERR_HANDLING:
         If CBool(GetFieldValue("UPDATED")) Then
             ' The select names only PrimaryDetailID and FieldValue.
             Dim updated As Boolean = LocateObjectsFactory.UpdateFieldColectionFromSQL(" Select tbCompletions_PrimaryDetails.PrimaryDetailID,  tbCompletions_PrimaryDetails.FieldValue from tbCompletions_PrimaryDetails ", "tbCompletions_PrimaryDetails", "PrimaryDetailID", Fields)
+            Return updated
         Else
             Return True
         End If
