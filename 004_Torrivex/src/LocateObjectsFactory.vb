@@ -242,16 +242,19 @@ Public Class LocateObjectsFactory
             ' Each child LoadRecord in the loop runs between ManualOpen and ManualClose on
             ' cnnDocConnection.
             cnnDocConnection.ManualOpen()
-            For Each r As DataRow In dt.Rows
-                Dim obj As LocateObject = CreateLocateObject(ClassName)
-                ' If CreateLocateObject returned Nothing for an unknown class name, this call
-                ' throws and the method returns False.
-                obj.LoadRecord(CInt(r.Item(ChildKeyName)))
-                ' Child keys must be unique within the parent. A repeat throws, and the children
-                ' already added stay in SubCollection.
-                SubCollection.Add(obj, r.Item(ChildKeyName))
-            Next
-            cnnDocConnection.ManualClose()
+            Try
+                For Each r As DataRow In dt.Rows
+                    Dim obj As LocateObject = CreateLocateObject(ClassName)
+                    ' If CreateLocateObject returned Nothing for an unknown class name, this call
+                    ' throws and the method returns False.
+                    obj.LoadRecord(CInt(r.Item(ChildKeyName)))
+                    ' Child keys must be unique within the parent. A repeat throws, and the children
+                    ' already added stay in SubCollection.
+                    SubCollection.Add(obj, r.Item(ChildKeyName))
+                Next
+            Finally
+                cnnDocConnection.ManualClose()
+            End Try
             Return True
         Catch ex As Exception
             If CodeConstructionTools.GetDebugMode = 1 Then
@@ -433,8 +436,7 @@ Public Class LocateObjectsFactory
             ' This row is read only for its column names and types. The values written all come
             ' from fields.
             Dim data As DataTable = cnn.SelectTable("select * from " & TableName & " where " & KeyName & "=" & fields.Item(KeyName), True)
-            UpdateFieldCollection(data, TableName, KeyName, fields)
-            UpdateFieldColectionFromTable = True
+            UpdateFieldColectionFromTable = UpdateFieldCollection(data, TableName, KeyName, fields)
         Catch ex As Exception
             MsgBox("Error updating a field collection " & TableName & " " & KeyName & vbCrLf & Err.Description)
             MsgBox(ex.Message & ex.StackTrace)
@@ -449,7 +451,7 @@ Public Class LocateObjectsFactory
             ' As with the loader, SQLCommand must end where a WHERE clause can follow. The key
             ' value is read from fields.
             Dim data As DataTable = cnn.SelectTable(SQLCommand & "  where " & KeyName & "=" & fields.Item(KeyName), True)
-            UpdateFieldCollection(data, TableName, KeyName, fields)
+            UpdateFieldColectionFromSQL = UpdateFieldCollection(data, TableName, KeyName, fields)
         Catch ex As Exception
             MsgBox("Error updating a field collection " & SQLCommand & " " & KeyName & vbCrLf & Err.Description)
             MsgBox(ex.Message & ex.StackTrace)
@@ -473,7 +475,9 @@ Public Class LocateObjectsFactory
                         ' Every column of the table must have a key in fields. A missing key makes
                         ' the Collection throw, and the whole update is abandoned. Extra keys such
                         ' as UPDATED are ignored because only table columns are visited.
-                        If IsDBNull(fields(colname)) Then
+                        ' A blank value in a non-text column is how the loaders store NULL, so it
+                        ' is written as Nothing.
+                        If IsDBNull(fields(colname)) OrElse (col.DataType IsNot GetType(String) AndAlso fields(colname).ToString = String.Empty) Then
                             sqlstr = sqlstr & colname & "=@" & colname & ","
                             params.Add("@" & colname, Nothing)
                         Else
@@ -517,7 +521,7 @@ Public Class LocateObjectsFactory
             If retval = -1 Then
                 Throw New Exception(sqlstr)
             End If
-            Return False
+            Return True
         Catch ex As Exception
             If CodeConstructionTools.GetDebugMode = 1 Then
                 CodeConstructionTools.ReportError(ex, "locateObjectFactory.UpdateFieldCollection : Error updating a field collection with " & PrimaryKeyName & " TableName " & TableName & "System was unable to complete the operation", "ERROR IN locateObjectFactory.UpdateFieldCollection")
@@ -535,6 +539,7 @@ Public Class LocateObjectsFactory
             For Each obj As LocateObject In SubCollection
                 obj.Update()
             Next
+            Return True
         Catch ex As Exception
             MsgBox("Error updating subCollection " & vbCrLf & Err.Description)
         End Try
@@ -547,6 +552,7 @@ Public Class LocateObjectsFactory
             For Each obj As LocateObject In SubCollection
                 obj.Update()
             Next
+            Return True
         Catch ex As Exception
             MsgBox("Error updating subCollection " & vbCrLf & Err.Description)
         End Try
