@@ -202,8 +202,8 @@ Module MapConversions
         Dim Northing100kNumber As Object = Floor((utm.Northing) / 100000) Mod 20
         Dim Northing100kLetter As Object = n100kLetters((utm.zone - 1) Mod 2).Substring(Northing100kNumber, 1)
 
-        Dim easting5digit As Integer = utm.Easting Mod 100000
-        Dim northing5digit As Integer = utm.Northing Mod 100000
+        Dim easting5digit As Integer = CInt(Floor(utm.Easting Mod 100000))
+        Dim northing5digit As Integer = CInt(Floor(utm.Northing Mod 100000))
         easting5digit = Convert.ToInt32(Math.Round(easting5digit, 6))
         northing5digit = Convert.ToInt32(Math.Round(northing5digit, 6))
 
