@@ -39,6 +39,8 @@ Public Class MultiViewListener
             PipeServer.Close()
             PipeServer = Nothing
         Catch ex As Exception
+            If Not IsNothing(PipeServer) Then PipeServer.Close()
+            PipeServer = Nothing
 
         End Try
     End Sub
