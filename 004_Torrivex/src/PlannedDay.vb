@@ -50,9 +50,10 @@ Partial Public Class PlannedDay
 			If Not IsNothing(Rows) Then
 				For Each r As DataRow In Rows.Rows
 					Dim Task As New PlannerTaskView(r, _myDate)
-					' Every UserID must be a locator ID; otherwise the lookup throws and no day
-					' columns are loaded.
-					Tasks(r.Item("UserID")).Add(Task)
+					' Tasks whose UserID is empty or not a locator ID are not shown in any column.
+					If Not IsDBNull(r.Item("UserID")) AndAlso Tasks.ContainsKey(CInt(r.Item("UserID"))) Then
+						Tasks(CInt(r.Item("UserID"))).Add(Task)
+					End If
 				Next
 			End If
 
