@@ -130,8 +130,8 @@ Public Class PlannerTaskView
 
     ''' <summary>
     ''' Clones an assignment row into a new private ticket. Fields that must not carry over are
-    ''' reset before the insert. Errors are reported only when debug mode is 1 and are otherwise
-    ''' dropped, so a failed copy is silent.
+    ''' reset before the insert. Errors are reported when debug mode is 1 and are then passed on
+    ''' to the caller.
     ''' </summary>
     Private Sub copyassignment(ByVal AssignmentId As Int64, ByVal WAP As String)
 
@@ -160,6 +160,7 @@ Public Class PlannerTaskView
             modUpload.ProcessNewAssignments(SavedAssignmentID)
         Catch ex As Exception
             If CodeConstructionTools.GetDebugMode() = 1 Then CodeConstructionTools.ReportError(ex, "frmPrivateEntry.SaveNewAssignment: System was unable to complete the operation", "ERROR IN frmPrivateEntry.SaveNewAssignment")
+            Throw
         Finally
 
         End Try
@@ -169,7 +170,7 @@ Public Class PlannerTaskView
 
     ''' <summary>
     ''' Reserves the next number from PrivateWAP and returns it prefixed, e.g. generated id 57 gives
-    ''' "PRIV57". Returns an empty string on failure.
+    ''' "PRIV57". Errors are passed on to the caller.
     ''' </summary>
     Private Function GeneratePrivateWAP(ByVal AssignmentID As Long) As String
         Dim dbLocal2 As New MySql.Data.MySqlClient.MySqlConnection(GetConnectionString(2))
@@ -204,9 +205,9 @@ Public Class PlannerTaskView
             Return "PRIV" & localID
 
         Catch ex As Exception
-            Trnx.Rollback()
+            If Trnx IsNot Nothing Then Trnx.Rollback()
             If CodeConstructionTools.GetDebugMode() = 1 Then CodeConstructionTools.ReportError(ex, "GeneratePrivateWAP: System was unable to complete the operation", "ERROR IN GeneratePrivateWAP")
-            Return String.Empty
+            Throw
 
         Finally
             ' Runs on both the success and failure paths, so the connection is always closed.
