@@ -296,6 +296,7 @@ Friend Class Primary
             If CodeConstructionTools.GetDebugMode() = 1 Then
                 CodeConstructionTools.ReportError(ex, "VerifyAtLeastOneCompletionDetaildFileldIn: System was unable to complete the operation", "ERROR IN VerifyAtLeastOneCompletionDetaildFileldIn")
             End If
+            Return "Unable to check that at least 2 items have been filled in: " & ex.Message
         End Try
     End Function
 
@@ -366,6 +367,7 @@ Friend Class Primary
             If CodeConstructionTools.GetDebugMode() = 1 Then
                 CodeConstructionTools.ReportError(ex, "VerifyAtLeastOneCompletionDetaildFileldIn: System was unable to complete the operation", "ERROR IN VerifyAtLeastOneCompletionDetaildFileldIn")
             End If
+            Return "Unable to check the fields that locators can not fill in: " & ex.Message
         End Try
     End Function
     Public Function VerifyOneOfEachCompletionDetailSelected() As String
@@ -502,6 +504,7 @@ Friend Class Primary
             Success = LoadSubCollection(ID, "tbCompletions_AssignmentDetailDrawings", "PrimaryID", "DrawingID", "AssignmentDrawings", assignmentDrawingCollection, Nothing, Data)
         End If
 
+        LoadRecord = Success
 
         Exit Function
 Err:
