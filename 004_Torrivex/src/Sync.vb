@@ -19,6 +19,8 @@ Public Class Sync
     End Sub
     Private Sub InitSyncTimes()
         Try
+            isFirstSyncLocal = False
+            isFirstSyncServer = False
             'First get our times
             _LastSyncLocal = CDate(_LocalDB.SelectScalar("Select SyncTime from Syncs where TableName='" & _Table & "'", True, False))
             If _LastSyncLocal = Nothing Then
@@ -32,7 +34,7 @@ Public Class Sync
             End If
             _CurrentSyncServer = CDate(_ServerDB.SelectScalar("Select now()", True, False))
         Catch ex As Exception
-            U2Error.DisplayError(ex)
+            Throw
         End Try
     End Sub
     Public Function SyncTable(ByVal Table As String, ByVal PrimaryKeyName As String) As Dictionary(Of Long, Long)
@@ -43,9 +45,9 @@ Public Class Sync
             '1. Put everything onto the server on the server
             Dim NewKeysList As Dictionary(Of Long, Long) = InsertOntoServer()
             '2. Send local changes to the server
-            UpdateServer()
+            If Not UpdateServer() Then Return NewKeysList
             '3. Download from server to local
-            DownloadToLocal()
+            If Not DownloadToLocal() Then Return NewKeysList
             'Update times
             If isFirstSyncLocal Then
                 _LocalDB.ExecuteNonQuery("Insert into Syncs (SyncTime,TableName) values ('" & _LocalDB.ConvertDateAndTime(_CurrentSyncLocal) & "','" & _Table & "')")
@@ -72,7 +74,7 @@ Public Class Sync
                 mydatarow("bFieldAdded") = 0
                 NewKey = _ServerDB.InsertRowWIthKey(mydatarow, _Table, _PrimaryKeyName)
                 NewKeysList.Add(mydatarow("ExcavatorID"), NewKey)
-                _LocalDB.ExecuteNonQuery("Update " & _Table & " set " & _PrimaryKeyName & "=" & NewKey & ",bFieldAdded=0 where " & _PrimaryKeyName & "=" & NewKeysList(mydatarow("ExcavatorID")))
+                _LocalDB.ExecuteNonQuery("Update " & _Table & " set " & _PrimaryKeyName & "=" & NewKey & ",bFieldAdded=0 where " & _PrimaryKeyName & "=" & mydatarow(_PrimaryKeyName))
             Next
             Return NewKeysList
         Catch ex As Exception
