@@ -13,7 +13,11 @@ Public Class Tasks
             Next
 
             ' Drops the trailing comma: IDs 3 and 7 build "3,7," and become "AssignmentID in
-            ' (3,7)". With no rows the string is empty, Substring throws and the catch reports it.
+            ' (3,7)". With no rows the string is empty and the task list is left empty.
+            If incidentIDs = String.Empty Then
+                TaskContainer.Controls.Clear()
+                Exit Sub
+            End If
             incidentIDs = "AssignmentID in (" & incidentIDs.Substring(0, incidentIDs.Length - 1) & ")"
 
             Dim dtTasks As New DataTable
