@@ -86,6 +86,7 @@ Public Class ThreeSixty
         Dim Username As String = "YOUR_FTP_USERNAME"
         Dim Password As String = "YOUR_FTP_PASSWORD"
         Dim FileName As String = String.Empty
+        Dim Writer As XmlTextWriter = Nothing
 
         ' This runs outside the Try, so a failure creating the folder goes to SendResponse's
         ' handler and nothing is written to tbError_360.
@@ -108,7 +109,7 @@ Public Class ThreeSixty
                 ' FFF drops trailing zeros, so a time of 14:05:09.120 ends the name in
                 ' "14050912.xml" and 14:05:09.000 in "140509.xml".
                 FileName = Now.ToString("yyyyMMddHHmmssFFF") & ".xml"
-                Dim Writer As New XmlTextWriter(TempDirectory & FileName, System.Text.Encoding.UTF8) 'set the file name and encoding
+                Writer = New XmlTextWriter(TempDirectory & FileName, System.Text.Encoding.UTF8) 'set the file name and encoding
 
                 ' Passing True writes standalone="yes" in the XML declaration.
                 Writer.WriteStartDocument(True)
@@ -168,15 +169,16 @@ Public Class ThreeSixty
 
                 Dim client As New Utilites.FTP.FTPclient(ftpServerAddress, Username, Password)
 
-                ' A failed upload is logged, but processing carries on to the steps below.
+                ' A failed upload is logged and no response is recorded; the file is deleted either way.
                 If Not client.Upload(TempDirectory & "\" & FileName, "") Then
 
 
                     LogError(AssignmentID, StationCode, ThreeSixtyResponseType.CompletedTicket)
+                Else
+                    ' ToString selects the String overload, so the value goes into the reasonid
+                    ' column, not Status.
+                    LogResponse(AssignmentID, StationCode, Row.Item("reasonid").ToString)
                 End If
-                ' ToString selects the String overload, so the value goes into the reasonid
-                ' column, not Status.
-                LogResponse(AssignmentID, StationCode, Row.Item("reasonid").ToString)
                 File.Delete(TempDirectory & FileName)
             End If
         Catch ex As Exception
@@ -184,9 +186,12 @@ Public Class ThreeSixty
             ' Every exception is logged as a CompletedTicket attempt, whatever ResponseType was
             ' passed in.
             LogError(AssignmentID, StationCode, ThreeSixtyResponseType.CompletedTicket)
+            If Writer IsNot Nothing Then
+                Writer.Close()
+            End If
             If FileName <> String.Empty Then
-                If File.Exists(Application.StartupPath & "\" & FileName) Then
-                    File.Delete(Application.StartupPath & "\" & FileName)
+                If File.Exists(TempDirectory & FileName) Then
+                    File.Delete(TempDirectory & FileName)
                 End If
             End If
         Finally
