@@ -271,6 +271,7 @@ Public Class TimeLog
     Private Sub TimeLog_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.DoubleClick, lblStartDate.DoubleClick, lblTitle.DoubleClick, lblEndDate.DoubleClick
         Dim formx = New Comments(Me)
         formx.ShowDialog()
+        formx.Dispose()
         Save()
     End Sub
 
@@ -480,7 +481,7 @@ Public Class TimeLog
             Else
                 query = "update TimeLogs set StartDate ='" & LocalTimeDB.ConvertDateAndTime(StartDate) & "',EndDate='" & LocalTimeDB.ConvertDateAndTime(EndDate) & "', " &
                     "Address='" & Replace(Address, "'", "''") & "', Title='" & Replace(Title, "'", "''") & "',RequestNumber='" & RequestNumber &
-                    "',Comments='" & Comments.Replace("'", "") &
+                    "',Comments='" & Replace(Comments, "'", "''") &
                     "',UserID=" & UserID & ",AssignmentID=" & _AssignmentID & ",PrimaryID=" & _PrimaryID & ",isFieldChanged=1 where LocalID=" & _LocalID
                 LocalTimeDB.ExecuteNonQuery(query)
             End If
