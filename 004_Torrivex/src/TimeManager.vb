@@ -27,6 +27,9 @@ Public Class TimeManager
                 TimeLogs(i) = el
             Next
 
+            For c As Integer = MyTimeContainer.Controls.Count - 1 To 0 Step -1
+                MyTimeContainer.Controls(c).Dispose()
+            Next
             MyTimeContainer.Controls.Clear()
 
             MyTimeContainer.SuspendLayout()
@@ -53,6 +56,9 @@ Public Class TimeManager
 
 
             ' Read before the empties are removed, so the log takes the place of its first block.
+            If Not TimeLogs(StartBlock).isEmpty Then
+                Return False
+            End If
             Dim NextTimeLogIndex As Integer = MyTimeContainer.Controls.GetChildIndex(TimeLogs(StartBlock))
             For i = StartBlock To EndBlock
                 If TimeLogs(i).isEmpty Then
