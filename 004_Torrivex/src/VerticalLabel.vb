@@ -57,7 +57,11 @@ Public Class VerticalLabel
         e.Graphics.RotateTransform(270)
 
         ' draw the string
-        e.Graphics.DrawString(labelText, Me.Font, textBrush, 100, 0)
+        e.Graphics.DrawString(labelText, Me.Font, textBrush, 0, 0)
+
+        p.Dispose()
+        b.Dispose()
+        textBrush.Dispose()
 
     End Sub
 
