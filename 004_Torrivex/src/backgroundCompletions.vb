@@ -64,8 +64,8 @@ Public Class backgroundCompletions
     End Function
     Public Sub clearAsync()
         Try
-            Dim tempLocateStatus As Integer = Assignment.GetFieldValue("LocateStatusID")
             If Assignment IsNot Nothing AndAlso Primary IsNot Nothing Then
+                Dim tempLocateStatus As Integer = Assignment.GetFieldValue("LocateStatusID")
                 If Assignment.GetFieldValue("LocateTypeID") = 8 Then
                     Assignment.SetFieldValue("LocateStatusID", 19)
                     Assignment.SetFieldValue("LocateStatusDesc", "PROJECT FINISHED")
@@ -183,6 +183,7 @@ Public Class backgroundCompletions
     Private Sub GeneratePDFWithClearMessage(ByVal oldStatus As Integer, Optional ByVal clearMessage As String = "")
         IO.Directory.CreateDirectory(Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\")
         Dim reportDoc As New CrystalDecisions.CrystalReports.Engine.ReportDocument
+        Try
         reportDoc.Load(Application.StartupPath & "\Reports\" & GetDrawingFileName(5))
         Dim dt As Custom.DataTable = PreparePrimaryDrawingsForViewingNew(reportDoc)
         If IsNothing(dt) Then
@@ -191,7 +192,7 @@ Public Class backgroundCompletions
             cnn.ExecuteNonQuery("Update tbCompletions_Assignments Set LocateStatusID = " & oldStatus & " where AssignmentID = " & Assignment.GetFieldValue("AssignmentID"))
             cnn.ExecuteNonQuery("Update tbCompletions_Primary Set CompletingLocatorID = """" where AssignmentID = " & Assignment.GetFieldValue("AssignmentID"))
             MsgBox("Due to an report generation error the system is unable to complete " & vbCrLf & "this ticket. Please contact your support personnel for " & vbCrLf & "assistance.  The ticket will not be marked as completed.", MsgBoxStyle.Critical, "ERROR: UNABLE TO UPDATE TICKET")
-            Exit Sub
+            Throw New ApplicationException
         End If
         If Not IsNothing(dt) Then
             Dim pdfFileName As String = Assignment.GetFieldValue("AssignmentID") & "_" & Primary.GetFieldValue("PrimaryID") & ".pdf"
@@ -204,7 +205,7 @@ Public Class backgroundCompletions
             Dim documentFullPath As String = Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & pdfFileName
             If File.Exists(documentFullPath) = False Then
                 MsgBox("Due to an report generation error the system is unable to complete " & vbCrLf & "this ticket. Please contact your support personnel for " & vbCrLf & "assistance.  The ticket will not be marked as completed.", MsgBoxStyle.Critical, "ERROR: UNABLE TO UPDATE TICKET")
-                Exit Sub
+                Throw New ApplicationException
             End If
             If UserCategoryID = 1 Then
                 AddSupplementalDocumentToLocalTable(Assignment.GetFieldValue("AssignmentID"), pdfFileName, "Completed Locate Document", True, 3)
@@ -214,6 +215,10 @@ Public Class backgroundCompletions
         Else
             Throw New ApplicationException
         End If
+        Finally
+            reportDoc.Close()
+            reportDoc.Dispose()
+        End Try
     End Sub
     Public Function GetDrawingFileName(ByVal DrawingCategoryID As Integer) As String
         Try
@@ -328,7 +333,9 @@ Public Class backgroundCompletions
                     End If
                 Catch
                 End Try
-                If Settings.ContainsKey(60) AndAlso Settings(60) = 1 Then
+                If Not UserName.Trim().Contains(" ") Then
+                    newrow("LocatedBy") = UserName.Trim()
+                ElseIf Settings.ContainsKey(60) AndAlso Settings(60) = 1 Then
                     Dim LocatorName As String = UserName.Substring(0, UserName.IndexOf(" ")) & " " & Trim(Mid(UserName, InStr(UserName, " "))).Substring(0, 1) & "."
                     newrow("LocatedBy") = LocatorName
                 Else
