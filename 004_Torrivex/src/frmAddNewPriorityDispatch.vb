@@ -9,9 +9,15 @@ Public Class frmAddNewPriorityDispatch
         Close()
     End Sub
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        ' CInt throws on a non-numeric code, so nothing is inserted. Doubled quotes keep the
+        ' A non-numeric code is turned away before anything is inserted. Doubled quotes keep the
         ' description inside its double-quoted literal.
-        cnn.ExecuteNonQuery("INSERT INTO DispatchExcavator (ExcavatorCode, Description) VALUES (" & CInt(tbContractor.Text) & ", """ & tbDescription.Text.Replace("""", """""") & """)")
+        Dim code As Integer
+        If Not Integer.TryParse(tbContractor.Text, code) Then
+            Me.DialogResult = DialogResult.None
+            MessageBox.Show("Contractor code must be a number.")
+            Return
+        End If
+        cnn.ExecuteNonQuery("INSERT INTO DispatchExcavator (ExcavatorCode, Description) VALUES (" & code & ", """ & tbDescription.Text.Replace("""", """""") & """)")
         Close()
     End Sub
 End Class
