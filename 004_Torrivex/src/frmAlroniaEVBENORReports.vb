@@ -229,10 +229,11 @@ Public Class frmAlroniaEVBENORReports
             ' The file is read completely and closed before the database connection is opened.
             Dim fs As New FileStream(File, FileMode.Open, FileAccess.Read)
             Dim numBytes As Long = fs.Length
-            Dim report_file(numBytes) As Byte
+            Dim report_file(numBytes - 1) As Byte
             fs.Read(report_file, 0, numBytes)
 
             fs.Close()
+            Try
             cnnServerConnection.ManualOpen(False)
             ' The file bytes, file name and utilities go in as parameters. DateCreated is written
             ' as null.
@@ -241,7 +242,9 @@ Public Class frmAlroniaEVBENORReports
             cmd.Parameters.AddWithValue("?FileName", FileName)
             cmd.Parameters.AddWithValue("?Utilities", Utilities.ToString)
             cmd.ExecuteNonQuery()
-            cnnServerConnection.ManualClose()
+            Finally
+                cnnServerConnection.ManualClose()
+            End Try
 
         Catch ex As Exception
             MsgBox(ex.Message & ex.StackTrace)
@@ -386,6 +389,7 @@ Public Class frmAlroniaEVBENORReports
         Dim dt As DataTable = Nothing
 
 
+        Try
         Select Case arg.Report
             Case frmAlroniaReports.Report.WorkForceExport
                 dt = CreateExportListReport(arg.Utilities, arg.StartDate, arg.EndDate)
@@ -420,6 +424,11 @@ Public Class frmAlroniaEVBENORReports
         Else
             MsgBox("No Tickets")
         End If
+        Catch ex As Exception
+            If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then
+                VelviDex.CodeConstructionTools.ReportError(ex, "threadRunLacDetails_DoWork: System was unable to complete the operation", "ERROR IN threadRunLacDetails_DoWork")
+            End If
+        End Try
 
         ' This call is the only thing that re-enables the panels, through ProgressChanged on the
         ' UI thread. If an exception escapes DoWork, this line is never reached and both panels
@@ -467,7 +476,7 @@ Public Class frmAlroniaEVBENORReports
                 builder = New System.Text.StringBuilder
 
                 For Each col As DataColumn In table.Columns
-                    builder.Append(sep).Append("""" + row(col.ColumnName).ToString().Replace(vbCrLf, " ") + """")
+                    builder.Append(sep).Append("""" + row(col.ColumnName).ToString().Replace(vbCrLf, " ").Replace(vbLf, " ").Replace("""", """""") + """")
                     sep = sepChar
                 Next
                 writer.WriteLine(builder.ToString())
