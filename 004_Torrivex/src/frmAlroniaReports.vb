@@ -711,15 +711,14 @@ Public Class frmAlroniaReports
                     ' Tickets whose utility name contains "Brantford" count raw lacP lines of both
                     ' Brantford families. For example, one BRAS01 line and one BRAP01 line give 2,
                     ' even though PDV kept only one row per family.
-                    row.Item("Number of Utilities") = bpBraIDNos.Item(currPrimaryId)
+                    row.Item("Number of Utilities") = GetCountOrZero(bpBraIDNos, currPrimaryId)
                 ElseIf row.Item("Locate Co").contains("NFLK02") Then 'This if handles the number of utilities for NFLK02 which is based on how many utilities the ticket is marked for
                     ' The NFLK02 count is its raw lines plus the other collapsed PDV rows for the
                     ' ticket. For example, 2 NFLK02 lines with 3 PDV rows gives 2 + 2 = 4.
-                    row.Item("Number of Utilities") = nflkIDNos.Item(currPrimaryId) + Math.Max(0, pdvPrimaryIDnos.Item(currPrimaryId) - 1) 'Unexpected sql result may cause errors on this line DO NOT REMOVE THE Math.Max() arguments
+                    row.Item("Number of Utilities") = GetCountOrZero(nflkIDNos, currPrimaryId) + Math.Max(0, GetCountOrZero(pdvPrimaryIDnos, currPrimaryId) - 1) 'Unexpected sql result may cause errors on this line DO NOT REMOVE THE Math.Max() arguments
                 Else
-                    ' The Item lookups throw if the PrimaryID has no qualifying lacP line. The
-                    ' Catch then ends the whole report, returning Nothing.
-                    row.Item("Number of Utilities") = pdvPrimaryIDnos.Item(currPrimaryId)
+                    ' A PrimaryID with no qualifying lacP line counts as 0.
+                    row.Item("Number of Utilities") = GetCountOrZero(pdvPrimaryIDnos, currPrimaryId)
                 End If
             Next
 
@@ -759,7 +758,7 @@ Public Class frmAlroniaReports
                     ' An errorCode of 1 returns here after the CSV is written but before anything
                     ' is marked or stored.
                     If auxDBR.errorCode = 1 Then
-                        Return temp
+                        Return tempTemp
                     Else
                         Throw New Exception(auxDBR.errorMessage)
                     End If
@@ -921,19 +920,26 @@ Public Class frmAlroniaReports
         Try
             Dim Cmd As MySqlCommand
             Dim Connection As FileStream = New FileStream(File, FileMode.Open, FileAccess.Read)
-            Dim Filesize As Long = Connection.Length
-            Dim tempFile As Byte() = New Byte(CInt(Filesize) - 1) {}
-            Connection.Read(tempFile, 0, Filesize)
-            Connection.Close()
+            Dim tempFile As Byte() = Nothing
+            Try
+                Dim Filesize As Long = Connection.Length
+                tempFile = New Byte(CInt(Filesize) - 1) {}
+                Connection.Read(tempFile, 0, Filesize)
+            Finally
+                Connection.Close()
+            End Try
             cnnServerConnection.ManualOpen(False)
-            Cmd = New MySqlCommand("Insert into InvoiceReports (InvoiceID,File,DateCreated,UserID,FileName,Utilities,EndDate) values (0,?File,null,?UserID,?FileName,?Utilities,?EndDate)", cnnServerConnection.Connection)
-            Cmd.Parameters.AddWithValue("?File", tempFile)
-            Cmd.Parameters.AddWithValue("?UserID", UserID)
-            Cmd.Parameters.AddWithValue("?FileName", FileName)
-            Cmd.Parameters.AddWithValue("?Utilities", Utilities.ToString)
-            Cmd.Parameters.AddWithValue("?EndDate", cnnServerConnection.ConvertDateAndTime(EndDate))
-            Cmd.ExecuteNonQuery()
-            cnnServerConnection.ManualClose()
+            Try
+                Cmd = New MySqlCommand("Insert into InvoiceReports (InvoiceID,File,DateCreated,UserID,FileName,Utilities,EndDate) values (0,?File,null,?UserID,?FileName,?Utilities,?EndDate)", cnnServerConnection.Connection)
+                Cmd.Parameters.AddWithValue("?File", tempFile)
+                Cmd.Parameters.AddWithValue("?UserID", UserID)
+                Cmd.Parameters.AddWithValue("?FileName", FileName)
+                Cmd.Parameters.AddWithValue("?Utilities", Utilities.ToString)
+                Cmd.Parameters.AddWithValue("?EndDate", cnnServerConnection.ConvertDateAndTime(EndDate))
+                Cmd.ExecuteNonQuery()
+            Finally
+                cnnServerConnection.ManualClose()
+            End Try
         Catch ex As Exception
             ' Errors appear in a message box and are not rethrown. Lines already marked invoiced
             ' stay marked.
@@ -1074,6 +1080,12 @@ Public Class frmAlroniaReports
             Return True
         End If
     End Function
+
+    Private Function GetCountOrZero(ByVal counts As Dictionary(Of Long, Integer), ByVal key As Long) As Integer
+        Dim value As Integer = 0
+        counts.TryGetValue(key, value)
+        Return value
+    End Function
 #End Region
 
 #Region "Threaded Functions"
@@ -1088,6 +1100,7 @@ Public Class frmAlroniaReports
         End If
 
         Dim dt As DataTable = Nothing
+        Try
         Select Case arguments.Report
             Case Report.WorkForceExport
                 dt = CreateExportListReport(arguments.Utilities, arguments.StartDate, arguments.EndDate)
@@ -1114,9 +1127,11 @@ Public Class frmAlroniaReports
             End If
             Me.DataTable2CSV(dt, Application.StartupPath & "\LateReports\" & arguments.Report.ToString & ".csv", ",")
         End If
-        ' This is the only completion signal. If a report throws out of DoWork, this line is
-        ' skipped and both panels stay disabled.
+        Finally
+        ' This is the only completion signal. It is sent even if a report throws out of DoWork,
+        ' so both panels are enabled again.
         Me.threadRunLacDetails.ReportProgress(100)
+        End Try
 
     End Sub
 
@@ -1139,7 +1154,8 @@ Public Class frmAlroniaReports
     End Sub
 
     ''' <summary>
-    ''' The header is written unquoted. Every value is quoted, with CRLF replaced by a space, and
+    ''' The header is written unquoted. Every value is quoted, with CRLF and LF replaced by a space
+    ''' and embedded quotes doubled, and
     ''' DBNull is written as "". An existing file is overwritten.
     ''' </summary>
     Public Sub DataTable2CSV(ByVal table As DataTable, _
@@ -1163,7 +1179,7 @@ Public Class frmAlroniaReports
                 builder = New System.Text.StringBuilder
 
                 For Each col As DataColumn In table.Columns
-                    builder.Append(sep).Append("""" & row(col.ColumnName).ToString().Replace(vbCrLf, " ") & """")
+                    builder.Append(sep).Append("""" & row(col.ColumnName).ToString().Replace(vbCrLf, " ").Replace(vbLf, " ").Replace("""", """""") & """")
                     sep = sepChar
                 Next
                 writer.WriteLine(builder.ToString())
