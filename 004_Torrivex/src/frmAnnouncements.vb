@@ -71,6 +71,7 @@ Public Class frmAnnouncements
             SaveAppointment(frm, 0)
         End If
         frm.Close()
+        frm.Dispose()
         dgvAnnouncements.DataSource = Populate(dgvAnnouncements)
     End Sub
 
@@ -133,6 +134,7 @@ Public Class frmAnnouncements
                     dgvAnnouncements.DataSource = Populate(dgvAnnouncements)
                 End If
                 frm.Close()
+                frm.Dispose()
             End If
         Catch ex As Exception
             If GetDebugMode() = DebugMode.Enabled Then Call ReportError(ex, "fgAnnoucements_Click: System was unable to complete the operation", "ERROR IN fgAnnoucements_Click")
