@@ -77,10 +77,11 @@ Public Class frmAutoDispatch
         Try
             conn.Open()
             For Each combo As ComboBox In ChangedCombos
-                Dim it As ComboItem = combo.SelectedItem
+                Dim leadhandID As Object = 0
+                If TypeOf combo.SelectedItem Is ComboItem Then leadhandID = CType(combo.SelectedItem, ComboItem).ID
                 Dim sql As String = "Update DispatchLookup set LeadhandID=@LeadhandID, IsNew=true where ID=@ID"
                 Dim cmd As New MySql.Data.MySqlClient.MySqlCommand(sql, conn)
-                cmd.Parameters.AddWithValue("@LeadhandID", it.ID)
+                cmd.Parameters.AddWithValue("@LeadhandID", leadhandID)
                 cmd.Parameters.AddWithValue("@ID", combo.Tag)
                 cmd.ExecuteNonQuery()
             Next
