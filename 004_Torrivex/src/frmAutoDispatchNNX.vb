@@ -346,6 +346,10 @@ Public Class frmAutoDispatchNNX
     Private Sub btnAddNewArea_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddNewArea.Click
         If tbAddNewArea.Text = "" Then Return
         Dim newID As Long = cnn.InsertWithNewKey("INSERT INTO DispatchAreas (AreaNameShort) VALUES ('" & tbAddNewArea.Text.Replace("'", "''") & "')")
+        If newID = -1 Then
+            MsgBox("Failed to insert Area in database (Possible Duplicate)", MsgBoxStyle.OkOnly, "Add New Area")
+            Return
+        End If
         AreaTable = cnn.SelectTable("Select * From DispatchAreas Order By AreaNameShort", True, False)
 
         ' Clearing the lists drops both selections, so they are saved here and restored by ID
@@ -410,7 +414,7 @@ Public Class frmAutoDispatchNNX
             btnSaveAndExit.Focus()
             Return
         End If
-        If PreviousLocator1.CompareTo(cbLocator.SelectedItem) <> 0 Then
+        If PreviousLocator1 Is Nothing OrElse PreviousLocator1.CompareTo(cbLocator.SelectedItem) <> 0 Then
             If PromptForChange("Locator") = False Then
                 changingArea = True
                 cbLocator.SelectedItem = PreviousLocator1
@@ -447,7 +451,7 @@ Public Class frmAutoDispatchNNX
             btnSaveAndExit.Focus()
             Return
         End If
-        If PreviousLocator2.CompareTo(cbLocator2.SelectedItem) <> 0 Then
+        If PreviousLocator2 Is Nothing OrElse PreviousLocator2.CompareTo(cbLocator2.SelectedItem) <> 0 Then
             If PromptForChange("Locator") = False Then
                 changingArea = True
                 cbLocator2.SelectedItem = PreviousLocator2
@@ -478,7 +482,7 @@ Public Class frmAutoDispatchNNX
             btnSaveAndExit.Focus()
             Return
         End If
-        If PreviousManager1.CompareTo(cbManager.SelectedItem) <> 0 Then
+        If PreviousManager1 Is Nothing OrElse PreviousManager1.CompareTo(cbManager.SelectedItem) <> 0 Then
             If PromptForChange("Manager") = False Then
                 changingArea = True
                 cbManager.SelectedItem = PreviousManager1
@@ -509,7 +513,7 @@ Public Class frmAutoDispatchNNX
             btnSaveAndExit.Focus()
             Return
         End If
-        If PreviousManager2.CompareTo(cbManager2.SelectedItem) <> 0 Then
+        If PreviousManager2 Is Nothing OrElse PreviousManager2.CompareTo(cbManager2.SelectedItem) <> 0 Then
             If PromptForChange("Manager") = False Then
                 changingArea = True
                 cbManager2.SelectedItem = PreviousManager2
@@ -570,13 +574,14 @@ Public Class frmAutoDispatchNNX
         End If
 
         lbNNX2.ClearSelected()
-        ' If no prefix in the list equals the search text exactly, idx ends on the last index and
-        ' the last prefix is selected. With an empty list idx stays -1 and the selection is
-        ' cleared. The comparison is case-sensitive against the upper-cased text.
+        ' If no prefix in the list equals the search text exactly, idx stays -1 and the selection
+        ' is cleared. The comparison is case-sensitive against the upper-cased text.
         Dim idx As Integer = -1
+        Dim pos As Integer = -1
         For Each c As ComboItem In lbNNX2.Items
-            idx += 1
+            pos += 1
             If c.name = sString Then
+                idx = pos
                 Exit For
             End If
         Next
