@@ -331,6 +331,7 @@ Friend Class frmAuxiliaryDrawing
         & ControlChars.NewLine & "system.", MsgBoxStyle.YesNo, "WARNING: ALL DRAWINGS WILL BE REMOVED")
         If (input = MsgBoxResult.Yes) Then
             RemoveAllDrawings()
+            drawings.Clear()
             Dim myAssignmentDrawing As New AssignmentDrawings
             myAssignmentDrawing.Fields = New Collection
             myAssignmentDrawing.Fields.Add("Auxiliary", "DrawingCategory")
@@ -599,6 +600,7 @@ Friend Class frmAuxiliaryDrawing
         Dim crReportDataTable As New DataTable
         'Create a new report object to store all of the data in memory
         Dim crReportDocument As New CrystalDecisions.CrystalReports.Engine.ReportDocument
+        Dim oldReportDocument As ReportDocument = TryCast(CrystalReportViewer1.ReportSource, ReportDocument)
         'Load the data for the primary sheet onto the report in memory
         crReportDocument.Load(Application.StartupPath & VelviDex.Settings.AuxiliaryReportFile)
         'Reinitialize datatable
@@ -610,6 +612,8 @@ Friend Class frmAuxiliaryDrawing
                    ControlChars.NewLine & "there are no auxiliary sheets yet for this locate or there " & _
                    ControlChars.NewLine & "has been report access error.", MsgBoxStyle.Exclamation, _
                    "ERROR: UNABLE TO DISPLAY PRIMARY SHEETS")
+            crReportDocument.Close()
+            crReportDocument.Dispose()
             Return False
         End If
 
@@ -622,6 +626,10 @@ Friend Class frmAuxiliaryDrawing
             CrystalReportViewer1.ShowPageNavigateButtons = True
             CrystalReportViewer1.DisplayToolbar = True
             CrystalReportViewer1.ReportSource = crReportDocument
+            If oldReportDocument IsNot Nothing Then
+                oldReportDocument.Close()
+                oldReportDocument.Dispose()
+            End If
         Else
             MsgBox("The system was unable to find any auxilary drawings for this locate." _
                             & ControlChars.NewLine & "Either none exist yet or there is an error accessing the database. ", MsgBoxStyle.Exclamation, "UNABLE TO ACCESS AUXILIARY SHEETS")
