@@ -48,11 +48,14 @@ Public Class frmChangeLocateStatus
 
     Private Sub cmdAccept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAccept.Click
         Try
-            ' Not Started has no branch here, so with it checked the status and description keep
-            ' their earlier values, -1 and empty on first use.
+            ' With no option checked, the status and description keep their earlier values,
+            ' -1 and empty on first use.
             If rbSelectNoShow.Checked Then
                 selectedLocateStatus = 12
                 selectedStatusDesc = "No Show"
+            ElseIf rbSelectNotStarted.Checked Then
+                selectedLocateStatus = 14
+                selectedStatusDesc = "Not Started"
             ElseIf rbSelectReadyForDispatching.Checked Then
                 selectedLocateStatus = 15
                 selectedStatusDesc = "Ready for Dispatching"
