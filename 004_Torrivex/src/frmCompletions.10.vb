@@ -206,7 +206,7 @@ Partial Friend Class frmCompletions
             End If
             Return False
         Finally
-
+            Me.Cursor = Cursors.Default
         End Try
     End Function
 
@@ -478,6 +478,7 @@ Partial Friend Class frmCompletions
         End If
 
         ' Archived rows, marked by their back colour, stay locked.
+        If dgvAuxiliaryDetails.SelectedCells.Count = 0 Then Exit Sub
         If dgvAuxiliaryDetails.SelectedCells(0).Style.BackColor = ArchivedColour Then Exit Sub
 
         ' Only a left double-click on column 6 unlocks the cell, and only for this one edit.
@@ -492,6 +493,7 @@ Partial Friend Class frmCompletions
         dgvAuxiliaryDetails.Rows(e.RowIndex).Cells(e.ColumnIndex).ReadOnly = True
     End Sub
     Private Sub dgvCommonDetails_CellContentClick(ByVal Sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles dgvCommonDetails.CellMouseClick
+        If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Exit Sub
         ' The clicked cell is made current first, so the CurrentCell checks below refer to it.
         dgvCommonDetails.CurrentCell = dgvCommonDetails.Rows(e.RowIndex).Cells(e.ColumnIndex)
         If UserCategoryID = UserCategories.Marker Then
