@@ -48,7 +48,7 @@ Partial Friend Class frmCompletions
                 ' The tick itself is flipped by the left-click block further down, so unticking
                 ' logs nothing.
                 If dgvAuxiliaryDetails.CurrentCell.Value = False Then
-                    Dim frmReasignJustification As frmInput = New frmInput("Please explain why this ticket is to be Reassigned to Mitator Region", "Reassign Ticket")
+                    Using frmReasignJustification As frmInput = New frmInput("Please explain why this ticket is to be Reassigned to Mitator Region", "Reassign Ticket")
                     frmReasignJustification.ShowDialog()
                     ' The locate description is read from column 4 five rows above the Reassign
                     ' row. An empty description, or one without "Waste", is treated as a water
@@ -60,6 +60,7 @@ Partial Friend Class frmCompletions
                     End If
                     ' The autolog keeps the typed justification as its text.
                     CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, AutologTypes.Reassignment, frmReasignJustification.GetResult(), Now, False)
+                    End Using
                 End If
             End If
 
@@ -123,7 +124,7 @@ Partial Friend Class frmCompletions
             End If
 
 
-            Dim frmSelectLocate As New frmSelectPersonToAssignTicketTo
+            Using frmSelectLocate As New frmSelectPersonToAssignTicketTo
             frmSelectLocate.NNX = Assignment.GetFieldValue("MapReference")
             frmSelectLocate.AssignmentID = Assignment.GetFieldValue("AssignmentID")
             frmSelectLocate.PrimaryID = Primary.GetFieldValue("PrimaryID")
@@ -205,7 +206,7 @@ Partial Friend Class frmCompletions
 
             End If
 
-            frmSelectLocate.Dispose()
+            End Using
         Catch ex As Exception
             If GetDebugMode() = DebugMode.DevelopmentMode Then ReportError(ex, "frmCompletions.cmdReassignLocate_Click : System was unable to complete the operation", "ERROR IN frmCompletions.cmdReassignLocate_Click")
         Finally
@@ -271,6 +272,11 @@ Partial Friend Class frmCompletions
 
             Dim dtPrimaryDrawings As DataTable = New DataTable
 
+            If crReportDocumentPrimary IsNot Nothing Then
+                PrimaryReportViewer.ReportSource = Nothing
+                crReportDocumentPrimary.Close()
+                crReportDocumentPrimary.Dispose()
+            End If
             crReportDocumentPrimary = New CrystalDecisions.CrystalReports.Engine.ReportDocument
             ' The report file is looked up in the Reports folder under the startup path, by
             ' drawing type.
@@ -282,7 +288,7 @@ Partial Friend Class frmCompletions
                 If crReportDocumentPrimary.IsLoaded Then
                     crReportDocumentPrimary.SetDataSource(CType(dtPrimaryDrawings, DataTable))
                     PrimaryReportViewer.DisplayToolbar = True
-                    CrystalReportViewer1.ShowPrintButton = False
+                    PrimaryReportViewer.ShowPrintButton = False
                     PrimaryReportViewer.ReportSource = crReportDocumentPrimary
                 End If
             Else
@@ -313,13 +319,18 @@ Partial Friend Class frmCompletions
 
 
             If Assignment.GetFieldValue("CallTypeID") = CallTypes.Sewer_Lateral Then
-                intAuxilaryDrawingID = Assignment.GetFieldValue("AuxiliaryReportTypeID")
+                intAuxilaryDrawingID = 11
             Else
                 intAuxilaryDrawingID = Assignment.GetFieldValue("AuxiliaryReportTypeID")
             End If
 
 
             ' A new report document replaces the previous one on every refresh.
+            If crReportDocument IsNot Nothing Then
+                CrystalReportViewer1.ReportSource = Nothing
+                crReportDocument.Close()
+                crReportDocument.Dispose()
+            End If
             crReportDocument = New CrystalDecisions.CrystalReports.Engine.ReportDocument
             crReportDocument.Load(Application.StartupPath & "\Reports\" & GetDrawingFileName(intAuxilaryDrawingID))
 
