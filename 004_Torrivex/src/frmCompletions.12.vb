@@ -144,8 +144,8 @@ Partial Class frmCompletions
                 Try
                     Dim strLocationsSQL_1 As String
                     ' Only type 2 uses the result. Each UtilityName marks column
-                    ' LocatingFor_<name>. If a name has no such column, the empty Catch stops
-                    ' marking the remaining ones. It also absorbs the error when there is no first
+                    ' LocatingFor_<name>. A name with no such column is skipped. The empty Catch
+                    ' absorbs the error when there is no first
                     ' drawing.
                     If LocatingForType = 1 Then
                         strLocationsSQL_1 = " SELECT PolygonCode, tbAdmin_Utilities.UtilityName, tbAdmin_Utilities.LogoFile, tbAdmin_Utilities.FooterText, tbAdmin_Utilities.HeaderText, tbAdmin_Utilities.UtilityDesc, tbCompletions_AssignmentDetailDrawingsLocatingFor.DrawingID FROM tbCompletions_AssignmentDetailDrawingsLocatingFor JOIN tbCompletions_AssignmentDetailDrawings USING (DrawingID) JOIN tbAdmin_Utilities on tbAdmin_Utilities.UtilityID = tbCompletions_AssignmentDetailDrawingsLocatingFor.UtilityCatID join tbAdmin_UtilityPolygons Using (UtilityID) WHERE tbCompletions_AssignmentDetailDrawingsLocatingFor.DrawingID = " & drFirstDrawing("DrawingID") & " and tbCompletions_AssignmentDetailDrawingsLocatingFor.FieldValue =1"
@@ -155,15 +155,18 @@ Partial Class frmCompletions
                     Dim dtLocatingForField As DataTable = cnn.SelectTable(strLocationsSQL_1, True, False)
                     If LocatingForType = 2 Then
                         For Each dr_2 As DataRow In dtLocatingForField.Rows
-                            dr.Item("LocatingFor_" & dr_2("UtilityName")) = True
+                            If ds.Tables(0).Columns.Contains("LocatingFor_" & dr_2("UtilityName")) Then
+                                dr.Item("LocatingFor_" & dr_2("UtilityName")) = True
+                            End If
                         Next
                     End If
                 Catch
                 End Try
                 ' Setting 60 picks "First L." over "F. Last" (e.g. "Jane Doe" gives "Jane D." or
-                ' "J. Doe"). Both branches need a space in UserName; without one they throw, and
-                ' the method returns Nothing.
-                If Settings.ContainsKey(60) AndAlso Settings(60) = 1 Then
+                ' "J. Doe"). A one-word UserName (a user with no last name) is shown as it is.
+                If UserName.Trim().IndexOf(" ") < 0 Then
+                    dr("LocatedBy") = UserName.Trim()
+                ElseIf Settings.ContainsKey(60) AndAlso Settings(60) = 1 Then
                     Dim strName As String = UserName.Substring(0, UserName.IndexOf(" ")) & " " & (Trim(Mid(UserName, InStr(UserName, " "))).Substring(0, 1)) & "."
                     dr("LocatedBy") = strName
                 Else
@@ -181,10 +184,10 @@ Partial Class frmCompletions
                     ' Assignment have it. Any failure in this block skips the fields after it.
                     If ds.Tables(0).Columns.Contains("DepthOfWork") And Assignment.Fields.Contains("DepthOfWork") Then dr("DepthOfWork") = Assignment.GetFieldValue("DepthOfWork")
                     If ds.Tables(0).Columns.Contains("Cyvivo") And Assignment.Fields.Contains("Cyvivo") Then dr("Cyvivo") = Assignment.GetFieldValue("Cyvivo")
-                    If ds.Tables(0).Columns.Contains("bPremarked") And Assignment.Fields.Contains("bPremarked") Then dr("bPremarked") = CBool(Assignment.GetFieldValue("bPremarked"))
-                    If ds.Tables(0).Columns.Contains("bWorkPlanSubmitted") And Assignment.Fields.Contains("bWorkPlanSubmitted") Then dr("bWorkPlanSubmitted") = CBool(Assignment.GetFieldValue("bWorkPlanSubmitted"))
-                    If ds.Tables(0).Columns.Contains("b3rdPartyLocates") And Assignment.Fields.Contains("b3rdPartyLocates") Then dr("b3rdPartyLocates") = CBool(Assignment.GetFieldValue("b3rdPartyLocates"))
-                    If ds.Tables(0).Columns.Contains("bGoTransitOther") And Assignment.Fields.Contains("bGoTransitOther") Then dr("bGoTransitOther") = CBool(Assignment.GetFieldValue("bGoTransitOther"))
+                    If ds.Tables(0).Columns.Contains("bPremarked") And Assignment.Fields.Contains("bPremarked") AndAlso Assignment.GetFieldValue("bPremarked") <> "" Then dr("bPremarked") = CBool(Assignment.GetFieldValue("bPremarked"))
+                    If ds.Tables(0).Columns.Contains("bWorkPlanSubmitted") And Assignment.Fields.Contains("bWorkPlanSubmitted") AndAlso Assignment.GetFieldValue("bWorkPlanSubmitted") <> "" Then dr("bWorkPlanSubmitted") = CBool(Assignment.GetFieldValue("bWorkPlanSubmitted"))
+                    If ds.Tables(0).Columns.Contains("b3rdPartyLocates") And Assignment.Fields.Contains("b3rdPartyLocates") AndAlso Assignment.GetFieldValue("b3rdPartyLocates") <> "" Then dr("b3rdPartyLocates") = CBool(Assignment.GetFieldValue("b3rdPartyLocates"))
+                    If ds.Tables(0).Columns.Contains("bGoTransitOther") And Assignment.Fields.Contains("bGoTransitOther") AndAlso Assignment.GetFieldValue("bGoTransitOther") <> "" Then dr("bGoTransitOther") = CBool(Assignment.GetFieldValue("bGoTransitOther"))
                     If ds.Tables(0).Columns.Contains("EndExcavationDate") And Assignment.Fields.Contains("EndExcavationDate") AndAlso IsDBNull(Assignment.GetFieldValue("EndExcavationDate")) = False Then dr("EndExcavationDate") = CDate(Assignment.GetFieldValue("EndExcavationDate"))
                 Catch
 
@@ -306,6 +309,8 @@ Partial Class frmCompletions
                                             ' detail is not cleared.
                                             If Not (dr.Item(detail.getValueXSD) = True) Then
                                                 gValue = False
+                                            Else
+                                                gValue = True
                                             End If
                                         End If
                                     Catch ex As Exception
@@ -351,6 +356,8 @@ Partial Class frmCompletions
                                     ' An empty decimal value is stored as 0 so the Decimal column
                                     ' gets a number.
                                     If gValue = "" Then gValue = 0
+                                Case Else
+                                    gValue = detail.getValue
                             End Select
                             dr(detail.getValueXSD) = gValue
                         End If
