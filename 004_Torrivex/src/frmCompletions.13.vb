@@ -158,7 +158,7 @@ Partial Friend Class frmCompletions
                         End If
                         ' The locator is shown as first initial plus everything after the first
                         ' space. For example, "First Last" prints "F. Last".
-                        newRow.Item("LocatedBy") = UserName.Substring(0, 1) & ". " & Trim(Mid(UserName, InStr(UserName, " ")))
+                        newRow.Item("LocatedBy") = If(InStr(UserName.Trim(), " ") = 0, UserName.Trim(), UserName.Substring(0, 1) & ". " & Trim(Mid(UserName, InStr(UserName, " "))))
                         Try
                             newRow.Item("LocatorPhoneNum") = UserPhoneNum
                         Catch
@@ -320,6 +320,8 @@ Partial Friend Class frmCompletions
                                                     value = CBool(False)
 
                                                     GoTo KeepBool
+                                                Else
+                                                    value = CBool(True)
                                                 End If
 
                                             End If
@@ -489,7 +491,7 @@ nextPRow:
                                     End If
 
                                     ' Zero-valued entries, MARKED and CLEARED add no unit text.
-                                    If bil.getValue = 0 Or bil.getValueDesc.ToUpper = "MARKED" Or bil.getValueDesc = "CLEARED" Then
+                                    If bil.getValue = 0 Or bil.getValueDesc.ToUpper = "MARKED" Or bil.getValueDesc.ToUpper = "CLEARED" Then
                                         Continue For
                                     End If
 
