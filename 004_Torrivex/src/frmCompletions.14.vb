@@ -77,8 +77,6 @@ Partial Friend Class frmCompletions
             ' Written to Documents\<AssignmentID>\<docName> under the startup folder. The report
             ' is closed and disposed here, so callers must not use it afterwards.
             crReport.ExportToDisk(ExportFormatType.PortableDocFormat, System.Windows.Forms.Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & docName)
-            crReport.Close()
-            crReport.Dispose()
             ' Turns an export that threw nothing but produced no file into the general failure
             ' message.
             If Not File.Exists(System.Windows.Forms.Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & docName) Then
@@ -93,6 +91,9 @@ Partial Friend Class frmCompletions
                    "this ticket. Please contact your support personnel for " & vbNewLine & _
                    "assistance.  The ticket will not be marked as completed.", MsgBoxStyle.Critical, "ERROR: UNABLE TO UPDATE TICKET")
             success = False
+        Finally
+            crReport.Close()
+            crReport.Dispose()
         End Try
         Return success
     End Function
@@ -249,6 +250,8 @@ Partial Friend Class frmCompletions
                         MsgBox("Due to an report generation error the system Is unable to complete " & vbNewLine & _
                                "this ticket. Please contact your support personnel for " & vbNewLine & _
                                "assistance.  The ticket will Not be marked as completed.", MsgBoxStyle.Critical, "ERROR UNABLE TO UPDATE TICKET")
+                        PrimaryReport.Close()
+                        PrimaryReport.Dispose()
                         Exit Sub
                     End If
                     If Not IsNothing(ReportData) Then
@@ -278,6 +281,9 @@ Partial Friend Class frmCompletions
                     MsgBox("Due to an report generation error the system Is unable to complete " & vbNewLine & _
                                "this ticket. Please contact your support personnel for " & vbNewLine & _
                                "assistance.  The ticket will Not be marked as completed.", MsgBoxStyle.Critical, "ERROR UNABLE TO UPDATE TICKET")
+                    crReportDocument.Close()
+                    crReportDocument.Dispose()
+                    crReportDocument = Nothing
                     Exit Sub
                 End If
 
@@ -302,6 +308,9 @@ Partial Friend Class frmCompletions
                 ElseIf Settings.ContainsKey(57) AndAlso Settings(57) = 1 Then
                     MsgBox("There must be at least one drawing to complete " & vbNewLine & _
                            "this ticket.  The ticket will Not be marked as completed.", MsgBoxStyle.Critical, "ERROR UNABLE TO UPDATE TICKET")
+                    crReportDocument.Close()
+                    crReportDocument.Dispose()
+                    crReportDocument = Nothing
                     Exit Sub
                 End If
 
@@ -365,9 +374,11 @@ Partial Friend Class frmCompletions
                        "the ticket in not in state that allows a status change. " & vbNewLine & _
                        "Pleaes contact your support contact for assistance.")
             End If
-            crReportDocument.Close()
-            crReportDocument.Dispose()
-            crReportDocument = Nothing
+            If Not crReportDocument Is Nothing Then
+                crReportDocument.Close()
+                crReportDocument.Dispose()
+                crReportDocument = Nothing
+            End If
             ' Only category 1 users refresh the locator overview, so frmLocatorOverview must be
             ' set for them.
             If UserCategoryID = 1 Then frmLocatorOverview.RefreshFormData()
@@ -377,7 +388,7 @@ Partial Friend Class frmCompletions
             End If
             ' Only the in-memory values are rolled back here; nothing is written to the database.
             DateCompleted.Text = ""
-            Primary.SetFieldValue("CompletingLocatorID", 0)
+            If Not Primary Is Nothing Then Primary.SetFieldValue("CompletingLocatorID", 0)
             Assignment.SetFieldValue("LocateStatusID", oldStatus)
         Finally
             Cursor = Cursors.Default
