@@ -294,6 +294,7 @@ Partial Class frmCompletions
                         If Not File.Exists(Application.StartupPath & "\Documents\" & Me.Assignment.GetFieldValue("AssignmentID") & "\" & PrintFileName) Then
                             MsgBox("Due to an report generation error the system is unable to complete " & vbCrLf & "this ticket. Please contact your support personnel for " & vbCrLf & "assistance.  The ticket will not be marked as completed.", MsgBoxStyle.Critical, "ERROR: UNABLE TO UPDATE TICKET")
                             Me.Primary.SetFieldValue("CompletingLocatorID", String.Empty)
+                            DateCompleted.Text = String.Empty
                             Me.Assignment.SetFieldValue("LocateStatusID", LocateStatusID)
                             Exit Sub
                         End If
@@ -325,19 +326,22 @@ Partial Class frmCompletions
                     'prepare the print file location
                     PrintFileName = Me.Assignment.GetFieldValue("AssignmentID") & "_" & Me.Primary.GetFieldValue("PrimaryID") & TypeFixName
 
-                    ' A fresh report document for the auxiliary template. The primary one was only
-                    ' closed when it was exported.
+                    ' A fresh report document for the auxiliary template. The previous one is
+                    ' closed first.
+                    DocReport.Close()
                     DocReport = New CrystalDecisions.CrystalReports.Engine.ReportDocument
 
                     Dim ReportPath As String = Application.StartupPath & "\Reports\" & GetDrawingFileName(Me.Assignment.GetFieldValue("AuxiliaryReportTypeID"))
                     DocReport.Load(Application.StartupPath & "\Reports\" & GetDrawingFileName(Me.Assignment.GetFieldValue("AuxiliaryReportTypeID")))
                     DocReport.SetDataSource(auxilaryDataTable)
                     DocReport.ExportToDisk(CrystalDecisions.Shared.ExportFormatType.PortableDocFormat, Application.StartupPath & "\Documents\" & Me.Assignment.GetFieldValue("AssignmentID") & "\" & PrintFileName)
+                    DocReport.Close()
 
                     ' Verify that it exists
                     If Not File.Exists(Application.StartupPath & "\Documents\" & Me.Assignment.GetFieldValue("AssignmentID") & "\" & PrintFileName) Then
                         MsgBox("Due to an report generation error the system is unable to complete " & vbCrLf & "this ticket. Please contact your support personnel for " & vbCrLf & "assistance.  The ticket will not be marked as completed.", MsgBoxStyle.Critical, "ERROR: UNABLE TO UPDATE TICKET")
                         Me.Primary.SetFieldValue("CompletingLocatorID", String.Empty)
+                        DateCompleted.Text = String.Empty
                         Me.Assignment.SetFieldValue("LocateStatusID", LocateStatusID)
                         Exit Sub
                     End If
@@ -355,18 +359,26 @@ Partial Class frmCompletions
 
                 ' LocateTypeID 8 moves to status 23 and every other type to 24, logged as Project
                 ' On Going and Locate On Going respectively.
+                Dim StatusChangeLog As String
                 If Me.Assignment.GetFieldValue("LocateTypeID") = 8 Then
                     Me.Assignment.SetFieldValue("LocateStatusID", 23)
-                    CreateNewAutolog(Me.Assignment.GetFieldValue("AssignmentID"), UserID, 9, LocateStatusDesc.Text & " to Project On Going because user requested change ", Now, False)
+                    StatusChangeLog = LocateStatusDesc.Text & " to Project On Going because user requested change "
                 Else
 
                     Me.Assignment.SetFieldValue("LocateStatusID", 24)
-                    CreateNewAutolog(Me.Assignment.GetFieldValue("AssignmentID"), UserID, 9, LocateStatusDesc.Text & " to Locate On Going because user requested change ", Now, False)
+                    StatusChangeLog = LocateStatusDesc.Text & " to Locate On Going because user requested change "
                 End If
 
 
                 'Update assignment
-                UpdateAssignment()
+                If UpdateAssignment() = False Then
+                    Me.Primary.SetFieldValue("CompletingLocatorID", String.Empty)
+                    Me.Assignment.SetFieldValue("LocateStatusID", LocateStatusID)
+                    DateCompleted.Text = String.Empty
+                    MsgBox("Due to an update error the system is unable to complete " & vbCrLf & "this ticket. Please contact your support personnel for " & vbCrLf & "assistance.  The ticket will not be marked as completed.", MsgBoxStyle.Critical, "ERROR: UNABLE TO UPDATE TICKET")
+                    Exit Sub
+                End If
+                CreateNewAutolog(Me.Assignment.GetFieldValue("AssignmentID"), UserID, 9, StatusChangeLog, Now, False)
 
                 'Load assignment back in (fixes change reference ID bug)
                 LoadAssignment(AssignmentID, PrimaryID)
@@ -460,6 +472,7 @@ Partial Class frmCompletions
                     Exit Sub
                 End If
                 Dim AssistanceReason As String = String.Empty
+                Dim AssistanceLog As String = String.Empty
 
                 Dim frmNew As New frmInput("Please provide an explanation for why you are " & vbCrLf & _
                                             "changing the status to Assistance Required" & vbCrLf & _
@@ -471,18 +484,13 @@ Partial Class frmCompletions
                     Exit Sub
                 Else
                     ' Apostrophes are removed as for the excavation date reason. The log entry is
-                    ' written before the status change and save, so it stays even if they fail.
+                    ' written only after the status change is saved.
                     AssistanceReason = frmNew.GetResult
                     AssistanceReason = AssistanceReason.Replace("'", "")
-                    CreateNewAutolog( _
-                        Me.Assignment.GetFieldValue("AssignmentID"), _
-                        UserID, _
-                        12, _
-                        UserName & " as changed " & LocateStatusDesc.Text & " to Mark as Assistance Required  " & AssistanceReason, _
-                        Now, _
-                        False)
+                    AssistanceLog = UserName & " as changed " & LocateStatusDesc.Text & " to Mark as Assistance Required  " & AssistanceReason
                 End If
 
+                Dim PreviousStatusID As Integer = Me.Assignment.GetFieldValue("LocateStatusID")
                 '26 is the ID for Assistance Required
                 Me.Assignment.SetFieldValue("LocateStatusID", 26)
 
@@ -491,7 +499,12 @@ Partial Class frmCompletions
                 DateCompleted.Text = String.Empty
 
                 'Update assignment
-                UpdateAssignment()
+                If UpdateAssignment() = False Then
+                    Me.Assignment.SetFieldValue("LocateStatusID", PreviousStatusID)
+                    MsgBox("Due to an update error the system is unable to change the status " & vbCrLf & "of this ticket. Please contact your support personnel for " & vbCrLf & "assistance.", MsgBoxStyle.Critical, "ERROR: UNABLE TO UPDATE TICKET")
+                    Exit Sub
+                End If
+                CreateNewAutolog(Me.Assignment.GetFieldValue("AssignmentID"), UserID, 12, AssistanceLog, Now, False)
 
                 'Grab assignment id
                 AssignmentID = CStr(Me.Assignment.GetFieldValue("AssignmentID"))
