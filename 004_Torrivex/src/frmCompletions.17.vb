@@ -75,6 +75,7 @@ Partial Class frmCompletions
                         End If
                     End If
 
+                    Dim locateStatus As Integer = Assignment.GetFieldValue("LocateStatusID")
                     Primary.SetFieldValue("CompletingLocatorID", CurrentCompletingLocator.ID)
                     'This section is to check for a project.  IF the assignment is going to be completed
                     'then change the status and autolog depending on the type of completion.
@@ -101,7 +102,6 @@ Partial Class frmCompletions
                     CompletedBy.Text = comboItems.name
                     If CDbl(Assignment.GetFieldValue("PrimaryReportTypeID")) = AuxillaryReports.Sketch_Expanded Or CDbl(Assignment.GetFieldValue("PrimaryReportTypeID")) = AuxillaryReports.Sketch_Basic Then
                         Dim PrimaryDrawingFileName As String = ""
-                        Dim locateStatus As Integer = Assignment.GetFieldValue("LocateStatusID")
 
                         ' The assignment is saved before the report is built. If saving fails,
                         ' nothing is exported or filed and the form fields are reset.
@@ -124,9 +124,13 @@ Partial Class frmCompletions
                         ' A report with no data table stops completion here, before any folder is
                         ' created or file is written.
                         If IsNothing(dt) Then
-                            Primary.SetFieldValue("CompletingLocatorID", "")
+                            MyRDReport.Close()
+                            MyRDReport.Dispose()
+                            Primary.SetFieldValue("CompletingLocatorID", 0)
+                            Primary.SetFieldValue("Archived", 0)
                             Assignment.SetFieldValue("LocateStatusID", locateStatus)
                             DateCompleted.Text = ""
+                            UpdateAssignment()
                             MsgBox("Due to an report generation error the system is unable to complete " & vbNewLine & _
                                 "this ticket. Please contact your support personnel for " & vbNewLine & _
                                 "assistance.  The ticket will not be marked as completed.", MsgBoxStyle.Critical, "ERROR: UNABLE TO UPDATE TICKET")
@@ -137,17 +141,20 @@ Partial Class frmCompletions
                             ' 1234 and PrimaryID 56 give "1234_56_pri.pdf" in that assignment's
                             ' folder.
                             PrimaryDrawingFileName = Assignment.GetFieldValue("AssignmentID") + "_" + Primary.GetFieldValue("PrimaryID") + "_pri.pdf"
-                            MyRDReport.SetDataSource(dt)
-                            ' Each assignment's generated documents go in their own folder,
-                            ' StartupPath\Documents\<AssignmentID>\, which is created on first
-                            ' use.
-                            If IO.Directory.Exists(Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\") Then
-                            Else
-                                IO.Directory.CreateDirectory(Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\")
-                            End If
-                            MyRDReport.ExportToDisk(CrystalDecisions.Shared.ExportFormatType.PortableDocFormat, Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & PrimaryDrawingFileName)
-                            MyRDReport.Close()
-                            MyRDReport.Dispose()
+                            Try
+                                MyRDReport.SetDataSource(dt)
+                                ' Each assignment's generated documents go in their own folder,
+                                ' StartupPath\Documents\<AssignmentID>\, which is created on first
+                                ' use.
+                                If IO.Directory.Exists(Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\") Then
+                                Else
+                                    IO.Directory.CreateDirectory(Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\")
+                                End If
+                                MyRDReport.ExportToDisk(CrystalDecisions.Shared.ExportFormatType.PortableDocFormat, Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & PrimaryDrawingFileName)
+                            Finally
+                                MyRDReport.Close()
+                                MyRDReport.Dispose()
+                            End Try
 
                             ' The export is confirmed by checking that the file exists. If it is
                             ' missing, the form fields are reset and the ticket is not filed or
@@ -159,8 +166,10 @@ Partial Class frmCompletions
                                   "this ticket. Please contact your support personnel for " & vbNewLine & _
                                   "assistance.  The ticket will not be marked as completed.", MsgBoxStyle.Critical, "ERROR: UNABLE TO UPDATE TICKET")
                                 DateCompleted.Text = ""
-                                Primary.SetFieldValue("CompletingLocatorID", "")
+                                Primary.SetFieldValue("CompletingLocatorID", 0)
+                                Primary.SetFieldValue("Archived", 0)
                                 Assignment.SetFieldValue("LocateStatusID", locateStatus)
+                                UpdateAssignment()
                                 Exit Sub
                             End If
                             ' A failed upload throws into the Catch below, so the database
@@ -364,7 +373,7 @@ Partial Class frmCompletions
             ' With no Primary loaded this still returns True. False comes only from an exception
             ' while setting the field.
             If Primary IsNot Nothing Then
-                Primary.SetFieldValue("ExcavatorCopyStatusID", modGV.ExcavatorStatusCopyStatus.Coming)
+                Primary.SetFieldValue("ExcavatorCopyStatusID", status)
             End If
 
             Return True
