@@ -43,6 +43,7 @@ Partial Class frmCompletions
                     Dim frmScheduleNote As New frmInput("Important:  Identify the person who okayed the excavation date change: ", "INPUT Name of person")
                     frmScheduleNote.ShowDialog()
                     If frmScheduleNote.Cancelled = True Then
+                        frmScheduleNote.Dispose()
                         If ExcavationDate.Text = "" Then
                             Exit Sub
                         Else
@@ -51,6 +52,7 @@ Partial Class frmCompletions
                         End If
                     End If
                     InputResult = frmScheduleNote.GetResult
+                    frmScheduleNote.Dispose()
                     InputResult = InputResult.Replace("'", "")
 
                     'Log autolog
@@ -298,7 +300,7 @@ Partial Class frmCompletions
                                                 " Where AssignmentID = " & Assignment.GetFieldValue("AssignmentID") & _
                                                 " and FileName = '" & FileName.Replace("'", "''") & "'")
                             Else
-                                Exit Sub
+                                Continue For
                             End If
                         Else
                             System.IO.File.Copy(FilePath, FileNewPath)
