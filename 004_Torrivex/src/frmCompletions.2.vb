@@ -111,6 +111,12 @@ Partial Friend Class frmCompletions
             If Not components Is Nothing Then
                 components.Dispose()
             End If
+            If Not CollapseImage Is Nothing Then
+                CollapseImage.Dispose()
+            End If
+            If Not ExpandImage Is Nothing Then
+                ExpandImage.Dispose()
+            End If
         End If
         MyBase.Dispose(Disposing)
     End Sub
