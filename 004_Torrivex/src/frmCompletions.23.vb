@@ -129,9 +129,9 @@ Partial Friend Class frmCompletions
                         ' valid SQL literal.
                         Dim fString As String = "Select EmailAddress from EmailBlacklist where EmailAddress='" & email.Text.Replace("'", "''") & "'"
                         Dim blistaddr As String = cnnServerConnection.SelectScalar(fString, True, False)
-                        ' An address counts as blacklisted only when the lookup returns exactly
-                        ' the text in the box.
-                        If blistaddr <> email.Text Then
+                        ' An address counts as blacklisted when the lookup returns the text in
+                        ' the box, ignoring letter case.
+                        If String.Compare(blistaddr, email.Text, True) <> 0 Then
                             Dim qFaxID As Int64 = gq.AddEmail(Primary.GetFieldValue("PrimaryID"), email.Text, Assignment.GetFieldValue("AssignmentID"), 0, 1)
                             gq.AddStatus("Email", qFaxID, FaxQueue.FaxStatus.Gathered, "")
                             bMail = True
@@ -171,8 +171,9 @@ Partial Friend Class frmCompletions
     ''' refreshed last so they reflect the new file.
     ''' </summary>
     Private Sub btnTakePicture_Click(sender As System.Object, e As System.EventArgs) Handles btnTakePicture.Click
+        Dim frm As frmCaptureImage = Nothing
         Try
-            Dim frm As New frmCaptureImage
+            frm = New frmCaptureImage
             Dim tFileDestination As String
             If frm.ShowDialog() = DialogResult.OK Then
                 ' OK with no bitmap saves nothing.
@@ -220,6 +221,11 @@ Partial Friend Class frmCompletions
             End If
         Catch ex As System.Exception
             If CodeConstructionTools.GetDebugMode() = 1 Then CodeConstructionTools.ReportError(ex, "btnTakePicture_Click: System was unable to complete the operation", "ERROR IN btnTakePicture_Click")
+        Finally
+            If frm IsNot Nothing Then
+                If frm.bitmap IsNot Nothing Then frm.bitmap.Dispose()
+                frm.Dispose()
+            End If
         End Try
     End Sub
 
