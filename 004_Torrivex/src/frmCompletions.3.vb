@@ -154,6 +154,7 @@ Partial Friend Class frmCompletions
 
 			'If updated or completely old, set to ArchivedColour
 			Dim assId As Long = Assignment.GetFieldValue("AssignmentID")
+			dgvDocuments.CurrentCell = Nothing
 			For Each row As DataGridViewRow In dgvDocuments.Rows
 				' Rows from another assignment (pulled in as related updates) and previous
 				' documents are shaded as archived.
@@ -173,7 +174,7 @@ Partial Friend Class frmCompletions
 
 			dgvDocuments.ClearSelection()
 		Catch ex As Exception
-
+			If CodeConstructionTools.GetDebugMode() = 1 Then CodeConstructionTools.ReportError(ex, "frmCompletions.SetupDocumentsGrid: System was unable to complete the operation", "ERROR IN frmCompletions.SetupDocumentsGrid")
 		End Try
 
 	End Sub
