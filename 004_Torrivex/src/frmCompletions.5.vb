@@ -278,29 +278,29 @@ Partial Friend Class frmCompletions
                 End If
                 If PhoneNumber.Text <> String.Empty AndAlso (UserCategoryID <> 1) Then
                     PhoneNumber.Cursor = Cursors.Hand
-                    PhoneNumber.Font = New Font(PhoneNumber.Font.FontFamily, PhoneNumber.Font.Size, FontStyle.Underline Or FontStyle.Bold)
+                    SetNumberFont(PhoneNumber, FontStyle.Underline Or FontStyle.Bold)
                     PhoneNumber.ForeColor = SystemColors.HotTrack
                 Else
                     PhoneNumber.Cursor = Cursors.IBeam
-                    PhoneNumber.Font = New Font(PhoneNumber.Font.FontFamily, PhoneNumber.Font.Size, FontStyle.Bold)
+                    SetNumberFont(PhoneNumber, FontStyle.Bold)
                     PhoneNumber.ForeColor = SystemColors.WindowText
                 End If
                 If AlternativeNumber.Text <> String.Empty AndAlso (UserCategoryID <> 1) Then
                     AlternativeNumber.Cursor = Cursors.Hand
-                    AlternativeNumber.Font = New Font(AlternativeNumber.Font.FontFamily, AlternativeNumber.Font.Size, FontStyle.Underline Or FontStyle.Bold)
+                    SetNumberFont(AlternativeNumber, FontStyle.Underline Or FontStyle.Bold)
                     AlternativeNumber.ForeColor = SystemColors.HotTrack
                 Else
                     AlternativeNumber.Cursor = Cursors.IBeam
-                    AlternativeNumber.Font = New Font(AlternativeNumber.Font.FontFamily, AlternativeNumber.Font.Size, FontStyle.Bold)
+                    SetNumberFont(AlternativeNumber, FontStyle.Bold)
                     AlternativeNumber.ForeColor = SystemColors.WindowText
                 End If
                 If CellNumber.Text <> String.Empty AndAlso (UserCategoryID <> 1) Then
                     CellNumber.Cursor = Cursors.Hand
-                    CellNumber.Font = New Font(CellNumber.Font.FontFamily, CellNumber.Font.Size, FontStyle.Underline Or FontStyle.Bold)
+                    SetNumberFont(CellNumber, FontStyle.Underline Or FontStyle.Bold)
                     CellNumber.ForeColor = SystemColors.HotTrack
                 Else
                     CellNumber.Cursor = Cursors.IBeam
-                    CellNumber.Font = New Font(CellNumber.Font.FontFamily, CellNumber.Font.Size, FontStyle.Bold)
+                    SetNumberFont(CellNumber, FontStyle.Bold)
                     CellNumber.ForeColor = SystemColors.WindowText
                 End If
             End If
@@ -425,5 +425,12 @@ Partial Friend Class frmCompletions
         Finally
         End Try
     End Function
+
+    Private Sub SetNumberFont(ByVal ctl As Control, ByVal style As FontStyle)
+        Dim oldFont As Font = ctl.Font
+        If oldFont.Style = style Then Return
+        ctl.Font = New Font(oldFont.FontFamily, oldFont.Size, style)
+        If oldFont IsNot Control.DefaultFont AndAlso (ctl.Parent Is Nothing OrElse oldFont IsNot ctl.Parent.Font) Then oldFont.Dispose()
+    End Sub
 
 End Class
