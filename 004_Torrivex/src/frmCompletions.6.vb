@@ -28,7 +28,8 @@ Partial Friend Class frmCompletions
                     SubStatus.SelectedItem = c
                 End If
             Next
-        Catch
+        Catch ex As Exception
+            If GetDebugMode() = DebugMode.DebugOn Then ReportError(ex, "frmCompletions.PopulateSubStatus: System was unable to complete the operation", "ERROR IN frmCompletions.PopulateSubStatus")
         End Try
     End Sub
 
