@@ -128,7 +128,7 @@ Partial Class frmCompletions
             Me.Primary.TransferContentsFromGridToSubCollection(Me.dgvAuxiliaryDetails, 7, 6, Me.Primary.primaryDetailsCollection)
             'Determine is the record that needs to be updated is the utility record or the unutility (billing) record
             'The first test (left argument - row in the data table representing utility, cell 4) checks to see if the user clicked
-            If (dgvAuxiliaryDetails.SelectedCells Is Nothing) OrElse ((dgvAuxiliaryDetails.Rows(dgvAuxiliaryDetails.SelectedCells(0).RowIndex).Cells(4).Value = "") And (dgvAuxiliaryDetails.Rows(dgvAuxiliaryDetails.SelectedCells(0).RowIndex).Cells(5).Value = "")) Then
+            If (dgvAuxiliaryDetails.SelectedCells.Count = 0) OrElse ((dgvAuxiliaryDetails.Rows(dgvAuxiliaryDetails.SelectedCells(0).RowIndex).Cells(4).Value = "") And (dgvAuxiliaryDetails.Rows(dgvAuxiliaryDetails.SelectedCells(0).RowIndex).Cells(5).Value = "")) Then
                 MsgBox("A delete utility operation cannot be performed, since there is no utility selected.  " & _
                 "Please select the utility you wish to delete by clicking on it is the data table, and try again.", MsgBoxStyle.Information, "CANNOT COMPLETE OPERATION")
             Else
