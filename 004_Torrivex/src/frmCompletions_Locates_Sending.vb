@@ -56,7 +56,7 @@ Partial Class frmCompletions
                 Dim BillingCategoryID As Integer
                 For Each dr As DataRow In dtLSPs.Rows
                     isEmail = CBool(dr("isEmail"))
-                    If Not IsDBNull(dr("EmailAddress")) Then emailAddress = dr("EmailAddress")
+                    emailAddress = If(IsDBNull(dr("EmailAddress")), String.Empty, CStr(dr("EmailAddress")))
                     Dim UtilityID As Integer = dr("UtilityID")
                     BillingCategoryID = CInt(dr("BillingCategoryID"))
 
@@ -96,7 +96,7 @@ Partial Class frmCompletions
                     Dim sBilling As String = "update tbCompletions_Billing set FieldValue=1 where AuxiliaryDetailID=" & lpID & " and UtilityBillingCatID=" & BillingCategoryID
                     Torrivex.modGV.cnnServerConnection.ExecuteNonQuery(sBilling)
                 Next
-                CreateNewAutolog(AssignmentID, UserID, 42, "Queued TO BE LOCATED to LSP(" & dtLSPs.Rows(0).Item("Name") & "):" & s, Now, False)
+                If dtLSPs.Rows.Count > 0 Then CreateNewAutolog(AssignmentID, UserID, 42, "Queued TO BE LOCATED to LSP(" & dtLSPs.Rows(0).Item("Name") & "):" & s, Now, False)
             Next
 
         Catch ex As Exception
