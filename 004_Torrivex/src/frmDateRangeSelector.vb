@@ -27,6 +27,7 @@ Public Class frmDateRangeSelector
         ' viewer is dismissed.
         CrystalView.Generate(_Report(Me.calStartDate.SelectedDate, Me.calEndDate.SelectedDate), _ReportFile)
         CrystalView.ShowDialog()
+        CrystalView.Dispose()
         Me.Close()
     End Sub
 
