@@ -355,7 +355,7 @@ Public Class frmDispatchEmergency
 	''' <summary>
 	''' WhereClause must start with " WHERE" because setting 44 appends an AND to it. groupbyClause
 	''' and OrderByClause are appended as given. The column aliases are the names used by
-	''' ColumnOrderDict, ColumnWidth and the hidden lists. Returns Nothing on any failure.
+	''' ColumnOrderDict, ColumnWidth and the hidden lists. Any failure is passed on to the caller.
 	''' </summary>
 	Private Function PopulateGrid(grid As CustomDataGridView, WhereClause As String, Optional OrderByClause As String = "", Optional groupbyClause As String = "") As DataTable
 		Try
@@ -442,10 +442,11 @@ Public Class frmDispatchEmergency
 																OrderByClause
 			Dim dbReturnValue As VelviDex.DBResult
 			dbReturnValue = modGV.cnnServerConnection.SelectTable(strSQLCmd, True, False)
+			If Not dbReturnValue.success Then Throw New Exception(dbReturnValue.errorMessage)
 			dtActualData = CType(dbReturnValue.result, DataTable)
 			Return dtActualData
 		Catch ex As Exception
-			Return Nothing
+			Throw
 		Finally
 
 		End Try
@@ -557,6 +558,13 @@ Public Class frmDispatchEmergency
 
             Me.Cursor = Cursors.WaitCursor
 
+            Dim keptTickets As New List(Of Int64)
+            If retainSelectedRows Then
+                For Each row As DataGridViewRow In dgvTicketOverviewScreen.SelectedRows
+                    keptTickets.Add(row.Cells("AssignmentID").Value)
+                Next
+            End If
+
             Dim strSQLWhere As String
 
             ' Lists only unassigned tickets that are not archived and not completed. It leaves out
@@ -570,6 +578,14 @@ Public Class frmDispatchEmergency
                             " and tbCompletions_Primary.DateCompleted is null "
 
             dgvTicketOverviewScreen.DataSource = PopulateGrid(dgvTicketOverviewScreen, strSQLWhere)
+            If keptTickets.Count > 0 Then
+                dgvTicketOverviewScreen.ClearSelection()
+                For Each row As DataGridViewRow In dgvTicketOverviewScreen.Rows
+                    If keptTickets.Contains(row.Cells("AssignmentID").Value) Then
+                        row.Selected = True
+                    End If
+                Next
+            End If
             ' DataSource assignment runs DataBindingComplete and ReorderColumns before it returns,
             ' so recording is switched back on only afterwards.
             DontReorderColumns = False   'from now on sort/column moves saved
@@ -735,6 +751,7 @@ Public Class frmDispatchEmergency
                 e.Graphics.DrawLine(rowSelectedBoxPen, rowSelectedLeft, rowSelectedBottom, rowSelectedRight, rowSelectedBottom)
             Catch
             End Try
+            rowSelectedBoxPen.Dispose()
 
         End If
 
