@@ -60,11 +60,12 @@ Partial Public Class frmDispatchOverviewScreen
     End Sub
 
     Private Sub btnAssignByMap_Click(sender As Object, e As EventArgs) Handles btnAssignByMap.Click
-        Dim frmAssignTickets As New frmSelectPersonToAssignTicketTo
-        frmAssignTickets.ShowDialog()
-        ' A cancelled choice exits before anything is written.
-        If frmAssignTickets.bCancelled Then Exit Sub
-        cnnServerConnection.ExecuteNonQuery("Update tbCompletions_Assignments Set CurrentLocatorID = " & frmAssignTickets.SelectedUserID & " Where AssignmentID = " & CLng(Val(lblAssign.Text)))
+        Using frmAssignTickets As New frmSelectPersonToAssignTicketTo
+            frmAssignTickets.ShowDialog()
+            ' A cancelled choice exits before anything is written.
+            If frmAssignTickets.bCancelled Then Exit Sub
+            cnnServerConnection.ExecuteNonQuery("Update tbCompletions_Assignments Set CurrentLocatorID = " & frmAssignTickets.SelectedUserID & " Where AssignmentID = " & CLng(Val(lblAssign.Text)))
+        End Using
         Dim strLocations As String = ""
 
         If Settings.ContainsKey(19) AndAlso
@@ -175,6 +176,7 @@ Partial Public Class frmDispatchOverviewScreen
 
     Private Sub btnExportCSV_Click(sender As Object, e As EventArgs) Handles btnExportCSV.Click
         Dim grid As Object = DetermineActiveGrid()
+        If Not TypeOf grid Is CustomDataGridView Then Exit Sub
 
         Dim exportFileDialog As New SaveFileDialog()
         exportFileDialog.DefaultExt = "csv"
@@ -206,7 +208,7 @@ Partial Public Class frmDispatchOverviewScreen
                     ' Each value is quoted and followed by a comma, including the last. Data rows
                     ' end with a bare LF, while the header line comes from WriteLine.
                     writer.Write("""")
-                    writer.Write(value)
+                    writer.Write(If(value, "").Replace("""", """"""))
                     writer.Write("""")
                     writer.Write(",")
                 Next
