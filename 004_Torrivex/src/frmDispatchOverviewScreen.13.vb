@@ -183,7 +183,8 @@ Partial Public Class frmDispatchOverviewScreen
 
             Dim d As DataTable = cnn.SelectTable(strSQL, True, False)
             Return d
-        Catch
+        Catch ex As Exception
+            If GetDebugMode() = 1 Then ReportError(ex, " PopulateGrid: System was unable to complete the operation", "ERROR IN PopulateGrid")
             Return Nothing
         Finally
         End Try
@@ -328,23 +329,32 @@ Partial Public Class frmDispatchOverviewScreen
 
 #Region " Mapping "
     Private Sub btnSaveRegions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveRegions.Click
-        cnn.ExecuteNonQuery("Truncate Table DispatchAreaGPS")
         Dim raw As String = wbMap.Document.GetElementById("polys").InnerText 'get raw polys
         Dim polys() As String = raw.Split("|")
-        For Each poly As String In polys
-            If poly = "" Then Continue For
-            Dim gps() As String = poly.Split(" ")
-            Dim ID As Integer = gps(0)
-            Dim index As Integer = 0
-            For Each point As String In gps
-                If index = 0 Then index += 1 : Continue For
-                Dim latlong() As String = point.Split(",")
-                Dim latValue, lngValue As Double
-                If Not Double.TryParse(latlong(0), NumberStyles.Float, CultureInfo.InvariantCulture, latValue) OrElse Not Double.TryParse(latlong(1), NumberStyles.Float, CultureInfo.InvariantCulture, lngValue) Then Continue For
-                Dim lat As String = latValue.ToString("R", CultureInfo.InvariantCulture)
-                Dim lng As String = lngValue.ToString("R", CultureInfo.InvariantCulture)
-                cnn.ExecuteNonQuery("Insert Into DispatchAreaGPS (AreaID, Lat, Lng) Values (" & ID & "," & lat & "," & lng & ")")
+        Dim inserts As New List(Of String)
+        Try
+            For Each poly As String In polys
+                If poly = "" Then Continue For
+                Dim gps() As String = poly.Split(" ")
+                Dim ID As Integer = gps(0)
+                Dim index As Integer = 0
+                For Each point As String In gps
+                    If index = 0 Then index += 1 : Continue For
+                    Dim latlong() As String = point.Split(",")
+                    Dim latValue, lngValue As Double
+                    If Not Double.TryParse(latlong(0), NumberStyles.Float, CultureInfo.InvariantCulture, latValue) OrElse Not Double.TryParse(latlong(1), NumberStyles.Float, CultureInfo.InvariantCulture, lngValue) Then Continue For
+                    Dim lat As String = latValue.ToString("R", CultureInfo.InvariantCulture)
+                    Dim lng As String = lngValue.ToString("R", CultureInfo.InvariantCulture)
+                    inserts.Add("Insert Into DispatchAreaGPS (AreaID, Lat, Lng) Values (" & ID & "," & lat & "," & lng & ")")
+                Next
             Next
+        Catch ex As Exception
+            If GetDebugMode() = 1 Then ReportError(ex, " btnSaveRegions_Click: System was unable to complete the operation", "ERROR IN btnSaveRegions_Click")
+            Exit Sub
+        End Try
+        cnn.ExecuteNonQuery("Truncate Table DispatchAreaGPS")
+        For Each insertSql As String In inserts
+            cnn.ExecuteNonQuery(insertSql)
         Next
     End Sub
 
