@@ -197,8 +197,9 @@ Partial Public Class frmDispatchOverviewScreen
     ''' </summary>
     Private Sub Button14_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnGoMetro.Click
         Try
-            Dim privateEntryForm As New frmPrivateEntryDordeZo
-            privateEntryForm.ShowDialog()
+            Using privateEntryForm As New frmPrivateEntryDordeZo
+                privateEntryForm.ShowDialog()
+            End Using
             RefreshFormData(True, False, True, "Unused")
         Catch ex As Exception
             If GetDebugMode() = 1 Then ReportError(ex, " Button17_Click: System was unable to complete the operation", "ERROR IN Opening private locate screen")
@@ -294,24 +295,30 @@ Partial Public Class frmDispatchOverviewScreen
                 Dim splitOptions As New frmUtilitySplitOptions
                 splitOptions.addUtilityCheckBoxes(utilityNames, utilityIDs)
                 If splitOptions.ShowDialog() <> DialogResult.OK Then
+                    splitOptions.Dispose()
                     Exit Sub
                 End If
                 ' The Finally block restores the cursor, including on the Exit Sub paths.
                 Me.Cursor = Cursors.WaitCursor
                 Dim selectedUtilityIDs As List(Of Integer) = splitOptions.getUtilityIDsSelected()
                 Dim selectedUtilityNames As List(Of String) = splitOptions.getUtilityNamesSelected()
+                splitOptions.Dispose()
 
                 For ticketNumber As Integer = 0 To selectedAssignmentIDs.Count - 1
                     Dim splitPrimaryID As Long = selectedPrimaryIDs(ticketNumber)
                     Dim splitAssignmentID As Long = selectedAssignmentIDs(ticketNumber)
                     ' splitExplanation is still empty here, so every split log entry reads "Split:
                     ' ".
-                    SplitTicket(splitPrimaryID, splitAssignmentID, selectedUtilityIDs, splitExplanation)
-                    CreateNewAutolog(CInt(splitAssignmentID), UserID, CStr(52), "Split: " & splitExplanation, Now, False)
+                    Try
+                        SplitTicket(splitPrimaryID, splitAssignmentID, selectedUtilityIDs, splitExplanation)
+                        CreateNewAutolog(CInt(splitAssignmentID), UserID, CStr(52), "Split: " & splitExplanation, Now, False)
+                    Catch
+                        ' SplitTicket has reported the failure; the split is not logged.
+                    End Try
                 Next
 
-                ' Reasons are recomputed from the data gathered before splitting; the outcome of
-                ' SplitTicket is not checked. A ticket is listed when it was skipped, has 0 or 1
+                ' Reasons are recomputed from the data gathered before splitting; a failed
+                ' SplitTicket is reported when it fails. A ticket is listed when it was skipped, has 0 or 1
                 ' utility, or lacks a chosen utility.
                 Dim anyNotSplit As Boolean = False
                 Dim reportMessage As String = "The following Selected tickets were not fully split." & vbLf & "Reasons:" & vbCrLf
@@ -446,6 +453,9 @@ Partial Public Class frmDispatchOverviewScreen
                             ' no utilities before this one is reassigned to it. Its AssignmentID
                             ' is then read back through the returned PrimaryID.
                             newPrimaryID = DuplicateTicket(CLng(detailRow("AssignmentID")), CLng(detailRow("PrimaryID")), False, False)
+                            If newPrimaryID = 0 Then
+                                Throw New Exception("SplitTicket - Ticket duplication failed")
+                            End If
                             newAssignmentID = cnnServerConnection.SelectScalar("SELECT AssignmentID FROM tbCompletions_Primary where PrimaryID=" & newPrimaryID, True, False)
                             reassignUtility(CLng(detailRow("UtilityID")), PrimaryID, newPrimaryID)
                             reassignPrimaryDetails(CLng(detailRow("UtilityID")), PrimaryID, newPrimaryID)
@@ -474,6 +484,7 @@ Partial Public Class frmDispatchOverviewScreen
             RemoveOutdatedPolygonEntries(PrimaryID, AssignmentID)
         Catch ex As Exception
             If GetDebugMode() = 1 Then ReportError(ex, "frmDispatchOverview.SplitTicket : System was unable to complete the operation", "ERROR IN frmDispatchOverview.SplitTicket")
+            Throw
         End Try
     End Sub
 
