@@ -143,18 +143,20 @@ Partial Public Class frmDispatchOverviewScreen
             ' Rows are ordered by EntryDate descending, so the details panel opens on the newest
             ' report. An empty table blanks the panel instead of indexing row 0.
             If dtDamages.Rows.Count > 0 Then
+                BlankDamageDetails()
                 PopulateDamageDetails(dtDamages.Rows(0)("AssignmentID"))
             Else
                 BlankDamageDetails()
             End If
 
             DontReorderColumns = False
+            Return True
         Catch ex As Exception
             If GetDebugMode() = 1 Then
                 ReportError(ex, " PopulateDamages: System was unable to complete the operation", "ERROR IN PopulateDamages")
             End If
         Finally
-
+            DontReorderColumns = False
         End Try
     End Function
 
