@@ -166,7 +166,7 @@ Partial Public Class frmDispatchOverviewScreen
 
         ' One figure covering the e-mail, fax and hazard queues, counting items with StatusID 2 or
         ' 8.
-        faxMaint = conDispOverview.SelectScalar("select sum(Num) from (SELECT count(EmailQueue.EmailID) as Num FROM `EmailQueue`  WHERE StatusID in (2,8) union Select count(FaxQueue.FaxID) as Num from FaxQueue where StatusID in (2,8) union Select count(HazardQueue.EmailID) as Num from HazardQueue where StatusID in (2,8)) as t", True, False)
+        faxMaint = conDispOverview.SelectScalar("select sum(Num) from (SELECT count(EmailQueue.EmailID) as Num FROM `EmailQueue`  WHERE StatusID in (2,8) union all Select count(FaxQueue.FaxID) as Num from FaxQueue where StatusID in (2,8) union all Select count(HazardQueue.EmailID) as Num from HazardQueue where StatusID in (2,8)) as t", True, False)
 
         numFaxMaintenance = faxMaint
 
