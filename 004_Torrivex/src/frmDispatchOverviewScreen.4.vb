@@ -131,6 +131,7 @@ Partial Public Class frmDispatchOverviewScreen
         ' The grid is late-bound, so its SelectedRows and tag are resolved at run time. Its tag is
         ' passed on to RefreshFormData.
         Dim tmpgridView As Object = DetermineActiveGrid()
+        Dim PopupUserSelection As frmSelectPersonToAssignTicketTo = Nothing
         Try
 
             'First, push all the data in the data collection into the database...
@@ -181,7 +182,7 @@ Partial Public Class frmDispatchOverviewScreen
                 End If
                 'Let's set up a form so that we can pick a user to assign tickets to.
 
-                Dim PopupUserSelection As New frmSelectPersonToAssignTicketTo
+                PopupUserSelection = New frmSelectPersonToAssignTicketTo
                 ' Only a single selection passes its IDs and MapRef, which is skipped when DBNull.
                 ' Any larger selection just sets MultipleRows.
                 If tmpgridView.SelectedRows.Count = 1 Then 'Only one row.  We want to highlight it
@@ -317,6 +318,10 @@ Partial Public Class frmDispatchOverviewScreen
 
 
                             cnnServerConnection.ExecuteNonQuery(strQueryString)
+                            ' DateCompleted lives on the primary record, not the assignment.
+                            If sAdditionalSQL_AddlUpdate <> String.Empty Then
+                                cnnServerConnection.ExecuteParameterizedNonQuery("update tbCompletions_Primary set DateCompleted=Null where PrimaryID = @PrimaryID", New Dictionary(Of String, Object) From {{"@PrimaryID", CLng(primaryID)}}, False)
+                            End If
                             ' One autolog entry of type 6 is written per assigned row, naming both
                             ' the acting user and the new assignee.
                             CreateNewAutolog(dgvLocalRows.Cells("AssignmentID").Value, UserID, 6, "Assigned by " & UserName & " to " & PopupUserSelection.SelectedUserName, Now, False)
@@ -363,6 +368,9 @@ Partial Public Class frmDispatchOverviewScreen
         Finally
             Me.Cursor = Cursors.Default
             lbUnassignedTicketsTab_ProcessingRequest.Visible = False
+            If PopupUserSelection IsNot Nothing Then
+                PopupUserSelection.Dispose()
+            End If
             timerRefreshOverview.Start()
         End Try
 
