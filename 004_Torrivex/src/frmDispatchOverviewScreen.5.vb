@@ -69,6 +69,14 @@ Partial Public Class frmDispatchOverviewScreen
                 End If
             End If
         Catch ex As Exception
+            tcSearchControl.Enabled = True
+            tcOverviewScreen.Enabled = True
+            pbSearchBar.Visible = False
+            cmdSearchForLocatorOrLeadHand.Enabled = True
+            cmdFullSearch.Enabled = True
+            cmdIDSearch.Enabled = True
+            cmdRequestNumSearch.Enabled = True
+            txtSearchResultsFeedback.Text = "SEARCH COULD NOT BE COMPLETED"
             If GetDebugMode() = 1 Then ReportError(ex, "frmDispatchOverview.SearchBy : System was unable to complete the operation", "ERROR IN frmDispatchOverview.SearchBy")
         Finally
             timerRefreshOverview.Start()
@@ -257,10 +265,12 @@ Partial Public Class frmDispatchOverviewScreen
 
             For Each frmCompletion As frmCompletions In frmCompletionCollection
                 Dim assign As Assignment = frmCompletion.Assignment
-                Dim primaryRecord As Primary = frmCompletion.Primary
-                frmCompletion.LoadAssignment(assign.GetFieldValue("AssignmentID"), primaryRecord.GetFieldValue("PrimaryID"))
+                If Not assign Is Nothing Then
+                    Dim primaryRecord As Primary = frmCompletion.Primary
+                    frmCompletion.LoadAssignment(assign.GetFieldValue("AssignmentID"), primaryRecord.GetFieldValue("PrimaryID"))
 
-                frmCompletion.UpdateDisplay()
+                    frmCompletion.UpdateDisplay()
+                End If
             Next
 
 
@@ -319,6 +329,7 @@ Partial Public Class frmDispatchOverviewScreen
             If GetDebugMode() = 1 Then ReportError(ex, "frmOverviewDispatch.PrintTickets (" & Button.Name & "): System was unable to complete the operation", "ERROR IN frmOverviewDispatch.PrintTickets")
         Finally
             Me.Cursor = Cursors.Default
+            timerRefreshOverview.Start()
         End Try
 
     End Sub
