@@ -76,7 +76,7 @@ Partial Public Class frmDispatchOverviewScreen
 
                                 primaryID = DocSplit(1).Split("."c).First
                             End If
-                            ' A second part that is not numeric makes CInt throw; the empty Catch
+                            ' A second part that is not numeric makes CInt throw; the first Catch
                             ' then skips that one document and the loop goes on.
                             If CInt(primaryID) = intSubNum Then
                                 Dim descrip As String = cnnDocConnection.SelectScalar("Select Description from tbCompletions_Documents Where DocumentID = " & dro("DocumentID"))
@@ -97,7 +97,9 @@ Partial Public Class frmDispatchOverviewScreen
                                 & "Description = """ + descrip.Replace("""", """""") + """ " _
                                 & "Where DocumentID = " & dro("DocumentID"))
                             End If
-                        Catch
+                        Catch ex As InvalidCastException
+                        Catch ex As Exception
+                            If GetDebugMode() = 1 Then ReportError(ex, "cmdUncomplete_Click: System was unable to mark document " & dro("DocumentID").ToString & " as invalid", "ERROR IN cmdUncomplete_Click")
                         End Try
                     End If
                 Next
@@ -313,7 +315,7 @@ Partial Public Class frmDispatchOverviewScreen
                 txtSearchResultsFeedback.Text = "THERE WERE " & ActiveGrid.Rows.Count & " MATCHES TO YOUR SEARCH CRITERIA"
             End If
 
-            If cbFoundItem.ID > 0 Then
+            If cbFoundItem.ID <= 0 Then
                 txtSearchResultsFeedback.Text = txtSearchResultsFeedback.Text & " - EXCLUDING COMPLETED TICKETS"
             End If
 
