@@ -51,6 +51,8 @@ Partial Public Class frmDispatchOverviewScreen
                 SubNum = row.Cells("SubNum").Value
                 RequestNum = row.Cells("RequestNum").Value
                 Status = 0
+                response = 0
+                email = String.Empty
 
                 ' This cell holds the FaxQueue ID for fax rows and the EmailQueue ID for email
                 ' rows, so its meaning depends on FaxGridType.
@@ -81,12 +83,14 @@ Partial Public Class frmDispatchOverviewScreen
 
                         ' The dialog result is kept as text and written into the log entry.
                         email = PriEmail.ShowDialog
+                        response = tempgridType
                         logStatus = AutoLogStatus.EmailCompleted
                         addResponse = " Tried email address:" & email
                     Case 2
                         ' Hazard rows are flagged for priority in the queue without opening a
                         ' dialog.
                         fq.EditHazardEmailforPriority(CLng(FaxId), 1)
+                        response = tempgridType
                         logStatus = AutoLogStatus.EmailCompleted
                         addResponse = " Tried email address:" & email
                     Case 3
@@ -149,7 +153,7 @@ Partial Public Class frmDispatchOverviewScreen
 
                 ' The email ID is looked up from SubNum because this path does not read the FaxID
                 ' cell.
-                Dim PriEmail As New PriorityEmail(RequestNum, GetEmailID(CLng(SubNum)), CLng(SubNum), "3rdParty", email, "")
+                Dim PriEmail As New PriorityEmail(RequestNum, GetEmailID(CLng(SubNum)), CLng(SubNum), email, "3rdParty", "")
                 email = PriEmail.ShowDialog
                 CreateNewAutolog(CInt(AssignmentID), UserID, AutoLogStatus.EmailCompleted, " Tried email address:" & email, Now, False)
             Next
@@ -250,6 +254,7 @@ Partial Public Class frmDispatchOverviewScreen
             End If
 
             ' Only the first selected row is shown, even when several are selected.
+            Call BlankDamageDetails()
             Call PopulateDamageDetails(dgvDamages.SelectedRows(0).Cells("AssignmentID").Value)
 
         Catch ex As Exception
