@@ -118,10 +118,10 @@ Partial Public Class frmEVBENORInvoicing
             Dim dt As DataTable = res.result
             Dim dr As DataRow = dt.Rows(0)
             fileLocation = GetLateReportPath(dr.Item("LACFileName"))
-            Dim fs As New FileStream(fileLocation, FileMode.Create, FileAccess.Write)
-            Dim in_file As Byte() = dr.Item("LACFile")
-            fs.Write(in_file, 0, in_file.Length)
-            fs.Close()
+            Using fs As New FileStream(fileLocation, FileMode.Create, FileAccess.Write)
+                Dim in_file As Byte() = dr.Item("LACFile")
+                fs.Write(in_file, 0, in_file.Length)
+            End Using
             Process.Start(fileLocation)
         Catch ex As Exception
             If CodeConstructionTools.GetDebugMode = 1 Then
@@ -149,10 +149,10 @@ Partial Public Class frmEVBENORInvoicing
             Dim dt As DataTable = res.result
             Dim dr As DataRow = dt.Rows(0)
             fileLocation = GetLateReportPath(dr.Item("LateFileName"))
-            Dim fs As New FileStream(fileLocation, FileMode.Create, FileAccess.Write)
-            Dim in_file As Byte() = dr.Item("LateFile")
-            fs.Write(in_file, 0, in_file.Length)
-            fs.Close()
+            Using fs As New FileStream(fileLocation, FileMode.Create, FileAccess.Write)
+                Dim in_file As Byte() = dr.Item("LateFile")
+                fs.Write(in_file, 0, in_file.Length)
+            End Using
             Process.Start(fileLocation)
         Catch ex As Exception
             If CodeConstructionTools.GetDebugMode = 1 Then
@@ -178,10 +178,10 @@ Partial Public Class frmEVBENORInvoicing
             Dim dt As DataTable = res.result
             Dim dr As DataRow = dt.Rows(0)
             fileLocation = GetLateReportPath(dr.Item("ComplianceFileName"))
-            Dim fs As New FileStream(fileLocation, FileMode.Create, FileAccess.Write)
-            Dim in_file As Byte() = dr.Item("ComplianceFile")
-            fs.Write(in_file, 0, in_file.Length)
-            fs.Close()
+            Using fs As New FileStream(fileLocation, FileMode.Create, FileAccess.Write)
+                Dim in_file As Byte() = dr.Item("ComplianceFile")
+                fs.Write(in_file, 0, in_file.Length)
+            End Using
             Process.Start(fileLocation)
         Catch ex As Exception
             If CodeConstructionTools.GetDebugMode = 1 Then
@@ -207,10 +207,10 @@ Partial Public Class frmEVBENORInvoicing
             Dim dt As DataTable = res.result
             Dim dr As DataRow = dt.Rows(0)
             fileLocation = GetLateReportPath(dr.Item("PopupFileName"))
-            Dim fs As New FileStream(fileLocation, FileMode.Create, FileAccess.Write)
-            Dim in_file As Byte() = dr.Item("PopupFile")
-            fs.Write(in_file, 0, in_file.Length)
-            fs.Close()
+            Using fs As New FileStream(fileLocation, FileMode.Create, FileAccess.Write)
+                Dim in_file As Byte() = dr.Item("PopupFile")
+                fs.Write(in_file, 0, in_file.Length)
+            End Using
             Process.Start(fileLocation)
         Catch ex As Exception
             If CodeConstructionTools.GetDebugMode = 1 Then
@@ -252,10 +252,10 @@ Partial Public Class frmEVBENORInvoicing
             Dim dr As DataRow = dt.Rows(0)
             Dim U As Utilities = dr.Item("Utilities")
             fileLocation = GetLateReportPath(dr.Item("InvoiceFileName"))
-            Dim fs As New FileStream(fileLocation, FileMode.Create, FileAccess.Write)
-            Dim in_file As Byte() = dr.Item("InvoiceFile")
-            fs.Write(in_file, 0, in_file.Length)
-            fs.Close()
+            Using fs As New FileStream(fileLocation, FileMode.Create, FileAccess.Write)
+                Dim in_file As Byte() = dr.Item("InvoiceFile")
+                fs.Write(in_file, 0, in_file.Length)
+            End Using
 
             Dim clearData1 As New DataTable
             clearData1.ReadXml(fileLocation)
@@ -310,10 +310,10 @@ Partial Public Class frmEVBENORInvoicing
                 Dim dt As DataTable = res.result
                 Dim dr As DataRow = dt.Rows(0)
                 fileLocation = GetLateReportPath(dr.Item("InvoiceFileName"))
-                Dim fs As New FileStream(fileLocation, FileMode.Create, FileAccess.Write)
-                Dim in_file As Byte() = dr.Item("InvoiceFile")
-                fs.Write(in_file, 0, in_file.Length)
-                fs.Close()
+                Using fs As New FileStream(fileLocation, FileMode.Create, FileAccess.Write)
+                    Dim in_file As Byte() = dr.Item("InvoiceFile")
+                    fs.Write(in_file, 0, in_file.Length)
+                End Using
 
                 Dim clearData As New DataTable
                 clearData.ReadXml(fileLocation)
@@ -322,7 +322,11 @@ Partial Public Class frmEVBENORInvoicing
                 For Each r As DataRow In clearData.Rows
                     sql.Append(r.Item("Dash") & ",")
                 Next
-                sql.Remove(sql.Length - 1, 1)
+                If clearData.Rows.Count > 0 Then
+                    sql.Remove(sql.Length - 1, 1)
+                Else
+                    sql.Append("NULL")
+                End If
                 sql.Append(")")
                 Dim qrMark As String = "Update tbCompletions_AuxiliaryDetails set isInvoiced=1 where PrimaryID in " & sql.ToString & " and UtilityID=" & dr.Item("Utilities")
                 cnnServerConnection.ExecuteNonQuery(qrMark)
@@ -333,6 +337,8 @@ Partial Public Class frmEVBENORInvoicing
                 lblLacDetails.BackColor = SystemColors.Control
             End If
         Catch ex As Exception
+            lblLacDetails.Text = "Marking failed"
+            lblLacDetails.BackColor = SystemColors.Control
             If CodeConstructionTools.GetDebugMode = 1 Then
                 CodeConstructionTools.ReportError(ex, "btnInvoice_Click: System was unable to complete the operation", "ERROR IN btnInvoice_Click")
             End If
@@ -363,10 +369,10 @@ Partial Public Class frmEVBENORInvoicing
                 Dim dt As DataTable = res.result
                 Dim dr As DataRow = dt.Rows(0)
                 fileLocation = GetLateReportPath(dr.Item("InvoiceFileName"))
-                Dim fs As New FileStream(fileLocation, FileMode.Create, FileAccess.Write)
-                Dim in_file As Byte() = dr.Item("InvoiceFile")
-                fs.Write(in_file, 0, in_file.Length)
-                fs.Close()
+                Using fs As New FileStream(fileLocation, FileMode.Create, FileAccess.Write)
+                    Dim in_file As Byte() = dr.Item("InvoiceFile")
+                    fs.Write(in_file, 0, in_file.Length)
+                End Using
 
                 Dim clearData As New DataTable
                 clearData.ReadXml(fileLocation)
@@ -375,7 +381,11 @@ Partial Public Class frmEVBENORInvoicing
                 For Each r As DataRow In clearData.Rows
                     sql.Append(r.Item("Dash") & ",")
                 Next
-                sql.Remove(sql.Length - 1, 1)
+                If clearData.Rows.Count > 0 Then
+                    sql.Remove(sql.Length - 1, 1)
+                Else
+                    sql.Append("NULL")
+                End If
                 sql.Append(")")
                 Dim qrMark As String = "Update tbCompletions_AuxiliaryDetails set isInvoiced=0 where PrimaryID in " & sql.ToString & " and UtilityID=" & dr.Item("Utilities")
                 cnnServerConnection.ExecuteNonQuery(qrMark)
