@@ -103,15 +103,19 @@ Partial Public Class frmEVBENORInvoicing
 
                 ' Tickets are bucketed by utility count, capped at maxUtilities, so a ticket with
                 ' 8 utilities and 3 billed units adds 3 to Utility6. A count of 0 lands in slot 0,
-                ' which is never copied out. A null NumOfUtilities or BilledUnits makes
-                ' Convert.ToInt32 throw, which ends the loop.
-                UtilityNames(Math.Min(Convert.ToInt32(ticketRow("NumOfUtilities")), maxUtilities)) += Convert.ToInt32(ticketRow("BilledUnits"))
+                ' which is never copied out. A ticket with a null NumOfUtilities or BilledUnits
+                ' adds to no bucket.
+                If Not IsDBNull(ticketRow("NumOfUtilities")) AndAlso Not IsDBNull(ticketRow("BilledUnits")) Then
+                    UtilityNames(Math.Min(Convert.ToInt32(ticketRow("NumOfUtilities")), maxUtilities)) += Convert.ToInt32(ticketRow("BilledUnits"))
+                End If
 
-                ' An on-time emergency flag takes precedence, so such a ticket is never counted as
-                ' a normal or previously charged ticket. It only adds to Emergencies when its
-                ' TicketType is also "Emergency".
-                If Not IsDBNull(ticketRow("EmergArrivedWithinTwoHrs")) AndAlso ticketRow("EmergArrivedWithinTwoHrs") = "Y" Then
-                    row("OnTimeEmergencies") += 1
+                ' An on-time emergency flag or an "Emergency" TicketType takes precedence, so such a
+                ' ticket is never counted as a normal or previously charged ticket. It only adds to
+                ' Emergencies when its TicketType is "Emergency", and to OnTimeEmergencies when flagged.
+                If (Not IsDBNull(ticketRow("EmergArrivedWithinTwoHrs")) AndAlso ticketRow("EmergArrivedWithinTwoHrs") = "Y") OrElse (Not IsDBNull(ticketRow("TicketType")) AndAlso ticketRow("TicketType") = "Emergency") Then
+                    If Not IsDBNull(ticketRow("EmergArrivedWithinTwoHrs")) AndAlso ticketRow("EmergArrivedWithinTwoHrs") = "Y" Then
+                        row("OnTimeEmergencies") += 1
+                    End If
                     If Not IsDBNull(ticketRow("TicketType")) AndAlso ticketRow("TicketType") = "Emergency" Then
                         row("Emergencies") += 1
                     End If
