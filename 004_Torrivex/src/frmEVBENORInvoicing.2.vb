@@ -103,7 +103,7 @@ Partial Public Class frmEVBENORInvoicing
                 End If
             Next
             ' The pass-through rows are appended after the merged ones.
-            CombinedDB.Merge(Companies.CopyToDataTable)
+            If Companies.Length > 0 Then CombinedDB.Merge(Companies.CopyToDataTable)
             Dim printSB As New System.Text.StringBuilder()
             For Each row As DataRow In CombinedDB.Rows
                 printSB.Append(row.Item("PrimaryID") & ",")
@@ -186,7 +186,7 @@ Partial Public Class frmEVBENORInvoicing
                     End If
                 End If
             Next
-            DBCodesCombined.Merge(DBTable2.CopyToDataTable)
+            If DBTable2.Length > 0 Then DBCodesCombined.Merge(DBTable2.CopyToDataTable)
             'Calculate Number Utilities
             'Number Utilities with parents
             Dim NumUtilities As New Dictionary(Of Long, Integer)
@@ -252,17 +252,15 @@ Partial Public Class frmEVBENORInvoicing
                     Entry.Item("Number of Utilities") = 1
                 Else
                     If Entry.Item("Locate Co").contains("Brantford") Then
-                        ' Every ticket reaching these lookups must have an entry in the dictionary
-                        ' used. Otherwise Item throws, and the method returns Nothing through the
-                        ' Catch.
-                        Entry.Item("Number of Utilities") = NumUtilitieswithBrantford.Item(PrimaryID)
+                        ' A ticket with no counted detail gets 0, as in the lookups below.
+                        Entry.Item("Number of Utilities") = CountOrZero(NumUtilitieswithBrantford, PrimaryID)
                     ElseIf Entry.Item("Locate Co").contains("NFLK02") Then
                         ' Subtracting 1 takes out the single NFLK02 row already in NumUtilities,
                         ' then adds every NFLK02 detail. For example, 3 NFLK02 details and a
                         ' NumUtilities of 2 give 3 + 1 = 4.
-                        Entry.Item("Number of Utilities") = KruppTickets(PrimaryID) + Math.Max(0, NumUtilities.Item(PrimaryID) - 1)
+                        Entry.Item("Number of Utilities") = CountOrZero(KruppTickets, PrimaryID) + Math.Max(0, CountOrZero(NumUtilities, PrimaryID) - 1)
                     Else
-                        Entry.Item("Number of Utilities") = NumUtilities.Item(PrimaryID)
+                        Entry.Item("Number of Utilities") = CountOrZero(NumUtilities, PrimaryID)
                     End If
                 End If
             Next
@@ -317,6 +315,12 @@ Partial Public Class frmEVBENORInvoicing
             End If
         End Try
         Return Nothing
+    End Function
+
+    Private Function CountOrZero(ByVal Counts As Dictionary(Of Long, Integer), ByVal PrimaryID As Long) As Integer
+        Dim Count As Integer
+        If Counts.TryGetValue(PrimaryID, Count) Then Return Count
+        Return 0
     End Function
 #End Region
 End Class
