@@ -5,8 +5,8 @@ Partial Public Class frmEVBENORInvoicing
 
 #Region " Inventory Adjustments "
     Private Function IsAfterHours(ByVal transDate As Date) As Boolean
+        Dim rtrnValue As Boolean = False
         Try
-            Dim rtrnValue As Boolean = False
             'define business hours
             If transDate.Hour < 7 Or transDate.Hour > 16 Then rtrnValue = True
             If transDate.DayOfWeek = DayOfWeek.Saturday Or transDate.DayOfWeek = DayOfWeek.Sunday Then rtrnValue = True
@@ -26,9 +26,9 @@ Partial Public Class frmEVBENORInvoicing
             If CodeConstructionTools.GetDebugMode() = 1 Then
                 CodeConstructionTools.ReportError(ex, "IsAfterHours: System was unable to complete the operation", "ERROR IN IsAfterHours")
             End If
-            ' Any failure, including the holiday lookup, returns False even when the hour or
-            ' weekend already qualified.
-            Return False
+            ' Any failure, including the holiday lookup, returns the hour and weekend result
+            ' determined so far.
+            Return rtrnValue
         Finally
 
         End Try
