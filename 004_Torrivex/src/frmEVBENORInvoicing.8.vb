@@ -374,11 +374,13 @@ Partial Public Class frmEVBENORInvoicing 'REALLY DISGUSTING CODE I WILL MANY TIM
                 cdCurrent.Item("ThreeUtility") = 0
                 cdCurrent.Item("FourUtility") = 0
                 cdCurrent.Item("FiveUtility") = 0
+                cdCurrent.Item("SixUtility") = 0
                 cdCurrent.Item("OneBill") = 0
                 cdCurrent.Item("TwoBill") = 0
                 cdCurrent.Item("ThreeBill") = 0
                 cdCurrent.Item("FourBill") = 0
                 cdCurrent.Item("FiveBill") = 0
+                cdCurrent.Item("SixBill") = 0
                 cdCurrent.Item("ClearNum") = 0
                 cdCurrent.Item("ClearBill") = 0
                 cdCurrent.Item("CurbNum") = 0
@@ -397,14 +399,13 @@ Partial Public Class frmEVBENORInvoicing 'REALLY DISGUSTING CODE I WILL MANY TIM
                     MsgBox("Error in computing rate. Unable to complete request")
                     Return Nothing
                 End If
-                If (i3 = 0) Then
+                If (i3 = 1) Then
                     cdCurrent.Item("ClearNum") = otherNum / (otherCount + 1)
                     cdCurrent.Item("ClearBill") = (otherNum / (otherCount + 1)) * rateDesc
                 Else
                     cdCurrent.Item("ClearNum") = 0
                     cdCurrent.Item("ClearBill") = 0
                 End If
-                cdCurrent.Item("ClearNum") = otherNum
                 cdCurrent.Item("CurbNum") = curbNum
                 cdCurrent.Item("CurbBill") = curbNum * rateCurb
                 cdCurrent.Item("ReassignNum") = reassignNum
