@@ -267,19 +267,29 @@ Partial Public Class frmEVBENORInvoicing
                     Select Case NumUtilities
                         Case 1
                             row("OneUtility") = OtherQuantity
+                            row("OneClearNum") = ClearedQuantity
                             row("OneBill") = OtherQuantity * UnitToBill
+                            row("OneClearBill") = ClearedQuantity * OtherToBill
                         Case 2
                             row("TwoUtility") = OtherQuantity
+                            row("TwoClearNum") = ClearedQuantity
                             row("TwoBill") = OtherQuantity * UnitToBill
+                            row("TwoClearBill") = ClearedQuantity * OtherToBill
                         Case 3
                             row("ThreeUtility") = OtherQuantity
+                            row("ThreeClearNum") = ClearedQuantity
                             row("ThreeBill") = OtherQuantity * UnitToBill
+                            row("ThreeClearBill") = ClearedQuantity * OtherToBill
                         Case 4
                             row("FourUtility") = OtherQuantity
+                            row("FourClearNum") = ClearedQuantity
                             row("FourBill") = OtherQuantity * UnitToBill
+                            row("FourClearBill") = ClearedQuantity * OtherToBill
                         Case 5, 6, 7, 8, 9
                             row("FiveUtility") = OtherQuantity
+                            row("FiveClearNum") = ClearedQuantity
                             row("FiveBill") = OtherQuantity * UnitToBill
+                            row("FiveClearBill") = ClearedQuantity * OtherToBill
                         Case Else
                             MsgBox("Error, invalid number of utilities:" & NumUtilities & " units:" & OtherQuantity & " other:" & ClearedQuantity & " bill:" & MustBill)
                     End Select
