@@ -94,9 +94,9 @@ Public Class frmGoodNightReports
             Case 0 'Yesterday
                 filter = "And Date(DateFromFile) = Date(SUBDATE(NOW(),1))"
             Case 1 'This Week
-                ' The year test keeps only days of the current calendar year, even when the week
-                ' number matches.
-                filter = "And Year(DateFromFile) = Year(Now()) And WeekOfYear(DateFromFile) = WeekOfYear(Now())"
+                ' The ISO year-week test keeps the whole current week, even when it crosses the
+                ' calendar year boundary.
+                filter = "And YearWeek(DateFromFile, 3) = YearWeek(Now(), 3)"
             Case 2 'This Month
                 filter = "And Year(DateFromFile) = Year(Now()) And Month(DateFromFile) = Month(Now())"
             Case 3 'All GoodNights
