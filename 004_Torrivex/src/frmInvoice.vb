@@ -13,6 +13,7 @@ Imports VelviDex.CodeConstructionTools
 Public Class frmInvoice
     Public Results As DataTable
     Public AssignmentID As Long
+    Private rptDocument As ReportDocument
 
     Private Sub frmInvoice_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -21,7 +22,7 @@ Public Class frmInvoice
 
             Me.CrystalReportViewer1.Visible = True
 
-            Dim rptDocument As New ReportDocument
+            rptDocument = New ReportDocument
 
             rptDocument.Load(Application.StartupPath & "\Reports\Invoice.rpt")
             rptDocument.SetDataSource(Results)
@@ -49,6 +50,15 @@ Public Class frmInvoice
         End If
 
 
+    End Sub
+
+    Private Sub frmInvoice_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+        Me.CrystalReportViewer1.ReportSource = Nothing
+        If rptDocument IsNot Nothing Then
+            rptDocument.Close()
+            rptDocument.Dispose()
+            rptDocument = Nothing
+        End If
     End Sub
 
     Private Function AddSupplementalDocumentToSever(ByVal docFileName As String, ByVal docFullPath As String, ByVal Description As String) As Boolean
