@@ -132,6 +132,7 @@ Partial Public Class frmLeadHand
             Dim dtLeadHands As DataTable
             Dim drHAZWOPPER As DataRow
             Dim CurrentSupervisor As String
+            Dim CurrentSupervisorID As String = ""
             Dim result As DBResult
             Dim NumLeadHandsRecords As Integer
 
@@ -159,12 +160,12 @@ Partial Public Class frmLeadHand
 
             ' Areas are users with UserCategoryID 2 and their direct reports. Assignments on
             ' UnassignedUserID or with ExcavatorID 0 are left out.
-            query = "SELECT tbLogin_Users_1.UserID, tbLogin_Users.FirstName, tbLogin_Users.LastName, tbCompletions_Assignments.AssignmentID, tbCompletions_Assignments.CallTypeID, " & _
+            query = "SELECT tbLogin_Users_1.UserID, tbLogin_Users.UserID AS SupervisorID, tbLogin_Users.FirstName, tbLogin_Users.LastName, tbCompletions_Assignments.AssignmentID, tbCompletions_Assignments.CallTypeID, " & _
                                    "tbCompletions_Assignments.ExcavationDate, tbCompletions_Assignments.AppointmentDate " & _
                                    "FROM (tbLogin_Users INNER JOIN tbLogin_Users AS tbLogin_Users_1 ON tbLogin_Users.UserID = tbLogin_Users_1.Supervisor) " & _
                                    "LEFT JOIN tbCompletions_Assignments ON tbLogin_Users_1.UserID = tbCompletions_Assignments.CurrentLocatorID " & _
                                    "WHERE tbCompletions_Assignments.CurrentLocatorID <> " & UnassignedUserID & " and tbCompletions_Assignments.ExcavatorID <> 0 and tbLogin_Users.UserCategoryID=" & 2 & " " & _
-                                   "ORDER BY tbLogin_Users.FirstName"
+                                   "ORDER BY tbLogin_Users.FirstName, tbLogin_Users.UserID"
 
             result = cnnServerConnection.SelectTable(query, True, False)
             dt = result.result
@@ -177,13 +178,13 @@ Partial Public Class frmLeadHand
             drHAZWOPPER.BeginEdit()
             drHAZWOPPER("Area") = CurrentSupervisor
 
-            ' Rows must arrive sorted by supervisor FirstName, because a new area row starts only
-            ' when FirstName changes. Two supervisors with the same first name end up in one area
-            ' row.
+            ' Rows must arrive sorted by supervisor, because a new area row starts only when the
+            ' supervisor's UserID changes.
             For Each dr In dt.Rows
 
                 If CurrentSupervisor = "STARTING" Then
 
+                    CurrentSupervisorID = CStr(dr("SupervisorID"))
                     drHAZWOPPER("Area") = dr("FirstName")
                     drHAZWOPPER("NumTickets") = 0
                     drHAZWOPPER("NumLates") = 0
@@ -196,18 +197,18 @@ Partial Public Class frmLeadHand
                 End If
 
 
-                ' This takes the name from the row being built, so the test below spots when the
-                ' next supervisor begins.
+                ' This takes the name from the row being built.
                 CurrentSupervisor = drHAZWOPPER("Area")
 
 
-                If dr("FirstName") <> CurrentSupervisor Then
+                If CStr(dr("SupervisorID")) <> CurrentSupervisorID Then
                     ' The finished area row is added before a new one starts. The last area is
                     ' added after the loop.
                     drHAZWOPPER.EndEdit()
                     dtLeadHands.Rows.Add(drHAZWOPPER)
 
                     drHAZWOPPER = dtLeadHands.NewRow
+                    CurrentSupervisorID = CStr(dr("SupervisorID"))
 
                     drHAZWOPPER("Area") = dr("FirstName")
                     drHAZWOPPER("NumTickets") = 0
