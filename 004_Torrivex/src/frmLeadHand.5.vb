@@ -159,6 +159,7 @@ Partial Public Class frmLeadHand
                     locatorID & strWAPField &
                     " where tbCompletions_Primary.PrimaryID = " & primaryID
             cnnServerConnection.ExecuteNonQuery(strUpdateSQL)
+            Return True
         Catch ex As Exception
             If GetDebugMode() = 1 Then
                 ReportError(ex, "AssignLocateToLocator: System was unable to complete the operation", "ERROR IN AssignLocateToLocator")
@@ -195,20 +196,21 @@ Partial Public Class frmLeadHand
 #Region "CSV"
     Private Sub btnExportCSV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExportToExcel.Click
         Dim grid As CustomDataGridView = DetermineActiveGrid()
-        Dim sfd As New SaveFileDialog
-        sfd.DefaultExt = "csv"
-        sfd.Filter = "CSV (*.csv) | *.csv"
-        sfd.AddExtension = True
-        sfd.FileName = "BreakdownOfOutstanding.csv"
-        sfd.InitialDirectory = Application.StartupPath
-        If sfd.ShowDialog() = DialogResult.OK Then
-            ExportToCSV(grid, sfd.FileName)
-        End If
+        Using sfd As New SaveFileDialog
+            sfd.DefaultExt = "csv"
+            sfd.Filter = "CSV (*.csv) | *.csv"
+            sfd.AddExtension = True
+            sfd.FileName = "BreakdownOfOutstanding.csv"
+            sfd.InitialDirectory = Application.StartupPath
+            If sfd.ShowDialog() = DialogResult.OK Then
+                ExportToCSV(grid, sfd.FileName)
+            End If
+        End Using
     End Sub
 
     Private Sub ExportToCSV(ByVal grid As CustomDataGridView, ByVal fileName As String)
         Dim headers As String() = (From header As DataGridViewColumn In grid.Columns.Cast(Of DataGridViewColumn)() Select header.HeaderText).ToArray
-        Dim rows As IEnumerable(Of String()) = From row As DataGridViewRow In grid.Rows.Cast(Of DataGridViewRow)() Where Not row.IsNewRow Select Array.ConvertAll(row.Cells.Cast(Of DataGridViewCell)().ToArray, Function(c As DataGridViewCell) If(c.Value IsNot Nothing, c.Value.ToString, ""))
+        Dim rows As IEnumerable(Of String()) = From row As DataGridViewRow In grid.Rows.Cast(Of DataGridViewRow)() Where Not row.IsNewRow Select Array.ConvertAll(row.Cells.Cast(Of DataGridViewCell)().ToArray, Function(c As DataGridViewCell) If(c.Value IsNot Nothing, CsvEscape(c.Value.ToString), ""))
 
         Using sw As StreamWriter = New StreamWriter(fileName)
             sw.WriteLine(String.Join(",", headers))
@@ -217,6 +219,13 @@ Partial Public Class frmLeadHand
             Next
         End Using
     End Sub
+
+    Private Shared Function CsvEscape(ByVal value As String) As String
+        If value.IndexOfAny(New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}) >= 0 Then
+            Return """" & value.Replace("""", """""") & """"
+        End If
+        Return value
+    End Function
 #End Region
 #Region "Functions associated with both.  Not sure which it may be best for the intended purpose yet"
     Private Sub DispatchToAuto()
@@ -270,6 +279,7 @@ Partial Public Class frmLeadHand
                 End If
             Catch
             End Try
+            aPen.Dispose()
         End If
     End Sub
 
