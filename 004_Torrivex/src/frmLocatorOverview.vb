@@ -224,12 +224,10 @@ Public Class frmLocatorOverview
                 End Try
 
                 If isServerAccessible Then
+                    ' The handler is attached once the page has finished loading. It then
+                    ' runs RefreshLabels on every click in the page.
+                    AddHandler wbMap.DocumentCompleted, Sub(s As Object, ev As WebBrowserDocumentCompletedEventArgs) Me.wbMap.Document.AttachEventHandler("onclick", New EventHandler(AddressOf RefreshLabels))
                     ShowMap()
-                    If wbMap.Document IsNot Nothing Then
-                        ' The handler is attached only if a document exists at this point. It then
-                        ' runs RefreshLabels on every click in the page.
-                        Me.wbMap.Document.AttachEventHandler("onclick", New EventHandler(AddressOf RefreshLabels))
-                    End If
                 End If
             Else
                 ' Without setting 63 = 1 the map tab is removed entirely. With it but no server,
@@ -544,7 +542,7 @@ Public Class frmLocatorOverview
                         ' Quotes are doubled to keep the dates inside the SQL string literals.
                         ' This range query covers all locators' field tickets, not only this
                         ' user's.
-                        Dim DateRangeDataTable As DataTable = cnn.SelectTable("SELECT * FROM tbCompletions_Assignments WHERE AssignmentType = 1 and ExcavatorID <> 0 AND (EntryDate BETWEEN '" & StartDateString.Replace("'", "''") & " 00:00:00' AND '" & EndDateString.Replace("'", "''") & " 00:00:00')", True, False)
+                        Dim DateRangeDataTable As DataTable = cnn.SelectTable("SELECT * FROM tbCompletions_Assignments WHERE AssignmentType = 1 and ExcavatorID <> 0 AND (EntryDate BETWEEN '" & StartDateString.Replace("'", "''") & " 00:00:00' AND '" & EndDateString.Replace("'", "''") & " 23:59:59')", True, False)
                         PopulateMap(DateRangeDataTable)
                     End If
                 End If
@@ -780,6 +778,7 @@ Public Class frmLocatorOverview
                 CodeConstructionTools.ReportError(ex, " RowPostPaint: System was unable to complete the operation", "ERROR IN RowPostPaint")
             End If
         End Try
+        rowSelectedPen.Dispose()
     End Sub
     Private Sub SelectionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles dgvOutstandingWork.SelectionChanged
         For i As Integer = 0 To sender.SelectedRows.Count - 1
