@@ -356,12 +356,10 @@ Partial Public Class frmMeetScheduler
             End If
 
 
-            If txtExcavator.Text <> String.Empty Then
-                strSelectedLocatorClause = " "
+            ' The typed excavator name filters the loaded rows, so the text never goes into the SQL.
+            If Populate(Me.dgvAppointments, StartDate, EndDate, strSelectedLocatorClause) AndAlso txtExcavator.Text <> String.Empty Then
+                CType(dgvAppointments.DataSource, DataTable).DefaultView.RowFilter = "[Excavator Name] = '" & Replace(txtExcavator.Text, "'", "''") & "'"
             End If
-
-
-            Populate(Me.dgvAppointments, StartDate, EndDate, strSelectedLocatorClause)
 
         Catch ex As Exception
             If GetDebugMode() = 1 Then
