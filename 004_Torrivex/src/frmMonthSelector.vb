@@ -18,17 +18,25 @@ Public Class frmMonthSelector
     End Sub
 
     Private Sub frmMonthSelector_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
-        ' Defaults to January. If typed text matches no item, SelectedIndex is -1 and month 0 is
-        ' passed.
+        ' Defaults to January. If typed text matches no item, SelectedIndex is -1 and Go asks the
+        ' user for a month.
         Me.cbMonth.SelectedIndex = 0
         Me.btnGo.Focus()
     End Sub
 
     Private Sub btnGo_Click(sender As System.Object, e As System.EventArgs) Handles btnGo.Click
-        Dim CrystalView As New frmCrystalView
-        ' The zero-based index becomes month 1 to 12. CInt throws if the year box is not numeric.
-        CrystalView.Generate(_Report(Me.cbMonth.SelectedIndex + 1, CInt(Me.txtYear.Text)), _ReportFile)
-        CrystalView.ShowDialog()
+        Dim Year As Integer
+        ' A month typed into the box counts when it matches a list item.
+        Dim Month As Integer = If(Me.cbMonth.SelectedIndex >= 0, Me.cbMonth.SelectedIndex, Me.cbMonth.FindStringExact(Me.cbMonth.Text))
+        If Month < 0 OrElse Not Integer.TryParse(Me.txtYear.Text, Year) Then
+            MessageBox.Show("Please select a month and enter a valid year.")
+            Return
+        End If
+        Using CrystalView As New frmCrystalView
+            ' The zero-based index becomes month 1 to 12.
+            CrystalView.Generate(_Report(Month + 1, Year), _ReportFile)
+            CrystalView.ShowDialog()
+        End Using
         Me.Close()
     End Sub
 End Class
