@@ -7,6 +7,7 @@ Public Class frmMonthYearPolygon
 
     Private _Report As frmReports.MonthYearPolygonReport
     Private _ReportFile As String = String.Empty
+    Private _CloseOnLoad As Boolean = False
 
     Public Sub New(ByVal ReportFunction As frmReports.MonthYearPolygonReport, ByVal ReportFile As String)
         ' This call is required by the designer.
@@ -44,20 +45,33 @@ Public Class frmMonthYearPolygon
 
         Catch ex As Exception
             VelviDexError.DisplayError(ex)
-            Me.Close()
+            _CloseOnLoad = True
         End Try
     End Sub
 
     Private Sub frmMonthSelector_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
+        If _CloseOnLoad Then
+            Me.Close()
+            Exit Sub
+        End If
         Me.cbMonth.SelectedIndex = 0
         Me.btnGo.Focus()
     End Sub
 
     Private Sub btnGo_Click(sender As System.Object, e As System.EventArgs) Handles btnGo.Click
-        Dim CrystalView As New frmCrystalView
-        ' Month 1 to 12, the year from the text box, and the selected station text.
-        CrystalView.Generate(_Report(Me.cbMonth.SelectedIndex + 1, CInt(Me.txtYear.Text), CStr(Me.cbPolygon.SelectedItem)), _ReportFile)
-        CrystalView.ShowDialog()
+        Dim Year As Integer
+        ' A month typed into the box counts when it matches a list item.
+        Dim Month As Integer = If(Me.cbMonth.SelectedIndex >= 0, Me.cbMonth.SelectedIndex, Me.cbMonth.FindStringExact(Me.cbMonth.Text))
+        If Month < 0 OrElse Not Integer.TryParse(Me.txtYear.Text, Year) Then
+            MessageBox.Show("Please select a month and enter a valid year.")
+            Me.txtYear.Focus()
+            Exit Sub
+        End If
+        Using CrystalView As New frmCrystalView
+            ' Month 1 to 12, the year from the text box, and the selected station text.
+            CrystalView.Generate(_Report(Month + 1, Year, CStr(Me.cbPolygon.SelectedItem)), _ReportFile)
+            CrystalView.ShowDialog()
+        End Using
         Me.Close()
     End Sub
 End Class
