@@ -387,9 +387,10 @@ Friend Class frmPrivateEntryDordeZo
 
     Private Function LaunchMeetSchedule() As Boolean
 
+        Dim frm As frmMeetScheduler = Nothing
         Try
 
-            Dim frm As New frmMeetScheduler
+            frm = New frmMeetScheduler
 
 
             If AppointmentDate.Text = "" Then
@@ -438,7 +439,7 @@ Friend Class frmPrivateEntryDordeZo
             If GetDebugMode() = DebugMode.DebugOn Then Call ReportError(ex, " : System was unable to complete the operation", "ERROR IN ")
             Return False
         Finally
-
+            If frm IsNot Nothing Then frm.Dispose()
         End Try
 
 
@@ -584,6 +585,7 @@ Friend Class frmPrivateEntryDordeZo
                 frm.PrivateLocate = Me
             End If
             frm.ShowDialog()
+            frm.Dispose()
 
         Catch ex As Exception
             If GetDebugMode() = DebugMode.DebugOn Then
@@ -621,6 +623,7 @@ Friend Class frmPrivateEntryDordeZo
                 frm.PrivateLocate = Me
             End If
             frm.ShowDialog()
+            frm.Dispose()
 
         Catch ex As Exception
             If GetDebugMode() = DebugMode.DebugOn Then
