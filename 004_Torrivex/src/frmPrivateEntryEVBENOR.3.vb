@@ -246,7 +246,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
 
             ' The number is built by prefixing 3 to the new ID, so ID 457 gives request number
             ' 3457. This must run after the insert because the ID does not exist earlier.
-            If RequestNumberSwap = 0 Then
+            If RequestNumberSwap = "0" Then
                 Dim tmpSqlUpdate As String = "update tbCompletions_Assignments Set RequestNumber=3" & NewID &
                     " WHERE tbCompletions_Assignments.AssignmentID=" & NewID
                 cnnServerConnection.ExecuteNonQuery(tmpSqlUpdate)
@@ -265,12 +265,12 @@ Partial Friend Class frmPrivateEntryEVBENOR
                     & ",bServiceReq_EMLocateMap=" & CInt(chkInvert.Checked) 'inversion 
                 tmpSql &= ",bServiceReq_GPS=" & CInt(chkGPR.Checked) _
                     & ",bServiceReq_GPR=" & CInt(chkConcrete.Checked) _
-                    & ",bServiceReq_CameraInspect=" & chkCamera.Checked _
+                    & ",bServiceReq_CameraInspect=" & CInt(chkCamera.Checked) _
                     & ",bServiceReq_SondeLocate=" & CInt(chkSonde.Checked) _
                     & ",bServiceReq_InspectMeasure=" & CInt(chkFault.Checked) _
                     & ",bServiceReq_FaultLocate=" & CInt(chkOther.Checked)
 
-                tmpSql &= ",bOutput_PaintAndFlag=" & chkMarkOnly.Checked _
+                tmpSql &= ",bOutput_PaintAndFlag=" & CInt(chkMarkOnly.Checked) _
                     & ",bOutput_ElectronicSketch=" & CInt(chkMarkSketch.Checked) _
                     & ",bOutput_MarkedUpDrawing=" & CInt(chkCADupdate.Checked) _
                     & ",bOutput_CADFile=" & CInt(chkOtherOutput.Checked)
