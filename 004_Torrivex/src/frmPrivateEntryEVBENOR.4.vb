@@ -127,6 +127,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
                 CM.PrivateLocate = Me
             End If
             CM.ShowDialog()
+            CM.Dispose()
         Catch ex As Exception
             If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then
                 VelviDex.CodeConstructionTools.ReportError(ex, "frmPrivateEntry.cmdCustomerManager_Click: System was unable to complete the operation", _
@@ -165,6 +166,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
                 LRM.PrivateLocate = Me
             End If
             LRM.ShowDialog()
+            LRM.Dispose()
         Catch ex As Exception
             If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then
                 VelviDex.CodeConstructionTools.ReportError(ex, "frmPrivateEntry.cmdRegionManager_Click: System was unable to complete the operation", _
