@@ -236,8 +236,9 @@ Partial Friend Class frmPrivateField
     Private MeetAreaID As Integer = 0
 
     Private Function LaunchMeetSchedule() As Boolean
+        Dim frmMeet As frmMeetScheduler = Nothing
         Try
-            Dim frmMeet As New frmMeetScheduler
+            frmMeet = New frmMeetScheduler
 
             ' An empty field is passed as the default DateTime, meaning no date. Text that cannot
             ' be parsed throws, and the function returns False.
@@ -288,7 +289,7 @@ Partial Friend Class frmPrivateField
 
             Return False
         Finally
-
+            If frmMeet IsNot Nothing Then frmMeet.Dispose()
         End Try
     End Function
     Private Sub cmdAddAppointment_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddAppointment.Click
@@ -428,6 +429,7 @@ Partial Friend Class frmPrivateField
             End If
 
             frmCustomers.ShowDialog()
+            frmCustomers.Dispose()
 
         Catch ex As Exception
 
@@ -472,6 +474,7 @@ Partial Friend Class frmPrivateField
             End If
 
             frmRegionManager.ShowDialog()
+            frmRegionManager.Dispose()
 
         Catch ex As Exception
 
