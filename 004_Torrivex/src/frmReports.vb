@@ -119,6 +119,7 @@ Public Class frmReports
             Panel1.Controls.Add(bexit)
 
         Finally
+            sqlConnection.Close()
         End Try
 
 
@@ -186,7 +187,7 @@ Public Class frmReports
     End Sub
 
     Private Sub AdvancedReportsCategory_Click(sender As Object, e As EventArgs)
-        Panel1.Controls.Clear()
+        ClearPanel()
 
         ' Advanced rows start at 30 rather than 10.
         Dim topcord As Integer = 30
@@ -266,8 +267,14 @@ Public Class frmReports
 
     End Sub
 
+    Private Sub ClearPanel()
+        Do While Panel1.Controls.Count > 0
+            Panel1.Controls(0).Dispose()
+        Loop
+    End Sub
+
     Private Sub BackButton_click(sender As Object, e As EventArgs)
-        Panel1.Controls.Clear()
+        ClearPanel()
 
         Call LoadCategories()
 
@@ -280,11 +287,13 @@ Public Class frmReports
 
     Private Sub Button_click(sender As Object, e As EventArgs)
         Dim b As Button = CType(sender, Button)
+        ' Read before ClearPanel disposes the clicked button.
+        Dim category As Integer = CInt(b.Name)
         ' LoadReports only adds controls, so the panel must be cleared first.
-        Panel1.Controls.Clear()
+        ClearPanel()
 
         ' The access level is always 1 here, so every category list is requested at that level.
-        LoadReports(CInt(b.Name), 1)
+        LoadReports(category, 1)
 
     End Sub
 
