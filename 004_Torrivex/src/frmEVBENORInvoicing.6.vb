@@ -74,7 +74,7 @@ Partial Public Class frmEVBENORInvoicing
                 For Each col As DataColumn In table.Columns
                     ' CRLF inside a value becomes a space, so each row stays on one line of the
                     ' file.
-                    builder.Append(sep).Append("""" & row(col.ColumnName).ToString.Replace(vbCrLf, " ") & """")
+                    builder.Append(sep).Append("""" & row(col.ColumnName).ToString.Replace(vbCrLf, " ").Replace(vbLf, " ").Replace("""", """""") & """")
                     sep = sepChar
                 Next
                 writer.WriteLine(builder.ToString())
