@@ -106,8 +106,9 @@ Partial Friend Class frmPrivateEntryEVBENOR
 
     ''' <summary>Picks the meet's time and locator on the meet scheduler.</summary>
     Private Sub cmdAddAppointment_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddAppointment.Click, cmdChangeAppointment.Click
+        Dim frmMeet As frmMeetScheduler = Nothing
         Try
-            Dim frmMeet As New frmMeetScheduler
+            frmMeet = New frmMeetScheduler
             frmMeet.AppointmentDate = If(AppointmentDate.Text = "", New DateTime(), DateTime.Parse(AppointmentDate.Text))
             frmMeet.AppointmentArea = MeetAreaID
             frmMeet.ShowDialog()
@@ -120,9 +121,10 @@ Partial Friend Class frmPrivateEntryEVBENOR
                 calAppointmentDate.SelectedDate = frmMeet.AppointmentDate
                 ShowAppointment(frmMeet.AppointmentDate <> Nothing)
             End If
-            frmMeet.Dispose()
         Catch ex As Exception
             If GetDebugMode() = 1 Then ReportError(ex, "frmPrivateEntry.cmdAddAppointment_Click: System was unable to complete the operation", "ERROR IN frmPrivateEntry.cmdAddAppointment_Click")
+        Finally
+            If frmMeet IsNot Nothing Then frmMeet.Dispose()
         End Try
     End Sub
 
