@@ -108,6 +108,7 @@ Partial Friend Class frmCompletions
 
             Dim printForm As New frmPrint
             printForm.Print(Application.StartupPath & "\Reports\Autolog.rpt", printTable)
+            printForm.Dispose()
         Catch ex As Exception
             If GetDebugMode() = 1 Then ReportError(ex, "frmCompletions.btnPrintAutolog_Click: System was unable to complete the operation", "ERROR IN frmCompletions.btnPrintAutolog_Click")
         Finally
