@@ -147,12 +147,14 @@ Public Class DispatchTests
         Dim f = Overview()
         Try
             SelectOnly(f.dgvOverviewScreen, ticket)
+            db.Execute("UPDATE tbCompletions_Primary SET DateCompleted = NOW() WHERE AssignmentID = " & ticket)
             AssignTo(f, Sub(d)
                             d.rbSelectLocator.Checked = True
                             Pick(d.cbLocators, 9003)
                             d.cmdAccept.PerformClick()
                         End Sub)
             Assert.Equal(9003, CInt(Field(ticket, "CurrentLocatorID")))
+            Assert.IsType(Of DBNull)(Field(ticket, "DateCompleted", "tbCompletions_Primary"))
             Assert.Equal(17, CInt(Field(ticket, "LocateStatusID")))
             Assert.StartsWith("6/9001:Assigned by Dana Dispatcher to Locator, Liz", Autologs(ticket))
             Assert.Null(Row(f.dgvOverviewScreen, ticket))
@@ -600,14 +602,16 @@ Public Class DispatchTests
 
     <Fact>
     Public Sub E1_AfterHoursSelfAssign()
-        Dim ticket = NewTicket()
+        Dim first = NewTicket(), ticket = NewTicket()
         LogIn(9003, 1, "Liz Locator")
         Dim f As New frmDispatchEmergency
         f.Show()
         Try
             SelectOnly(f.dgvTicketOverviewScreen, ticket)
+            f.cmdRefresh.PerformClick() ' the choice outlives a refresh
             f.cmdAssignLocates.PerformClick()
             Assert.Equal("9003/17", db.Scalar("SELECT CONCAT(CurrentLocatorID, '/', LocateStatusID) FROM tbCompletions_Assignments WHERE AssignmentID = " & ticket))
+            Assert.Equal("0/14", db.Scalar("SELECT CONCAT(CurrentLocatorID, '/', LocateStatusID) FROM tbCompletions_Assignments WHERE AssignmentID = " & first))
             Assert.Equal("6/9003:Assigned by Liz Locator to Liz Locator", Autologs(ticket))
         Finally
             f.Dispose()
