@@ -343,6 +343,7 @@ Public Class CompletionsTests
     Public Sub J20_J27_J28_J39_LocatorDrawsCompletesAndPrints_StatusBillingAutologAndPdfInTheLocalDatabase()
         Dim id = NewTicket(Locator)
         Dim f = OpenAsLocator()
+        UserName = "Tester " : modGV.Settings(60) = 1 ' a user with no last name, as the login joins it, and "First L." names on the report
         f.cmdRecordTimeIn.PerformClick()
         f.cmdRecordTimeOut.PerformClick()
         Click(f, f.cmdAddPrimaryDrawing)
@@ -361,6 +362,27 @@ Public Class CompletionsTests
         Click(f, f.cmdPrintReports)
         Assert.Equal(1L, CLng(Local("SELECT COUNT(*) FROM tbCompletions_Autolog WHERE DescID = 23")))
     End Sub
+
+    <Fact>
+    Public Sub LocatorsNewPrivateOfATicketKeepsItsProjectAndPONumbers()
+        Dim id = NewTicket(Locator)
+        db.Execute("INSERT IGNORE INTO tbAdmin_RegionList VALUES (8101, 'HAMILTON'); INSERT IGNORE INTO tbAdmin_SubRegionsList VALUES (8102, 8101, 'ANCASTER');" &
+                   "UPDATE tbCompletions_Assignments SET RegionID = 8101, SubRegionID = 8102, LocateCrossStreet = 'KING ST', LocateSecondCrossStreet = 'JOHN ST', " &
+                   "ProjectNum = 'P-1', PONum = 'PO-9' WHERE AssignmentID = " & id & ";" &
+                   "INSERT INTO tbCompletions_Assignments (ExcavatorID, CurrentLocatorID, LocateTypeID) VALUES (0, " & Locator & ", 12)") ' the blank the private fills
+        Dim blank = CLng(db.Scalar("SELECT MAX(AssignmentID) FROM tbCompletions_Assignments"))
+        modGV.Settings(EnumSettings.e_PrivateTicketOptions) = 1
+        Dim f = OpenAsLocator()
+        Click(f, f.btnNewPrivate)
+        Dim entry = Application.OpenForms.OfType(Of frmPrivateField).Single()
+        forms.Add(entry)
+        Assert.Equal({"P-1", "PO-9"}, {entry.ProjectNum.Text, entry.PONum.Text})
+        Pick(entry.UtilityComboBox, 1)
+        Dim said = Dialogs(Of Form)(Sub() entry.cmdSave.PerformClick())
+        Assert.True(entry.IsDisposed, said)
+        Assert.Equal("P-1/PO-9", CStr(Local("SELECT ProjectNum || '/' || PONum FROM tbCompletions_Assignments WHERE AssignmentID = " & blank)))
+    End Sub
+
     <Fact>
     Public Sub J08_ChangingTheExcavationDateAsksWhoApprovedItAndLogsIt()
         Dim id = NewTicket(Office)
@@ -414,6 +436,7 @@ Public Class CompletionsTests
     Public Sub J25_OfficeClearCompletesTheTicketInTheBackgroundWithTheClearedBillingAndPdf()
         Dim id = NewTicket(Office)
         Dim f = Open(Office)
+        UserName = "Tester " : modGV.Settings(60) = 1 ' a user with no last name, as the login joins it, and "First L." names on the report
         Dialogs(Of Form)(Sub() Click(f, f.btnClear))
         Assert.Contains("Office Cleared", Logged(id, 40))
         Assert.Equal(20, CInt(Server(id, "LocateStatusID")))
