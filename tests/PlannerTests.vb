@@ -106,8 +106,12 @@ Public Class PlannerTests
     Public Sub J3_J4_InstructionsAndTimesFromNoonAreSavedOnThePlannedTask()
         Dim id = NewTicket(9302)
         Dim view As PlannerView = Nothing
+        ' a task of an office user on the same day is in no column and must not hide the locators' columns
+        db.Execute("INSERT INTO Tasks (StartDate, EndDate, RequestNumber, Comments, UserID) VALUES ('" & Today.AddHours(10).ToString("yyyy-MM-dd HH:mm:ss") & "', '" &
+                   Today.AddHours(11).ToString("yyyy-MM-dd HH:mm:ss") & "', '0', '', 9301)")
         Try
-            Dim tile = PlannedTile(id, view)
+            Dim tile As PlannerTaskView = Nothing
+            Assert.Null(MessageText(Sub() tile = PlannedTile(id, view)))
             WhenShown(Of Instructions)(Sub(f)
                                            f.TextBox1.Text = "Call Pat first"
                                            f.OK_Button.PerformClick()
@@ -398,6 +402,12 @@ Public Class PlannerTests
             scheduler.calStartDate.SelectedDate = Today
             scheduler.calEndDate.SelectedDate = meet.Date
             scheduler.cbLocators.SelectedItem = Nothing
+            scheduler.cmdAccept.PerformClick()
+            Assert.Contains("3" & id, scheduler.dgvAppointments.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Request Number").Value)))
+            scheduler.txtExcavator.Text = "NO SUCH DIGGING"
+            scheduler.cmdAccept.PerformClick()
+            Assert.Empty(scheduler.dgvAppointments.Rows)
+            scheduler.txtExcavator.Text = "PLAN DIGGING"
             scheduler.cmdAccept.PerformClick()
             Assert.Contains("3" & id, scheduler.dgvAppointments.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Request Number").Value)))
         Finally
