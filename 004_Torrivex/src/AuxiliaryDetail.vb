@@ -538,15 +538,15 @@ Friend Class AuxiliaryDetail
 
     Public Overrides Function Update() As Boolean
 
-        Dim rVal As Boolean
+        Dim rVal As Boolean = True
         ' The detail row is written only when it is flagged UPDATED, but the billing items are
         ' always passed on for saving.
         If CType(GetFieldValue("UPDATED"), Boolean) Then
             rVal = LocateObjectsFactory.UpdateFieldColectionFromTable("tbCompletions_AuxiliaryDetails", "AuxiliaryDetailID", Fields)
         End If
 
-        rVal = LocateObjectsFactory.UpdateSubCollection(billingCollection)
-
+        rVal = LocateObjectsFactory.UpdateSubCollection(billingCollection) And rVal
+        Return rVal
 
     End Function
 
