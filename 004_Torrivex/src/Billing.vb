@@ -132,7 +132,7 @@ Friend Class Billing
         If GetFieldValue("UPDATED") Then
             ' The select names only BillingID and FieldValue, so FieldValue is the only column
             ' saved.
-            UpdateFieldColectionFromSQL(" select tbCompletions_Billing.BillingID, tbCompletions_Billing.FieldValue from tbCompletions_Billing ", "tbCompletions_Billing", "BillingID", Me.Fields)
+            Update = UpdateFieldColectionFromSQL(" select tbCompletions_Billing.BillingID, tbCompletions_Billing.FieldValue from tbCompletions_Billing ", "tbCompletions_Billing", "BillingID", Me.Fields)
             ' Once saved, the change is no longer pending: the next save of this loaded ticket
             ' (completing saves it three times) logs and writes only what changed after this one.
             Fields.Remove("OriginalValue") : Fields.Add(getValue, "OriginalValue")
