@@ -25,6 +25,5 @@ Public Class NotifyColourListbox
         ' recently added item as the last fully visible entry in the 
         ' ListBox or the last item in the ListBox
         classListbox.TopIndex = classListbox.Items.Count - itemsThatCanFit
-        classListbox.TopIndex = classListbox.Items.Count - itemsThatCanFit
     End Sub
 End Class

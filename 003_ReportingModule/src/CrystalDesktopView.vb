@@ -27,27 +27,24 @@ Public Class CrystalDesktopView
             Dim table As DataTable = New DataTable
             table = CType(_DB.SelectTable(report.Query, True, False), DataTable)
 
-            If Not IsNothing(table) Then
-            table.TableName = report.QueryName
-            ' The final table name is "Parameters", replacing QueryName. The template's data
-            ' source must use that name.
-            table.TableName = "Parameters"
-            ' Every row gets the same SubTitle, so the template can print it from any row.
-            table.Columns.Add("SubTitle")
-            For Each row As DataRow In table.Rows
-                row.Item("SubTitle") = report.SubTitle
-            Next
-            End If
-
             Dim rpt As New CrystalReportForm
             If Not IsNothing(table) Then
+                table.TableName = report.QueryName
+                ' The final table name is "Parameters", replacing QueryName. The template's data
+                ' source must use that name.
+                table.TableName = "Parameters"
+                ' Every row gets the same SubTitle, so the template can print it from any row.
+                table.Columns.Add("SubTitle")
+                For Each row As DataRow In table.Rows
+                    row.Item("SubTitle") = report.SubTitle
+                Next
+
                 rpt.CrystalReportViewer1.Visible = True
                 Dim DOC As New CrystalDecisions.CrystalReports.Engine.ReportDocument
                 ' FileMode.Create replaces any file at FilePath. The bytes must be written and the
                 ' stream closed before DOC.Load reads that path.
                 Using fsReport As New IO.FileStream(report.FilePath, IO.FileMode.Create, IO.FileAccess.Write)
-                fsReport.Write(report.FileBytes, 0, report.FileBytes.Length)
-                fsReport.Close()
+                    fsReport.Write(report.FileBytes, 0, report.FileBytes.Length)
                 End Using
                 DOC.Load(report.FilePath)
                 DOC.SetDataSource(table)

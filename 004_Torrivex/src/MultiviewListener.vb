@@ -36,12 +36,12 @@ Public Class MultiViewListener
             PrimaryID = ss.PrimaryID
             img = I
             MultiviewThread.ReportProgress(1)
-            PipeServer.Close()
-            PipeServer = Nothing
         Catch ex As Exception
+
+        Finally
+            ' The pipe is closed after a good read and after a failed one, so Run listens again.
             If Not IsNothing(PipeServer) Then PipeServer.Close()
             PipeServer = Nothing
-
         End Try
     End Sub
 

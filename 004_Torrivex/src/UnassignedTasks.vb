@@ -19,12 +19,10 @@ Public Class UnassignedTasks
         Try
             isRefreshing = True
             TaskContainer.SuspendLayout()
-            Dim oldControls(TaskContainer.Controls.Count - 1) As Control
-            TaskContainer.Controls.CopyTo(oldControls, 0)
-            TaskContainer.Controls.Clear()
-            For Each oldControl As Control In oldControls
-                oldControl.Dispose()
+            For c As Integer = TaskContainer.Controls.Count - 1 To 0 Step -1
+                TaskContainer.Controls(c).Dispose()
             Next
+            TaskContainer.Controls.Clear()
             ' Lists assignments that are not archived and have no DateCompleted. The grouping
             ' below relies on the ORDER BY.
             Dim SQL As String = "SELECT tbCompletions_Assignments.AssignmentID,  tbCompletions_Primary.PrimaryID,  tbCompletions_Assignments.RequestNumber, tbCompletions_Assignments.LocateSubDivision,  tbCompletions_Assignments.CurrentLocatorID, tbAdmin_Excavators.ExcavatorName, tbLogin_Users.FirstName  FROM (((((tbAdmin_CallType INNER JOIN ((tbAdmin_RegionList INNER JOIN tbCompletions_Assignments ON tbAdmin_RegionList.RegionID = tbCompletions_Assignments.RegionID) INNER JOIN tbLogin_Users ON tbCompletions_Assignments.CurrentLocatorID = tbLogin_Users.UserID) ON tbAdmin_CallType.CallTypeID = tbCompletions_Assignments.CallTypeID) INNER JOIN tbAdmin_SubRegionsList ON tbCompletions_Assignments.SubRegionID = tbAdmin_SubRegionsList.SubRegionID) INNER JOIN tbAdmin_LocateType ON tbCompletions_Assignments.LocateTypeID = tbAdmin_LocateType.LocateTypeID) INNER JOIN tbAdmin_LocateStatus ON tbCompletions_Assignments.LocateStatusID = tbAdmin_LocateStatus.LocateStatusID) LEFT JOIN tbCompletions_Primary ON tbCompletions_Assignments.AssignmentID = tbCompletions_Primary.AssignmentID) INNER JOIN tbAdmin_Excavators ON tbCompletions_Assignments.ExcavatorID = tbAdmin_Excavators.ExcavatorID where(tbCompletions_Primary.Archived = False And (CurrentLocatorID <> 12) And (CompletingLocatorID Is null Or CompletingLocatorID <> 11)) and DateCompleted is null Order by CurrentLocatorID,EntryDate Asc"

@@ -1081,7 +1081,7 @@ Public Class frmAlroniaReports
         End If
     End Function
 
-    Private Function GetCountOrZero(ByVal counts As Dictionary(Of Long, Integer), ByVal key As Long) As Integer
+    Friend Shared Function GetCountOrZero(ByVal counts As Dictionary(Of Long, Integer), ByVal key As Long) As Integer
         Dim value As Integer = 0
         counts.TryGetValue(key, value)
         Return value

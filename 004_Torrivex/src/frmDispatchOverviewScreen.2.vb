@@ -141,15 +141,13 @@ Partial Public Class frmDispatchOverviewScreen
 
             ActiveDataGrid.DataSource = dtDamages
             ' Rows are ordered by EntryDate descending, so the details panel opens on the newest
-            ' report. An empty table blanks the panel instead of indexing row 0.
+            ' report, blanked first so no field of an earlier report stays. An empty table leaves it
+            ' blank instead of indexing row 0.
+            BlankDamageDetails()
             If dtDamages.Rows.Count > 0 Then
-                BlankDamageDetails()
                 PopulateDamageDetails(dtDamages.Rows(0)("AssignmentID"))
-            Else
-                BlankDamageDetails()
             End If
 
-            DontReorderColumns = False
             Return True
         Catch ex As Exception
             If GetDebugMode() = 1 Then

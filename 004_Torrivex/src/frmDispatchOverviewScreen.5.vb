@@ -6,6 +6,20 @@ Partial Public Class frmDispatchOverviewScreen
 
 #Region "Search Tab Controls"
 
+    ''' <summary>
+    ''' Turns the search tabs and buttons back on and hides the progress bar, once a search has
+    ''' ended or failed.
+    ''' </summary>
+    Private Sub EnableSearchControls()
+        tcSearchControl.Enabled = True
+        tcOverviewScreen.Enabled = True
+        pbSearchBar.Visible = False
+        cmdSearchForLocatorOrLeadHand.Enabled = True
+        cmdFullSearch.Enabled = True
+        cmdIDSearch.Enabled = True
+        cmdRequestNumSearch.Enabled = True
+    End Sub
+
     Private Sub SearchBy(ByVal SearchField As String, ByVal Value As String)
         Try
             Dim numericValue As Long
@@ -53,13 +67,7 @@ Partial Public Class frmDispatchOverviewScreen
                 CheckForIllegalCrossThreadCalls = True
 
                 Dim dt As DataTable = SearchData
-                tcSearchControl.Enabled = True
-                tcOverviewScreen.Enabled = True
-                pbSearchBar.Visible = False
-                cmdSearchForLocatorOrLeadHand.Enabled = True
-                cmdFullSearch.Enabled = True
-                cmdIDSearch.Enabled = True
-                cmdRequestNumSearch.Enabled = True
+                EnableSearchControls()
 
                 If Grid.Rows.Count = 0 Then
                     MsgBox("There were no matching records for you search criteria.", , "NO RECORDS FOUND")
@@ -69,13 +77,7 @@ Partial Public Class frmDispatchOverviewScreen
                 End If
             End If
         Catch ex As Exception
-            tcSearchControl.Enabled = True
-            tcOverviewScreen.Enabled = True
-            pbSearchBar.Visible = False
-            cmdSearchForLocatorOrLeadHand.Enabled = True
-            cmdFullSearch.Enabled = True
-            cmdIDSearch.Enabled = True
-            cmdRequestNumSearch.Enabled = True
+            EnableSearchControls()
             txtSearchResultsFeedback.Text = "SEARCH COULD NOT BE COMPLETED"
             If GetDebugMode() = 1 Then ReportError(ex, "frmDispatchOverview.SearchBy : System was unable to complete the operation", "ERROR IN frmDispatchOverview.SearchBy")
         Finally
@@ -130,13 +132,7 @@ Partial Public Class frmDispatchOverviewScreen
             CheckForIllegalCrossThreadCalls = True
 
             Dim dt As DataTable = SearchData
-            tcSearchControl.Enabled = True
-            tcOverviewScreen.Enabled = True
-            pbSearchBar.Visible = False
-            cmdSearchForLocatorOrLeadHand.Enabled = True
-            cmdFullSearch.Enabled = True
-            cmdIDSearch.Enabled = True
-            cmdRequestNumSearch.Enabled = True
+            EnableSearchControls()
 
             If Grid.Rows.Count = 0 Then
                 MsgBox("There were no matching records for you search criteria.", MsgBoxStyle.Information, "NO RECORDS FOUND")

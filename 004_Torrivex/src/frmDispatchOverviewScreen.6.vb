@@ -299,13 +299,7 @@ Partial Public Class frmDispatchOverviewScreen
             tbrecords = SearchData
 
             'Enable all tabs and assignment button
-            tcSearchControl.Enabled = True
-            tcOverviewScreen.Enabled = True
-            pbSearchBar.Visible = False
-            cmdSearchForLocatorOrLeadHand.Enabled = True
-            cmdFullSearch.Enabled = True
-            cmdIDSearch.Enabled = True
-            cmdRequestNumSearch.Enabled = True
+            EnableSearchControls()
 
             'Now process the data
             If ActiveGrid.Rows.Count = 0 Then

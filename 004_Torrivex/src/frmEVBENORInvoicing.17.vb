@@ -112,13 +112,11 @@ Partial Public Class frmEVBENORInvoicing
                 ' An on-time emergency flag or an "Emergency" TicketType takes precedence, so such a
                 ' ticket is never counted as a normal or previously charged ticket. It only adds to
                 ' Emergencies when its TicketType is "Emergency", and to OnTimeEmergencies when flagged.
-                If (Not IsDBNull(ticketRow("EmergArrivedWithinTwoHrs")) AndAlso ticketRow("EmergArrivedWithinTwoHrs") = "Y") OrElse (Not IsDBNull(ticketRow("TicketType")) AndAlso ticketRow("TicketType") = "Emergency") Then
-                    If Not IsDBNull(ticketRow("EmergArrivedWithinTwoHrs")) AndAlso ticketRow("EmergArrivedWithinTwoHrs") = "Y" Then
-                        row("OnTimeEmergencies") += 1
-                    End If
-                    If Not IsDBNull(ticketRow("TicketType")) AndAlso ticketRow("TicketType") = "Emergency" Then
-                        row("Emergencies") += 1
-                    End If
+                Dim onTimeEmergency As Boolean = Not IsDBNull(ticketRow("EmergArrivedWithinTwoHrs")) AndAlso ticketRow("EmergArrivedWithinTwoHrs") = "Y"
+                Dim emergency As Boolean = Not IsDBNull(ticketRow("TicketType")) AndAlso ticketRow("TicketType") = "Emergency"
+                If onTimeEmergency OrElse emergency Then
+                    If onTimeEmergency Then row("OnTimeEmergencies") += 1
+                    If emergency Then row("Emergencies") += 1
                 ElseIf Not IsDBNull(ticketRow("BilledUnits")) AndAlso Convert.ToInt32(ticketRow("BilledUnits")) > 0 Then
                     'only count tickets that have not been cleared by lac arrival
                     row("NormalTickets") += 1

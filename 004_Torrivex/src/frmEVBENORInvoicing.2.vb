@@ -253,14 +253,14 @@ Partial Public Class frmEVBENORInvoicing
                 Else
                     If Entry.Item("Locate Co").contains("Brantford") Then
                         ' A ticket with no counted detail gets 0, as in the lookups below.
-                        Entry.Item("Number of Utilities") = CountOrZero(NumUtilitieswithBrantford, PrimaryID)
+                        Entry.Item("Number of Utilities") = frmAlroniaReports.GetCountOrZero(NumUtilitieswithBrantford, PrimaryID)
                     ElseIf Entry.Item("Locate Co").contains("NFLK02") Then
                         ' Subtracting 1 takes out the single NFLK02 row already in NumUtilities,
                         ' then adds every NFLK02 detail. For example, 3 NFLK02 details and a
                         ' NumUtilities of 2 give 3 + 1 = 4.
-                        Entry.Item("Number of Utilities") = CountOrZero(KruppTickets, PrimaryID) + Math.Max(0, CountOrZero(NumUtilities, PrimaryID) - 1)
+                        Entry.Item("Number of Utilities") = frmAlroniaReports.GetCountOrZero(KruppTickets, PrimaryID) + Math.Max(0, frmAlroniaReports.GetCountOrZero(NumUtilities, PrimaryID) - 1)
                     Else
-                        Entry.Item("Number of Utilities") = CountOrZero(NumUtilities, PrimaryID)
+                        Entry.Item("Number of Utilities") = frmAlroniaReports.GetCountOrZero(NumUtilities, PrimaryID)
                     End If
                 End If
             Next
@@ -315,12 +315,6 @@ Partial Public Class frmEVBENORInvoicing
             End If
         End Try
         Return Nothing
-    End Function
-
-    Private Function CountOrZero(ByVal Counts As Dictionary(Of Long, Integer), ByVal PrimaryID As Long) As Integer
-        Dim Count As Integer
-        If Counts.TryGetValue(PrimaryID, Count) Then Return Count
-        Return 0
     End Function
 #End Region
 End Class

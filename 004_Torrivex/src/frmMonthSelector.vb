@@ -25,13 +25,8 @@ Public Class frmMonthSelector
     End Sub
 
     Private Sub btnGo_Click(sender As System.Object, e As System.EventArgs) Handles btnGo.Click
-        Dim Year As Integer
-        ' A month typed into the box counts when it matches a list item.
-        Dim Month As Integer = If(Me.cbMonth.SelectedIndex >= 0, Me.cbMonth.SelectedIndex, Me.cbMonth.FindStringExact(Me.cbMonth.Text))
-        If Month < 0 OrElse Not Integer.TryParse(Me.txtYear.Text, Year) Then
-            MessageBox.Show("Please select a month and enter a valid year.")
-            Return
-        End If
+        Dim Month, Year As Integer
+        If Not ReadMonthAndYear(Me.cbMonth, Me.txtYear, Month, Year) Then Return
         Using CrystalView As New frmCrystalView
             ' The zero-based index becomes month 1 to 12.
             CrystalView.Generate(_Report(Month + 1, Year), _ReportFile)
@@ -39,4 +34,16 @@ Public Class frmMonthSelector
         End Using
         Me.Close()
     End Sub
+
+    ''' <summary>
+    ''' The chosen month, 0 to 11 (a month typed into the box counts when it matches a list item),
+    ''' and the year, for both month forms. Without a month or a whole-number year the user is told
+    ''' and False is returned.
+    ''' </summary>
+    Friend Shared Function ReadMonthAndYear(ByVal cbMonth As ComboBox, ByVal txtYear As TextBox, ByRef Month As Integer, ByRef Year As Integer) As Boolean
+        Month = If(cbMonth.SelectedIndex >= 0, cbMonth.SelectedIndex, cbMonth.FindStringExact(cbMonth.Text))
+        If Month >= 0 AndAlso Integer.TryParse(txtYear.Text, Year) Then Return True
+        MessageBox.Show("Please select a month and enter a valid year.")
+        Return False
+    End Function
 End Class

@@ -59,11 +59,8 @@ Public Class frmMonthYearPolygon
     End Sub
 
     Private Sub btnGo_Click(sender As System.Object, e As System.EventArgs) Handles btnGo.Click
-        Dim Year As Integer
-        ' A month typed into the box counts when it matches a list item.
-        Dim Month As Integer = If(Me.cbMonth.SelectedIndex >= 0, Me.cbMonth.SelectedIndex, Me.cbMonth.FindStringExact(Me.cbMonth.Text))
-        If Month < 0 OrElse Not Integer.TryParse(Me.txtYear.Text, Year) Then
-            MessageBox.Show("Please select a month and enter a valid year.")
+        Dim Month, Year As Integer
+        If Not frmMonthSelector.ReadMonthAndYear(Me.cbMonth, Me.txtYear, Month, Year) Then
             Me.txtYear.Focus()
             Exit Sub
         End If
