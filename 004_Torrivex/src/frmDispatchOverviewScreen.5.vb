@@ -141,6 +141,7 @@ Partial Public Class frmDispatchOverviewScreen
                 txtSearchResultsFeedback.Text = "THERE WERE " & Grid.Rows.Count & " MATCHES TO YOUR SEARCH CRITERIA"
             End If
         Catch ex As Exception
+            EnableSearchControls()
             If GetDebugMode() = 1 Then ReportError(ex, "frmDispatchOverview.cmdFullSearch_Click: System was unable to complete the operation", "ERROR IN frmDispatchOverview.cmdFullSearch_Click")
         Finally
             timerRefreshOverview.Start()

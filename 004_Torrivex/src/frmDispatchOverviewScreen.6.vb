@@ -315,7 +315,8 @@ Partial Public Class frmDispatchOverviewScreen
 
         Catch ex As Exception
 
-            'Report the error and do nothing else
+            'Turn the search controls back on and report the error
+            EnableSearchControls()
             If GetDebugMode() = 1 Then
                 ReportError(ex, "frmDispatchOverview.cmdRequestNumSearch_Click : System was unable to " &
                 "complete the operation", "ERROR IN frmDispatchOverview.cmdRequestNumSearch_Click")
