@@ -416,6 +416,7 @@ Partial Public Class frmRouteSheet
                 Me.CrystalReportViewer1.DisplayToolbar = True
                 Me.CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.GroupTree
 
+                ReleaseViewerReport(Me.CrystalReportViewer1)
                 Me.CrystalReportViewer1.ReportSource = oReport
 
             Else
@@ -478,6 +479,7 @@ Partial Public Class frmRouteSheet
             Me.CrystalReportViewer1.DisplayToolbar = True
             Me.CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.GroupTree
 
+            ReleaseViewerReport(Me.CrystalReportViewer1)
             Me.CrystalReportViewer1.ReportSource = oReport
 
         Else

@@ -108,6 +108,7 @@ Partial Public Class frmRouteSheet
             CrystalReportViewer1.DisplayGroupTree = True
             CrystalReportViewer1.DisplayToolbar = True
             CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None
+            ReleaseViewerReport(CrystalReportViewer1)
             CrystalReportViewer1.ReportSource = myReport
         Else
             Throw New ApplicationException
@@ -124,6 +125,7 @@ Partial Public Class frmRouteSheet
                 CrystalReportViewer2.DisplayGroupTree = True
                 CrystalReportViewer2.DisplayToolbar = True
                 CrystalReportViewer2.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None
+                ReleaseViewerReport(CrystalReportViewer2)
                 CrystalReportViewer2.ReportSource = myReport2
             Else
                 Throw New ApplicationException
@@ -169,13 +171,12 @@ Partial Public Class frmRouteSheet
         strUtility = myItem.name
         ' Every row gets the same utility name and the current value of numRecords as its ticket
         ' count. The report then shows that figure, not a count of these rows.
-        For Each UtilityCb In myData.Rows
-
-            UtilityCb.Item("utilityName") = strUtility
-            UtilityCb.Item("numTickets") = numRecords
-        Next
-
         If Not IsNothing(myData) Then
+            For Each UtilityCb In myData.Rows
+
+                UtilityCb.Item("utilityName") = strUtility
+                UtilityCb.Item("numTickets") = numRecords
+            Next
             CrystalReportViewer1.Visible = True
             Dim myReport As New ReportDocument
             myReport.Load(Application.StartupPath & "\Reports\LatesReportNew.rpt")
@@ -184,10 +185,12 @@ Partial Public Class frmRouteSheet
             CrystalReportViewer1.DisplayGroupTree = True
             CrystalReportViewer1.DisplayToolbar = True
             CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None
+            ReleaseViewerReport(CrystalReportViewer1)
             CrystalReportViewer1.ReportSource = myReport
 
 
         Else
+            Me.Cursor = Cursors.Default
             Throw New ApplicationException
         End If
 
@@ -229,12 +232,11 @@ Partial Public Class frmRouteSheet
         Else
             strUtility = myItem.name
         End If
-        For Each UtilityCb In myData.Rows
-
-            UtilityCb.Item("utilityName") = strUtility
-        Next
-
         If Not IsNothing(myData) Then
+            For Each UtilityCb In myData.Rows
+
+                UtilityCb.Item("utilityName") = strUtility
+            Next
             CrystalReportViewer1.Visible = True
             Dim myReport As New ReportDocument
             myReport.Load(Application.StartupPath & "\Reports\Outstanding.rpt")
@@ -243,9 +245,11 @@ Partial Public Class frmRouteSheet
             CrystalReportViewer1.DisplayGroupTree = True
             CrystalReportViewer1.DisplayToolbar = True
             CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None
+            ReleaseViewerReport(CrystalReportViewer1)
             CrystalReportViewer1.ReportSource = myReport
 
         Else
+            Me.Cursor = Cursors.Default
             Throw New ApplicationException
         End If
 
@@ -290,8 +294,10 @@ Partial Public Class frmRouteSheet
             CrystalReportViewer1.DisplayGroupTree = True
             CrystalReportViewer1.DisplayToolbar = True
             CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None
+            ReleaseViewerReport(CrystalReportViewer1)
             CrystalReportViewer1.ReportSource = myReport
         Else
+            Me.Cursor = Cursors.Default
             Throw New ApplicationException
         End If
 
@@ -351,9 +357,19 @@ Partial Public Class frmRouteSheet
         CrystalReportViewer1.DisplayGroupTree = True
         CrystalReportViewer1.DisplayToolbar = True
         CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None
+        ReleaseViewerReport(CrystalReportViewer1)
         CrystalReportViewer1.ReportSource = myReport
         tcRouteSheets.DeselectTab(0)
 
+    End Sub
+
+    Private Sub ReleaseViewerReport(ByVal viewer As CrystalReportViewer)
+        Dim oldReport As ReportDocument = TryCast(viewer.ReportSource, ReportDocument)
+        viewer.ReportSource = Nothing
+        If oldReport IsNot Nothing Then
+            oldReport.Close()
+            oldReport.Dispose()
+        End If
     End Sub
 
     Private Sub cmdIncentiveProgramReport_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdIncentiveProgramReport.Click
@@ -418,6 +434,7 @@ Partial Public Class frmRouteSheet
                 CrystalReportViewer1.DisplayGroupTree = True
                 CrystalReportViewer1.DisplayToolbar = True
                 CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None
+                ReleaseViewerReport(CrystalReportViewer1)
                 CrystalReportViewer1.ReportSource = myReport
 
             Else
@@ -513,6 +530,7 @@ Partial Public Class frmRouteSheet
             CrystalReportViewer1.DisplayGroupTree = True
             CrystalReportViewer1.DisplayToolbar = True
             CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None
+            ReleaseViewerReport(CrystalReportViewer1)
             CrystalReportViewer1.ReportSource = myReport
         Else
             Throw New ApplicationException

@@ -515,6 +515,7 @@ Partial Public Class frmRouteSheet
             CrystalReportViewer1.DisplayGroupTree = True
             CrystalReportViewer1.DisplayToolbar = True
             CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None
+            ReleaseViewerReport(CrystalReportViewer1)
             CrystalReportViewer1.ReportSource = CR1
 
         Else

@@ -44,6 +44,7 @@ Partial Public Class frmRouteSheet
                 Me.CrystalReportViewer1.DisplayToolbar = True
                 Me.CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.GroupTree
 
+                ReleaseViewerReport(Me.CrystalReportViewer1)
                 Me.CrystalReportViewer1.ReportSource = cryRpt
             Else
                 ' Ending up here without a table lands in the Catch block. That block reports only

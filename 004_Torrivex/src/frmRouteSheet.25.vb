@@ -26,6 +26,7 @@ Partial Public Class frmRouteSheet
         Me.CrystalReportViewer1.DisplayGroupTree = True
         Me.CrystalReportViewer1.DisplayToolbar = True
         Me.CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None
+        ReleaseViewerReport(Me.CrystalReportViewer1)
         Me.CrystalReportViewer1.ReportSource = reporter
         ' When tab 0 is current, DeselectTab selects the following tab and brings that page
         ' forward.
@@ -49,6 +50,7 @@ Partial Public Class frmRouteSheet
         Me.CrystalReportViewer1.DisplayGroupTree = True
         Me.CrystalReportViewer1.DisplayToolbar = True
         Me.CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None
+        ReleaseViewerReport(Me.CrystalReportViewer1)
         Me.CrystalReportViewer1.ReportSource = reporter
         Me.tcRouteSheets.DeselectTab(0)
     End Sub
@@ -75,6 +77,7 @@ Partial Public Class frmRouteSheet
             Me.CrystalReportViewer1.DisplayGroupTree = True
             Me.CrystalReportViewer1.DisplayToolbar = True
             Me.CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None
+            ReleaseViewerReport(Me.CrystalReportViewer1)
             Me.CrystalReportViewer1.ReportSource = oBrateroReport
         Else
             Throw New ApplicationException
@@ -102,6 +105,7 @@ Partial Public Class frmRouteSheet
             Me.CrystalReportViewer1.DisplayGroupTree = True
             Me.CrystalReportViewer1.DisplayToolbar = True
             Me.CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None
+            ReleaseViewerReport(Me.CrystalReportViewer1)
             Me.CrystalReportViewer1.ReportSource = oBrateroReport
         Else
             Throw New ApplicationException
@@ -131,6 +135,7 @@ Partial Public Class frmRouteSheet
             Me.CrystalReportViewer1.DisplayGroupTree = True
             Me.CrystalReportViewer1.DisplayToolbar = True
             Me.CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None
+            ReleaseViewerReport(Me.CrystalReportViewer1)
             Me.CrystalReportViewer1.ReportSource = oBrateroReport
         Else
             Throw New ApplicationException
@@ -189,6 +194,7 @@ Partial Public Class frmRouteSheet
             Me.CrystalReportViewer1.DisplayGroupTree = True
             Me.CrystalReportViewer1.DisplayToolbar = True
             Me.CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None
+            ReleaseViewerReport(Me.CrystalReportViewer1)
             Me.CrystalReportViewer1.ReportSource = oReport
         Else
             Throw New ApplicationException
@@ -200,6 +206,7 @@ Partial Public Class frmRouteSheet
                 Me.CrystalReportViewer2.DisplayGroupTree = True
                 Me.CrystalReportViewer2.DisplayToolbar = True
                 Me.CrystalReportViewer2.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None
+                ReleaseViewerReport(Me.CrystalReportViewer2)
                 Me.CrystalReportViewer2.ReportSource = oSecondReport
             Else
                 Throw New ApplicationException
@@ -249,6 +256,7 @@ Partial Public Class frmRouteSheet
             Me.CrystalReportViewer1.DisplayGroupTree = True
             Me.CrystalReportViewer1.DisplayToolbar = True
             Me.CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None
+            ReleaseViewerReport(Me.CrystalReportViewer1)
             Me.CrystalReportViewer1.ReportSource = oReport
         Else
             Throw New ApplicationException
@@ -260,6 +268,7 @@ Partial Public Class frmRouteSheet
                 Me.CrystalReportViewer2.DisplayGroupTree = True
                 Me.CrystalReportViewer2.DisplayToolbar = True
                 Me.CrystalReportViewer2.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None
+                ReleaseViewerReport(Me.CrystalReportViewer2)
                 Me.CrystalReportViewer2.ReportSource = oSecondReport
             Else
                 Throw New ApplicationException
@@ -592,6 +601,7 @@ Partial Public Class frmRouteSheet
                 Me.CrystalReportViewer1.DisplayGroupTree = True
                 Me.CrystalReportViewer1.DisplayToolbar = True
                 Me.CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None
+                ReleaseViewerReport(Me.CrystalReportViewer1)
                 Me.CrystalReportViewer1.ReportSource = oReport
             Else
                 Throw New ApplicationException

@@ -87,6 +87,7 @@ Partial Public Class frmRouteSheet
                 CrystalReportViewer1.DisplayGroupTree = True
                 CrystalReportViewer1.DisplayToolbar = True
                 CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None
+                ReleaseViewerReport(CrystalReportViewer1)
                 CrystalReportViewer1.ReportSource = oRpt
 
             Else
@@ -399,6 +400,7 @@ Partial Public Class frmRouteSheet
             oRpt.SetDataSource(FinalSummaryTable)
             CrystalReportViewer1.DisplayToolbar = True
             CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None
+            ReleaseViewerReport(CrystalReportViewer1)
             CrystalReportViewer1.ReportSource = oRpt
 
         Else

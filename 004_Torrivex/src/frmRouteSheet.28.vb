@@ -90,6 +90,7 @@ Partial Public Class frmRouteSheet
             CrystalReportViewer1.DisplayGroupTree = True
             CrystalReportViewer1.DisplayToolbar = True
             CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.GroupTree
+            ReleaseViewerReport(CrystalReportViewer1)
             CrystalReportViewer1.ReportSource = reportDoc
         Else
             Throw New ApplicationException
@@ -100,6 +101,7 @@ Partial Public Class frmRouteSheet
                 CrystalReportViewer2.DisplayGroupTree = True
                 CrystalReportViewer2.DisplayToolbar = True
                 CrystalReportViewer2.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.GroupTree
+                ReleaseViewerReport(CrystalReportViewer2)
                 CrystalReportViewer2.ReportSource = reportDoc2
             Else
                 Throw New ApplicationException
@@ -180,6 +182,7 @@ Partial Public Class frmRouteSheet
 
                 CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.GroupTree
 
+                ReleaseViewerReport(CrystalReportViewer1)
                 CrystalReportViewer1.ReportSource = reportDoc
             Else
                 Throw New ApplicationException

@@ -43,6 +43,7 @@ Partial Public Class frmRouteSheet
         CrystalReportViewer1.DisplayGroupTree = True
         CrystalReportViewer1.DisplayToolbar = True
         CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.GroupTree
+        ReleaseViewerReport(CrystalReportViewer1)
         CrystalReportViewer1.ReportSource = report
         tcRouteSheets.DeselectTab(0)
     End Sub

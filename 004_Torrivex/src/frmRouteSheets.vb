@@ -52,6 +52,7 @@ Partial Public Class frmRouteSheet
                 Report.SetDataSource(Changes)
                 CrystalReportViewer1.DisplayToolbar = True
                 CrystalReportViewer1.ToolPanelView = ToolPanelViewType.None
+                ReleaseViewerReport(CrystalReportViewer1)
                 CrystalReportViewer1.ReportSource = Report
             Else
                 Throw New ApplicationException
@@ -90,6 +91,7 @@ Partial Public Class frmRouteSheet
                 Report.SetDataSource(Changes)
                 CrystalReportViewer1.DisplayToolbar = True
                 CrystalReportViewer1.ToolPanelView = ToolPanelViewType.None
+                ReleaseViewerReport(CrystalReportViewer1)
                 CrystalReportViewer1.ReportSource = Report
             Else
                 Throw New ApplicationException
@@ -138,6 +140,7 @@ Partial Public Class frmRouteSheet
             Report.SetDataSource(DataRows)
             CrystalReportViewer1.DisplayToolbar = True
             CrystalReportViewer1.ToolPanelView = ToolPanelViewType.None
+            ReleaseViewerReport(CrystalReportViewer1)
             CrystalReportViewer1.ReportSource = Report
 
         Else
