@@ -163,25 +163,36 @@ Partial Public Class frmRouteSheet
                                 NewRow("OneBill") = Other * otherUnitRate
                             End If
 
+                            NewRow("OneClearNum") = ClearNums
+                            NewRow("OneClearBill") = ClearNums * clearUnitRate
+
                         Case 2
 
                             NewRow("TwoUtility") = Other
                             NewRow("TwoBill") = Other * otherUnitRate
+                            NewRow("TwoClearNum") = ClearNums
+                            NewRow("TwoClearBill") = ClearNums * clearUnitRate
 
                         Case 3
 
                             NewRow("ThreeUtility") = Other
                             NewRow("ThreeBill") = Other * otherUnitRate
+                            NewRow("ThreeClearNum") = ClearNums
+                            NewRow("ThreeClearBill") = ClearNums * clearUnitRate
 
                         Case 4
 
                             NewRow("FourUtility") = Other
                             NewRow("FourBill") = Other * otherUnitRate
+                            NewRow("FourClearNum") = ClearNums
+                            NewRow("FourClearBill") = ClearNums * clearUnitRate
 
                         Case 5, 6, 7, 8, 9
 
                             NewRow("FiveUtility") = Other
                             NewRow("FiveBill") = Other * otherUnitRate
+                            NewRow("FiveClearNum") = ClearNums
+                            NewRow("FiveClearBill") = ClearNums * clearUnitRate
 
                         Case Else
 
@@ -309,8 +320,8 @@ Partial Public Class frmRouteSheet
 
         End While
 
-        ' The last group is billed here. This copy also fills the tier-specific clear columns
-        ' (OneClearNum, OneClearBill and so on), which the in-loop copy does not, so change both
+        ' The last group is billed here. Like the in-loop copy, this copy also fills the
+        ' tier-specific clear columns (OneClearNum, OneClearBill and so on), so change both
         ' together.
         If NewRow IsNot Nothing Then
 
