@@ -183,21 +183,31 @@ Partial Public Class frmRouteSheet
                     Select Case total
                         Case 1
                             row.Item("OneUtility") = dash
+                            row.Item("OneClearNum") = clear
                             ' Marked units use the Units rate for the utility count, for example 3
                             ' units at 12 give 36.
                             row.Item("OneBill") = dash * rate
+                            row.Item("OneClearBill") = clear * ratetemp
                         Case 2
                             row.Item("TwoUtility") = dash
+                            row.Item("TwoClearNum") = clear
                             row.Item("TwoBill") = dash * rate
+                            row.Item("TwoClearBill") = clear * ratetemp
                         Case 3
                             row.Item("ThreeUtility") = dash
+                            row.Item("ThreeClearNum") = clear
                             row.Item("ThreeBill") = dash * rate
+                            row.Item("ThreeClearBill") = clear * ratetemp
                         Case 4
                             row.Item("FourUtility") = dash
+                            row.Item("FourClearNum") = clear
                             row.Item("FourBill") = dash * rate
+                            row.Item("FourClearBill") = clear * ratetemp
                         Case 5, 6, 7, 8, 9
                             row.Item("FiveUtility") = dash
+                            row.Item("FiveClearNum") = clear
                             row.Item("FiveBill") = dash * rate
+                            row.Item("FiveClearBill") = clear * ratetemp
                         Case Else
                             MsgBox("Error, invalid number of utilities:" & total & " units:" & dash & " other:" & clear & " bill:" & countadded)
                     End Select
