@@ -133,19 +133,29 @@ Partial Public Class frmRouteSheet
                     Select Case dashTotal
                         Case 1
                             currentrow("OneUtility") = utilityUnits
+                            currentrow("OneClearNum") = clearNum
                             currentrow("OneBill") = utilityUnits * rate
+                            currentrow("OneClearBill") = clearNum * clearrate
                         Case 2
                             currentrow("TwoUtility") = utilityUnits
+                            currentrow("TwoClearNum") = clearNum
                             currentrow("TwoBill") = utilityUnits * rate
+                            currentrow("TwoClearBill") = clearNum * clearrate
                         Case 3
                             currentrow("ThreeUtility") = utilityUnits
+                            currentrow("ThreeClearNum") = clearNum
                             currentrow("ThreeBill") = utilityUnits * rate
+                            currentrow("ThreeClearBill") = clearNum * clearrate
                         Case 4
                             currentrow("FourUtility") = utilityUnits
+                            currentrow("FourClearNum") = clearNum
                             currentrow("FourBill") = utilityUnits * rate
+                            currentrow("FourClearBill") = clearNum * clearrate
                         Case 5, 6, 7, 8, 9
                             currentrow("FiveUtility") = utilityUnits
+                            currentrow("FiveClearNum") = clearNum
                             currentrow("FiveBill") = utilityUnits * rate
+                            currentrow("FiveClearBill") = clearNum * clearrate
                         Case Else
                             MsgBox("Error, invalid number of utilities:" & dashTotal & " units:" & utilityUnits & " other:" & clearNum & " bill:" & firstUtility)
                     End Select
@@ -294,7 +304,7 @@ Partial Public Class frmRouteSheet
                 End If
                 currentrow("ClearNum") = clearNum
                 currentrow("ClearBill") = clearNum * clearrate
-                ' Unlike the rows closed inside the loop, this final row also fills the per-tier
+                ' Like the rows closed inside the loop, this final row also fills the per-tier
                 ' clear columns.
                 Select Case dashTotal
                     Case 1
