@@ -26,8 +26,8 @@ Partial Public Class frmRouteSheet
 
 
     Private Function IsAfterHours(transDate As Date) As Boolean
+        Dim blnAfterHours As Boolean = False
         Try
-            Dim blnAfterHours As Boolean = False
             ' Hour > 16 means 16:59 is still working time and 17:00 is after hours; before 07:00
             ' is also after hours.
             If transDate.Hour < 7 Or transDate.Hour > 16 Then
@@ -47,16 +47,16 @@ Partial Public Class frmRouteSheet
             Return blnAfterHours
         Catch ex As Exception
             If GetDebugMode() = 1 Then ReportError(ex, "IsAfterHours: System was unable to complete the operation", "ERROR IN IsAfterHours")
-            ' Any failure reports the time as within working hours.
-            Return False
+            ' Any failure reports the result of the hour and weekend checks.
+            Return blnAfterHours
         Finally
         End Try
     End Function
 
 
     Private Function IsLocatorAfterHours(transDate As Date) As Boolean
+        Dim blnAfterHours As Boolean = False
         Try
-            Dim blnAfterHours As Boolean = False
             ' The cut-off is earlier here: 15:29 is still working time, 15:30 is after hours, and
             ' so is anything before 06:00.
             If (transDate.Hour = 15 And transDate.Minute > 29) Or transDate.Hour < 6 Or transDate.Hour > 15 Then
@@ -74,8 +74,8 @@ Partial Public Class frmRouteSheet
             Return blnAfterHours
         Catch ex As Exception
             If GetDebugMode() = 1 Then ReportError(ex, "IsAfterHours: System was unable to complete the operation", "ERROR IN IsAfterHours")
-            ' Any failure reports the time as within locator hours.
-            Return False
+            ' Any failure reports the result of the locator hour and weekend checks.
+            Return blnAfterHours
         Finally
         End Try
     End Function
