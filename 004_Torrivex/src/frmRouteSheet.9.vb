@@ -120,6 +120,8 @@ Partial Public Class frmRouteSheet
             Else
                 SqlString = " SELECT tbCompletions_Assignments.ExcavationDate, tbCompletions_Primary.PrimaryID, tbCompletions_Primary.DateCompleted, tbCompletions_Assignments.CallTypeID," & _
                                   "tbCompletions_Assignments.LocateStatusID, tbCompletions_Assignments.SubRegionID, " & _
+                                  "tbCompletions_Assignments.OriginalExcavationDate, tbCompletions_Assignments.CallDate, tbCompletions_Assignments.LocateSubRegionName, " & _
+                                  "tbCompletions_Primary.TimeIn, tbCompletions_Primary.Timeout, " & _
                                   "tbCompletions_Assignments.TransmitDate, tbCompletions_Primary.CompletingLocatorID, " & _
                                   "tbLogin_Users.LastName, tbLogin_Users.FirstName, tbCompletions_Assignments.RequestNumber, " & _
                                   " tbCompletions_Assignments.CallTypeID, tbCompletions_AuxiliaryDetails.UtilityID, " & _
@@ -264,7 +266,7 @@ Partial Public Class frmRouteSheet
                                 Dim TempArriveTime As DateTime
                                 TempArriveTime = CType(TempDataRow("ArriveTime"), DateTime)
 
-                                If Not IsDBNull(TempReadRow("TransmitDate")) Then
+                                If Not IsDBNull(TempDataRow("TransmitDate")) Then
                                     ' The comparison is strictly less than. For a ticket
                                     ' transmitted at 14:00, an arrival at 15:59 gives Y and an
                                     ' arrival at 16:00 gives N.
@@ -326,7 +328,7 @@ Partial Public Class frmRouteSheet
                                 TotalEmergRequests += 1
                                 ' AfterHoursEmergTickets counts emergencies whose transmit time
                                 ' IsAfterHours accepts. TotalEmergAfterHours counts the rest.
-                                AfterHoursTicket = IsAfterHours(CType(TempDataRow("TransmitDate"), DateTime))
+                                AfterHoursTicket = IsAfterHours(TempDateTransmit)
                                 If AfterHoursTicket = True Then
                                     AfterHoursEmergTickets += 1
                                 Else
@@ -369,7 +371,7 @@ Partial Public Class frmRouteSheet
                         If Not IsDBNull(TempDataRow("EmergArrivedWithinTwoHrs")) Then
                             ' An after-hours emergency marked N adds to NumArriveWithinTwoHrs. Any
                             ' other emergency marked N adds to NumNotArriveTwoHrs.
-                            If TempDataRow("EmergArrivedWithinTwoHrs") = "N" And IsAfterHours(CType(TempDataRow("TransmitDate"), DateTime)) = True Then
+                            If TempDataRow("EmergArrivedWithinTwoHrs") = "N" And IsAfterHours(TempDateTransmit) = True Then
                                 NumArriveWithinTwoHrs += 1
                             ElseIf TempDataRow("EmergArrivedWithinTwoHrs") = "N" Then
                                 NumNotArriveTwoHrs += 1
@@ -400,11 +402,12 @@ Partial Public Class frmRouteSheet
 
                 TempDataRow("LocArea") = "HN01"
                 If Not IsDBNull(TempReadRow("TransmitDate")) Then
-                    ' Only the date is kept in this column, so later conversions of TransmitDate
-                    ' give midnight. The full transmit time stays in TempDateTransmit for the
-                    ' two-hour check and the product code.
+                    ' Only the date is kept in this column. The full transmit time stays in
+                    ' TempDateTransmit for the two-hour check, the after-hours checks and the product code.
                     TempDataRow("TransmitDate") = CType(TempReadRow("TransmitDate"), Date).ToString("yyyy-MM-dd")
                     TempDateTransmit = TempReadRow("TransmitDate")
+                Else
+                    TempDateTransmit = Nothing
                 End If
 
                 TempDataRow("WorkBeginDate") = CType(TempReadRow("OriginalExcavationDate"), Date).ToString("yyyy-MM-dd")
@@ -500,7 +503,7 @@ Partial Public Class frmRouteSheet
                         MsgBox(TempReadRow("RequestNumber"))
                 End Select
 
-                If TempDataRow("LocatedBeforeWorkBeginDate") = "N" Then
+                If Not IsDBNull(TempDataRow("LocatedBeforeWorkBeginDate")) AndAlso TempDataRow("LocatedBeforeWorkBeginDate") = "N" Then
                 End If
                 ' The invoice year and month come from the completion date, not the transmit date.
                 TempDataRow("InvoiceYear") = TempDateComplete.Date.Year
@@ -640,7 +643,18 @@ Partial Public Class frmRouteSheet
                         TempDataRow("BilledUnits") = BilledUnits
                     End If
                     If TempDataRow("TicketType") = "Emergency" Then
-                        TempDataRow("EmergArrivedWithinTwoHrs") = "Y"
+                        If Not (IsDBNull(TempDataRow("ArriveTime")) Or TempDataRow("ArriveTime") = String.Empty Or IsDBNull(TempDataRow("TransmitDate"))) Then
+                            Dim TempArriveTime As DateTime
+                            TempArriveTime = CType(TempDataRow("ArriveTime"), DateTime)
+
+                            If TempArriveTime < DateAdd(DateInterval.Hour, 2, TempDateTransmit) Then
+                                TempDataRow("EmergArrivedWithinTwoHrs") = "Y"
+                            Else
+                                TempDataRow("EmergArrivedWithinTwoHrs") = "N"
+                            End If
+                        Else
+                            TempDataRow("EmergArrivedWithinTwoHrs") = "Y"
+                        End If
                     Else
                         TempDataRow("EmergArrivedWithinTwoHrs") = String.Empty
                     End If
@@ -678,7 +692,7 @@ Partial Public Class frmRouteSheet
                         Case CallTypes.Emergency
                             Dim AfterHoursTicket As Boolean
                             TotalEmergRequests += 1
-                            AfterHoursTicket = IsAfterHours(CType(TempDataRow("TransmitDate"), DateTime))
+                            AfterHoursTicket = IsAfterHours(TempDateTransmit)
                             If AfterHoursTicket = True Then
                                 AfterHoursEmergTickets += 1
                             Else
@@ -715,7 +729,7 @@ Partial Public Class frmRouteSheet
                     End If
 
                     If Not IsDBNull(TempDataRow("EmergArrivedWithinTwoHrs")) Then
-                        If TempDataRow("EmergArrivedWithinTwoHrs") = "N" And IsAfterHours(CType(TempDataRow("TransmitDate"), DateTime)) = True Then
+                        If TempDataRow("EmergArrivedWithinTwoHrs") = "N" And IsAfterHours(TempDateTransmit) = True Then
                             NumArriveWithinTwoHrs += 1
                         ElseIf TempDataRow("EmergArrivedWithinTwoHrs") = "N" Then
                             NumNotArriveTwoHrs += 1
