@@ -25,7 +25,7 @@ Public Class frmSearchDrawings
             End If
             ' Non-digit input is reported as not found instead of being sent to the server. Trim
             ' applies only to this check; the query uses the untrimmed text.
-            If Not tbRequestNumber.Text.Trim.All(AddressOf Char.IsDigit) Then
+            If tbRequestNumber.Text.Trim = "" OrElse Not tbRequestNumber.Text.Trim.All(AddressOf Char.IsDigit) Then
                 MsgBox("The system could not find that Request Number in the server." & vbNewLine & "Please make sure the number is entered correctly and try again", MsgBoxStyle.OkOnly, "RequestNumber Not Found")
                 Exit Sub
             End If
@@ -51,24 +51,25 @@ Public Class frmSearchDrawings
     End Sub
 
     ''' <summary>
-    ''' Fetches each listed document not already present in Documents\&lt;assignID&gt;\ under the
-    ''' startup folder, e.g. C:\App\Documents\42\ for assignID 42. A file already present by name is
-    ''' never fetched again.
+    ''' Fetches each listed document not already present in Documents\&lt;its AssignmentID&gt;\ under
+    ''' the startup folder, e.g. C:\App\Documents\42\ for a document of assignment 42. A file already
+    ''' present by name is never fetched again.
     ''' </summary>
     Private Sub DownloadDocs(ByRef data As DataTable)
         Dim fileName As String
         Dim docID As Long
-        Dim localPath As String = Application.StartupPath & "\Documents\" & assignID & "\"
+        Dim localPath As String
         Dim serverPath As String = "/ImageStorage/" & tbRequestNumber.Text & "/"
-        If (System.IO.Directory.Exists(localPath)) Then
-
-        Else
-            System.IO.Directory.CreateDirectory(localPath)
-        End If
 
         For Each dr As DataRow In data.Rows
             docID = dr("DocumentID")
             fileName = dr("FileName")
+            localPath = Application.StartupPath & "\Documents\" & dr("AssignmentID") & "\"
+            If (System.IO.Directory.Exists(localPath)) Then
+
+            Else
+                System.IO.Directory.CreateDirectory(localPath)
+            End If
             If Not (IO.File.Exists(localPath & fileName)) Then
                 frm.RetrieveFileFromServer(fileName, localPath, fileName, serverPath, docID)
             End If
@@ -102,12 +103,12 @@ Public Class frmSearchDrawings
         dgvDocuments.Columns("DocumentTypeID").Visible = False
         dgvDocuments.Columns("isSendable").Visible = False
         dgvDocuments.Columns("Date").ReadOnly = True
-        dgvDocuments.Columns("Filename").ReadOnly = True
+        dgvDocuments.Columns("FileName").ReadOnly = True
         dgvDocuments.Columns("Description").ReadOnly = True
         dgvDocuments.Columns("Type").ReadOnly = True
-        dgvDocuments.Columns("Filename").AutoSizeMode = DataGridViewAutoSizeColumnMode.None
+        dgvDocuments.Columns("FileName").AutoSizeMode = DataGridViewAutoSizeColumnMode.None
         dgvDocuments.Columns("Date").AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-        dgvDocuments.Columns("Filename").Width = 120
+        dgvDocuments.Columns("FileName").Width = 120
         dgvDocuments.Columns("Date").Width = 120
         dgvDocuments.Columns("Description").AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
     End Sub
@@ -139,6 +140,7 @@ Public Class frmSearchDrawings
                     Exit Sub
                 End If
                 Dim fileName As String = .SelectedRows(0).Cells("Filename").Value
+                assignID = .SelectedRows(0).Cells("AssignmentID").Value
                 ' Case-sensitive match on ".pdf"; any other file, including an upper-case PDF
                 ' name, goes to the Bitmap path and can end as an empty preview.
                 Dim isPDF As Boolean = fileName.Contains(".pdf")
@@ -342,7 +344,11 @@ Public Class frmSearchDrawings
 
                 If (assignIDs.Count > 0) Then
                     assignID = CLng(assignIDs(0))
-                    loadDocuments(assignIDs)
+                    If Not loadDocuments(assignIDs) Then
+                        If TypeOf dgvDocuments.DataSource Is DataTable Then
+                            CType(dgvDocuments.DataSource, DataTable).Clear()
+                        End If
+                    End If
                 Else
                     MsgBox("The system could not find that any documents for this ticket.", MsgBoxStyle.OkOnly, "No Documents Found")
                     Exit Sub
