@@ -209,7 +209,7 @@ Public Class frmSelectPersonToAssignTicketTo
                     Next
 
                     'Now, populate the team members combobox
-                    strSQL = " SELECT UserID, EmployeeID, LastName, FirstName from tbLogin_Users Where Supervisor = " & UserID & " order by FirstName"
+                    strSQL = " SELECT UserID, EmployeeID, LastName, FirstName from tbLogin_Users Where Supervisor = " & UserID & " and UserCategoryID = " & guUserCategory.Locator & " and Archived=0 order by FirstName"
                     result = cnnServerConnection.SelectTable(strSQL, result.success, False)
                     dt = result.result
                     For Each drRow As DataRow In dt.Rows
