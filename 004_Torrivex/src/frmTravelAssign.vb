@@ -19,7 +19,9 @@ Public Class frmTravelAssign
         If IsNumeric(txtHours.Text) Then
             ' IsNumeric passed, so the text compares numerically with the remaining hours.
             ' Entering exactly the remainder is allowed.
-            If txtHours.Text <= _HoursLeft Then
+            If txtHours.Text <= 0 Then
+                MsgBox("Hours has to be greater than zero")
+            ElseIf txtHours.Text <= _HoursLeft Then
                 Dim r As DBResult
                 Dim Table As DataTable
                 Dim Sql As String
@@ -39,6 +41,10 @@ Public Class frmTravelAssign
                     r = cnnServerConnection.SelectTable("Select * from tbCompletions_Assignments inner join tbCompletions_Primary on tbCompletions_Primary.AssignmentID = tbCompletions_Assignments.AssignmentID where RequestNumber='" & Replace(txtRequestNumber.Text, "'", "''") & "'", r.success, False)
                     Dim Table2 As DataTable
                     Table2 = r.result
+                    If Table2.Rows.Count = 0 Then
+                        MsgBox("Request number not found")
+                        Exit Sub
+                    End If
                     ' SourceID links the new entry back to the entry it was split from.
                     Sql2 = "insert into TimeLogs (StartDate,EndDate,Address,Title,RequestNumber,UserID,AssignmentID,PrimaryID,SourceID) values ('" & cnnServerConnection.ConvertDateAndTime(StartDate) & "','" & cnnServerConnection.ConvertDateAndTime(EndDate) & "','" & Replace(Table.Rows(0).Item("Address").ToString(), "'", "''") & "','" & Replace(Table.Rows(0).Item("Title").ToString(), "'", "''") & "','" & Replace(txtRequestNumber.Text, "'", "''") & "'," & Table.Rows(0).Item("UserID") & "," & Table2.Rows(0).Item("AssignmentID") & "," & Table2.Rows(0).Item("PrimaryID") & "," & _TimeLogID & ")"
                 Else
