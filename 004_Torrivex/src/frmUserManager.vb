@@ -27,7 +27,7 @@ Public Class frmUserManager
 
         If lstEmployee.Items.Count > 0 Then
 
-            lstEmployee.SelectedIndex = 1
+            lstEmployee.SelectedIndex = 0
 
         End If
 
@@ -81,6 +81,10 @@ Public Class frmUserManager
 
 
         Catch ex As Exception
+
+            UserID.Text = ""
+            FirstName.Text = ""
+            LastName.Text = ""
 
             If GetDebugMode() = 1 Then
 
@@ -148,9 +152,11 @@ Public Class frmUserManager
                 resultItem2 = UserCategoryID.SelectedItem
 
 
-                strText = "update tbLogin_Users set UserCategoryID=" & resultItem2.ID _
-                    & ",Password='" & sHashedPassword _
-                    & "',FirstName='" & FirstName.Text.Replace("'", "''") _
+                strText = "update tbLogin_Users set UserCategoryID=" & resultItem2.ID
+                If Me.Password.Text <> "" Then
+                    strText = strText & ",Password='" & sHashedPassword & "'"
+                End If
+                strText = strText & ",FirstName='" & FirstName.Text.Replace("'", "''") _
                     & "',LastName='" & LastName.Text.Replace("'", "''") _
                     & "',Supervisor=" & resultItem.ID _
                     & " where UserID = " & sThisUserID
@@ -271,12 +277,12 @@ Public Class frmUserManager
             End If
 
             UserID.Text = sUserIDtoAdd
-            UserCategoryID.SelectedIndex = 1
+            UserCategoryID.SelectedIndex = 0
             Password.Text = GenerateRandomPassword()
             Password2.Text = Password.Text
             FirstName.Text = "<EnterFirstName>"
             LastName.Text = "<EnterLastName>"
-            SupervisorID.SelectedIndex = 1
+            SupervisorID.SelectedIndex = 0
 
             cnn.ExecuteNonQuery(strText)
             cnnServerConnection.ExecuteNonQuery(strText)
@@ -298,7 +304,7 @@ Public Class frmUserManager
 
     Private Sub cmdCancel_Click(sender As System.Object, e As System.EventArgs) Handles cmdCancel.Click
 
-        Dim MainWindow As System.Windows.Forms.Form = New frmMain
+        Dim MainWindow As System.Windows.Forms.Form = frmMain.DefInstance
         Me.Close()
         MainWindow.Show()
 
