@@ -63,7 +63,7 @@ Public Class frmWorksheetView
             SQL = "Insert into tbCompletions_Documents" & _
             " (DocumentID,AssignmentID,CreationDate,Description, FileName,DocumentTypeID,RequestNumber,bFieldAdded,`File`)" & _
             " Values(?ID," & AssignmentID & ", NULL, '" & Replace(Replace(Description, "\", "\\"), "'", "''") & "','" & Replace(Replace(docFileName, "\", "\\"), "'", "''") & "',4, 0,False,?File)"
-            db.StoreFile(docFullPath, SQL, "tbCompletions_Documents")
+            If Not db.StoreFile(docFullPath, SQL, "tbCompletions_Documents") Then Throw New Exception("The worksheet could not be stored on the central server.")
             Me.Cursor = Cursors.Default
 
             Return True
