@@ -152,7 +152,7 @@ Module modGlobalFunctions
             End If
 
         Catch ex As Exception
-
+            If GetDebugMode() = 1 Then ReportError(ex, "registerComputerID: System was unable to complete the operation", "ERROR IN registerComputerID")
         End Try
     End Sub
 
@@ -162,38 +162,37 @@ Module modGlobalFunctions
         Dim entry As ZipEntry = Nothing
         Dim buffer As Integer = 1
         Dim s As ZipInputStream = New ZipInputStream(New FileStream(zipFilename, FileMode.Open, FileAccess.Read))
-        entry = s.GetNextEntry
-        Directory.CreateDirectory(ExtractDir)
+        Try
+            entry = s.GetNextEntry
+            Directory.CreateDirectory(ExtractDir)
 
-        Do Until ((entry Is Nothing))
-            If Not IsPathInsideFolder(ExtractDir, ExtractDir & "\" & entry.Name) Then
-                ' Entries that resolve outside ExtractDir are not written
-            ElseIf entry.IsDirectory Then
-                Directory.CreateDirectory(ExtractDir & "\" & entry.Name)
-            Else
-                If Not Directory.Exists(ExtractDir & "\" & Path.GetDirectoryName(entry.Name)) Then
-                    Directory.CreateDirectory(ExtractDir & "\" & Path.GetDirectoryName(entry.Name))
+            Do Until ((entry Is Nothing))
+                If Not IsPathInsideFolder(ExtractDir, ExtractDir & "\" & entry.Name) Then
+                    ' Entries that resolve outside ExtractDir are not written
+                ElseIf entry.IsDirectory Then
+                    Directory.CreateDirectory(ExtractDir & "\" & entry.Name)
+                Else
+                    If Not Directory.Exists(ExtractDir & "\" & Path.GetDirectoryName(entry.Name)) Then
+                        Directory.CreateDirectory(ExtractDir & "\" & Path.GetDirectoryName(entry.Name))
+                    End If
+                    fs = New FileStream(ExtractDir & "\" & entry.Name, FileMode.Create, FileAccess.Write)
+                    Dim data(4096) As Byte
+                    Dim dataSize As Integer = s.Read(data, 0, 4096)
+                    Do While dataSize > 0
+                        fs.Write(data, 0, dataSize)
+                        dataSize = s.Read(data, 0, 4096)
+                    Loop
+
+                    fs.Close()
                 End If
-                fs = New FileStream(ExtractDir & "\" & entry.Name, FileMode.OpenOrCreate, FileAccess.Write)
-                Dim data(4096) As Byte
-                Dim dataSize As Integer = s.Read(data, 0, 4096)
-                Do While dataSize > 0
-                    fs.Write(data, 0, dataSize)
-                    dataSize = s.Read(data, 0, 4096)
-                Loop
 
-                fs.Close()
-            End If
-
-            Try
                 entry = s.GetNextEntry
-            Catch Ex As Exception
-                entry = Nothing
-            End Try
-        Loop
+            Loop
 
-        If s IsNot Nothing Then s.Close()
-        If Not IsNothing(fs) Then fs.Close()
+        Finally
+            If s IsNot Nothing Then s.Close()
+            If Not IsNothing(fs) Then fs.Close()
+        End Try
     End Sub
 
     Private Function IsPathInsideFolder(ByVal baseDir As String, ByVal target As String) As Boolean
@@ -256,7 +255,7 @@ Module modGlobalFunctions
                 cnn.ExecuteNonQuery(strSQL)
 
             Else
-                strSQL2 = "Insert into tbCompletions_Autolog (AssignmentID, UserID, DescID, Explaination, logDate) values (" & assignID & "," & logUserID & "," & logDescID & ",'" & logExplaination & "', now())"
+                strSQL2 = "Insert into tbCompletions_Autolog (AssignmentID, UserID, DescID, Explaination, logDate) values (" & assignID & "," & logUserID & "," & logDescID & ",'" & logExplaination.Replace("\", "\\") & "', now())"
                 cnnServerConnection.ExecuteNonQuery(strSQL2)
 
             End If
@@ -618,7 +617,7 @@ Module modGlobalFunctions
             If ClearItems Then cb.Items.Clear()
             If orderByClause = "" Then orderByClause = Name
             If whereClause = String.Empty Then
-                strSQL = "Select " & Id & "," & Name & " from " & tableName & " order by " & Name
+                strSQL = "Select " & Id & "," & Name & " from " & tableName & " order by " & orderByClause
             Else
                 strSQL = "Select " & Id & "," & Name & " from " & tableName & " where " & whereClause & " order by " & orderByClause
             End If
@@ -660,9 +659,12 @@ Module modGlobalFunctions
                 If TypeOf cb.Items(i) Is String Then Continue For
 
                 li = CType(cb.Items.Item(i), ComboItem)
-                If li.ID = Id Then cb.SelectedIndex = i
+                If li.ID = Id Then
+                    cb.SelectedIndex = i
+                    Return True
+                End If
             Next
-            Return True
+            Return False
         Catch ex As Exception
             If GetDebugMode() = 1 Then
                 ReportError(ex, "selectListBoxItem: System was unable to complete the operation", "ERROR IN selectListBoxItem")
@@ -675,37 +677,40 @@ Module modGlobalFunctions
 
         Try
 
-            Dim Msg As New MailMessage()
+            Using Msg As New MailMessage()
 
-            'FROM
-            Msg.From = New MailAddress("Sewer Lateral Locates <sewerlateral@locates.example>")
+                'FROM
+                Msg.From = New MailAddress("Sewer Lateral Locates <sewerlateral@locates.example>")
 
-            'TO
-            For Each TO_Address As String In EmailAddress
-                If isValidEmail(TO_Address) Then
-                    Msg.To.Add(New MailAddress(TO_Address))
-                End If
-            Next
+                'TO
+                For Each TO_Address As String In EmailAddress
+                    If isValidEmail(TO_Address) Then
+                        Msg.To.Add(New MailAddress(TO_Address))
+                    End If
+                Next
 
-            Msg.Subject = StopProceed & " - Sewer Lateral Locate:" & RequestNumber
+                Msg.Subject = StopProceed & " - Sewer Lateral Locate:" & RequestNumber
 
-            Msg.Body = "Here is the locate  for Request Number:" & RequestNumber & vbCrLf & vbCrLf
+                Msg.Body = "Here is the locate  for Request Number:" & RequestNumber & vbCrLf & vbCrLf
 
-            'our attachments
-            For Each attachment As String In Files
-                Msg.Attachments.Add(New Attachment(attachment))
-            Next
+                'our attachments
+                For Each attachment As String In Files
+                    Msg.Attachments.Add(New Attachment(attachment))
+                Next
 
-            Dim smtp As New SmtpClient("mail.locates.example")
-            smtp.DeliveryMethod = SmtpDeliveryMethod.Network
-            smtp.Port = 587
-            'message creds
-            Dim cred As New NetworkCredential
-            cred.UserName = "sewerlateral@locates.example"
-            cred.Password = "<SMTP_PASSWORD>"
-            smtp.UseDefaultCredentials = False
-            smtp.Credentials = cred
-            smtp.Send(Msg)
+                Using smtp As New SmtpClient("mail.locates.example")
+                    smtp.DeliveryMethod = SmtpDeliveryMethod.Network
+                    smtp.Port = 587
+                    'message creds
+                    Dim cred As New NetworkCredential
+                    cred.UserName = "sewerlateral@locates.example"
+                    cred.Password = "<SMTP_PASSWORD>"
+                    smtp.UseDefaultCredentials = False
+                    smtp.Credentials = cred
+                    smtp.Send(Msg)
+                End Using
+
+            End Using
             MsgBox("Email Successfully Sent")
             CreateNewAutolog(AssignmentID, UserID, LogDescription.InTheFieldEmailSent, "In the Field Email Sent", Now)
 
@@ -986,8 +991,8 @@ SkipDueDates:
 
     Public Sub HoldChanges(ByVal AssignmentID As Long)
 
-        If (Settings.ContainsKey(AllowCreateDrawing) Or Settings.ContainsKey(AllowChangePolygonChanges)) _
-             AndAlso (Settings.Item(AllowCreateDrawing) Or Settings.Item(AllowChangePolygonChanges)) Then
+        If (Settings.ContainsKey(AllowCreateDrawing) AndAlso Settings.Item(AllowCreateDrawing)) _
+             OrElse (Settings.ContainsKey(AllowChangePolygonChanges) AndAlso Settings.Item(AllowChangePolygonChanges)) Then
 
             Dim sql As String = "update tbCompletions_Assignments set DrawingStatusID= " & DrawingStatus.OasisOnline &
                 " where assignmentID =" & AssignmentID
