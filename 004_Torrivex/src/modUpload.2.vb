@@ -317,6 +317,7 @@ Partial Module modUpload
                             Completed = DBFile.StoreFile(Path, sqlInsertDocument, "tbCompletions_Documents")
                             i = i + 1
                         End While
+                        If Not Completed Then Throw New IO.IOException
                         i = 0
                         ' The native drawing is the local file named by DrawingID with no
                         ' extension; the .jpg above is its image.
@@ -327,7 +328,7 @@ Partial Module modUpload
                             Completed = DBFile.StoreFile(Path, sqlInsertDocument, "tbCompletions_Documents")
                             i = i + 1
                         End While
-                        If i > maxNumAttempts Then Throw New IO.IOException
+                        If Not Completed Then Throw New IO.IOException
                     End If
                 End If
             Next
