@@ -127,6 +127,8 @@ Partial Module modUpload
             For Each row As DataRow In dt.Rows
                 strSQL = "update " & tableName & " set "
                 Dim lstUpdates As New Dictionary(Of String, String)
+                Dim bQueueDateChanged As Boolean = False
+                Dim strDateChangedExplanation As String = Nothing
                 For Each col As DataColumn In dt.Columns
                     Dim fieldName As String = col.ColumnName
 
@@ -154,7 +156,8 @@ Partial Module modUpload
                             lstUpdates.Add("@" & fieldName, cnnServerConnection.ConvertDateAndTime(CDate(row.Item(fieldName))))
                             Dim strExcavationUpdatedSQL As String = "Select Explaination from tbCompletions_Autolog where AssignmentID=" & row.Item("AssignmentID") & " and DescID=1 order by logDate desc limit 0,1"
                             Dim explanation As String = cnn.SelectScalar(strExcavationUpdatedSQL, True, False)
-                            Queue360(row.Item("AssignmentID"), ThreeSixty.ThreeSixtyResponseType.DateChanged, explanation)
+                            strDateChangedExplanation = explanation
+                            bQueueDateChanged = True
                         End If
                     Else
                         If (row.Item("CallTypeID") <> 9 AndAlso FieldNamesNotAllowedToUploadIfUpdatedOnServer.Contains(fieldName)) Then
@@ -174,6 +177,7 @@ Partial Module modUpload
                 Next
                 strSQL = strSQL.Substring(0, strSQL.Length - 1) & " where " & primaryKey & "=" & row.Item(primaryKey)
                 If cnnServerConnection.ExecuteParameterizedNonQuery(strSQL, lstUpdates, False) = -1 Then Throw New Exception(strSQL)
+                If bQueueDateChanged Then Queue360(row.Item("AssignmentID"), ThreeSixty.ThreeSixtyResponseType.DateChanged, strDateChangedExplanation)
             Next
             Return True
         Catch ex As Exception
@@ -214,6 +218,8 @@ Partial Module modUpload
                         End If
                     ElseIf col.DataType Is GetType(String) And Not IsDBNull(row.Item(col.ColumnName)) Then
                         strSQL &= "'" & row.Item(col.ColumnName).replace("'", "''") & "',"
+                    ElseIf IsDBNull(row.Item(col.ColumnName)) Then
+                        strSQL &= "null,"
                     Else
                         strSQL &= "'" & row.Item(col.ColumnName) & "',"
                     End If
