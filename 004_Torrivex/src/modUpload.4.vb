@@ -51,53 +51,56 @@ Partial Module modUpload
 
             ' The connection stays open for the whole batch of inserts.
             cnn.ManualOpen(True)
+            Try
 
-            'The ID's are now fixed on the server side so we can add the data to our client. 
-            For Each r As DataRow In ServerData.Rows
-                ' The insert has no column list, so the server's column order must match the local
-                ' table's column order exactly.
-                Dim sql As String = "Insert into " & TableName & " values ("
-                For Each c As DataColumn In ServerData.Columns
-                    If Not (c.ColumnName = "File" And TableName = "tbCompletions_Documents") Then
-                        If IsDBNull(r(c.ColumnName)) Then
-                            sql &= "null,"
-                        ElseIf c.DataType.ToString = "System.DateTime" Then
-                            sql &= "'" & cnn.ConvertDateAndTime(CType(r(c.ColumnName), Date)) & "',"
-                        ElseIf c.DataType.ToString = "System.String" Then
-                            ' Single quotes are doubled so that text values stay inside their SQL
-                            ' literal.
-                            sql &= "'" & r(c.ColumnName).Replace("'", "''") & "',"
-                        Else
-                            sql &= "'" & r(c.ColumnName) & "',"
+                'The ID's are now fixed on the server side so we can add the data to our client. 
+                For Each r As DataRow In ServerData.Rows
+                    ' The insert has no column list, so the server's column order must match the local
+                    ' table's column order exactly.
+                    Dim sql As String = "Insert into " & TableName & " values ("
+                    For Each c As DataColumn In ServerData.Columns
+                        If Not (c.ColumnName = "File" And TableName = "tbCompletions_Documents") Then
+                            If IsDBNull(r(c.ColumnName)) Then
+                                sql &= "null,"
+                            ElseIf c.DataType.ToString = "System.DateTime" Then
+                                sql &= "'" & cnn.ConvertDateAndTime(CType(r(c.ColumnName), Date)) & "',"
+                            ElseIf c.DataType.ToString = "System.String" Then
+                                ' Single quotes are doubled so that text values stay inside their SQL
+                                ' literal.
+                                sql &= "'" & r(c.ColumnName).Replace("'", "''") & "',"
+                            Else
+                                sql &= "'" & r(c.ColumnName) & "',"
+                            End If
                         End If
+                    Next
+
+                    ' Removes the trailing comma left by the column loop.
+                    sql = sql.Substring(0, sql.Length - 1)
+
+                    'this is specific to documents because we are not transferring the binary data. 
+                    If TableName = "tbCompletions_Documents" Then
+                        ' The local table takes one more value than the server query returns: an empty
+                        ' string for its binary File column, which must be the last column locally,
+                        ' because the file contents are not downloaded.
+                        sql &= ",'')"
+                    Else
+                        sql &= ")"
+                    End If
+                    cnn.ExecuteNonQuery(sql)
+
+                    ' Collects the downloaded keys as one condition. For example, keys 5 and 9 give "
+                    ' (DocumentId = 5 or DocumentId = 9)". The function returns an empty string when
+                    ' nothing was downloaded.
+                    If strIDList = String.Empty Then
+                        strIDList = " (" & ChildPrimaryKeyName & " = " & r(ChildPrimaryKeyName)
+                    Else
+                        strIDList &= " or " & ChildPrimaryKeyName & " = " & r(ChildPrimaryKeyName)
                     End If
                 Next
 
-                ' Removes the trailing comma left by the column loop.
-                sql = sql.Substring(0, sql.Length - 1)
-
-                'this is specific to documents because we are not transferring the binary data. 
-                If TableName = "tbCompletions_Documents" Then
-                    ' The local table takes one more value than the server query returns: an empty
-                    ' string for its binary File column, which must be the last column locally,
-                    ' because the file contents are not downloaded.
-                    sql &= ",'')"
-                Else
-                    sql &= ")"
-                End If
-                cnn.ExecuteNonQuery(sql)
-
-                ' Collects the downloaded keys as one condition. For example, keys 5 and 9 give "
-                ' (DocumentId = 5 or DocumentId = 9)". The function returns an empty string when
-                ' nothing was downloaded.
-                If strIDList = String.Empty Then
-                    strIDList = " (" & ChildPrimaryKeyName & " = " & r(ChildPrimaryKeyName)
-                Else
-                    strIDList &= " or " & ChildPrimaryKeyName & " = " & r(ChildPrimaryKeyName)
-                End If
-            Next
-
-            cnn.ManualClose()
+            Finally
+                cnn.ManualClose()
+            End Try
 
             If strIDList <> String.Empty Then
                 Return strIDList & ")"
@@ -211,41 +214,45 @@ Partial Module modUpload
             Dim primaryID As Long
             Dim Ipri As Integer
 
-            'check server first
-            primaryID = cnnServerConnection.SelectScalar(" SELECT tbCompletions_Primary.PrimaryID FROM tbCompletions_Primary " & _
-                " WHERE AssignmentID= " & AssignmentId, True, False)
+            For Each exRow As DataRow In ExcavatorData.Rows
+                AssignmentId = CLng(exRow("AssignmentID"))
+                'check server first
+                primaryID = cnnServerConnection.SelectScalar(" SELECT tbCompletions_Primary.PrimaryID FROM tbCompletions_Primary " & _
+                    " WHERE AssignmentID= " & AssignmentId, True, False)
 
-            ' An existing Primary on the server is reused, and its child records are only created
-            ' when the Primary is new.
-            If primaryID > 0 Then
-                Ipri = primaryID
-                bNewPrimary = False
-            Else
+                ' An existing Primary on the server is reused, and its child records are only created
+                ' when the Primary is new.
+                If primaryID > 0 Then
+                    Ipri = primaryID
+                    bNewPrimary = False
+                Else
 
-                'AddNewPrimary
-                Ipri = modUpload_AddNewPrimary(AssignmentId, UserID)
-                bNewPrimary = True
-            End If
+                    'AddNewPrimary
+                    Ipri = modUpload_AddNewPrimary(AssignmentId, UserID)
+                    If Ipri <= 0 Then Return False
+                    bNewPrimary = True
+                End If
 
 
-            If bNewPrimary Then
-                'ADDING A NEW AUXILIARY LOCATE ENTRY
-                Dim bAuxExists As Integer = cnnServerConnection.SelectScalar(" SELECT count(AuxiliaryDetailID) FROM tbCompletions_AuxiliaryDetails " & _
-                                            " WHERE PrimaryID= " & Ipri, True, False)
-                ' Each set of child rows is added only if none exist yet for this PrimaryID, so a
-                ' repeated run does not duplicate them.
-                If bAuxExists <= 0 Then modUpload_AddNewAuxilaryLocateDetails(AssignmentId, Ipri)
+                If bNewPrimary Then
+                    'ADDING A NEW AUXILIARY LOCATE ENTRY
+                    Dim bAuxExists As Integer = cnnServerConnection.SelectScalar(" SELECT count(AuxiliaryDetailID) FROM tbCompletions_AuxiliaryDetails " & _
+                                                " WHERE PrimaryID= " & Ipri, True, False)
+                    ' Each set of child rows is added only if none exist yet for this PrimaryID, so a
+                    ' repeated run does not duplicate them.
+                    If bAuxExists <= 0 Then modUpload_AddNewAuxilaryLocateDetails(AssignmentId, Ipri)
 
-                'ADDING A NEW PRIMARY DETAILS RECORDS
-                Dim bExists As Integer = cnnServerConnection.SelectScalar(" Select count(PrimaryDetailID) from tbCompletions_PrimaryDetails " & _
-                                        " WHERE PrimaryID=" & Ipri, True, False)
-                If bExists <= 0 Then modUpload_AddNewPrimaryDetails(AssignmentId, Ipri)
+                    'ADDING A NEW PRIMARY DETAILS RECORDS
+                    Dim bExists As Integer = cnnServerConnection.SelectScalar(" Select count(PrimaryDetailID) from tbCompletions_PrimaryDetails " & _
+                                            " WHERE PrimaryID=" & Ipri, True, False)
+                    If bExists <= 0 Then modUpload_AddNewPrimaryDetails(AssignmentId, Ipri)
 
-                Dim bExisting As Integer = cnnServerConnection.SelectScalar("Select count(CommonDetailID) from tbCompletions_CommonDetails " & _
-                                           " WHERE PrimaryID=" & Ipri, True, False)
-                If bExisting <= 0 Then modUpload_AddNewCommonDetails(AssignmentId, Ipri)
+                    Dim bExisting As Integer = cnnServerConnection.SelectScalar("Select count(CommonDetailID) from tbCompletions_CommonDetails " & _
+                                               " WHERE PrimaryID=" & Ipri, True, False)
+                    If bExisting <= 0 Then modUpload_AddNewCommonDetails(AssignmentId, Ipri)
 
-            End If
+                End If
+            Next
 
             Return True
         Catch ex As Exception
@@ -270,6 +277,7 @@ Partial Module modUpload
             strSQL &= iUserID
             strSQL &= ",'','','','',1)"
             primaryID = cnnServerConnection.InsertWithNewKey(strSQL)
+            If primaryID <= 0 Then Throw New Exception(strSQL)
 
             Return primaryID
         Catch ex As Exception
@@ -305,11 +313,12 @@ Partial Module modUpload
             Dim cmd As String = String.Empty
             For Each r As DataRow In AuxData.Rows
                 cmd = "Insert into tbCompletions_CommonDetails (PrimaryID,CommonDetailsFieldID) values (" & iPrimaryID & "," & r("PrimaryDetailsFieldID") & ")"
-                cnnServerConnection.ExecuteNonQuery(cmd)
+                If Not cnnServerConnection.ExecuteNonQuery(cmd) Then Throw New Exception(cmd)
             Next
 
         Catch ex As Exception
             If GetDebugMode() = 1 Then Call ReportError(ex, "modUpload_AddNewCommonDetails: System was unable to complete the operation", "ERROR IN modUpload_AddNewCommonDetails")
+            Throw
         Finally
         End Try
     End Sub
