@@ -126,6 +126,9 @@ Partial Module modUpload
 							Dim OldAssignmentID As String = String.Empty
 						End If
 					Next
+					If requestNumber.EndsWith("(") Then
+						Exit Sub
+					End If
 					' Drops the final comma, so "(12,15," becomes "(12,15)".
 					requestNumber = requestNumber.Substring(0, requestNumber.Length - 1) & ")"
 
