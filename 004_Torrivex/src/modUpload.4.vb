@@ -376,7 +376,7 @@ Partial Module modUpload
                 ' Chr(145) and Chr(146) are the curly single quotes in the Windows code page. Each
                 ' is replaced by an escaped straight quote, like a normal apostrophe.
                 cmd = "Insert into tbCompletions_Autolog (logdate,Explaination,AssignmentID,UserID,DescID) values ('" _
-                    & cnnServerConnection.ConvertDateAndTime(CType(r("logDate"), Date)) & "','" & r("Explaination").Replace("'", "''").Replace(Chr(145), "''").Replace(Chr(146), "''") & "'," _
+                    & cnnServerConnection.ConvertDateAndTime(CType(r("logDate"), Date)) & "','" & r("Explaination").Replace("\", "\\").Replace("'", "''").Replace(Chr(145), "''").Replace(Chr(146), "''") & "'," _
                     & r("AssignmentID") & "," & r("UserID") & "," & r("DescID") & ")"
 
 
