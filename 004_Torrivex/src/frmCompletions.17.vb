@@ -321,6 +321,7 @@ Partial Class frmCompletions
             ' The new primary is given to UnassignedUserID. The ID returned here is the second
             ' argument to the detail calls and to LoadAssignment, so those calls must follow it.
             NewLocatorID = modUpload_AddNewPrimary(NewAssignmentID, UnassignedUserID)
+            If NewLocatorID <= 0 Then Exit Sub
             modUpload_AddNewPrimaryDetails(NewAssignmentID, NewLocatorID)
             modUpload_AddNewCommonDetails(NewAssignmentID, NewLocatorID)
             modUpload_AddNewAuxilaryLocateDetails(NewAssignmentID, NewLocatorID)

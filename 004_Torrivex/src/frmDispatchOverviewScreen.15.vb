@@ -130,6 +130,7 @@ Partial Public Class frmDispatchOverviewScreen
 
             Else
                 NewPrimaryID = modUpload_AddNewPrimary(NewAssignmentID, UserID)
+                If NewPrimaryID <= 0 Then Return 0
                 modUpload_AddNewCommonDetails(NewAssignmentID, NewPrimaryID)
             End If
 

@@ -348,11 +348,12 @@ Partial Module modUpload
             Dim cmd As String = String.Empty
             For Each r As DataRow In AuxData.Rows
                 cmd = "Insert into tbCompletions_PrimaryDetails (PrimaryID,PrimaryDetailsFieldID,FieldValue) values (" & iPrimaryID & "," & r("PrimaryDetailsFieldID") & ",0)"
-                cnnServerConnection.ExecuteNonQuery(cmd)
+                If Not cnnServerConnection.ExecuteNonQuery(cmd) Then Throw New Exception(cmd)
             Next
 
         Catch ex As Exception
             If GetDebugMode() = 1 Then Call ReportError(ex, "modUpload_AddNewPrimaryDetails: System was unable to complete the operation", "ERROR IN modUpload_AddNewPrimaryDetails")
+            Throw
         Finally
         End Try
     End Sub
@@ -402,10 +403,12 @@ Partial Module modUpload
             For Each iUtid As Integer In arrUtilityList
                 sql = "Insert into tbCompletions_AuxiliaryDetails (PrimaryID,UtilityID,bFieldAdded,DrawingStatusID) values (" & iPrimaryID & "," & iUtid & "," & False & ",1)"
                 newKey = cnnServerConnection.InsertWithNewKey(sql)
+                If newKey <= 0 Then Throw New Exception(sql)
                 modUpload_AddNewAuxilaryBillingRecords(newKey, iUtid, False)
             Next
         Catch ex As Exception
             If GetDebugMode() = 1 Then Call ReportError(ex, "modUpload_AddNewAuxilaryLocateDetails: System was unable to complete the operation", "ERROR IN modUpload_AddNewAuxilaryLocateDetails")
+            Throw
         Finally
         End Try
     End Sub

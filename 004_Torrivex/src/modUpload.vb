@@ -319,6 +319,7 @@ Partial Module modUpload
                         'I need to duplicate the the ongoing project.....
                         'First the Primary
                         Dim pID As Integer = modUpload_AddNewPrimary(TicketRow("AssignmentID"), CreatedByID)
+                        If pID <= 0 Then Throw New IO.IOException
                         modUpload_AddNewPrimaryDetails(TicketRow("AssignmentID"), pID)
                         modUpload_AddNewCommonDetails(TicketRow("AssignmentID"), pID)
                         modUpload_AddNewAuxilaryLocateDetails(TicketRow("AssignmentID"), pID)
