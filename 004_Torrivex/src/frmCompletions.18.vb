@@ -58,17 +58,15 @@ Partial Class frmCompletions
                     'Log autolog
                     CreateNewAutolog(CInt(Assignment.GetFieldValue("AssignmentID")), UserID, 1, InputResult, Now, False)
 
-                    'Add to the 360 Queue
-                    If UserCategoryID = 4 Or UserCategoryID = 6 Or UserCategoryID = 2 Then
-                        Queue360(Assignment.GetFieldValue("AssignmentID"), ThreeSixty.ThreeSixtyResponseType.DateChanged, InputResult)
-                    End If
-
                     ExcavationDate.Text = calExcavationDate.SelectedDate
                     Assignment.SetFieldValue("ExcavationDate", ExcavationDate.Text)
                     If Settings.ContainsKey(59) AndAlso CInt(Settings.Item(59)) = 1 Then
                         CommentsToExcavator.Text += "Start date revised as per " & InputResult
                     End If
-                    Assignment.Update()
+                    'Add to the 360 Queue once the server has the new date
+                    If Assignment.Update() AndAlso (UserCategoryID = 4 Or UserCategoryID = 6 Or UserCategoryID = 2) Then
+                        Queue360(Assignment.GetFieldValue("AssignmentID"), ThreeSixty.ThreeSixtyResponseType.DateChanged, InputResult)
+                    End If
                 Else
                     If ExcavationDate.Text = "" Then
                     Else
