@@ -320,9 +320,9 @@ Public Class frmAlroniaEVBENORReports
     End Function
 
     Private Function IsAfterHours(ByVal transDate As DateTime) As Boolean
+        Dim isAftHours As Boolean = False
 
         Try
-            Dim isAftHours As Boolean = False
             ' Weekday business hours are 07:00 to 16:59; from 17:00 on counts as after hours.
             If (transDate.Hour < 7) Or (transDate.Hour > 16) Then
                 isAftHours = True
@@ -354,8 +354,8 @@ Public Class frmAlroniaEVBENORReports
             If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then
                 VelviDex.CodeConstructionTools.ReportError(ex, "IsAfterHours: System was unable to complete the operation", "ERROR IN IsAfterHours")
             End If
-            ' Any failure reports the time as within business hours.
-            Return False
+            ' Any failure returns the hour and weekend result determined so far.
+            Return isAftHours
         Finally
 
         End Try

@@ -1037,8 +1037,8 @@ Public Class frmAlroniaReports
 #Region "Functions"
 
     Private Function IsAfterHours(ByVal transDate As Date) As Boolean
+        Dim afterHours As Boolean = False
         Try
-            Dim afterHours As Boolean = False
             ' The hours 7 to 16 count as business hours. For example, 16:59 is inside them and
             ' 17:00 is after hours.
             If transDate.Hour < 7 Or transDate.Hour > 16 Then
@@ -1066,8 +1066,8 @@ Public Class frmAlroniaReports
             If CodeConstructionTools.GetDebugMode() = 1 Then
                 CodeConstructionTools.ReportError(ex, "IsAfterHours: System was unable to complete the operation", "ERROR IN IsAfterHours")
             End If
-            ' Any failure is treated as business hours.
-            Return False
+            ' Any failure returns the hour and weekend result determined so far.
+            Return afterHours
         Finally
         End Try
     End Function
