@@ -87,7 +87,7 @@ Partial Public Class frmLeadHand
 
             'this will populate the first dropdown   
             query = " SELECT UserID, LastName, FirstName from tbLogin_Users " & _
-                    "Where Supervisor = " & UserID & " order by LastName"
+                    "Where Supervisor = " & UserID & " and Archived=0 order by LastName"
 
             dt = cnn.SelectTable(query, True, False)
 
