@@ -26,7 +26,9 @@ Public Class frmTravelEditAssign
         If IsNumeric(txtHours.Text) Then
             ' Fewer hours than the entry holds splits it. Exactly all of them reassigns the entry
             ' in place. More is refused.
-            If CDbl(txtHours.Text) < _HoursLeft Then
+            If CDbl(txtHours.Text) <= 0 Then
+                MsgBox("Hours has to be greater than zero")
+            ElseIf CDbl(txtHours.Text) < _HoursLeft Then
                 Dim Result As DBResult = cnnServerConnection.SelectTable("Select * from TimeLogs where TimeLogID=" & _TimeLogID, True, False)
                 Dim dt As DataTable = Result.result
 
@@ -47,6 +49,10 @@ Public Class frmTravelEditAssign
                     'Select one with the assignment/primary
                     Result = cnnServerConnection.SelectTable("Select * from tbCompletions_Assignments inner join tbCompletions_Primary on tbCompletions_Primary.AssignmentID = tbCompletions_Assignments.AssignmentID where RequestNumber='" & SqlText(txtRequestNumber.Text) & "'", Result.success, False)
                     Dim dtRequestNumber As DataTable = Result.result
+                    If dtRequestNumber.Rows.Count = 0 Then
+                        MsgBox("Request number not found")
+                        Exit Sub
+                    End If
                     RequestNumberUpdate = "insert into TimeLogs (StartDate,EndDate,Address,Title,RequestNumber,UserID,AssignmentID,PrimaryID,SourceID) values ('" & cnnServerConnection.ConvertDateAndTime(startdt) & "','" & cnnServerConnection.ConvertDateAndTime(enddt) & "','" & SqlText(dt.Rows(0)("Address")) & "','" & SqlText(dt.Rows(0)("Title")) & "','" & SqlText(txtRequestNumber.Text) & "'," & dt.Rows(0)("UserID") & "," & dtRequestNumber.Rows(0)("AssignmentID") & "," & dtRequestNumber.Rows(0)("PrimaryID") & "," & SourceID & ")"
                 Else
                     RequestNumberUpdate = "insert into TimeLogs (StartDate,EndDate,Address,Title,RequestNumber,UserID,AssignmentID,PrimaryID,SourceID) values ('" & cnnServerConnection.ConvertDateAndTime(startdt) & "','" & cnnServerConnection.ConvertDateAndTime(enddt) & "','" & SqlText(dt.Rows(0)("Address")) & "','" & SqlText(dt.Rows(0)("Title")) & "','" & SqlText(txtRequestNumber.Text) & "'," & dt.Rows(0)("UserID") & "," & "-1" & "," & "-1" & "," & SourceID & ")"
@@ -72,6 +78,10 @@ Public Class frmTravelEditAssign
                     'Select one with the assignment/primary
                     Result = cnnServerConnection.SelectTable("Select * from tbCompletions_Assignments inner join tbCompletions_Primary on tbCompletions_Primary.AssignmentID = tbCompletions_Assignments.AssignmentID where RequestNumber='" & SqlText(txtRequestNumber.Text) & "'", True, False)
                     Dim dtRequestNumber As DataTable = Result.result
+                    If dtRequestNumber.Rows.Count = 0 Then
+                        MsgBox("Request number not found")
+                        Exit Sub
+                    End If
                     ' The stored request number comes from the matched row, not from the typed
                     ' text.
                     RequestNumberUpdate = "update TimeLogs set RequestNumber='" & SqlText(dtRequestNumber.Rows(0)("RequestNumber")) & "',AssignmentID=" & dtRequestNumber.Rows(0)("AssignmentID") & ",PrimaryID=" & dtRequestNumber.Rows(0)("PrimaryID") & " where TimeLogID=" & _TimeLogID
