@@ -824,7 +824,7 @@ Public Class backgroundCompletions
             CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, 4, "", Now)
             Dim newDocument As New DBFile
             Dim InsertNewDocumentStatement As String = "Insert into tbCompletions_Documents (DocumentID,AssignmentID,`CreationDate`,Description, FileName,DocumentTypeID,RequestNumber,bFieldAdded,isSendable,`File`) Values(?ID," & Assignment.GetFieldValue("ID") & ", NULL, """ & desc & """,""" & docFileName & """," & DocType & ", " & Assignment.GetFieldValue("RequestNumber") & " ,False," & isSendable & ",?File)"
-            newDocument.StoreFile(docFullPath, InsertNewDocumentStatement, "tbCompletions_Documents")
+            If Not newDocument.StoreFile(docFullPath, InsertNewDocumentStatement, "tbCompletions_Documents") Then Throw New Exception("The document could not be stored on the central server.")
             Return True
         Catch ex As Exception
             If GetDebugMode() = 1 Then ReportError(ex, "AddSupplementalDocumentToSever: System was unable to complete the operation", "ERROR IN AddSupplementalDocumentToSever")

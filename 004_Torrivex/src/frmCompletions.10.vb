@@ -196,7 +196,7 @@ Partial Friend Class frmCompletions
             ' Double quotes in the file name are doubled for the SQL string literal, e.g. a"b.pdf
             ' becomes "a""b.pdf".
             Dim SQL As String = "Insert into tbCompletions_Documents (DocumentID,AssignmentID,`CreationDate`,Description, FileName,DocumentTypeID,RequestNumber,bFieldAdded,isSendable,`File`) Values(?ID," + Assignment.GetFieldValue("ID") + ", NULL, """ + _Description + """,""" + Replace(docFileName, """", """""") + """," + CStr(DocType) + ", " + Assignment.GetFieldValue("RequestNumber") + " ,False," & CStr(isSendable) & ",?File)"
-            DBF.StoreFile(docFullPath, SQL, "tbCompletions_Documents")
+            If Not DBF.StoreFile(docFullPath, SQL, "tbCompletions_Documents") Then Throw New Exception("The document could not be stored on the central server.")
 
             Me.Cursor = Cursors.Default
             Return True

@@ -69,7 +69,7 @@ Public Class frmInvoice
             ' ?File are left for StoreFile.
             Dim strSql As String = "Insert into tbCompletions_Documents (DocumentID,AssignmentID,CreationDate,Description, FileName,DocumentTypeID,RequestNumber,bFieldAdded,`File`) Values(?ID," & AssignmentID & ", NULL, '" & Replace(Replace(Description, "\", "\\"), "'", "''") & "','" & Replace(Replace(docFileName, "\", "\\"), "'", "''") & "',4, 0,False,?File)"
 
-            objFile.StoreFile(docFullPath, strSql, "tbCompletions_Documents")
+            If Not objFile.StoreFile(docFullPath, strSql, "tbCompletions_Documents") Then Throw New Exception("The document could not be stored on the central server.")
 
             Me.Cursor = Cursors.Default
 
