@@ -408,11 +408,11 @@ Partial Public Class frmRouteSheet
             End If
             ' Every row gets the selected utility's name and numRecords, overwriting whatever the
             ' summary returned.
-            For Each row As DataRow In reportTable.Rows
-                row.Item("utilityName") = utility.name
-                row.Item("numTickets") = numRecords
-            Next
             If Not IsNothing(reportTable) Then
+                For Each row As DataRow In reportTable.Rows
+                    row.Item("utilityName") = utility.name
+                    row.Item("numTickets") = numRecords
+                Next
 
                 Dim PDFreporter As New ReportDocument
                 PDFreporter.Load(Application.StartupPath & "\Reports\LatesReportNew.rpt")
@@ -523,11 +523,11 @@ Partial Public Class frmRouteSheet
 
                 reportTable = CreateLacSummary(args.StartDate, args.EndDate, -1, utility.ID, False, True, utility.name)
             End If
-            For Each row As DataRow In reportTable.Rows
-                row.Item("utilityName") = utility.name
-                row.Item("numTickets") = numRecords
-            Next
             If Not IsNothing(reportTable) Then
+                For Each row As DataRow In reportTable.Rows
+                    row.Item("utilityName") = utility.name
+                    row.Item("numTickets") = numRecords
+                Next
 
                 Dim EXCELreporter As New ReportDocument
                 EXCELreporter.Load(Application.StartupPath & "\Reports\LacReport.rpt")
