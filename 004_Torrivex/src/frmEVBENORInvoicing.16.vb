@@ -407,7 +407,7 @@ Partial Public Class frmEVBENORInvoicing
                     Case Else
                         MsgBox(currentTicket("RequestNumber"))
                 End Select
-                If previousTicket("LocatedBeforeWorkBeginDate") = "N" Then
+                If Not IsDBNull(previousTicket("LocatedBeforeWorkBeginDate")) AndAlso previousTicket("LocatedBeforeWorkBeginDate") = "N" Then
                 End If
 
                 ' Invoice period comes from the completion date.
@@ -572,7 +572,17 @@ Partial Public Class frmEVBENORInvoicing
                         previousTicket("BilledUnits") = numCharged
                     End If
                     If previousTicket("TicketType") = "Emergency" Then
-                        previousTicket("EmergArrivedWithinTwoHrs") = "Y"
+                        If Not IsDBNull(previousTicket("ArriveTime")) AndAlso Not IsDBNull(previousTicket("TransmitDate")) Then
+                            dateTransmitted = previousTicket("TransmitDate")
+                            dateArrive = previousTicket("ArriveTime")
+                            If dateArrive < DateAdd(DateInterval.Hour, 2, dateTransmitted) Then
+                                previousTicket("EmergArrivedWithinTwoHrs") = "Y"
+                            Else
+                                previousTicket("EmergArrivedWithinTwoHrs") = "N"
+                            End If
+                        Else
+                            previousTicket("EmergArrivedWithinTwoHrs") = "Y"
+                        End If
                     Else
                         previousTicket("EmergArrivedWithinTwoHrs") = " "
                     End If
