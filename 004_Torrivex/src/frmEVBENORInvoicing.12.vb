@@ -258,7 +258,7 @@ Partial Public Class frmEVBENORInvoicing
                         If Not (IsDBNull(record("ArriveTime")) Or record("ArriveTime") = String.Empty Or IsDBNull(record("TransmitDate"))) Then
                             Dim arrivedBy As Date = record("ArriveTime")
 
-                            If Not IsDBNull(ct("TransmitDate")) Then
+                            If Not IsDBNull(record("TransmitDate")) Then
                                 ' Example: transmit at 14:00 and arrival at 15:59 gives Y. Arrival
                                 ' at 16:00 gives N.
                                 If arrivedBy < DateAdd(DateInterval.Hour, 2, dtCompletion_2) Then
@@ -319,7 +319,7 @@ Partial Public Class frmEVBENORInvoicing
                     Select Case CallType
                         Case 1
                             totalEmerg += 1
-                            Dim After5OrSat As Boolean = IsAfterHours(record("TransmitDate"))
+                            Dim After5OrSat As Boolean = IsAfterHours(dtCompletion_2)
 
                             If After5OrSat Then
                                 '//TICKET COMPLETED ON A SAT OR AFTER 5PM
@@ -372,7 +372,7 @@ Partial Public Class frmEVBENORInvoicing
                     If Not IsDBNull(record("EmergArrivedWithinTwoHrs")) Then
                         ' An emergency flagged N that was transmitted after hours goes to one
                         ' counter. Any other emergency flagged N goes to the other.
-                        If record("EmergArrivedWithinTwoHrs") = "N" And (IsAfterHours(record("TransmitDate"))) Then
+                        If record("EmergArrivedWithinTwoHrs") = "N" And (IsAfterHours(dtCompletion_2)) Then
                             EmergArrivedWithin2HrsOfTransmitCounter += 1
                         ElseIf record("EmergArrivedWithinTwoHrs") = "N" Then
                             PsatsIncompCounter += 1
@@ -404,10 +404,11 @@ Partial Public Class frmEVBENORInvoicing
                 record("DateCompleted") = FormatDateTime(ct("DateCompleted"), DateFormat.ShortDate)
                 record("LocArea") = "HN01"
 
-                ' With no transmit date, dtCompletion_2 is not reassigned here.
                 If Not IsDBNull(ct("TransmitDate")) Then
                     record("TransmitDate") = CDate(ct("TransmitDate")).ToString("yyyy-MM-dd")
                     dtCompletion_2 = ct("TransmitDate")
+                Else
+                    dtCompletion_2 = Nothing
                 End If
 
                 record("WorkBeginDate") = CDate(ct("OriginalExcavationDate")).ToString("yyyy-MM-dd")
@@ -494,7 +495,7 @@ Partial Public Class frmEVBENORInvoicing
                         MsgBox(ct("RequestNumber"))
                 End Select
 
-                If record("LocatedBeforeWorkBeginDate") = "N" Then
+                If Not IsDBNull(record("LocatedBeforeWorkBeginDate")) AndAlso record("LocatedBeforeWorkBeginDate") = "N" Then
                 End If
 
                 record("InvoiceYear") = dtCompletion_1.Date.Year
@@ -640,8 +641,17 @@ Partial Public Class frmEVBENORInvoicing
                 End If
 
                 If record("TicketType") = ("Emergency") Then
-                    ' For the last ticket, an emergency is set to "Y" without the two-hour test.
-                    record("EmergArrivedWithinTwoHrs") = "Y"
+                    If Not (IsDBNull(record("ArriveTime")) Or record("ArriveTime") = String.Empty Or IsDBNull(record("TransmitDate"))) Then
+                        Dim arrivedBy As Date = record("ArriveTime")
+
+                        If arrivedBy < DateAdd(DateInterval.Hour, 2, dtCompletion_2) Then
+                            record("EmergArrivedWithinTwoHrs") = "Y"
+                        Else
+                            record("EmergArrivedWithinTwoHrs") = "N"
+                        End If
+                    Else
+                        record("EmergArrivedWithinTwoHrs") = "Y"
+                    End If
                 Else
                     record("EmergArrivedWithinTwoHrs") = String.Empty
                 End If
@@ -684,7 +694,7 @@ Partial Public Class frmEVBENORInvoicing
                 Select Case CallType
                     Case 1
                         totalEmerg += 1
-                        Dim After5OrSat As Boolean = IsAfterHours(record("TransmitDate"))
+                        Dim After5OrSat As Boolean = IsAfterHours(dtCompletion_2)
 
                         If After5OrSat Then
                             '//TICKET COMPLETED ON A SAT OR AFTER 5PM
@@ -733,7 +743,7 @@ Partial Public Class frmEVBENORInvoicing
 
                 If Not IsDBNull(record("EmergArrivedWithinTwoHrs")) Then
                     If Not IsDBNull(record("EmergArrivedWithinTwoHrs")) Then
-                        If record("EmergArrivedWithinTwoHrs") = "N" And (IsAfterHours(record("TransmitDate"))) Then
+                        If record("EmergArrivedWithinTwoHrs") = "N" And (IsAfterHours(dtCompletion_2)) Then
                             EmergArrivedWithin2HrsOfTransmitCounter += 1
                         ElseIf record("EmergArrivedWithinTwoHrs") = "N" Then
                             PsatsIncompCounter += 1
