@@ -399,7 +399,7 @@ Partial Public Class frmEVBENORInvoicing
                         MsgBox(locFirstRow.Item("RequestNumber"))
                 End Select
 
-                If InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N" Then
+                If Not IsDBNull(InvoicingRows.Item("LocatedBeforeWorkBeginDate")) AndAlso InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N" Then
                 End If
 
                 InvoicingRows.Item("InvoiceYear") = CompletedDate.Date.Year
@@ -551,10 +551,20 @@ Partial Public Class frmEVBENORInvoicing
                     InvoicingRows.Item("BilledUnits") = utilitiesCounter
                 End If
 
-                ' Emergency arrival is not timed here. An emergency always gets "Y" and other
-                ' types get a single space.
+                ' Emergency arrival is timed as in the loop. Other types get a single space.
                 If InvoicingRows.Item("TicketType") = "Emergency" Then
-                    InvoicingRows.Item("EmergArrivedWithinTwoHrs") = "Y"
+                    If (Not IsDBNull(InvoicingRows.Item("ArriveTime")) AndAlso Not IsDBNull(InvoicingRows.Item("TransmitDate"))) Then
+                        Dim transmitTimestamp As Date = InvoicingRows.Item("TransmitDate")
+                        Dim arriveTimestamp As Date = InvoicingRows.Item("ArriveTime")
+
+                        If arriveTimestamp < DateAdd(DateInterval.Hour, 2, transmitTimestamp) Then
+                            InvoicingRows.Item("EmergArrivedWithinTwoHrs") = "Y"
+                        Else
+                            InvoicingRows.Item("EmergArrivedWithinTwoHrs") = "N"
+                        End If
+                    Else
+                        InvoicingRows.Item("EmergArrivedWithinTwoHrs") = "Y"
+                    End If
                 Else
                     InvoicingRows.Item("EmergArrivedWithinTwoHrs") = " "
                 End If
