@@ -208,7 +208,7 @@ Partial Public Class frmEVBENORInvoicing
                     If (r1("TicketType") = "Emergency") Then
                         If Not (IsDBNull(r1("ArriveTime")) Or (r1("ArriveTime") = String.Empty) Or IsDBNull(r1("TransmitDate"))) Then
                             Dim arrivalTime As Date = CDate(r1("ArriveTime"))
-                            If IsDBNull(r("TransmitDate")) = False Then
+                            If IsDBNull(r1("TransmitDate")) = False Then
                                 ' Uses the full transmit time kept in TransmitDate, not the
                                 ' column, which holds only yyyy-MM-dd. A transmit at 14:10
                                 ' with arrival at 16:05 gives Y, and arrival at 16:15 gives N.
@@ -263,7 +263,7 @@ Partial Public Class frmEVBENORInvoicing
                     Select Case currentCallTypeID
                         Case modGV.CallTypes.Emergency
                             TotalEmergency += 1
-                            Dim isAfterHoursBool As Boolean = IsAfterHours(r1("TransmitDate"))
+                            Dim isAfterHoursBool As Boolean = IsAfterHours(TransmitDate)
 
                             If isAfterHoursBool = True Then
                                 TotalTickets2Hrs += 1
@@ -300,7 +300,7 @@ Partial Public Class frmEVBENORInvoicing
                     End If
                     If Not IsDBNull(r1("EmergArrivedWithinTwoHrs")) Then
 
-                        If r1("EmergArrivedWithinTwoHrs") = "N" AndAlso IsAfterHours(r1("TransmitDate")) = True Then
+                        If r1("EmergArrivedWithinTwoHrs") = "N" AndAlso IsAfterHours(TransmitDate) = True Then
                             TicketNumbersAfterHrsAfter2hrs += 1
                         ElseIf r1("EmergArrivedWithinTwoHrs") = "N" Then
                             TicketNumbersAfterHrs += 1
@@ -327,6 +327,8 @@ Partial Public Class frmEVBENORInvoicing
                 If IsDBNull(r("TransmitDate")) = False Then
                     r1("TransmitDate") = CDate(r("TransmitDate")).ToString("yyyy-MM-dd")
                     TransmitDate = CDate(r("TransmitDate"))
+                Else
+                    TransmitDate = Nothing
                 End If
                 r1("WorkBeginDate") = CDate(r("OriginalExcavationDate")).ToString("yyyy-MM-dd")
                 r1("CreateDate") = CDate(r("CallDate")).ToString("yyyy-MM-dd")
@@ -481,7 +483,7 @@ Partial Public Class frmEVBENORInvoicing
 
             ' The loop closes a ticket only when the next one starts, so the last ticket is
             ' closed here. Unlike the in-loop block, this one takes its product code from
-            ' GetBellProductCode and marks every Emergency as arrived within two hours.
+            ' GetBellProductCode.
             If Not r1 Is Nothing AndAlso (TotalBilledUnits > 0 Or PreviouslyCharged) Then
 
                 Dim EffectiveNumUtils As Integer = 0
@@ -525,7 +527,16 @@ Partial Public Class frmEVBENORInvoicing
                     r1("BilledUnits") = TotalBilledUnits
                 End If
                 If r1("TicketType") = "Emergency" Then
-                    r1("EmergArrivedWithinTwoHrs") = "Y"
+                    If Not (IsDBNull(r1("ArriveTime")) Or (r1("ArriveTime") = String.Empty) Or IsDBNull(r1("TransmitDate"))) Then
+                        Dim arrivalTime As Date = CDate(r1("ArriveTime"))
+                        If arrivalTime < DateAdd(DateInterval.Hour, 2, TransmitDate) Then
+                            r1("EmergArrivedWithinTwoHrs") = "Y"
+                        Else
+                            r1("EmergArrivedWithinTwoHrs") = "N"
+                        End If
+                    Else
+                        r1("EmergArrivedWithinTwoHrs") = "Y"
+                    End If
                 Else
                     r1("EmergArrivedWithinTwoHrs") = String.Empty
                 End If
@@ -557,7 +568,7 @@ Partial Public Class frmEVBENORInvoicing
                 Select Case currentCallTypeID
                     Case modGV.CallTypes.Emergency
                         TotalEmergency += 1
-                        Dim isAfterHoursBool As Boolean = IsAfterHours(r1("TransmitDate"))
+                        Dim isAfterHoursBool As Boolean = IsAfterHours(TransmitDate)
 
                         If isAfterHoursBool = True Then
                             TotalTickets2Hrs += 1
@@ -590,7 +601,7 @@ Partial Public Class frmEVBENORInvoicing
                 End If
                 If Not IsDBNull(r1("EmergArrivedWithinTwoHrs")) AndAlso Not IsDBNull(r1("EmergArrivedWithinTwoHrs")) Then
 
-                    If r1("EmergArrivedWithinTwoHrs") = "N" AndAlso IsAfterHours(r1("TransmitDate")) = True Then
+                    If r1("EmergArrivedWithinTwoHrs") = "N" AndAlso IsAfterHours(TransmitDate) = True Then
                         TicketNumbersAfterHrsAfter2hrs += 1
                     ElseIf r1("EmergArrivedWithinTwoHrs") = "N" Then
                         TicketNumbersAfterHrs += 1
