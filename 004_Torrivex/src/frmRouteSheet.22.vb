@@ -369,7 +369,7 @@ Partial Public Class frmRouteSheet
                     Case Else
                         MsgBox(dt1Temp3.Rows(rownumber).Item("RequestNumber"))
                 End Select
-                If dr3("LocatedBeforeWorkBeginDate") = "N" Then
+                If IsDBNull(dr3("LocatedBeforeWorkBeginDate")) = False AndAlso dr3("LocatedBeforeWorkBeginDate") = "N" Then
                 End If
                 dr3("InvoiceYear") = tempcompletedate.Date.Year
                 dr3("InvoiceMonth") = tempcompletedate.Date.Month
@@ -502,7 +502,17 @@ Partial Public Class frmRouteSheet
                     dr3("BilledUnits") = payRateQuantity
                 End If
                 If dr3("TicketType") = "Emergency" Then
-                    dr3("EmergArrivedWithinTwoHrs") = "Y"
+                    If IsDBNull(dr3("ArriveTime")) = False AndAlso IsDBNull(dr3("TransmitDate")) = False Then
+                        Dim transmit As DateTime = CType(dr3("TransmitDate"), Date)
+                        Dim arrivedTime As DateTime = CType(dr3("ArriveTime"), Date)
+                        If arrivedTime < DateAdd(DateInterval.Hour, 2, transmit) Then
+                            dr3("EmergArrivedWithinTwoHrs") = "Y"
+                        Else
+                            dr3("EmergArrivedWithinTwoHrs") = "N"
+                        End If
+                    Else
+                        dr3("EmergArrivedWithinTwoHrs") = "Y"
+                    End If
                 Else
                     dr3("EmergArrivedWithinTwoHrs") = " "
                 End If
