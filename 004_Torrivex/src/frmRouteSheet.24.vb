@@ -415,7 +415,7 @@ Partial Public Class frmRouteSheet
                     Case Else
                         MsgBox(rowPrimary("RequestNumber"))
                 End Select
-                If drPrimary("LocatedBeforeWorkBeginDate") = "N" Then
+                If Not IsDBNull(drPrimary("LocatedBeforeWorkBeginDate")) AndAlso drPrimary("LocatedBeforeWorkBeginDate") = "N" Then
                 End If
                 ' Invoice year and month follow the completion date, not the transmit or call
                 ' date.
@@ -509,8 +509,7 @@ Partial Public Class frmRouteSheet
                 End While
             End While
             ' This finishes the last ticket, which the loop leaves open. Unlike the in-loop block,
-            ' it does not check arrival time: emergencies always get "Y" and other types get a
-            ' blank.
+            ' non-emergency types get a blank arrival flag.
             If Not drPrimary Is Nothing AndAlso ((currentBilledunits > 0) Or primaryBilledUnits) Then
                 '***ForLastRecord            'we have at least 1 utility on this completion and we have a new request
                 Dim totalNumUtilities As Integer = 0
@@ -570,7 +569,18 @@ Partial Public Class frmRouteSheet
                 End If
 
                 If drPrimary("TicketType") = "Emergency" Then
-                    drPrimary("EmergArrivedWithinTwoHrs") = "Y"
+                    If (Not IsDBNull(drPrimary("ArriveTime"))) AndAlso (Not IsDBNull(drPrimary("TransmitDate"))) Then
+                        Dim primtransmitdate, primarrivetime As Date
+                        primtransmitdate = drPrimary("TransmitDate")
+                        primarrivetime = drPrimary("ArriveTime")
+                        If primarrivetime < DateAdd(DateInterval.Hour, 2, primtransmitdate) Then
+                            drPrimary("EmergArrivedWithinTwoHrs") = "Y"
+                        Else
+                            drPrimary("EmergArrivedWithinTwoHrs") = "N"
+                        End If
+                    Else
+                        drPrimary("EmergArrivedWithinTwoHrs") = "Y"
+                    End If
                 Else 'TicketTypeID is 12 (Sewer), 8 (Project), 7 (Standard) or 2-6 (Priority)
                     drPrimary("EmergArrivedWithinTwoHrs") = " "
                 End If
