@@ -204,21 +204,31 @@ Partial Public Class frmEVBENORInvoicing
 
                         Case 1
                             datarowsds("OneUtility") = clearUtility
+                            datarowsds("OneClearNum") = clearnumber
                             ' For example, 4 units at a unit price of 10 gives 40 in the
                             ' one-utility tier.
                             datarowsds("OneBill") = (clearUtility * unitprice1)
+                            datarowsds("OneClearBill") = (clearnumber * clearRate)
                         Case 2
                             datarowsds("TwoUtility") = clearUtility
+                            datarowsds("TwoClearNum") = clearnumber
                             datarowsds("TwoBill") = (clearUtility * unitprice1)
+                            datarowsds("TwoClearBill") = (clearnumber * clearRate)
                         Case 3
                             datarowsds("ThreeUtility") = clearUtility
+                            datarowsds("ThreeClearNum") = clearnumber
                             datarowsds("ThreeBill") = (clearUtility * unitprice1)
+                            datarowsds("ThreeClearBill") = (clearnumber * clearRate)
                         Case 4
                             datarowsds("FourUtility") = clearUtility
+                            datarowsds("FourClearNum") = clearnumber
                             datarowsds("FourBill") = (clearUtility * unitprice1)
+                            datarowsds("FourClearBill") = (clearnumber * clearRate)
                         Case 5, 6, 7, 8, 9
                             datarowsds("FiveUtility") = clearUtility
+                            datarowsds("FiveClearNum") = clearnumber
                             datarowsds("FiveBill") = (clearUtility * unitprice1)
+                            datarowsds("FiveClearBill") = (clearnumber * clearRate)
                         Case Else
                             MsgBox("Error, invalid number of utilities:" & NumberOfUtilities & " units:" & clearUtility & " other:" & clearnumber & " bill:" & BillableCallAlreadyFound)
                     End Select
@@ -353,7 +363,7 @@ Partial Public Class frmEVBENORInvoicing
         End While
 
         ' Writes out the final ticket, which the loop never reaches. Any change to the pricing
-        ' above must be repeated here. This copy also sets the per-tier clear columns.
+        ' above must be repeated here.
         If Not datarowsds Is Nothing Then
             Dim NumberOfUtilities As Integer = 0
 
