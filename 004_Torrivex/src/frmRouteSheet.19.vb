@@ -146,19 +146,29 @@ Partial Public Class frmRouteSheet
                                 row3("OneUtility") = unitBill
                                 row3("OneBill") = (unitBill * unitRate)
                             End If
+                            row3("OneClearNum") = k
+                            row3("OneClearBill") = (k * otherRate)
 
                         Case 2
                             row3("TwoUtility") = unitBill
+                            row3("TwoClearNum") = k
                             row3("TwoBill") = (unitBill * unitRate)
+                            row3("TwoClearBill") = (k * otherRate)
                         Case 3
                             row3("ThreeUtility") = unitBill
+                            row3("ThreeClearNum") = k
                             row3("ThreeBill") = (unitBill * unitRate)
+                            row3("ThreeClearBill") = (k * otherRate)
                         Case 4
                             row3("FourUtility") = unitBill
+                            row3("FourClearNum") = k
                             row3("FourBill") = (unitBill * unitRate)
+                            row3("FourClearBill") = (k * otherRate)
                         Case 5, 6, 7, 8, 9
                             row3("FiveUtility") = unitBill
+                            row3("FiveClearNum") = k
                             row3("FiveBill") = (unitBill * unitRate)
+                            row3("FiveClearBill") = (k * otherRate)
                         Case Else
                             MsgBox("Error, invalid number of utilities:" & numUtil & " units:" & unitBill & " other:" & k & " bill:" & doesBill)
                     End Select
@@ -272,7 +282,7 @@ Partial Public Class frmRouteSheet
         'append last record
         If Not row3 Is Nothing Then
             ' The last group is finished here because the loop only flushes a group when the next
-            ' one begins. Unlike the loop, this also fills the tier's own clear columns.
+            ' one begins. Like the loop, this also fills the tier's own clear columns.
             Dim numUtil As Integer = 0
             For idx = 0 To appliedUtilities.Length - 1
                 numUtil += appliedUtilities(idx)
