@@ -219,6 +219,21 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
         Dim lac As New DataSet
         lac.ReadXml(Path.Combine(db.Folder, "BellWeeklyLacReport.xml"))
         Assert.Equal("20197101", Column(lac.Tables(0), "RequestNum"))
+        ' 20197103 of a call type the builder does not list (11) leaves the file whole; the emergency 20197102, sent at
+        ' 20:00, billed to Bell and reached at 22:00, is late in the week and also as the last ticket of 1-3 March.
+        db.Execute("UPDATE tbCompletions_Assignments SET CallTypeID = 11 WHERE AssignmentID = 71003; UPDATE tbCompletions_Billing SET UtilityBillingCatID = 3 WHERE AuxiliaryDetailID = 71011; UPDATE tbCompletions_Primary SET TimeIn = '2019-03-03 22:00' WHERE PrimaryID = 71002")
+        Try
+            For Each last In {8, 4}
+                Find(Of ComponentGo.Calendars.Calendar)(f, "calEndDate").SelectedDate = New Date(2019, 3, last)
+                File.Delete(Path.Combine(db.Folder, "BellWeeklyLacReport.xml"))
+                Press(f, "btnNewBellLAC")
+                lac = New DataSet
+                lac.ReadXml(Path.Combine(db.Folder, "BellWeeklyLacReport.xml"))
+                Assert.Equal("20197101,20197102|,N", Column(lac.Tables(0), "RequestNum") & "|" & Column(lac.Tables(0), "EmergArrivedWithinTwoHrs"))
+            Next
+        Finally
+            db.Execute("UPDATE tbCompletions_Assignments SET CallTypeID = 7 WHERE AssignmentID = 71003; UPDATE tbCompletions_Billing SET UtilityBillingCatID = 1 WHERE AuxiliaryDetailID = 71011; UPDATE tbCompletions_Primary SET TimeIn = '2019-03-03 21:00' WHERE PrimaryID = 71002")
+        End Try
     End Sub
 
     <Fact>
