@@ -343,21 +343,27 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
     Public Sub EI1_LacOutputsOfSoldaliaAndBellShowEachTicketsTimeOfCompletionAndHoursOnPremise()
         Dim f = Open(Of frmEVBENORInvoicing)(month:=4)
         SelectRows(f.fgLateUtilities, 26, 2, 6)
-        RunInvoicing(f)
+        ' 20197110 as an emergency (sent on 1 April, reached the next day), the last ticket of each Bell LAC, is late.
+        db.Execute("UPDATE tbCompletions_Assignments SET CallTypeID = 1 WHERE AssignmentID = 71010")
+        Try
+            RunInvoicing(f)
+        Finally
+            db.Execute("UPDATE tbCompletions_Assignments SET CallTypeID = 7 WHERE AssignmentID = 71010")
+        End Try
         ' EI2_EI3 opens the latest SoldaliaHydro invoice, of March.
         db.Execute("DELETE FROM InvoiceReports WHERE EndDate >= '2019-04-01'")
         Dim lacCsv = Function(pattern As String, ticket As String)
                          Dim lines = File.ReadAllLines(Directory.GetFiles(late, pattern).Single())
                          Dim row = lines.First(Function(l) l.Contains("""" & ticket & """")).Split(","c)
-                         Return String.Join("|", {"TimeCompleted", "OnPremise"}.Select(Function(c) row(Array.IndexOf(lines(0).Split(","c), c)).Trim(""""c)))
+                         Return String.Join("|", {"TimeCompleted", "OnPremise", "EmergArrivedWithinTwoHrs"}.Select(Function(c) row(Array.IndexOf(lines(0).Split(","c), c)).Trim(""""c)))
                      End Function
-        Dim bell = FormatDateTime(#3:00:00 PM#, DateFormat.ShortTime) & "|1.5"
-        Assert.Equal(FormatDateTime(#1:00:00 PM#, DateFormat.ShortTime) & "|0.75", lacCsv("LAC*Soldalia*.csv", "20197109"))
+        Dim bell = FormatDateTime(#3:00:00 PM#, DateFormat.ShortTime) & "|1.5|N"
+        Assert.Equal(FormatDateTime(#1:00:00 PM#, DateFormat.ShortTime) & "|0.75| ", lacCsv("LAC*Soldalia*.csv", "20197109"))
         Assert.Equal(bell, lacCsv("LAC*BellCanada.csv", "20197110"))
         For Each weekly In {"BellWeeklyLacReport.xml", "BellTorontoWeeklyLacReport.xml"}
             Dim lac As New DataSet
             lac.ReadXml(Path.Combine(db.Folder, weekly))
-            Assert.Equal(bell, Column(lac.Tables(0), "TimeCompleted") & "|" & Column(lac.Tables(0), "OnPremise"))
+            Assert.Equal(bell, Column(lac.Tables(0), "TimeCompleted") & "|" & Column(lac.Tables(0), "OnPremise") & "|" & Column(lac.Tables(0), "EmergArrivedWithinTwoHrs"))
         Next
     End Sub
 
