@@ -234,11 +234,18 @@ Public Class PlannerTests
         Try
             tabs.dgvUnassignedTravel.ClearSelection()
             tabs.dgvUnassignedTravel.Rows.Cast(Of DataGridViewRow).First(Function(r) CLng(r.Cells(0).Value) = log).Selected = True
+            ' No hours, then a request number that has no ticket, are refused with the form left open.
+            Dim refused As String = Nothing
             WhenShown(Of frmTravelAssign)(Sub(f)
-                                              f.txtRequestNumber.Text = CStr(Field(first, "RequestNumber"))
+                                              f.txtHours.Text = "0"
+                                              refused = MessageText(Sub() f.btnOK.PerformClick())
+                                              f.txtRequestNumber.Text = "NOSUCH"
                                               f.txtHours.Text = "1.5"
+                                              refused &= "|" & MessageText(Sub() f.btnOK.PerformClick())
+                                              f.txtRequestNumber.Text = CStr(Field(first, "RequestNumber"))
                                               f.btnOK.PerformClick()
                                           End Sub, Sub() tabs.btnTravelAssign.PerformClick())
+            Assert.Equal("Hours has to be greater than zero|Request number not found", refused)
             Dim split = CLng(db.Scalar("SELECT TimeLogID FROM TimeLogs WHERE SourceID = " & log))
             Assert.Equal(first, CLng(db.Scalar("SELECT AssignmentID FROM TimeLogs WHERE TimeLogID = " & split)))
             Assert.Equal(90L, CLng(db.Scalar("SELECT TIMESTAMPDIFF(MINUTE, StartDate, EndDate) FROM TimeLogs WHERE TimeLogID = " & split)))
