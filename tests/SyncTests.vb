@@ -150,6 +150,7 @@ Public Class SyncTests
         cnn.ExecuteNonQuery("update tbCompletions_Primary set DateCompleted = '2024-05-01 10:00:00', CompletingLocatorID = 8501 where PrimaryID = " & primary)
         cnn.ExecuteNonQuery("update tbCompletions_Billing set FieldValue = 1 where UtilityBillingCatID = 1 and AuxiliaryDetailID in (select AuxiliaryDetailID from tbCompletions_AuxiliaryDetails where PrimaryID = " & primary & ")")
         CreateNewAutolog(done, Locator, 9, "SYNC marked completed", Now)
+        CreateNewAutolog(done, Locator, 9, "SYNC path C:\tmp\'s", Now)
         ' A utility added in the field as the completion screen adds it (Primary.vb), marked too.
         Dim aux = cnn.InsertWithNewKey("insert into tbCompletions_AuxiliaryDetails (PrimaryID, UtilityID, bFieldAdded) values (" & primary & ", 11, 1)")
         modUpload_AddNewAuxilaryBillingRecords(aux, 11, True)
@@ -165,10 +166,34 @@ Public Class SyncTests
         Assert.Equal(CLng(billingRows) + 3, db.Scalar("select count(*) from tbCompletions_Billing join tbCompletions_AuxiliaryDetails using (AuxiliaryDetailID) where PrimaryID = " & primary))
         Assert.Equal("7:1,11:1", db.Scalar("select group_concat(UtilityID, ':', FieldValue order by UtilityID) from tbCompletions_Billing join tbCompletions_AuxiliaryDetails using (AuxiliaryDetailID) where UtilityBillingCatID = 1 and PrimaryID = " & primary))
         Assert.Equal(1L, db.Scalar("select count(*) from tbCompletions_Autolog where Explaination = 'SYNC marked completed' and AssignmentID = " & done))
+        Assert.Equal("SYNC path C:\tmp\'s", db.Scalar("select Explaination from tbCompletions_Autolog where Explaination like 'SYNC path%' and AssignmentID = " & done))
         Assert.Equal(1L, db.Scalar("select count(*) from tbCompletions_Autolog where DescID = 22 and AssignmentID = " & done))
         Assert.Equal(0L, db.Scalar("select count(*) from ProtectedTickets where UserID = 8501"))
         Assert.Equal("1/0", db.Scalar("select concat((select count(*) from EmailQueue where AssignmentID = " & done & "), '/', (select count(*) from FaxQueue where AssignmentID = " & done & "))"))
         Assert.Equal(0L, Local("select count(*) from sqlite_master where name = 'tbCompletions_Assignments'"))
+    End Sub
+
+    <Fact>
+    Public Sub J19_UploadOfADrawingWhoseNativeFileCannotBeStoredFailsAndKeepsTheLocalWork()
+        Dim done = NewTicket()
+        Download()
+        Dim primary = Local("select PrimaryID from tbCompletions_Primary where AssignmentID = " & done)
+        cnn.ExecuteNonQuery("update tbCompletions_Assignments set LocateStatusID = 20 where AssignmentID = " & done)
+        ' The drawing's image is on disk but its native file is not.
+        Dim drawing = cnn.InsertWithNewKey("insert into tbCompletions_AssignmentDetailDrawings (PrimaryID, DrawingName) values (" & primary & ", 'SYNC sketch')")
+        Dim jpg = Path.Combine(Application.StartupPath, "Drawings", drawing & ".jpg")
+        Directory.CreateDirectory(Path.GetDirectoryName(jpg))
+        File.WriteAllText(jpg, "jpg")
+        File.Delete(Path.ChangeExtension(jpg, Nothing))
+        Try
+            Dim m = OpenMenu(Locator, 1)
+            Click(m.cmdUpload(0))
+            Assert.Equal("Error in upload. System was unable to complete the request.", m.txtServerConnectionStatus.Text)
+            Assert.Equal(20L, Local("select LocateStatusID from tbCompletions_Assignments where AssignmentID = " & done))
+            Assert.Equal(17L, CLng(db.Scalar("select LocateStatusID from tbCompletions_Assignments where AssignmentID = " & done)))
+        Finally
+            File.Delete(jpg)
+        End Try
     End Sub
 
     <Fact>
