@@ -141,14 +141,14 @@ Partial Friend Class frmCompletions
 			dgvDocuments.Columns("DocumentTypeID").Visible = False
 			dgvDocuments.Columns("isSendable").Visible = False
 			dgvDocuments.Columns("Date").ReadOnly = True
-			dgvDocuments.Columns("Filename").ReadOnly = True
+			dgvDocuments.Columns("FileName").ReadOnly = True
 			dgvDocuments.Columns("Description").ReadOnly = True
 			dgvDocuments.Columns("Type").ReadOnly = True
 
-			dgvDocuments.Columns("Filename").AutoSizeMode = DataGridViewAutoSizeColumnMode.None
+			dgvDocuments.Columns("FileName").AutoSizeMode = DataGridViewAutoSizeColumnMode.None
 			dgvDocuments.Columns("Date").AutoSizeMode = DataGridViewAutoSizeColumnMode.None
 
-			dgvDocuments.Columns("Filename").Width = 120
+			dgvDocuments.Columns("FileName").Width = 120
 			dgvDocuments.Columns("Date").Width = 120
 			dgvDocuments.Columns("Description").AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
 
