@@ -188,22 +188,7 @@ Partial Public Class frmEVBENORInvoicing
                         End If
 
                         If (InvoicingRows.Item("TicketType") = "Emergency") Then
-                            If (Not IsDBNull(InvoicingRows.Item("ArriveTime")) AndAlso Not IsDBNull(InvoicingRows.Item("TransmitDate"))) Then
-                                Dim transmitTimestamp As Date = InvoicingRows.Item("TransmitDate")
-                                Dim arriveTimestamp As Date = InvoicingRows.Item("ArriveTime")
-
-                                ' The test is strictly less than two hours. Sent at 10:00, an
-                                ' arrival at 11:59 is "Y" and one at 12:00 or later is "N". With
-                                ' no arrival or transmit time, the ticket counts as arrived in
-                                ' time.
-                                If arriveTimestamp < DateAdd(DateInterval.Hour, 2, transmitTimestamp) Then
-                                    InvoicingRows.Item("EmergArrivedWithinTwoHrs") = "Y"
-                                Else
-                                    InvoicingRows.Item("EmergArrivedWithinTwoHrs") = "N"
-                                End If
-                            Else
-                                InvoicingRows.Item("EmergArrivedWithinTwoHrs") = "Y"
-                            End If
+                            InvoicingRows.Item("EmergArrivedWithinTwoHrs") = EmergArrivedWithinTwoHrs(InvoicingRows)
                         End If
 
                         InvoicingRows.Item("Marked") = 0
@@ -553,18 +538,7 @@ Partial Public Class frmEVBENORInvoicing
 
                 ' Emergency arrival is timed as in the loop. Other types get a single space.
                 If InvoicingRows.Item("TicketType") = "Emergency" Then
-                    If (Not IsDBNull(InvoicingRows.Item("ArriveTime")) AndAlso Not IsDBNull(InvoicingRows.Item("TransmitDate"))) Then
-                        Dim transmitTimestamp As Date = InvoicingRows.Item("TransmitDate")
-                        Dim arriveTimestamp As Date = InvoicingRows.Item("ArriveTime")
-
-                        If arriveTimestamp < DateAdd(DateInterval.Hour, 2, transmitTimestamp) Then
-                            InvoicingRows.Item("EmergArrivedWithinTwoHrs") = "Y"
-                        Else
-                            InvoicingRows.Item("EmergArrivedWithinTwoHrs") = "N"
-                        End If
-                    Else
-                        InvoicingRows.Item("EmergArrivedWithinTwoHrs") = "Y"
-                    End If
+                    InvoicingRows.Item("EmergArrivedWithinTwoHrs") = EmergArrivedWithinTwoHrs(InvoicingRows)
                 Else
                     InvoicingRows.Item("EmergArrivedWithinTwoHrs") = " "
                 End If

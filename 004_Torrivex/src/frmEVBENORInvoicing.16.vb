@@ -127,8 +127,6 @@ Partial Public Class frmEVBENORInvoicing
             Dim timeOut As Date
             Dim timeIn As Date
             Dim timeResult As TimeSpan
-            Dim dateTransmitted As Date
-            Dim dateArrive As Date
             Dim incModCharge As Integer
             ' With no matching rows the loop never runs and an empty report table is returned.
             If dataTix.Rows.Count > 0 Then
@@ -208,23 +206,7 @@ Partial Public Class frmEVBENORInvoicing
 
                         If previousTicket("TicketType") = "Emergency" Then
 
-                            If Not IsDBNull(previousTicket("ArriveTime")) AndAlso Not IsDBNull(previousTicket("TransmitDate")) Then
-                                dateTransmitted = previousTicket("TransmitDate")
-                                dateArrive = previousTicket("ArriveTime")
-
-                                ' Arrival must be strictly before transmit time plus two hours.
-                                ' Transmitted at 14:00, an arrival at 15:59 is Y and one at 16:00
-                                ' is N.
-                                If dateArrive < DateAdd(DateInterval.Hour, 2, dateTransmitted) Then
-                                    previousTicket("EmergArrivedWithinTwoHrs") = "Y"
-                                Else
-                                    previousTicket("EmergArrivedWithinTwoHrs") = "N"
-                                End If
-                            Else
-                                ' When either the arrival time or the transmit time is missing,
-                                ' the emergency is counted as on time.
-                                previousTicket("EmergArrivedWithinTwoHrs") = "Y"
-                            End If
+                            previousTicket("EmergArrivedWithinTwoHrs") = EmergArrivedWithinTwoHrs(previousTicket)
 
                         End If
                         previousTicket("Marked") = 0
@@ -572,17 +554,7 @@ Partial Public Class frmEVBENORInvoicing
                         previousTicket("BilledUnits") = numCharged
                     End If
                     If previousTicket("TicketType") = "Emergency" Then
-                        If Not IsDBNull(previousTicket("ArriveTime")) AndAlso Not IsDBNull(previousTicket("TransmitDate")) Then
-                            dateTransmitted = previousTicket("TransmitDate")
-                            dateArrive = previousTicket("ArriveTime")
-                            If dateArrive < DateAdd(DateInterval.Hour, 2, dateTransmitted) Then
-                                previousTicket("EmergArrivedWithinTwoHrs") = "Y"
-                            Else
-                                previousTicket("EmergArrivedWithinTwoHrs") = "N"
-                            End If
-                        Else
-                            previousTicket("EmergArrivedWithinTwoHrs") = "Y"
-                        End If
+                        previousTicket("EmergArrivedWithinTwoHrs") = EmergArrivedWithinTwoHrs(previousTicket)
                     Else
                         previousTicket("EmergArrivedWithinTwoHrs") = " "
                     End If

@@ -165,20 +165,7 @@ Partial Public Class frmRouteSheet
                         dr3("BilledUnits") = payRateQuantity
                     End If
                     If dr3("TicketType") = "Emergency" Then
-                        If IsDBNull(dr3("ArriveTime")) = False AndAlso IsDBNull(dr3("TransmitDate")) = False Then
-                            Dim transmit As DateTime = CType(dr3("TransmitDate"), Date)
-                            Dim arrivedTime As DateTime = CType(dr3("ArriveTime"), Date)
-                            ' The arrival must be strictly within two hours. With TransmitDate
-                            ' 14:10, arriving at 16:09 is Y and arriving at 16:10 is N. A ticket
-                            ' with no arrival time or no transmit time counts as Y.
-                            If arrivedTime < DateAdd(DateInterval.Hour, 2, transmit) Then
-                                dr3("EmergArrivedWithinTwoHrs") = "Y"
-                            Else
-                                dr3("EmergArrivedWithinTwoHrs") = "N"
-                            End If
-                        Else
-                            dr3("EmergArrivedWithinTwoHrs") = "Y"
-                        End If
+                        dr3("EmergArrivedWithinTwoHrs") = EmergArrivedWithinTwoHrs(dr3)
                     End If
 
                     dr3("Marked") = 0
@@ -502,17 +489,7 @@ Partial Public Class frmRouteSheet
                     dr3("BilledUnits") = payRateQuantity
                 End If
                 If dr3("TicketType") = "Emergency" Then
-                    If IsDBNull(dr3("ArriveTime")) = False AndAlso IsDBNull(dr3("TransmitDate")) = False Then
-                        Dim transmit As DateTime = CType(dr3("TransmitDate"), Date)
-                        Dim arrivedTime As DateTime = CType(dr3("ArriveTime"), Date)
-                        If arrivedTime < DateAdd(DateInterval.Hour, 2, transmit) Then
-                            dr3("EmergArrivedWithinTwoHrs") = "Y"
-                        Else
-                            dr3("EmergArrivedWithinTwoHrs") = "N"
-                        End If
-                    Else
-                        dr3("EmergArrivedWithinTwoHrs") = "Y"
-                    End If
+                    dr3("EmergArrivedWithinTwoHrs") = EmergArrivedWithinTwoHrs(dr3)
                 Else
                     dr3("EmergArrivedWithinTwoHrs") = " "
                 End If

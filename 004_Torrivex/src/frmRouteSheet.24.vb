@@ -219,21 +219,7 @@ Partial Public Class frmRouteSheet
                     End If
 
                     If drPrimary("TicketType") = "Emergency" Then
-                        If (Not IsDBNull(drPrimary("ArriveTime"))) AndAlso (Not IsDBNull(drPrimary("TransmitDate"))) Then
-                            Dim primtransmitdate, primarrivetime As Date
-                            primtransmitdate = drPrimary("TransmitDate")
-                            primarrivetime = drPrimary("ArriveTime")
-                            ' Arrival must be strictly before transmit time plus two hours.
-                            ' Arriving at exactly two hours gives "N". With arrival or transmit
-                            ' time missing, the ticket is treated as on time.
-                            If primarrivetime < DateAdd(DateInterval.Hour, 2, primtransmitdate) Then
-                                drPrimary("EmergArrivedWithinTwoHrs") = "Y"
-                            Else
-                                drPrimary("EmergArrivedWithinTwoHrs") = "N"
-                            End If
-                        Else
-                            drPrimary("EmergArrivedWithinTwoHrs") = "Y"
-                        End If
+                        drPrimary("EmergArrivedWithinTwoHrs") = EmergArrivedWithinTwoHrs(drPrimary)
                     End If
                     drPrimary("Marked") = 0
                     drPrimary("Cleared") = 0
@@ -569,18 +555,7 @@ Partial Public Class frmRouteSheet
                 End If
 
                 If drPrimary("TicketType") = "Emergency" Then
-                    If (Not IsDBNull(drPrimary("ArriveTime"))) AndAlso (Not IsDBNull(drPrimary("TransmitDate"))) Then
-                        Dim primtransmitdate, primarrivetime As Date
-                        primtransmitdate = drPrimary("TransmitDate")
-                        primarrivetime = drPrimary("ArriveTime")
-                        If primarrivetime < DateAdd(DateInterval.Hour, 2, primtransmitdate) Then
-                            drPrimary("EmergArrivedWithinTwoHrs") = "Y"
-                        Else
-                            drPrimary("EmergArrivedWithinTwoHrs") = "N"
-                        End If
-                    Else
-                        drPrimary("EmergArrivedWithinTwoHrs") = "Y"
-                    End If
+                    drPrimary("EmergArrivedWithinTwoHrs") = EmergArrivedWithinTwoHrs(drPrimary)
                 Else 'TicketTypeID is 12 (Sewer), 8 (Project), 7 (Standard) or 2-6 (Priority)
                     drPrimary("EmergArrivedWithinTwoHrs") = " "
                 End If

@@ -44,6 +44,16 @@ Module modGlobalFunctions
         Return folder.TrimEnd("\"c, "/"c) & "\" & relative.TrimStart("\"c, "/"c)
     End Function
 
+    ''' <summary>
+    ''' "Y" when an emergency ticket's row shows an arrival strictly before its transmit time plus two
+    ''' hours, else "N". Transmitted at 14:00, an arrival at 15:59 is "Y" and one at 16:00 is "N". With
+    ''' no arrival or no transmit time the ticket counts as arrived in time ("Y").
+    ''' </summary>
+    Public Function EmergArrivedWithinTwoHrs(ByVal ticket As DataRow) As String
+        If IsDBNull(ticket("ArriveTime")) OrElse IsDBNull(ticket("TransmitDate")) Then Return "Y"
+        Return If(CDate(ticket("ArriveTime")) < DateAdd(DateInterval.Hour, 2, CDate(ticket("TransmitDate"))), "Y", "N")
+    End Function
+
     'Returns UserID of suggested candidate (0 if nobody available)
     Public Function DetermineAutoDispatchUser(ByVal AssignmentID As Long, ByVal PrimaryID As Long, ByVal NNX As String) As Long
         Try
