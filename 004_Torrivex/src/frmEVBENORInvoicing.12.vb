@@ -258,14 +258,12 @@ Partial Public Class frmEVBENORInvoicing
                         If Not (IsDBNull(record("ArriveTime")) Or record("ArriveTime") = String.Empty Or IsDBNull(record("TransmitDate"))) Then
                             Dim arrivedBy As Date = record("ArriveTime")
 
-                            If Not IsDBNull(record("TransmitDate")) Then
-                                ' Example: transmit at 14:00 and arrival at 15:59 gives Y. Arrival
-                                ' at 16:00 gives N.
-                                If arrivedBy < DateAdd(DateInterval.Hour, 2, dtCompletion_2) Then
-                                    record("EmergArrivedWithinTwoHrs") = "Y"
-                                Else
-                                    record("EmergArrivedWithinTwoHrs") = "N"
-                                End If
+                            ' Example: transmit at 14:00 and arrival at 15:59 gives Y. Arrival
+                            ' at 16:00 gives N.
+                            If arrivedBy < DateAdd(DateInterval.Hour, 2, dtCompletion_2) Then
+                                record("EmergArrivedWithinTwoHrs") = "Y"
+                            Else
+                                record("EmergArrivedWithinTwoHrs") = "N"
                             End If
                         Else
                             record("EmergArrivedWithinTwoHrs") = "Y"

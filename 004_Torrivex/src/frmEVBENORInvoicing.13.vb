@@ -208,15 +208,13 @@ Partial Public Class frmEVBENORInvoicing
                     If (r1("TicketType") = "Emergency") Then
                         If Not (IsDBNull(r1("ArriveTime")) Or (r1("ArriveTime") = String.Empty) Or IsDBNull(r1("TransmitDate"))) Then
                             Dim arrivalTime As Date = CDate(r1("ArriveTime"))
-                            If IsDBNull(r1("TransmitDate")) = False Then
-                                ' Uses the full transmit time kept in TransmitDate, not the
-                                ' column, which holds only yyyy-MM-dd. A transmit at 14:10
-                                ' with arrival at 16:05 gives Y, and arrival at 16:15 gives N.
-                                If arrivalTime < DateAdd(DateInterval.Hour, 2, TransmitDate) Then
-                                    r1("EmergArrivedWithinTwoHrs") = "Y"
-                                Else
-                                    r1("EmergArrivedWithinTwoHrs") = "N"
-                                End If
+                            ' Uses the full transmit time kept in TransmitDate, not the
+                            ' column, which holds only yyyy-MM-dd. A transmit at 14:10
+                            ' with arrival at 16:05 gives Y, and arrival at 16:15 gives N.
+                            If arrivalTime < DateAdd(DateInterval.Hour, 2, TransmitDate) Then
+                                r1("EmergArrivedWithinTwoHrs") = "Y"
+                            Else
+                                r1("EmergArrivedWithinTwoHrs") = "N"
                             End If
                         Else
                             ' An emergency with no arrival time or no transmit date is

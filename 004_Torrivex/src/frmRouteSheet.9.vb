@@ -266,16 +266,14 @@ Partial Public Class frmRouteSheet
                                 Dim TempArriveTime As DateTime
                                 TempArriveTime = CType(TempDataRow("ArriveTime"), DateTime)
 
-                                If Not IsDBNull(TempDataRow("TransmitDate")) Then
-                                    ' The comparison is strictly less than. For a ticket
-                                    ' transmitted at 14:00, an arrival at 15:59 gives Y and an
-                                    ' arrival at 16:00 gives N.
-                                    If TempArriveTime < DateAdd(DateInterval.Hour, 2, TempDateTransmit) Then
-                                        TempDataRow("EmergArrivedWithinTwoHrs") = "Y"
-                                    Else
-                                        TempDataRow("EmergArrivedWithinTwoHrs") = "N"
+                                ' The comparison is strictly less than. For a ticket
+                                ' transmitted at 14:00, an arrival at 15:59 gives Y and an
+                                ' arrival at 16:00 gives N.
+                                If TempArriveTime < DateAdd(DateInterval.Hour, 2, TempDateTransmit) Then
+                                    TempDataRow("EmergArrivedWithinTwoHrs") = "Y"
+                                Else
+                                    TempDataRow("EmergArrivedWithinTwoHrs") = "N"
 
-                                    End If
                                 End If
                             Else
                                 ' An emergency with no arrival time or no transmit date counts as
