@@ -255,19 +255,7 @@ Partial Public Class frmEVBENORInvoicing
                     If record("TicketType") = ("Emergency") Then
                         ' An emergency with no arrive time or no transmit date is counted as
                         ' arriving in time.
-                        If Not (IsDBNull(record("ArriveTime")) Or record("ArriveTime") = String.Empty Or IsDBNull(record("TransmitDate"))) Then
-                            Dim arrivedBy As Date = record("ArriveTime")
-
-                            ' Example: transmit at 14:00 and arrival at 15:59 gives Y. Arrival
-                            ' at 16:00 gives N.
-                            If arrivedBy < DateAdd(DateInterval.Hour, 2, dtCompletion_2) Then
-                                record("EmergArrivedWithinTwoHrs") = "Y"
-                            Else
-                                record("EmergArrivedWithinTwoHrs") = "N"
-                            End If
-                        Else
-                            record("EmergArrivedWithinTwoHrs") = "Y"
-                        End If
+                        record("EmergArrivedWithinTwoHrs") = EmergArrivedWithinTwoHrs(record, dtCompletion_2)
 
                     Else
                         record("EmergArrivedWithinTwoHrs") = String.Empty
@@ -639,17 +627,7 @@ Partial Public Class frmEVBENORInvoicing
                 End If
 
                 If record("TicketType") = ("Emergency") Then
-                    If Not (IsDBNull(record("ArriveTime")) Or record("ArriveTime") = String.Empty Or IsDBNull(record("TransmitDate"))) Then
-                        Dim arrivedBy As Date = record("ArriveTime")
-
-                        If arrivedBy < DateAdd(DateInterval.Hour, 2, dtCompletion_2) Then
-                            record("EmergArrivedWithinTwoHrs") = "Y"
-                        Else
-                            record("EmergArrivedWithinTwoHrs") = "N"
-                        End If
-                    Else
-                        record("EmergArrivedWithinTwoHrs") = "Y"
-                    End If
+                    record("EmergArrivedWithinTwoHrs") = EmergArrivedWithinTwoHrs(record, dtCompletion_2)
                 Else
                     record("EmergArrivedWithinTwoHrs") = String.Empty
                 End If

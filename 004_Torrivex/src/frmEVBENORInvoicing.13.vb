@@ -206,21 +206,7 @@ Partial Public Class frmEVBENORInvoicing
                         r1("BilledUnits") = TotalBilledUnits
                     End If
                     If (r1("TicketType") = "Emergency") Then
-                        If Not (IsDBNull(r1("ArriveTime")) Or (r1("ArriveTime") = String.Empty) Or IsDBNull(r1("TransmitDate"))) Then
-                            Dim arrivalTime As Date = CDate(r1("ArriveTime"))
-                            ' Uses the full transmit time kept in TransmitDate, not the
-                            ' column, which holds only yyyy-MM-dd. A transmit at 14:10
-                            ' with arrival at 16:05 gives Y, and arrival at 16:15 gives N.
-                            If arrivalTime < DateAdd(DateInterval.Hour, 2, TransmitDate) Then
-                                r1("EmergArrivedWithinTwoHrs") = "Y"
-                            Else
-                                r1("EmergArrivedWithinTwoHrs") = "N"
-                            End If
-                        Else
-                            ' An emergency with no arrival time or no transmit date is
-                            ' reported as arrived within two hours.
-                            r1("EmergArrivedWithinTwoHrs") = "Y"
-                        End If
+                        r1("EmergArrivedWithinTwoHrs") = EmergArrivedWithinTwoHrs(r1, TransmitDate)
                     Else
                         r1("EmergArrivedWithinTwoHrs") = String.Empty
                     End If
@@ -525,16 +511,7 @@ Partial Public Class frmEVBENORInvoicing
                     r1("BilledUnits") = TotalBilledUnits
                 End If
                 If r1("TicketType") = "Emergency" Then
-                    If Not (IsDBNull(r1("ArriveTime")) Or (r1("ArriveTime") = String.Empty) Or IsDBNull(r1("TransmitDate"))) Then
-                        Dim arrivalTime As Date = CDate(r1("ArriveTime"))
-                        If arrivalTime < DateAdd(DateInterval.Hour, 2, TransmitDate) Then
-                            r1("EmergArrivedWithinTwoHrs") = "Y"
-                        Else
-                            r1("EmergArrivedWithinTwoHrs") = "N"
-                        End If
-                    Else
-                        r1("EmergArrivedWithinTwoHrs") = "Y"
-                    End If
+                    r1("EmergArrivedWithinTwoHrs") = EmergArrivedWithinTwoHrs(r1, TransmitDate)
                 Else
                     r1("EmergArrivedWithinTwoHrs") = String.Empty
                 End If

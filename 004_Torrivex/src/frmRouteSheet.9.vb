@@ -262,24 +262,7 @@ Partial Public Class frmRouteSheet
                             TempDataRow("BilledUnits") = BilledUnits
                         End If
                         If TempDataRow("TicketType") = "Emergency" Then
-                            If Not (IsDBNull(TempDataRow("ArriveTime")) Or TempDataRow("ArriveTime") = String.Empty Or IsDBNull(TempDataRow("TransmitDate"))) Then
-                                Dim TempArriveTime As DateTime
-                                TempArriveTime = CType(TempDataRow("ArriveTime"), DateTime)
-
-                                ' The comparison is strictly less than. For a ticket
-                                ' transmitted at 14:00, an arrival at 15:59 gives Y and an
-                                ' arrival at 16:00 gives N.
-                                If TempArriveTime < DateAdd(DateInterval.Hour, 2, TempDateTransmit) Then
-                                    TempDataRow("EmergArrivedWithinTwoHrs") = "Y"
-                                Else
-                                    TempDataRow("EmergArrivedWithinTwoHrs") = "N"
-
-                                End If
-                            Else
-                                ' An emergency with no arrival time or no transmit date counts as
-                                ' arrived within two hours.
-                                TempDataRow("EmergArrivedWithinTwoHrs") = "Y"
-                            End If
+                            TempDataRow("EmergArrivedWithinTwoHrs") = EmergArrivedWithinTwoHrs(TempDataRow, TempDateTransmit)
                         Else
                             TempDataRow("EmergArrivedWithinTwoHrs") = String.Empty
                         End If
@@ -641,18 +624,7 @@ Partial Public Class frmRouteSheet
                         TempDataRow("BilledUnits") = BilledUnits
                     End If
                     If TempDataRow("TicketType") = "Emergency" Then
-                        If Not (IsDBNull(TempDataRow("ArriveTime")) Or TempDataRow("ArriveTime") = String.Empty Or IsDBNull(TempDataRow("TransmitDate"))) Then
-                            Dim TempArriveTime As DateTime
-                            TempArriveTime = CType(TempDataRow("ArriveTime"), DateTime)
-
-                            If TempArriveTime < DateAdd(DateInterval.Hour, 2, TempDateTransmit) Then
-                                TempDataRow("EmergArrivedWithinTwoHrs") = "Y"
-                            Else
-                                TempDataRow("EmergArrivedWithinTwoHrs") = "N"
-                            End If
-                        Else
-                            TempDataRow("EmergArrivedWithinTwoHrs") = "Y"
-                        End If
+                        TempDataRow("EmergArrivedWithinTwoHrs") = EmergArrivedWithinTwoHrs(TempDataRow, TempDateTransmit)
                     Else
                         TempDataRow("EmergArrivedWithinTwoHrs") = String.Empty
                     End If

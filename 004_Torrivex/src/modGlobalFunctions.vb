@@ -54,6 +54,15 @@ Module modGlobalFunctions
         Return If(CDate(ticket("ArriveTime")) < DateAdd(DateInterval.Hour, 2, CDate(ticket("TransmitDate"))), "Y", "N")
     End Function
 
+    ''' <summary>
+    ''' The same test for a row whose TransmitDate column holds only the date: the full transmit time is
+    ''' passed in, and an empty arrival time also counts as arrived in time.
+    ''' </summary>
+    Public Function EmergArrivedWithinTwoHrs(ByVal ticket As DataRow, ByVal transmitted As Date) As String
+        If IsDBNull(ticket("ArriveTime")) Or ticket("ArriveTime") = String.Empty Or IsDBNull(ticket("TransmitDate")) Then Return "Y"
+        Return If(CDate(ticket("ArriveTime")) < DateAdd(DateInterval.Hour, 2, transmitted), "Y", "N")
+    End Function
+
     'Returns UserID of suggested candidate (0 if nobody available)
     Public Function DetermineAutoDispatchUser(ByVal AssignmentID As Long, ByVal PrimaryID As Long, ByVal NNX As String) As Long
         Try
