@@ -4,8 +4,8 @@
 # (on a virtual display when there is none).
 set -e
 ROOT="$(cd "$(dirname "$0")" && pwd)"
-OUT="$ROOT/004_Torrivex/src/bin/Debug/net48"
-SQL="$ROOT/004_Torrivex/src/Database"
+OUT="$ROOT/Torrivex/src/bin/Debug/net48"
+SQL="$ROOT/Torrivex/src/Database"
 DB=torrivex
 DOCS=torrivex_docs
 DBUSER=torrivex
@@ -58,12 +58,12 @@ if [ ! -f "$OUT/Torrivex.exe" ]; then
   if grep -q 'Torrivex.vbproj' "$ROOT/Torrivex.slnx"; then
     dotnet build "$ROOT/Torrivex.slnx"
   else
-    dotnet build "$ROOT/004_Torrivex/src/Torrivex.vbproj"
+    dotnet build "$ROOT/Torrivex/src/Torrivex.vbproj"
   fi
 fi
 
 # The updater the program starts at an update (AutoUpdate) stands beside it, with its config.
-cp -u "$ROOT/002_PatchControl/src/bin/Debug/net48/"PatchControl.exe* "$OUT/"
+cp -u "$ROOT/PatchControl/src/bin/Debug/net48/"PatchControl.exe* "$OUT/"
 
 # settings.dat (VelviDex.Settings' XML): both databases on this machine.
 if [ ! -f "$OUT/settings.dat" ]; then

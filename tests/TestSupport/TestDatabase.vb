@@ -61,13 +61,13 @@ Public Class TestDatabase
     Private schemaLoaded As Boolean
 
     ''' <summary>
-    ''' Loads the program's schema (004_Torrivex/src/Database: documents.sql, then server.sql) into Name,
+    ''' Loads the program's schema (Torrivex/src/Database: documents.sql, then server.sql) into Name,
     ''' once a run, or into another database of CreateDatabase, with the mariadb client as the schema
     ''' asks (DELIMITER).
     ''' </summary>
     Public Sub LoadSchema(Optional ByVal database As String = Nothing)
         If database Is Nothing AndAlso schemaLoaded Then Return
-        Dim folder = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "004_Torrivex", "src", "Database"))
+        Dim folder = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "Torrivex", "src", "Database"))
         For Each file In {"documents.sql", "server.sql"}
             Dim start As New ProcessStartInfo("mariadb", "-h" & Server & " -u" & User & " -p" & Password & " " & If(database, Name)) With {
                 .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardError = True}
