@@ -160,7 +160,7 @@ Friend Class MainModule
             Command.Parameters.AddWithValue("@ApplicationID", AppID)
             Command.ExecuteNonQuery()
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugMode.EnableDebugger Then CodeConstructionTools.ReportError(ex, "RecordUpdate: System was unable to complete the operation", "ERROR IN RecordUpdate")
+            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugModeTypes.reportError Then CodeConstructionTools.ReportError(ex, "RecordUpdate: System was unable to complete the operation", "ERROR IN RecordUpdate")
 
         Finally
             myConnection.Close()
@@ -193,7 +193,7 @@ Friend Class MainModule
 
             Return 0
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugMode.EnableDebugger Then CodeConstructionTools.ReportError(ex, "frmLogin.SetListToLastUserIfPossible: The system was unable to access the local database" & System.Environment.NewLine & _
+            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugModeTypes.reportError Then CodeConstructionTools.ReportError(ex, "frmLogin.SetListToLastUserIfPossible: The system was unable to access the local database" & System.Environment.NewLine & _
                           "and is unable to start up. Please contact your " & System.Environment.NewLine & _
                           "support administrator for assistance", "ERROR IN SetListToLastUserIfPossible")
             Return 0
@@ -205,7 +205,7 @@ Friend Class MainModule
         Try
             Return System.Environment.MachineName
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugMode.EnableDebugger Then CodeConstructionTools.ReportError(ex, "getComputerName: The system was unable to access the local database" & System.Environment.NewLine & _
+            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugModeTypes.reportError Then CodeConstructionTools.ReportError(ex, "getComputerName: The system was unable to access the local database" & System.Environment.NewLine & _
                           "and is unable to start up. Please contact your " & System.Environment.NewLine & _
                           "support administrator for assistance", "ERROR IN getComputerName")
             Return String.Empty

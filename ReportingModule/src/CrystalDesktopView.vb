@@ -59,7 +59,7 @@ Public Class CrystalDesktopView
             End If
             Return True
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "Produce: System was unable to complete the operation", "ERROR IN Produce")
             End If
             ' Any exception yields False. The error is shown only in debug mode 1.

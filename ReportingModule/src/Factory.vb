@@ -39,7 +39,7 @@ Public Class Factory
         Catch ex As Exception
             ' Errors are reported only when debug mode is 1. Otherwise they are dropped and
             ' Nothing is returned.
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "GetParameter: System was unable to complete the operation", "ERROR IN GetParameter")
             End If
             Return Nothing
@@ -58,7 +58,7 @@ Public Class Factory
             Return temp
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "GetParametersWinForm: System was unable to complete the operation", "ERROR IN GetParametersWinForm")
             End If
             Return Nothing
@@ -97,7 +97,7 @@ Public Class Factory
             Return temp
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "GetWebReport: System was unable to complete the operation", "ERROR IN GetWebReport")
             End If
             Return Nothing
@@ -118,7 +118,7 @@ Public Class Factory
             temp.ServerRoot = ServerRootPath
             Return temp
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "GetWebReportView: System was unable to complete the operation", "ERROR IN GetWebReportView")
             End If
             Return Nothing
@@ -138,7 +138,7 @@ Public Class Factory
             temp.report = Report
             Return temp
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "GetCrystalDesktopView: System was unable to complete the operation", "ERROR IN GetCrystalDesktopView")
             End If
             Return Nothing

@@ -111,7 +111,7 @@ Public Class ParameterForm
             If Successfull Then Me.Close()
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "btnDone_Click: System was unable to complete the operation", "ERROR IN btnDone_Click")
             End If
             Successfull = False

@@ -95,7 +95,7 @@ Implements IGetParameters
                 Return True
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "getParameterValues: System was unable to complete the operation", "ERROR IN getParameterValues")
             End If
             Return False
@@ -123,7 +123,7 @@ Implements IGetParameters
             Next
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "PopulateCombo: System was unable to complete the operation", "ERROR IN PopulateCombo")
             End If
         Finally

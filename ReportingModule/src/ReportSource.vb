@@ -40,7 +40,7 @@ Public Class ReportSource
 
             Return True
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "GetReports: System was unable to complete the operation", "ERROR IN GetReports")
             End If
             Return False
@@ -93,7 +93,7 @@ Public Class ReportSource
 
             Return Reports
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "GetList: System was unable to complete the operation", "ERROR IN GetList")
             End If
             Return Nothing

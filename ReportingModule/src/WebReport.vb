@@ -56,7 +56,7 @@ Public Class WebReport
             classQuery = sqlString
             Return True
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "CreateWhereClause: System was unable to complete the operation", "ERROR IN CreateWhereClause")
             End If
             Return False
@@ -85,7 +85,7 @@ Public Class WebReport
             classSubTitle = sqlString
             Return True
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "CreateSubTitle: System was unable to complete the operation", "ERROR IN CreateSubTitle")
             End If
             Return False

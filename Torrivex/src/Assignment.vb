@@ -71,7 +71,7 @@ Friend Class Assignment
             Return status
 
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "Assignment.LoadRecord: System was unable to complete the operation", "ERROR IN Assignment.LoadRecord")
                 MsgBox("Error Looking up record for given assignment number" & assignmentID & vbCrLf & vbCrLf & Err.Description, MsgBoxStyle.Critical, "ERROR LOADING DATA")
             End If
@@ -139,7 +139,7 @@ Friend Class Assignment
 
             Return status
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "Assignment.LoadRecord: System was unable to complete the operation", "ERROR IN Assignment.LoadRecord")
                 MsgBox("Error Looking up record for given assignment number" & AssignmentID & vbCrLf & vbCrLf & Err.Description, MsgBoxStyle.Critical, "ERROR LOADING DATA")
             End If
@@ -163,7 +163,7 @@ Friend Class Assignment
             Return status
 
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "Assignment.Update: System was unable to complete the operation", "ERROR IN Assignment.Update")
             End If
             Return False

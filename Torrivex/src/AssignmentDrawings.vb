@@ -163,7 +163,7 @@ Friend Class AssignmentDrawings
 
             Return True
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "AddDrawing: System was unable to complete the operation", "ERROR IN AddDrawing")
             End If
             Return False

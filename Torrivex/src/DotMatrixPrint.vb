@@ -133,7 +133,7 @@ Public Class DotMatrixPrint
         Catch ex As Exception
             ' Any failure, including an assignment with no joined rows at Rows(0), ends the whole
             ' print and is reported only in debug mode.
-            If GetDebugMode() = DebugMode.Debug Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "Print: System was unable to complete the operation", "ERROR IN Print")
             End If
         Finally

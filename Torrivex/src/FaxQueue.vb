@@ -32,7 +32,7 @@ Public Class FaxQueue
         Catch ex As Exception
             ' Errors are reported only in debug mode. Otherwise the failure shows up only as the
             ' -1 return value.
-            If GetDebugMode() = 1 Then ReportError(ex, "AddFax: System was unable to complete the operation", "ERROR IN AddFax")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "AddFax: System was unable to complete the operation", "ERROR IN AddFax")
             Return -1
         End Try
     End Function
@@ -63,7 +63,7 @@ Public Class FaxQueue
                 Return lngTemp
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "AddEmail: System was unable to complete the operation", "ERROR IN AddEmail")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "AddEmail: System was unable to complete the operation", "ERROR IN AddEmail")
             Return -1
         Finally
 
@@ -88,7 +88,7 @@ Public Class FaxQueue
                 Return lngTemp
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "AddHazardEmail: System was unable to complete the operation", "ERROR IN AddHazardEmail")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "AddHazardEmail: System was unable to complete the operation", "ERROR IN AddHazardEmail")
             Return -1
         End Try
     End Function
@@ -105,7 +105,7 @@ Public Class FaxQueue
             "FaxNumber=" & FaxNumber & ",Priority=" & priority & " where FaxID=" & Faxid, cnnDatabase)
             cmdTemp.ExecuteNonQuery()
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "AddFax: System was unable to complete the operation", "ERROR IN AddFax")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "AddFax: System was unable to complete the operation", "ERROR IN AddFax")
         Finally
             cnnDatabase.Close()
         End Try
@@ -122,7 +122,7 @@ Public Class FaxQueue
             cmdTemp.Parameters.AddWithValue("@EmailAddress", If(EmailAddress, ""))
             cmdTemp.ExecuteNonQuery()
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "AddFax: System was unable to complete the operation", "ERROR IN AddFax")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "AddFax: System was unable to complete the operation", "ERROR IN AddFax")
         Finally
             cnnDatabase.Close()
         End Try
@@ -137,7 +137,7 @@ Public Class FaxQueue
                     "Priority=" & priority & " where EmailID=" & Emailid, cnnDatabase)
             cmdTemp.ExecuteNonQuery()
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "AddFax: System was unable to complete the operation", "ERROR IN AddFax")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "AddFax: System was unable to complete the operation", "ERROR IN AddFax")
         Finally
             cnnDatabase.Close()
         End Try
@@ -197,7 +197,7 @@ Public Class FaxQueue
                 Case FaxStatus.Retrying, FaxStatus.RetriesExceeded, FaxStatus.Adandoned, FaxStatus.ManuallySent
             End Select
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "AddStatus: System was unable to complete the operation", "ERROR IN AddStatus")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "AddStatus: System was unable to complete the operation", "ERROR IN AddStatus")
         Finally
             cnnDatabase.Close()
         End Try
@@ -260,7 +260,7 @@ Public Class FaxQueue
             End Select
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "AddEmailStatus: System was unable to complete the operation", "ERROR IN AddEmailStatus")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "AddEmailStatus: System was unable to complete the operation", "ERROR IN AddEmailStatus")
         Finally
             cnnDatabase.Close()
         End Try
@@ -289,7 +289,7 @@ Public Class FaxQueue
 
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "AddEmailStatus: System was unable to complete the operation", "ERROR IN AddEmailStatus")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "AddEmailStatus: System was unable to complete the operation", "ERROR IN AddEmailStatus")
         Finally
             cnnDatabase.Close()
         End Try
@@ -306,7 +306,7 @@ Public Class FaxQueue
             mdaQueue.UpdateCommand = mcmUpdate
             mdaQueue.UpdateCommand.ExecuteNonQuery()
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "CountAttempt: System was unable to complete the operation", "ERROR IN CountAttempt")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "CountAttempt: System was unable to complete the operation", "ERROR IN CountAttempt")
         Finally
             cnnDatabase.Close()
         End Try
@@ -346,7 +346,7 @@ Public Class FaxQueue
             Command.ExecuteNonQuery()
             Return True
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "CreateNewAutolog: System was unable to complete the operation", "ERROR IN CreateNewAutolog")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "CreateNewAutolog: System was unable to complete the operation", "ERROR IN CreateNewAutolog")
 
         Finally
             Conn.Close()
@@ -402,7 +402,7 @@ Public Class FaxQueue
             Command.ExecuteNonQuery()
             Return True
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "CreateEmailAutolog: System was unable to complete the operation", "ERROR IN CreateEmailAutolog")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "CreateEmailAutolog: System was unable to complete the operation", "ERROR IN CreateEmailAutolog")
 
         Finally
             Conn.Close()

@@ -47,7 +47,7 @@ Friend MustInherit Class LocateObject
             Next
             Panel.ResumeLayout()
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmCompletions.DisplayContentsToGroupBox: System was unable to complete the operation", "ERROR IN frmCompletions.DisplayContentsToGroupBox")
             End If
         Finally
@@ -189,7 +189,7 @@ Friend MustInherit Class LocateObject
             ' The Object is converted to String on return. A missing key gives String.Empty.
             Return Fields(Key)
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "GetFieldValue for Key: " & Key & "System was unable to complete the operation for " & Key, "ERROR IN GetFieldValue")
             End If
             Return String.Empty

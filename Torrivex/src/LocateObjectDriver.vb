@@ -147,7 +147,7 @@ Friend Class SupplementalDocument
         Catch ex As Exception
             ' Failures are reported only in debug mode. Otherwise the caller sees nothing but
             ' False.
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "SupplementalDocument.LoadRecord: System was unable to complete the operation", "ERROR IN SupplementalDocument.LoadRecord")
             End If
 

@@ -37,7 +37,7 @@ Public Class LocateObjectsFactory
         Catch ex As Exception
             ' Errors are shown only when debug mode is 1. Otherwise the method returns False
             ' silently.
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "LocateObjectFactory.LoadFieldColectionFromTable: Error Looking up record for given ID " & ID & " in table " & TableName & " with key " & KeyName & vbCrLf & "System was unable to complete the operation", "ERROR IN LocateObjectFactory.LoadFieldColectionFromTable")
             End If
             ' fields is passed ByVal, so this clears only the local reference. The caller's
@@ -70,7 +70,7 @@ Public Class LocateObjectsFactory
             fields.Add(False, "UPDATED")
             Return True
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "LocateObjectFactory.LoadFieldColectionFromTable: Error Looking up record for given ID  in table " & TableName & " with key " & KeyName & vbCrLf & "System was unable to complete the operation", "ERROR IN LocateObjectFactory.LoadFieldColectionFromTable")
             End If
             fields = Nothing
@@ -99,7 +99,7 @@ Public Class LocateObjectsFactory
             fields.Add(False, "UPDATED")
             Return True
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "LocateObjectFactory.LoadFieldColectionFromTable: Error Looking up record for given ID  in table " & tablename & " with key " & KeyName & vbCrLf & "System was unable to complete the operation", "ERROR IN LocateObjectFactory.LoadFieldColectionFromTable")
             End If
             fields = Nothing
@@ -127,7 +127,7 @@ Public Class LocateObjectsFactory
             fields.Add(False, "UPDATED")
             Return True
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, ": Error Looking up record for given ID  from SQL Command  with key " & KeyName & vbCrLf, "ERROR IN locateobjectsfactory.LoadFieldColectionFromSQL")
             End If
             fields = Nothing
@@ -156,7 +156,7 @@ Public Class LocateObjectsFactory
             fields.Add(False, "UPDATED")
             Return True
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, ": Error Looking up record for given ID  from SQL Command  with key " & KeyName & vbCrLf, "ERROR IN locateobjectsfactory.LoadFieldColectionFromSQL")
             End If
             fields = Nothing
@@ -211,7 +211,7 @@ Public Class LocateObjectsFactory
             fields.Add(False, "UPDATED")
             Return True
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, ": Error Looking up record for given ID " & ID & " from SQL Command " & SQLCommand & " with key " & KeyName & vbCrLf, "ERROR IN locateobjectsfactory.LoadFieldColectionFromSQL")
             End If
             fields = Nothing
@@ -257,7 +257,7 @@ Public Class LocateObjectsFactory
             End Try
             Return True
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "LocateObjectFactory: Error Looking up record for given key number " & ID & " with parentKey " & ParentKeyName & " and ChildKey " & ChildKeyName & " from table " & TableName & " to put in a sub collection of " & ClassName & " objects", "ERROR LOADING DATA")
             End If
             Return False
@@ -327,7 +327,7 @@ Public Class LocateObjectsFactory
             Next
             Return True
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "LocateObjectFactory: Error Looking up record for given key number " & ID & " with parentKey " & ParentKeyName & " and ChildKey " & ChildKeyName & " from table " & TableName & " to put in a sub collection of " & ClassName & " objects", "ERROR LOADING DATA")
             End If
             Return False
@@ -375,7 +375,7 @@ Public Class LocateObjectsFactory
             Next
             Return True
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "LocateObjectFactory: Error Looking up record for given key number " & ID & " with parentKey " & ParentKeyName & " and ChildKey " & ChildKeyName & " from table " & TableName & " to put in a sub collection of " & ClassName & " objects", "ERROR LOADING DATA")
             End If
             Return False
@@ -422,7 +422,7 @@ Public Class LocateObjectsFactory
             Next
             Return True
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "LocateObjectFactory: Error Looking up record for given key number " & ID & " with parentKey " & ParentKeyName & " and ChildKey " & ChildKeyName & " from table " & TableName & " to put in a sub collection of " & ClassName & " objects", "ERROR LOADING DATA")
             End If
             Return False
@@ -523,7 +523,7 @@ Public Class LocateObjectsFactory
             End If
             Return True
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "locateObjectFactory.UpdateFieldCollection : Error updating a field collection with " & PrimaryKeyName & " TableName " & TableName & "System was unable to complete the operation", "ERROR IN locateObjectFactory.UpdateFieldCollection")
             End If
             Return False

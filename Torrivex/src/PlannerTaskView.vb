@@ -159,7 +159,7 @@ Public Class PlannerTaskView
 
             modUpload.ProcessNewAssignments(SavedAssignmentID)
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then CodeConstructionTools.ReportError(ex, "frmPrivateEntry.SaveNewAssignment: System was unable to complete the operation", "ERROR IN frmPrivateEntry.SaveNewAssignment")
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then CodeConstructionTools.ReportError(ex, "frmPrivateEntry.SaveNewAssignment: System was unable to complete the operation", "ERROR IN frmPrivateEntry.SaveNewAssignment")
             Throw
         Finally
 
@@ -206,7 +206,7 @@ Public Class PlannerTaskView
 
         Catch ex As Exception
             If Trnx IsNot Nothing Then Trnx.Rollback()
-            If CodeConstructionTools.GetDebugMode() = 1 Then CodeConstructionTools.ReportError(ex, "GeneratePrivateWAP: System was unable to complete the operation", "ERROR IN GeneratePrivateWAP")
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then CodeConstructionTools.ReportError(ex, "GeneratePrivateWAP: System was unable to complete the operation", "ERROR IN GeneratePrivateWAP")
             Throw
 
         Finally
@@ -233,7 +233,7 @@ Public Class PlannerTaskView
             da.UpdateCommand.ExecuteNonQuery()
 
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then CodeConstructionTools.ReportError(ex, "UpdateWAP: System was unable to complete the operation", "ERROR IN UpdateWAP")
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then CodeConstructionTools.ReportError(ex, "UpdateWAP: System was unable to complete the operation", "ERROR IN UpdateWAP")
 
         Finally
             dbLocal2.Close()

@@ -293,7 +293,7 @@ Friend Class Primary
             Return errorMsg
 
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "VerifyAtLeastOneCompletionDetaildFileldIn: System was unable to complete the operation", "ERROR IN VerifyAtLeastOneCompletionDetaildFileldIn")
             End If
             Return "Unable to check that at least 2 items have been filled in: " & ex.Message
@@ -364,7 +364,7 @@ Friend Class Primary
             Return errorMsg
 
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "VerifyAtLeastOneCompletionDetaildFileldIn: System was unable to complete the operation", "ERROR IN VerifyAtLeastOneCompletionDetaildFileldIn")
             End If
             Return "Unable to check the fields that locators can not fill in: " & ex.Message
@@ -553,7 +553,7 @@ Err:
             Update = Success
 
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "Primary.Update: System was unable to complete the operation", "ERROR IN Primary.Update")
             End If
             Return False
@@ -697,7 +697,7 @@ Err:
                 Next
             End If
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmCompletions.SetupDetailDataGrid: System was unable to complete the operation", "ERROR IN frmCompletions.SetupDetailDataGrid")
             End If
 
@@ -780,7 +780,7 @@ Err:
 
             Return True
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, ": System was unable to complete the operation", "ERROR IN ")
             End If
             Return False
@@ -853,7 +853,7 @@ Err:
 
             Return True
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, ": System was unable to complete the operation", "ERROR IN ")
             End If
             Return False

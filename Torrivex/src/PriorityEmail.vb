@@ -48,7 +48,7 @@ Public Class PriorityEmail
         Catch ex As Exception
             ' Errors are reported only when GetDebugMode returns 1; otherwise they are swallowed
             ' and the form may be only partly set up.
-            If GetDebugMode() = 1 Then ReportError(ex, "PriorityEmail.New: System was unable to complete the operation", "ERROR IN PriorityEmail.New")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "PriorityEmail.New: System was unable to complete the operation", "ERROR IN PriorityEmail.New")
         Finally
         End Try
     End Sub
@@ -68,7 +68,7 @@ Public Class PriorityEmail
             FQ.EditEmailforPriority(classEmailID, txtEmailAddress.Text, 1)
             Me.Close()
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "PriorityEmail.btnFax_Click: System was unable to complete the operation", "ERROR IN PriorityEmail.btnFax_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "PriorityEmail.btnFax_Click: System was unable to complete the operation", "ERROR IN PriorityEmail.btnFax_Click")
         Finally
         End Try
     End Sub
@@ -86,7 +86,7 @@ Public Class PriorityEmail
             MyBase.ShowDialog()
             Return txtEmailAddress.Text
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "PriorityEmail.showdialog: System was unable to complete the operation", "ERROR IN PriorityEmail.showdialog")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "PriorityEmail.showdialog: System was unable to complete the operation", "ERROR IN PriorityEmail.showdialog")
             Return String.Empty
         Finally
         End Try

@@ -20,7 +20,7 @@ Public Class PriorityFax
             Me.Text = "Excavator Fax"
             MaskedTextBox1.Text = OriginalFaxNumber
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "PriorityFax.New: System was unable to complete the operation", "ERROR IN PriorityFax.New")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "PriorityFax.New: System was unable to complete the operation", "ERROR IN PriorityFax.New")
         Finally
         End Try
     End Sub
@@ -35,7 +35,7 @@ Public Class PriorityFax
             FaxQueue.EditFaxforPriority(classFaxID, txtFaxNumber.Text, 1)
             Me.Close()
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "PriorityFax.btnFax_Click: System was unable to complete the operation", "ERROR IN PriorityFax.btnFax_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "PriorityFax.btnFax_Click: System was unable to complete the operation", "ERROR IN PriorityFax.btnFax_Click")
         Finally
         End Try
     End Sub
@@ -54,7 +54,7 @@ Public Class PriorityFax
             End If
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "PriorityFax.btnFax_Click: System was unable to complete the operation", "ERROR IN PriorityFax.btnFax_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "PriorityFax.btnFax_Click: System was unable to complete the operation", "ERROR IN PriorityFax.btnFax_Click")
         Finally
         End Try
     End Function

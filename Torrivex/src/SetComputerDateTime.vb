@@ -31,7 +31,7 @@ Public Class SetComputerDateTime
             ' PC's time zone. Returns False if Windows refuses the change.
             Return SetLocalTime(SysTime)
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "cmd360ProgramUpdate_Click: System was unable to complete the operation", "ERROR IN cmd360ProgramUpdate_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "cmd360ProgramUpdate_Click: System was unable to complete the operation", "ERROR IN cmd360ProgramUpdate_Click")
             Return False
         Finally
             MysqlComputer.Close()

@@ -54,7 +54,7 @@ Public Class SetDateTime
             blnOperationOutcome = SetLocalTime(stUpdateTime)
             Return blnOperationOutcome
         Catch excError As Exception
-            If GetDebugMode() = 1 Then ReportError(excError, "UpdateSystemTime: System was unable to complete the operation", "ERROR IN UpdateSystemTime")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(excError, "UpdateSystemTime: System was unable to complete the operation", "ERROR IN UpdateSystemTime")
             ' Any exception returns False, and the Finally still closes the connection.
             Return False
         Finally

@@ -189,7 +189,7 @@ Public Class Task
             End If
             Return True
         Catch ex As Exception
-            If VelviDex.CodeConstructionTools.GetDebugMode = VelviDex.CodeConstructionTools.DebugStateEnum.Release Then
+            If VelviDex.CodeConstructionTools.GetDebugMode = VelviDex.CodeConstructionTools.DebugModeTypes.reportError Then
                 'Then we want a friendly error to the User
                 VelviDex.CodeConstructionTools.ReportError(ex, "Task.Save: System was unable to complete the operation", "ERROR IN Task.Save")
             End If
@@ -213,7 +213,7 @@ Public Class Task
             End If
             Return False
         Catch ex As Exception
-            If VelviDex.CodeConstructionTools.GetDebugMode = VelviDex.CodeConstructionTools.DebugStateEnum.Release Then
+            If VelviDex.CodeConstructionTools.GetDebugMode = VelviDex.CodeConstructionTools.DebugModeTypes.reportError Then
                 'Then we want a friendly error to the User
                 VelviDex.CodeConstructionTools.ReportError(ex, "Task.AssignLocatortoMe: System was unable to complete the operation", "ERROR IN Task.AssignLocatortoMe")
             End If
@@ -230,7 +230,7 @@ Public Class Task
             End If
             Exit Sub
         Catch ex As Exception
-            If VelviDex.CodeConstructionTools.GetDebugMode = VelviDex.CodeConstructionTools.DebugStateEnum.Release Then
+            If VelviDex.CodeConstructionTools.GetDebugMode = VelviDex.CodeConstructionTools.DebugModeTypes.reportError Then
                 'Then we want a friendly error to the User
                 VelviDex.CodeConstructionTools.ReportError(ex, "Task.UnassignMe: System was unable to complete the operation", "ERROR IN Task.UnassignMe")
             End If

@@ -120,7 +120,7 @@ Public Class backgroundCompletions
                 Exit Sub
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "frmCompletions.ClearTicket: System was unable to complete the operation", "ERROR IN frmCompletions.ClearTicket")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.ClearTicket: System was unable to complete the operation", "ERROR IN frmCompletions.ClearTicket")
         Finally
 
         End Try
@@ -142,7 +142,7 @@ Public Class backgroundCompletions
                 Return True
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmCompletions.ProtectedTicketsCheck: System was unable to complete the operation", "ERROR IN frmCompletions.ProtectedTicketsCheck")
                 Return False
             End If
@@ -610,7 +610,7 @@ Public Class backgroundCompletions
             Return primaryDrawingsDataTable
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "frmCompletions.PreparePrimaryDrawingsForViewing: System was unable to complete the operation", "ERROR IN frmCompletions.PreparePrimaryDrawingsForViewing")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.PreparePrimaryDrawingsForViewing: System was unable to complete the operation", "ERROR IN frmCompletions.PreparePrimaryDrawingsForViewing")
             Return Nothing
         Finally
         End Try
@@ -674,7 +674,7 @@ Public Class backgroundCompletions
                 End If
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "QueueExcavatorDocumentSending: System was unable to complete the operation", "ERROR IN QueueExcavatorDocumentSending")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "QueueExcavatorDocumentSending: System was unable to complete the operation", "ERROR IN QueueExcavatorDocumentSending")
             Exit Sub
         End Try
     End Sub
@@ -773,7 +773,7 @@ Public Class backgroundCompletions
             Next
             Return clearMarkedStationCodeCollection
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "FindStationCodestoClear: System was unable to complete the operation", "ERROR IN FindStationCodestoClear")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "FindStationCodestoClear: System was unable to complete the operation", "ERROR IN FindStationCodestoClear")
             Return Nothing
         Finally
         End Try
@@ -808,7 +808,7 @@ Public Class backgroundCompletions
             Return True
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "frmCompletions.AddSupplementalDocument: System was unable to complete the operation", "ERROR IN frmCompletions.AddSupplementalDocument")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.AddSupplementalDocument: System was unable to complete the operation", "ERROR IN frmCompletions.AddSupplementalDocument")
             Return False
         Finally
         End Try
@@ -827,7 +827,7 @@ Public Class backgroundCompletions
             If Not newDocument.StoreFile(docFullPath, InsertNewDocumentStatement, "tbCompletions_Documents") Then Throw New Exception("The document could not be stored on the central server.")
             Return True
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "AddSupplementalDocumentToSever: System was unable to complete the operation", "ERROR IN AddSupplementalDocumentToSever")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "AddSupplementalDocumentToSever: System was unable to complete the operation", "ERROR IN AddSupplementalDocumentToSever")
             Return False
         Finally
         End Try

@@ -120,7 +120,7 @@ Friend Class frmAddUtilityToLocate
 
         Catch ex As Exception
             ' Outside debug mode 1 errors are swallowed and only the False return shows them.
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "UpdateUtilityChoices: System was unable to complete the operation", "ERROR IN frmCompletions.cmdAddUtility_Click")
             End If
             Return False
@@ -142,7 +142,7 @@ Friend Class frmAddUtilityToLocate
             DialogResult = DialogResult.OK
             Exit Sub
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "cmdAddUtility_Click: System was unable to complete the operation", "ERROR IN frmCompletions.cmdAddUtility_Click")
             End If
             Exit Sub

@@ -115,7 +115,7 @@ Public Class frmAlroniaEVBENORReports
 
             Return dt
         Catch ex As Exception
-            If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then
+            If VelviDex.CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 VelviDex.CodeConstructionTools.ReportError(ex, "CreateSuperReport: System was unable to complete the operation", "ERROR IN CreateSuperReport")
             End If
 
@@ -215,7 +215,7 @@ Public Class frmAlroniaEVBENORReports
 
             Return dt
         Catch ex As Exception
-            If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then
+            If VelviDex.CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 VelviDex.CodeConstructionTools.ReportError(ex, "CreateSuperReport: System was unable to complete the operation", "ERROR IN CreateSuperReport")
             End If
 
@@ -351,7 +351,7 @@ Public Class frmAlroniaEVBENORReports
 
             Return isAftHours
         Catch ex As Exception
-            If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then
+            If VelviDex.CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 VelviDex.CodeConstructionTools.ReportError(ex, "IsAfterHours: System was unable to complete the operation", "ERROR IN IsAfterHours")
             End If
             ' Any failure returns the hour and weekend result determined so far.
@@ -425,7 +425,7 @@ Public Class frmAlroniaEVBENORReports
             MsgBox("No Tickets")
         End If
         Catch ex As Exception
-            If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then
+            If VelviDex.CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 VelviDex.CodeConstructionTools.ReportError(ex, "threadRunLacDetails_DoWork: System was unable to complete the operation", "ERROR IN threadRunLacDetails_DoWork")
             End If
         End Try
@@ -496,7 +496,7 @@ Public Class frmAlroniaEVBENORReports
             Return CDate(cnnServerConnection.SelectScalar(SQL, True, False).result)
 
         Catch ex As Exception
-            If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then
+            If VelviDex.CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 VelviDex.CodeConstructionTools.ReportError(ex, "getFirstCompleteDate: System was unable to complete the operation", "ERROR IN getFirstCompleteDate")
             End If
         End Try
@@ -544,7 +544,7 @@ Public Class frmAlroniaEVBENORReports
                 Return 0D
             End If
         Catch ex As Exception
-            If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then
+            If VelviDex.CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 VelviDex.CodeConstructionTools.ReportError(ex, "getOnPremise: System was unable to complete the operation", "ERROR IN getOnPremise")
             End If
 
@@ -673,7 +673,7 @@ Public Class frmAlroniaEVBENORReports
 
 
         Catch ex As Exception
-            If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then
+            If VelviDex.CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 VelviDex.CodeConstructionTools.ReportError(ex, "ViewInvoice: System was unable to complete the operation", "ERROR IN ViewInvoice")
             End If
         End Try

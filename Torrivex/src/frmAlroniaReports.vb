@@ -173,7 +173,7 @@ Public Class frmAlroniaReports
 
             System.Diagnostics.Process.Start(Application.StartupPath & "\LateReports\" & dr.Item("FileName"))
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "ViewInvoice: System was unable to complete the operation", "ERROR IN ViewInvoice")
             End If
         End Try
@@ -188,7 +188,7 @@ Public Class frmAlroniaReports
             Dim dt As DataTable = dbr.result
             gridInvoices.DataSource = dt
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "LoadInvoicesListing: System was unable to complete the operation", "ERROR IN LoadInvoicesListing")
             End If
         End Try
@@ -787,7 +787,7 @@ Public Class frmAlroniaReports
             Return tempTemp
 
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "CreateSuperReport: System was unable to complete the operation", "ERROR IN CreateSuperReport")
             End If
         End Try
@@ -905,7 +905,7 @@ Public Class frmAlroniaReports
             Return temp
 
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "CreateSuperReport: System was unable to complete the operation", "ERROR IN CreateSuperReport")
             End If
         End Try
@@ -1063,7 +1063,7 @@ Public Class frmAlroniaReports
             Return afterHours
 
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "IsAfterHours: System was unable to complete the operation", "ERROR IN IsAfterHours")
             End If
             ' Any failure returns the hour and weekend result determined so far.
@@ -1200,7 +1200,7 @@ Public Class frmAlroniaReports
             ' On failure the function returns Date's default value.
             completeDate = CDate(CStr(cnnServerConnection.SelectScalar(sql, True, False)))
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "getFirstCompleteDate: System was unable to complete the operation", "ERROR IN getFirstCompleteDate")
             End If
         End Try
@@ -1228,7 +1228,7 @@ Public Class frmAlroniaReports
                 Return CDec(0.0)
             End If
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "getOnPremise: System was unable to complete the operation", "ERROR IN getOnPremise")
             End If
         End Try

@@ -23,7 +23,7 @@ Public Class frmAnnouncements
 
             Return dtMain
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.Enabled Then Call ReportError(ex, "Populate: System was unable to complete the operation", "ERROR IN Populate")
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, "Populate: System was unable to complete the operation", "ERROR IN Populate")
             Return Nothing
         Finally
         End Try
@@ -47,7 +47,7 @@ Public Class frmAnnouncements
             End If
             cnnServerConnection.ExecuteNonQuery(strSQL)
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.Enabled Then Call ReportError(ex, "cmdAddAnnoucement_Click: System was unable to complete the operation", "ERROR IN cmdAddAnnoucement_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, "cmdAddAnnoucement_Click: System was unable to complete the operation", "ERROR IN cmdAddAnnoucement_Click")
 
         Finally
 
@@ -91,7 +91,7 @@ Public Class frmAnnouncements
                 MsgBox("Deletion was unsuccessful as there is currently " & Chr(13) & Chr(10) & "no row selected. Please choose an entry and try again.", vbExclamation, "DELETION UNSUCCESSFUL")
             End If
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.Enabled Then Call ReportError(ex, "cmdDelete_Click: System was unable to complete the operation", "ERROR IN cmdDelete_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, "cmdDelete_Click: System was unable to complete the operation", "ERROR IN cmdDelete_Click")
 
         Finally
 
@@ -137,7 +137,7 @@ Public Class frmAnnouncements
                 frm.Dispose()
             End If
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.Enabled Then Call ReportError(ex, "fgAnnoucements_Click: System was unable to complete the operation", "ERROR IN fgAnnoucements_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, "fgAnnoucements_Click: System was unable to complete the operation", "ERROR IN fgAnnoucements_Click")
 
         Finally
 

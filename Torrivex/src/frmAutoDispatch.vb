@@ -59,7 +59,7 @@ Public Class frmAutoDispatch
                 autopanel.Controls.Add(lblCol3)
             Next
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DevelopmentMode Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, " frmAutoDispatch_Load: System was unable to complete the operation", "ERROR IN frmAutoDispatch_Load")
             End If
         End Try
@@ -88,7 +88,7 @@ Public Class frmAutoDispatch
             ' The form closes only after every update succeeds.
             Me.Close()
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DevelopmentMode Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, " btnSave_Click: System was unable to complete the operation", "ERROR IN btnSave_Click")
             End If
         Finally

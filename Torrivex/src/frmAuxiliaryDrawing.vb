@@ -93,7 +93,7 @@ Friend Class frmAuxiliaryDrawing
         Catch ex As Exception
             ' In debug mode the error is reported and the function still returns False, its
             ' default value.
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmCompletions.AddDrawingToLocate: System was unable to complete the operation", "ERROR IN frmCompletions.AddDrawingToLocate")
             Else
                 Return False
@@ -189,7 +189,7 @@ Friend Class frmAuxiliaryDrawing
         Catch ex As Exception
 
 
-            If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then
+            If VelviDex.CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 Call VelviDex.CodeConstructionTools.ReportError(ex, "frmCompletions.SetupDetailDataGrid: System was unable to complete the operation", "ERROR IN frmCompletions.SetupDetailDataGrid")
             Else
                 SetupDetailDataGrid = False
@@ -275,7 +275,7 @@ Friend Class frmAuxiliaryDrawing
             grid.ClearSelection()
             grid.Refresh()
         Catch ex As Exception
-            If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then
+            If VelviDex.CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 Call VelviDex.CodeConstructionTools.ReportError(ex, "PopulateDetailDataGrid: System was unable to complete the operation", "ERROR IN PopulateDetailDataGrid")
             End If
         Finally
@@ -313,7 +313,7 @@ Friend Class frmAuxiliaryDrawing
             Next
             Return (True)
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 Call ReportError(ex, "cmdClearAllDrawings_Click: System was unable to complete the operation", "ERROR IN cmdClearAllDrawings_Click")
             Else
                 Return False
@@ -447,7 +447,7 @@ Friend Class frmAuxiliaryDrawing
             myDrawing.Init()
         Catch ex As Exception
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmCompletions.LaunchDrawingForm: System was unable to complete the operation", "ERROR IN frmCompletions.LaunchDrawingForm")
             End If
 
@@ -486,7 +486,7 @@ Friend Class frmAuxiliaryDrawing
             PopulateDetailDataGrid(dgvDrawingDetails, drawings)
 
         Catch ex As Exception
-            If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then
+            If VelviDex.CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 Call VelviDex.CodeConstructionTools.ReportError(ex, "frmCompletions.cmdRemoveDrawing_Click: System was unable to complete the operation", "ERROR IN frmCompletions.cmdRemoveDrawing_Click")
             End If
         End Try
@@ -563,7 +563,7 @@ Friend Class frmAuxiliaryDrawing
         Catch ex As Exception
 
 
-            If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then
+            If VelviDex.CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 Call VelviDex.CodeConstructionTools.ReportError(ex, "frmCompletions.PrepareAuxilaryDrawingsForViewing: System was unable to complete the operation", "ERROR IN frmCompletions.PrepareAuxilaryDrawingsForViewing")
             Else
                 PrepareAuxilaryDrawingsForViewing = Nothing
@@ -585,7 +585,7 @@ Friend Class frmAuxiliaryDrawing
             CrystalReportViewer1.ReportSource = crReportDocument
             CrystalReportViewer1.PrintReport()
         Catch ex As Exception
-            If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then
+            If VelviDex.CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 Call VelviDex.CodeConstructionTools.ReportError(ex, "cmdPrintReports_Click: System was unable to complete the operation", "ERROR IN cmdPrintReports_Click")
             End If
         End Try

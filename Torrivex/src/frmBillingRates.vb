@@ -87,7 +87,7 @@ Public Class frmBillingRates
 
         Catch exception As System.Exception
             ' Errors are reported only in debug mode. Otherwise the failure is silent.
-            If CodeConstructionTools.GetDebugMode = 1 Then CodeConstructionTools.ReportError(exception, "PopulateBillingRates: System was unable to complete the operation", "ERROR IN PopulateBillingRates")
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then CodeConstructionTools.ReportError(exception, "PopulateBillingRates: System was unable to complete the operation", "ERROR IN PopulateBillingRates")
             Return False
         End Try
     End Function
@@ -122,7 +122,7 @@ Public Class frmBillingRates
         Catch exception As System.Exception
             ' The function returns False here, but any types updated before the failure are not
             ' undone.
-            If CodeConstructionTools.GetDebugMode = 1 Then CodeConstructionTools.ReportError(exception, "cmdAccept_Click: System was unable to complete the operation", "ERROR IN cmdAccept_Click")
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then CodeConstructionTools.ReportError(exception, "cmdAccept_Click: System was unable to complete the operation", "ERROR IN cmdAccept_Click")
         End Try
     End Function
 

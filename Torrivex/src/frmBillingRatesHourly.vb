@@ -80,7 +80,7 @@ Public Class frmBillingRatesHourly
 
         Catch excp As Exception
             ' Errors are shown only in debug mode; otherwise callers see just False.
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(excp, "PopulateBillingRates: System was unable to complete the operation", "ERROR IN PopulateBillingRates")
             End If
             Return False
@@ -106,7 +106,7 @@ Public Class frmBillingRatesHourly
         Catch excp As Exception
             ' When the Catch runs, the function ends without a Return and so yields False, the
             ' Boolean default.
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(excp, "cmdAccept_Click: System was unable to complete the operation", "ERROR IN cmdAccept_Click")
             End If
         Finally

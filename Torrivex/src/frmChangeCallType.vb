@@ -67,7 +67,7 @@ Public Class frmChangeCallType
         Catch Ex As Exception
             ' Errors are reported only when debug mode is 1; otherwise they are swallowed and the
             ' form keeps its current state.
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(Ex, "frmChangeTransmissionType_Load : System was unable to complete the operation", "ERROR IN frmChangeTransmissionType_Load")
             End If
         Finally
@@ -122,7 +122,7 @@ Public Class frmChangeCallType
                 Me.Close()
             End If
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmSelectPersonToAssignTicket.cmdAccept_Click : System was unable to complete the operation", "ERROR IN frmSelectPersonToAssignTicket.cmdAccept_Click")
             End If
         Finally

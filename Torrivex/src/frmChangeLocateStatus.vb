@@ -38,7 +38,7 @@ Public Class frmChangeLocateStatus
 
             End Select
         Catch ex As Exception
-            If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then
+            If VelviDex.CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 VelviDex.CodeConstructionTools.ReportError(ex, "frmChangeTransmissionType_Load : System was unable to complete the operation", "ERROR IN frmChangeTransmissionType_Load")
             End If
         Finally
@@ -93,7 +93,7 @@ Public Class frmChangeLocateStatus
         Catch ex As Exception
             ' Errors are reported only in debug mode 1; otherwise they are swallowed and the form
             ' stays open.
-            If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then
+            If VelviDex.CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 VelviDex.CodeConstructionTools.ReportError(ex, "frmSelectPersonToAssignTicket.cmdAccept_Click : System was unable to complete the operation", "ERROR IN frmSelectPersonToAssignTicket.cmdAccept_Click")
             End If
         Finally

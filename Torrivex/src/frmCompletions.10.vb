@@ -43,7 +43,7 @@ Partial Friend Class frmCompletions
             Next
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "PrintPDFsAsDispatcher: System was unable to complete the operation", "ERROR IN PrintPDFsAsDispatcher")
             End If
         Finally
@@ -85,7 +85,7 @@ Partial Friend Class frmCompletions
             ' above.
             CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, Torrivex.AutologType.Printed, " locate printed", Now, False)
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "PrintPDFsAsLocator: System was unable to complete the operation", "ERROR IN PrintPDFsAsLocator")
             End If
         Finally
@@ -120,7 +120,7 @@ Partial Friend Class frmCompletions
 
             UpdateDisplay()
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "cmdNextLocate_Click: System was unable to complete the operation", "ERROR IN cmdNextLocate_Click")
             End If
         Finally
@@ -201,7 +201,7 @@ Partial Friend Class frmCompletions
             Me.Cursor = Cursors.Default
             Return True
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "AddSupplementalDocumentToSever: System was unable to complete the operation", "ERROR IN AddSupplementalDocumentToSever")
             End If
             Return False
@@ -286,7 +286,7 @@ Partial Friend Class frmCompletions
                 End If
             End With
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmCompletions.cmdRemoveDoc_Click: System was unable to complete the operation", "ERROR IN frmCompletions.cmdRemoveDoc_Click")
             End If
         Finally
@@ -308,7 +308,7 @@ Partial Friend Class frmCompletions
 
             Return True
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmCompletions.RetrieveFileFromServer: System was unable to complete the operation", "ERROR IN frmCompletions.RetrieveFileFromServer")
             End If
             Return False
@@ -384,7 +384,7 @@ Partial Friend Class frmCompletions
                 End If
             End With
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmCompletions.cmdViewDoc_Click: System was unable to complete the operation", "ERROR IN frmCompletions.cmdViewDoc_Click")
             End If
         Finally

@@ -90,7 +90,7 @@ Partial Friend Class frmCompletions
             End If
         Catch ex As Exception
             ' Outside development mode the error is dropped silently and the grid stays as it was.
-            If GetDebugMode() = DebugMode.DevelopmentMode Then ReportError(ex, "frmCompletion.fgAuxilaryDetailData_Click System was unable to complete the operation", "ERROR IN frmCompletion.fgAuxilaryDetailData_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletion.fgAuxilaryDetailData_Click System was unable to complete the operation", "ERROR IN frmCompletion.fgAuxilaryDetailData_Click")
         Finally
         End Try
     End Sub
@@ -208,7 +208,7 @@ Partial Friend Class frmCompletions
 
             End Using
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DevelopmentMode Then ReportError(ex, "frmCompletions.cmdReassignLocate_Click : System was unable to complete the operation", "ERROR IN frmCompletions.cmdReassignLocate_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.cmdReassignLocate_Click : System was unable to complete the operation", "ERROR IN frmCompletions.cmdReassignLocate_Click")
         Finally
         End Try
     End Sub
@@ -233,7 +233,7 @@ Partial Friend Class frmCompletions
                 End If
             End If
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DevelopmentMode Then ReportError(ex, "frmCompletions: System was unable to complete the operation", "ERROR IN frmCompletions")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions: System was unable to complete the operation", "ERROR IN frmCompletions")
         Finally
         End Try
 
@@ -299,7 +299,7 @@ Partial Friend Class frmCompletions
             End If
             Return True
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DevelopmentMode Then ReportError(ex, "frmCompletions.RefreshPrimarySheetTab: System was unable to complete the operation", "ERROR IN frmCompletions.RefreshPrimarySheetTab")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.RefreshPrimarySheetTab: System was unable to complete the operation", "ERROR IN frmCompletions.RefreshPrimarySheetTab")
             Return False
         Finally
             tabControl_Completions.Enabled = True
@@ -377,7 +377,7 @@ Partial Friend Class frmCompletions
             Return True
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DevelopmentMode Then ReportError(ex, "frmCompletions.RefreshAuxilarySheetTab: System was unable to complete the operation", "ERROR IN frmCompletions.RefreshAuxilarySheetTab")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.RefreshAuxilarySheetTab: System was unable to complete the operation", "ERROR IN frmCompletions.RefreshAuxilarySheetTab")
             Return False
         Finally
             tabControl_Completions.Enabled = True

@@ -514,7 +514,7 @@ Partial Class frmCompletions
             Return tmpDt
         Catch ex As Exception
             ' The error is only shown in debug mode. Otherwise the caller just receives Nothing.
-            If CodeConstructionTools.GetDebugMode() = 1 Then CodeConstructionTools.ReportError(ex, "frmCompletions.PreparePrimaryDrawingsForViewing: System was unable to complete the operation", "ERROR IN frmCompletions.PreparePrimaryDrawingsForViewing")
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then CodeConstructionTools.ReportError(ex, "frmCompletions.PreparePrimaryDrawingsForViewing: System was unable to complete the operation", "ERROR IN frmCompletions.PreparePrimaryDrawingsForViewing")
             Return Nothing
         Finally
         End Try

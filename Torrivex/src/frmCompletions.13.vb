@@ -559,7 +559,7 @@ nextPRow:
         Catch ex As Exception
             ' The error is reported only in debug mode. Otherwise the caller just receives
             ' Nothing, the same result as having no primary or no drawings.
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmCompletions.PrepareAuxilaryDrawingsForViewing: System was unable to complete the operation", "ERROR IN frmCompletions.PrepareAuxilaryDrawingsForViewing")
             End If
 

@@ -65,7 +65,7 @@ Partial Friend Class frmCompletions
         Catch ex As Exception
             ' Outside debug mode errors are dropped without a message; Finally still restores the
             ' cursor.
-            If GetDebugMode() = 1 Then ReportError(ex, "frmCompletions.fgNavigationSideBar_Click: System was unable to complete the operation", "ERROR IN frmCompletions.fgNavigationSideBar_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.fgNavigationSideBar_Click: System was unable to complete the operation", "ERROR IN frmCompletions.fgNavigationSideBar_Click")
         Finally
             Cursor = Cursors.Default
         End Try
@@ -383,7 +383,7 @@ Partial Friend Class frmCompletions
             ' set for them.
             If UserCategoryID = 1 Then frmLocatorOverview.RefreshFormData()
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmCompletions.cmdMarkAsLocateCompleted_Click: System was unable to complete the operation", "ERROR IN frmCompletions.cmdMarkAsLocateCompleted_Click")
             End If
             ' Only the in-memory values are rolled back here; nothing is written to the database.

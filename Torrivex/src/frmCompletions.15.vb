@@ -240,7 +240,7 @@ Partial Friend Class frmCompletions
                    "Pleaes contact your support contact for assistance.")
             End If
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmCompletions.cmdMarkAsLocateCompleted_Click: System was unable to complete the operation", _
                                     "ERROR IN frmCompletions.cmdMarkAsLocateCompleted_Click")
             End If
@@ -324,7 +324,7 @@ Partial Friend Class frmCompletions
             End If
             Return True
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmCompletions.AddSupplementalDocument: System was unable to complete the operation", _
                                     "ERROR IN frmCompletions.AddSupplementalDocument")
             End If
@@ -380,7 +380,7 @@ Partial Friend Class frmCompletions
             End If
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmCompletions.cmdMarkAsLocateCompleted_Click: System was unable to complete the operation", "ERROR IN frmCompletions.cmdMarkAsInTheField_Click")
             End If
         Finally
@@ -428,7 +428,7 @@ Partial Friend Class frmCompletions
             End If
             Return True
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "VerifyLocateIsDigCompletable: System was unable to complete the operation", _
                             "ERROR IN VerifyLocateIsDigCompletable")
             End If

@@ -116,7 +116,7 @@ Partial Class frmCompletions
             Return returnValue
         Catch ex As Exception
             ' Errors are reported only in debug mode. The ticket is then treated as not complete.
-            If GetDebugMode() = 1 Then ReportError(ex, "VerifyLocateIsCompleted: System was unable to complete the operation", "ERROR IN VerifyLocateIsCompleted")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "VerifyLocateIsCompleted: System was unable to complete the operation", "ERROR IN VerifyLocateIsCompleted")
             Return False
         Finally
         End Try
@@ -395,7 +395,7 @@ Partial Class frmCompletions
             If UserCategoryID = 1 Then Me.frmLocatorOverview.RefreshFormData()
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "frmCompletions.cmdMarkAsLocateOnGoing_Click: System was unable to complete the operation", "ERROR IN frmCompletions.cmdMarkAsLocateOnGoing_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.cmdMarkAsLocateOnGoing_Click: System was unable to complete the operation", "ERROR IN frmCompletions.cmdMarkAsLocateOnGoing_Click")
             Me.Primary.SetFieldValue("CompletingLocatorID", String.Empty)
             Me.Assignment.SetFieldValue("LocateStatusID", LocateStatusID)
         Finally
@@ -445,7 +445,7 @@ Partial Class frmCompletions
 
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "frmCompletions.cmdMarkAsExcavDatePending_Click: System was unable to complete the operation", "ERROR IN frmCompletions.cmdMarkAsExcavDatePending_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.cmdMarkAsExcavDatePending_Click: System was unable to complete the operation", "ERROR IN frmCompletions.cmdMarkAsExcavDatePending_Click")
         Finally
         End Try
     End Sub
@@ -525,7 +525,7 @@ Partial Class frmCompletions
             If UserCategoryID = 1 Then Me.frmLocatorOverview.RefreshFormData()
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "cmdMarkAssistanceRequired_Click: System was unable to complete the operation", "ERROR IN cmdMarkAssistanceRequired_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "cmdMarkAssistanceRequired_Click: System was unable to complete the operation", "ERROR IN cmdMarkAssistanceRequired_Click")
         Finally
         End Try
     End Sub

@@ -217,7 +217,7 @@ Partial Class frmCompletions
             Else : frmDispatchOverview.RefreshVisableGrid()
             End If
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then ReportError(ex, "cmdOfficeCompletions_Click: System was unable to complete the operation", "ERROR IN ")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "cmdOfficeCompletions_Click: System was unable to complete the operation", "ERROR IN ")
         Finally
             Me.Cursor = Cursors.Default
 
@@ -258,7 +258,7 @@ Partial Class frmCompletions
         Catch ex As Exception
             ' On an error the box keeps any rows already added, and the error is shown only in
             ' ShowErrors debug mode.
-            If GetDebugMode() = DebugMode.DebugOn Then ReportError(ex, "PopulateLocatorsListBox: System was unable to complete the operation", "ERROR IN PopulateLocatorsListBox")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "PopulateLocatorsListBox: System was unable to complete the operation", "ERROR IN PopulateLocatorsListBox")
         Finally
             cnnConnectionLocal.Close()
         End Try
@@ -340,7 +340,7 @@ Partial Class frmCompletions
             frmDispatchOverview.RefreshFormData(False, True, False, "Unused")
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then ReportError(ex, "cmdOfficeCompletions_Click: System was unable to complete the operation", "ERROR IN ")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "cmdOfficeCompletions_Click: System was unable to complete the operation", "ERROR IN ")
         Finally
             Me.Cursor = Cursors.Default
 
@@ -379,7 +379,7 @@ Partial Class frmCompletions
 
             Return True
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then ReportError(ex, "SetEcavatorStatus: System was unable to complete the operation", "ERROR IN SetEcavatorStatus")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "SetEcavatorStatus: System was unable to complete the operation", "ERROR IN SetEcavatorStatus")
             Return False
 
         Finally
@@ -486,7 +486,7 @@ Partial Class frmCompletions
             ' Month and day are not zero-padded, so day 5 of month 3 ends in "-3-5".
             Return inputDate.Year & "-" & inputDate.Month & "-" & inputDate.Day
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then ReportError(ex, "Database FormatDate: System was unable to complete the operation", "ERROR IN Database FormatDate:")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "Database FormatDate: System was unable to complete the operation", "ERROR IN Database FormatDate:")
             Return String.Empty
         Finally
         End Try
@@ -528,7 +528,7 @@ Partial Class frmCompletions
             End If
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then ReportError(ex, "frmCompletions.calExcavationDate_ClickEvent: System was unable to complete the operation", "ERROR IN frmCompletions.calExcavationDate_ClickEvent")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.calExcavationDate_ClickEvent: System was unable to complete the operation", "ERROR IN frmCompletions.calExcavationDate_ClickEvent")
         Finally
 
         End Try

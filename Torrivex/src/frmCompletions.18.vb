@@ -14,7 +14,7 @@ Partial Class frmCompletions
         Try
             LaunchMeetSchedule()
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "frmCompletions.calAppointmentDate_ClickEvent: System was unable to complete the operation", "ERROR IN frmCompletions.calAppointmentDate_ClickEvent")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.calAppointmentDate_ClickEvent: System was unable to complete the operation", "ERROR IN frmCompletions.calAppointmentDate_ClickEvent")
         Finally
 
         End Try
@@ -88,7 +88,7 @@ Partial Class frmCompletions
                 Exit Sub
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "frmCompletions.calExcavationDate_ClickEvent: System was unable to complete the operation", "ERROR IN frmCompletions.calExcavationDate_ClickEvent")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.calExcavationDate_ClickEvent: System was unable to complete the operation", "ERROR IN frmCompletions.calExcavationDate_ClickEvent")
         Finally
 
         End Try
@@ -121,7 +121,7 @@ Partial Class frmCompletions
             Dim result As String = CType(cnn.SelectScalar("Select Filename from tbAdmin_AssignmentDrawingCategories where AssignmentDrawingCategoryID=" & DrawingType, True, False), String)
             Return result
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "frmCompletions.GetReportName: System was unable to complete the operation", "ERROR IN frmCompletions.GetReportName")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.GetReportName: System was unable to complete the operation", "ERROR IN frmCompletions.GetReportName")
             Return Nothing
         End Try
     End Function
@@ -154,7 +154,7 @@ Partial Class frmCompletions
             CreateNewAutolog(CInt(Assignment.GetFieldValue("AssignmentID")), UserID, 23, " locate printed", Now, False)
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "cmdPrintReports_Click: System was unable to complete the operation", "ERROR IN cmdPrintReports_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "cmdPrintReports_Click: System was unable to complete the operation", "ERROR IN cmdPrintReports_Click")
         Finally
 
         End Try
@@ -331,7 +331,7 @@ Partial Class frmCompletions
                 tpSupplementalDocuments.Text = "Documentation"
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "frmCompletions.cmdAddDoc_Click: System was unable to complete the operation", "ERROR IN frmCompletions.cmdAddDoc_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.cmdAddDoc_Click: System was unable to complete the operation", "ERROR IN frmCompletions.cmdAddDoc_Click")
         Finally
             Cursor = Cursors.Default
         End Try
@@ -450,7 +450,7 @@ Partial Class frmCompletions
                 frmDispatchOverview.RefreshFormData(False, True, False, "Unused")
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "frmCompletions.ClearTicket: System was unable to complete the operation", "ERROR IN frmCompletions.ClearTicket")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.ClearTicket: System was unable to complete the operation", "ERROR IN frmCompletions.ClearTicket")
         Finally
             Cursor = Cursors.Default
         End Try

@@ -161,7 +161,7 @@ Partial Friend Class frmCompletions
             Exit Sub
         Catch ex As Exception
             ' Outside debug mode the error is not shown to the user.
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmCompletions.ClearTicket: System was unable to complete the operation", "ERROR IN frmCompletions.ClearTicket")
             End If
             Primary.SetFieldValue("CompletingLocatorID", "")

@@ -77,7 +77,7 @@ Partial Friend Class frmCompletions
             End If
         Catch ex As Exception
             ' Outside debug mode 1, errors are swallowed and the user sees nothing.
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "btnSendToLSP_Click: System was unable to complete the operation", "ERROR IN btnSendToLSP_Click")
             End If
         End Try
@@ -334,7 +334,7 @@ Partial Friend Class frmCompletions
             Dim drawingCategory() As Integer = {Assignment.GetFieldValue("PrimaryReportTypeID"), Assignment.GetFieldValue("AuxiliaryReportTypeID"), AuxillaryReports.GeoGraphic_Background, 13}
             If AddDrawingToLocate(drawingCategory(choice.SelectedDrawingType)) Then LaunchDrawingForm(LastDrawingIDAdded, ThisUpdateThread.GetImage())
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "frmCompletions.Multiview_ProgressChanged: System was unable to complete the operation", "ERROR IN frmCompletions.Multiview_ProgressChanged")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.Multiview_ProgressChanged: System was unable to complete the operation", "ERROR IN frmCompletions.Multiview_ProgressChanged")
         End Try
     End Sub
 
@@ -586,7 +586,7 @@ Partial Friend Class frmCompletions
                 Return False
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ' The message names cmdCompletionMethod_Click because that handler is where this
                 ' check runs.
                 ReportError(ex, "cmdCompletionMethod_Click: System was unable to complete the operation", "ERROR IN cmdCompletionMethod_Click")
@@ -658,7 +658,7 @@ Partial Friend Class frmCompletions
                 Call ClearTicketAsync(ClearOption.BillingCategoryID)
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "cmdCompletionMethod_Click: System was unable to complete the operation", "ERROR IN cmdCompletionMethod_Click")
             End If
         Finally

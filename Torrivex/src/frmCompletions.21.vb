@@ -34,7 +34,7 @@ Partial Friend Class frmCompletions
 			Return ClearMessage
 
 		Catch ex As Exception
-			If GetDebugMode() = 1 Then
+			If GetDebugMode() = DebugModeTypes.reportError Then
 				ReportError(ex, "GetClearMessage: System was unable to complete the operation", "ERROR IN GetClearMessage")
 			End If
 			Return String.Empty
@@ -84,7 +84,7 @@ Partial Friend Class frmCompletions
 			Next
 			Return _message
 		Catch ex As Exception
-			If GetDebugMode() = 1 Then
+			If GetDebugMode() = DebugModeTypes.reportError Then
 				ReportError(ex, "FindUtilityNamestoSend: System was unable to complete the operation", "ERROR IN FindUtilityNamestoSend")
 			End If
 			Return Nothing
@@ -133,7 +133,7 @@ Partial Friend Class frmCompletions
 			Next
 			Return PolygonCodes
 		Catch ex As Exception
-			If GetDebugMode() = 1 Then
+			If GetDebugMode() = DebugModeTypes.reportError Then
 				ReportError(ex, "FindStationCodestoSend: System was unable to complete the operation", "ERROR IN FindStationCodestoSend")
 			End If
 			Return Nothing
@@ -172,7 +172,7 @@ Partial Friend Class frmCompletions
 		Catch ex As Exception
 			' There is no Return on this path, so an exception makes the function return
 			' False.
-			If GetDebugMode() = 1 Then
+			If GetDebugMode() = DebugModeTypes.reportError Then
 				ReportError(ex, "isOkaytoSendToLSP: System was unable to complete the operation", "ERROR IN isOkaytoSendToLSP")
 			End If
 		Finally
@@ -212,7 +212,7 @@ Partial Friend Class frmCompletions
 			Next
 			Return UtilityNames
 		Catch ex As Exception
-			If GetDebugMode() = 1 Then
+			If GetDebugMode() = DebugModeTypes.reportError Then
 				ReportError(ex, "FindUtilityNamestoClear: System was unable to complete the operation", "ERROR IN FindUtilityNamestoClear")
 			End If
 			Return Nothing
@@ -262,7 +262,7 @@ Partial Friend Class frmCompletions
 			Next
 			Return PolygonCodes
 		Catch ex As Exception
-			If GetDebugMode() = 1 Then
+			If GetDebugMode() = DebugModeTypes.reportError Then
 				ReportError(ex, "FindStationCodestoClear: System was unable to complete the operation", "ERROR IN FindStationCodestoClear")
 			End If
 			Return Nothing
@@ -288,7 +288,7 @@ Partial Friend Class frmCompletions
 			Next
 			Return AssignmentList
 		Catch ex As Exception
-			If GetDebugMode() = 1 Then
+			If GetDebugMode() = DebugModeTypes.reportError Then
 				ReportError(ex, "FindStationCodesToCancel: System was unable to complete the operation", "ERROR IN FindStationCodesToCancel")
 			End If
 			Return Nothing

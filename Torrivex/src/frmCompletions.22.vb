@@ -78,7 +78,7 @@ Partial Friend Class frmCompletions
         Catch ex As Exception
             ' Errors are shown only when GetDebugMode() returns 1. Otherwise the operation stops
             ' silently.
-            If GetDebugMode() = 1 Then ReportError(ex, "EmailIntheField_Click: System was unable to complete the operation", "ERROR IN EmailIntheField_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "EmailIntheField_Click: System was unable to complete the operation", "ERROR IN EmailIntheField_Click")
         Finally
         End Try
     End Sub
@@ -110,7 +110,7 @@ Partial Friend Class frmCompletions
             printForm.Print(Application.StartupPath & "\Reports\Autolog.rpt", printTable)
             printForm.Dispose()
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "frmCompletions.btnPrintAutolog_Click: System was unable to complete the operation", "ERROR IN frmCompletions.btnPrintAutolog_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.btnPrintAutolog_Click: System was unable to complete the operation", "ERROR IN frmCompletions.btnPrintAutolog_Click")
         Finally
         End Try
     End Sub
@@ -222,7 +222,7 @@ Partial Friend Class frmCompletions
             Call CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, 11, OldCalltypedesc & " to " & CallTypeDesc.Text & " because " & ExplanationForChange, Now, False)
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "frmCompletions.cmdChangeCallType_Click: System was unable to complete the operation", "ERROR IN frmCompletions.cmdChangeCallType_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.cmdChangeCallType_Click: System was unable to complete the operation", "ERROR IN frmCompletions.cmdChangeCallType_Click")
         Finally
         End Try
     End Sub

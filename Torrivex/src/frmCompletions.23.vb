@@ -33,7 +33,7 @@ Partial Friend Class frmCompletions
                 CheckOwnership = True
             End If
         Catch ex As System.Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then CodeConstructionTools.ReportError(ex, "frmCompletions.TicketTimeout_Tick: System was unable to complete the operation", "ERROR IN frmCompletions.TicketTimeout_Tick")
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then CodeConstructionTools.ReportError(ex, "frmCompletions.TicketTimeout_Tick: System was unable to complete the operation", "ERROR IN frmCompletions.TicketTimeout_Tick")
         Finally
 
         End Try
@@ -52,7 +52,7 @@ Partial Friend Class frmCompletions
                 End If
             End If
         Catch ex As System.Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then CodeConstructionTools.ReportError(ex, "frmCompletions.TicketUpdater_Tick: System was unable to complete the operation", "ERROR IN frmCompletions.TicketUpdater_Tick")
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then CodeConstructionTools.ReportError(ex, "frmCompletions.TicketUpdater_Tick: System was unable to complete the operation", "ERROR IN frmCompletions.TicketUpdater_Tick")
         Finally
 
         End Try
@@ -108,7 +108,7 @@ Partial Friend Class frmCompletions
 
             CreateNewAutolog(CInt(Me.Assignment.GetFieldValue("AssignmentID")), UserID, 60, thisMaskedTextBox.Text & ": " & details, Now, False)
         Catch ex As System.Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then CodeConstructionTools.ReportError(ex, "frmCompletions.PhoneNumber_MouseClick: System was unable to complete the operation", "ERROR IN frmCompletions.PhoneNumber_MouseClick")
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then CodeConstructionTools.ReportError(ex, "frmCompletions.PhoneNumber_MouseClick: System was unable to complete the operation", "ERROR IN frmCompletions.PhoneNumber_MouseClick")
         End Try
     End Sub
     ''' <summary>
@@ -155,7 +155,7 @@ Partial Friend Class frmCompletions
                 End If
             End If
         Catch ex As System.Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then CodeConstructionTools.ReportError(ex, "QueueExcavatorDocumentSending: System was unable to complete the operation", "ERROR IN QueueExcavatorDocumentSending")
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then CodeConstructionTools.ReportError(ex, "QueueExcavatorDocumentSending: System was unable to complete the operation", "ERROR IN QueueExcavatorDocumentSending")
         End Try
     End Sub
 
@@ -220,7 +220,7 @@ Partial Friend Class frmCompletions
                 End If
             End If
         Catch ex As System.Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then CodeConstructionTools.ReportError(ex, "btnTakePicture_Click: System was unable to complete the operation", "ERROR IN btnTakePicture_Click")
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then CodeConstructionTools.ReportError(ex, "btnTakePicture_Click: System was unable to complete the operation", "ERROR IN btnTakePicture_Click")
         Finally
             If frm IsNot Nothing Then
                 If frm.bitmap IsNot Nothing Then frm.bitmap.Dispose()
@@ -350,7 +350,7 @@ Partial Friend Class frmCompletions
             ' SetText throws on an empty string, and the error goes to the Catch.
             Clipboard.SetText(converted)
         Catch ex As System.Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then CodeConstructionTools.ReportError(ex, "frmCompletions.btnMGRS_Click: System was unable to complete the operation", "ERROR IN frmCompletions.btnMGRS_Click")
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then CodeConstructionTools.ReportError(ex, "frmCompletions.btnMGRS_Click: System was unable to complete the operation", "ERROR IN frmCompletions.btnMGRS_Click")
         Finally
 
         End Try

@@ -174,7 +174,7 @@ Partial Friend Class frmCompletions
 
 			dgvDocuments.ClearSelection()
 		Catch ex As Exception
-			If CodeConstructionTools.GetDebugMode() = 1 Then CodeConstructionTools.ReportError(ex, "frmCompletions.SetupDocumentsGrid: System was unable to complete the operation", "ERROR IN frmCompletions.SetupDocumentsGrid")
+			If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then CodeConstructionTools.ReportError(ex, "frmCompletions.SetupDocumentsGrid: System was unable to complete the operation", "ERROR IN frmCompletions.SetupDocumentsGrid")
 		End Try
 
 	End Sub

@@ -247,7 +247,7 @@ Partial Friend Class frmCompletions
 
         Catch ex As Exception
             ' Outside this debug mode, errors here are swallowed with no message.
-            If CodeConstructionTools.GetDebugMode = DebugMode.DebugOn Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmCompletions.CellClick: System was unable to complete the operation", "ERROR IN frmCompletions.CellClick")
             End If
         Finally

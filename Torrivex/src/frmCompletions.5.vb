@@ -420,7 +420,7 @@ Partial Friend Class frmCompletions
             Return True
         Catch ex As Exception
             ' REPORT ERROR
-            If CodeConstructionTools.GetDebugMode = 1 Then CodeConstructionTools.ReportError(ex, "frmCompletions.UpdateDisplay: System was unable to complete the operation", "ERROR IN frmCompletions.UpdateDisplay")
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then CodeConstructionTools.ReportError(ex, "frmCompletions.UpdateDisplay: System was unable to complete the operation", "ERROR IN frmCompletions.UpdateDisplay")
             Return False
         Finally
         End Try

@@ -29,7 +29,7 @@ Partial Friend Class frmCompletions
                 End If
             Next
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then ReportError(ex, "frmCompletions.PopulateSubStatus: System was unable to complete the operation", "ERROR IN frmCompletions.PopulateSubStatus")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.PopulateSubStatus: System was unable to complete the operation", "ERROR IN frmCompletions.PopulateSubStatus")
         End Try
     End Sub
 
@@ -99,7 +99,7 @@ Partial Friend Class frmCompletions
                 Return CType(cnnDocConnection.SelectScalar(CommandString, True, False), Integer)
             End If
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then ReportError(ex, "frmCompletions.CountDocuments: System was unable to complete the operation", "ERROR IN frmCompletions.CountDocuments")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.CountDocuments: System was unable to complete the operation", "ERROR IN frmCompletions.CountDocuments")
             ' A failed count returns 0, the same as a ticket with no documents.
             Return 0
         End Try
@@ -492,7 +492,7 @@ Partial Friend Class frmCompletions
 
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then ReportError(ex, "frmCompletions_Load: System was unable to complete the operation", "ERROR IN frmCompletions_Load")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions_Load: System was unable to complete the operation", "ERROR IN frmCompletions_Load")
         Finally
             SuspendUpdate.EndSuspend(Me)
         End Try
@@ -539,7 +539,7 @@ Partial Friend Class frmCompletions
             End If
             Return True
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then ReportError(ex, "frmCompletions.DisplayAssignmentIfPossible: System was unable to complete the operation", "ERROR IN frmCompletions.DisplayAssignmentIfPossible")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.DisplayAssignmentIfPossible: System was unable to complete the operation", "ERROR IN frmCompletions.DisplayAssignmentIfPossible")
             Return False
         Finally
         End Try

@@ -146,7 +146,7 @@ Partial Class frmCompletions
             Next
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then Call ReportError(ex, "frmCompletions.LoadListViewWithRequestNumbers: System was unable to complete the operation", "ERROR IN frmCompletions.LoadListViewWithRequestNumbers")
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, "frmCompletions.LoadListViewWithRequestNumbers: System was unable to complete the operation", "ERROR IN frmCompletions.LoadListViewWithRequestNumbers")
             MsgBox("Unable to load request numbers.  Either no assignments are assigned, or database access" & _
                             " has been disrupted" & vbCrLf & Err.Description,
                             MsgBoxStyle.Critical, "ERROR LOADING REQUEST NUMBERS")
@@ -267,7 +267,7 @@ Partial Class frmCompletions
 
             Return True
         Catch ex As Exception
-            If GetDebugMode() = 1 Then Call ReportError(ex, "UpdateDispatcherRemarksIfChanged: System was unable to complete the operation " & sqlstring, "ERROR IN UpdateDispatcherRemarksIfChanged")
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, "UpdateDispatcherRemarksIfChanged: System was unable to complete the operation " & sqlstring, "ERROR IN UpdateDispatcherRemarksIfChanged")
             Return False
 
         End Try

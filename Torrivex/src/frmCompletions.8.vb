@@ -143,7 +143,7 @@ Partial Class frmCompletions
                 Return False
             End If
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.Debug_Mode_ON Then ReportError(ex, "frmCompletions.UpdateAssignment: System was unable to complete the operation", "ERROR IN frmCompletions.UpdateAssignment")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.UpdateAssignment: System was unable to complete the operation", "ERROR IN frmCompletions.UpdateAssignment")
             Return False
         Finally
         End Try
@@ -256,7 +256,7 @@ Partial Class frmCompletions
             AddHandler frmNewDrawing.VisibleChanged, AddressOf DrawingFormHidden
 
         Catch e As Exception
-            If GetDebugMode() = DebugMode.Debug_Mode_ON Then ReportError(e, "frmCompletions.LaunchDrawingForm: System was unable to complete the operation", "ERROR IN frmCompletions.LaunchDrawingForm")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(e, "frmCompletions.LaunchDrawingForm: System was unable to complete the operation", "ERROR IN frmCompletions.LaunchDrawingForm")
         Finally
             Select Case UserCategoryID
                 Case 6, 4
@@ -408,7 +408,7 @@ Partial Class frmCompletions
             End If
             AddDrawingToLocate = True
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.Debug_Mode_ON Then ReportError(ex, "frmCompletions.AddDrawingToLocate: System was unable to complete the operation", "ERROR IN frmCompletions.AddDrawingToLocate")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.AddDrawingToLocate: System was unable to complete the operation", "ERROR IN frmCompletions.AddDrawingToLocate")
         Finally
         End Try
     End Function
@@ -456,7 +456,7 @@ Partial Class frmCompletions
 
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.Debug_Mode_ON Then ReportError(ex, "frmCompletions.cmdRemoveDrawing_Click: System was unable to complete the operation", "ERROR IN frmCompletions.cmdRemoveDrawing_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.cmdRemoveDrawing_Click: System was unable to complete the operation", "ERROR IN frmCompletions.cmdRemoveDrawing_Click")
         Finally
         End Try
     End Sub

@@ -104,7 +104,7 @@ Partial Class frmCompletions
         Catch ex As Exception
             ' The error is shown only when debug mode is 1; otherwise the exception is swallowed
             ' and the user sees nothing.
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmCompletions.cmdAddUtility_Click: System was unable to complete the operation", "ERROR IN frmCompletions.cmdAddUtility_Click")
             End If
         End Try
@@ -175,7 +175,7 @@ Partial Class frmCompletions
 
 
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmCompletions.cmdRemoveUtility_Click: System was unable to complete the operation", "ERROR IN frmCompletions.cmdRemoveUtility_Click")
             End If
         End Try
@@ -208,7 +208,7 @@ Partial Class frmCompletions
 
 
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmCompletions.RemoveOutdatedPolygonEntries: System was unable to complete the operation", "ERROR IN frmCompletions.RemoveOutdatedPolygonEntries")
             End If
         End Try
@@ -259,7 +259,7 @@ Partial Class frmCompletions
             '/5/11/11
 
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmCompletions.cmdExit_Click: System was unable to complete the operation", "ERROR IN frmCompletions.cmdExit_Click")
             End If
         End Try
@@ -365,7 +365,7 @@ Partial Class frmCompletions
                 Return True
             End With
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, " : System was unable to complete the operation", "ERROR IN ")
             End If
             Return False
@@ -401,7 +401,7 @@ Partial Class frmCompletions
                 result = result & row.Item("UtilityDesc") & vbCrLf
             Next
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmCompletions.UpdateLocatingForList : System was unable to complete the operation", "ERROR IN frmCompletions.UpdateLocatingForList")
             End If
         End Try
@@ -455,7 +455,7 @@ Partial Class frmCompletions
                 Exit Sub
             End If
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmCompletions.cmdCancelAppointment_Click : System was unable to complete the operation", "ERROR IN frmCompletions.cmdCancelAppointment_Click")
             End If
         End Try

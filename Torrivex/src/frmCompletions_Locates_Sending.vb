@@ -402,7 +402,7 @@ Partial Class frmCompletions
                 Return True
             End If
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then CodeConstructionTools.ReportError(ex, "frmCompletions.ProtectedTicketsCheck: System was unable to complete the operation", "ERROR IN frmCompletions.ProtectedTicketsCheck")
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then CodeConstructionTools.ReportError(ex, "frmCompletions.ProtectedTicketsCheck: System was unable to complete the operation", "ERROR IN frmCompletions.ProtectedTicketsCheck")
             Return False
         Finally
 

@@ -58,7 +58,7 @@ Public Class frmCustomers
                 End If
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then Call ReportError(ex, "UpdateSelectionList: The system was unable to access the database" & vbCrLf & _
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, "UpdateSelectionList: The system was unable to access the database" & vbCrLf & _
                                                             "and is unable to start up. Please contact your " & vbCrLf & _
                                                             "support administrator for assistance", "ERROR IN UpdateSelectionList")
         Finally
@@ -118,7 +118,7 @@ Public Class frmCustomers
             End If
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then Call ReportError(ex, "frmCustomers.cbCustomers_SelectedIndexChanged: System was unable to complete the operation", "ERROR IN frmCustomers.cbCustomers_SelectedIndexChanged")
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, "frmCustomers.cbCustomers_SelectedIndexChanged: System was unable to complete the operation", "ERROR IN frmCustomers.cbCustomers_SelectedIndexChanged")
         Finally
 
         End Try
@@ -189,7 +189,7 @@ Public Class frmCustomers
                 End If
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then Call ReportError(ex, "frmCustomers.cmdSave_Click: System was unable to complete the operation", "ERROR IN frmCustomers.cmdSave_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, "frmCustomers.cmdSave_Click: System was unable to complete the operation", "ERROR IN frmCustomers.cmdSave_Click")
         Finally
             Cursor = Cursors.Default
             PrivateLocate = Nothing
@@ -232,7 +232,7 @@ Public Class frmCustomers
             updateSuccess = True
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then Call ReportError(ex, "frmCustomers.UpdateCustomer: System was unable to complete the operation", "ERROR IN frmCustomers.cmdSave_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, "frmCustomers.UpdateCustomer: System was unable to complete the operation", "ERROR IN frmCustomers.cmdSave_Click")
         Finally
 
         End Try
@@ -281,7 +281,7 @@ Public Class frmCustomers
 
             addSuccess = True
         Catch ex As Exception
-            If GetDebugMode() = 1 Then Call ReportError(ex, "frmCustomers.AddCustomer: System was unable to complete the operation", "ERROR IN frmCustomers.cmdSave_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, "frmCustomers.AddCustomer: System was unable to complete the operation", "ERROR IN frmCustomers.cmdSave_Click")
         Finally
 
         End Try

@@ -260,7 +260,7 @@ Public Class frmDamageComplianceReport
             UpdateUtility(UtilityID, ObdetiaTotal)
         Catch ex As Exception
             ' Errors are only shown in debug mode. Otherwise the utility's row is left as it was.
-            If GetDebugMode() = 1 Then ReportError(ex, "frmDamageCompliance.CalculateUnits: System was unable to complete the operation", "ERROR IN frmDamageCompliance.CalculateUnits")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmDamageCompliance.CalculateUnits: System was unable to complete the operation", "ERROR IN frmDamageCompliance.CalculateUnits")
         End Try
     End Function
 
@@ -298,7 +298,7 @@ Public Class frmDamageComplianceReport
             ' Deselecting the first tab moves the view to the Final Report tab.
             TabControl1.DeselectTab(0)
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "frmDamageCompliance.btnGenerateReport_Click: System was unable to complete the operation", "ERROR IN frmDamageCompliance.btnGenerateReport_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmDamageCompliance.btnGenerateReport_Click: System was unable to complete the operation", "ERROR IN frmDamageCompliance.btnGenerateReport_Click")
         End Try
     End Sub
 

@@ -502,8 +502,8 @@ Public Class frmDispatchEmergency
 
             Exit Sub
         Catch ex As Exception
-            ' Errors are reported only in HappyFunTimeMode. Otherwise they are silently dropped.
-            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugMode.HappyFunTimeMode Then
+            ' Errors are reported only in the reportError debug mode. Otherwise they are silently dropped.
+            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, _
                  "frmDispatchEmergencyScreen_Load: System was unable to complete the operation", _
                  "ERROR IN frmDispatchEmergencyScreen_Load")
@@ -529,7 +529,7 @@ Public Class frmDispatchEmergency
 
             Exit Sub
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugMode.HappyFunTimeMode Then
+            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, _
                  "frmDispatchEmergency.cmdExit_Click: System was unable to complete the operation", _
                  "ERROR IN frmDispatchEmergency.cmdExit_Click")
@@ -592,7 +592,7 @@ Public Class frmDispatchEmergency
 
             Return True
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugMode.HappyFunTimeMode Then
+            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, _
                  "frmDispatchEmergency.RefreshFormData: System was unable to complete the operation", "ERROR IN frmDispatchEmergency")
             End If
@@ -612,7 +612,7 @@ Public Class frmDispatchEmergency
 
             Exit Sub
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugMode.HappyFunTimeMode Then
+            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "timerRefreshOverview_Tick : System was unable to complete the operation", "ERROR IN timerRefreshOverview_Tick")
             End If
             Exit Sub
@@ -687,7 +687,7 @@ Public Class frmDispatchEmergency
             RefreshFormData(False, False, True) 'updates screen
             Exit Sub
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugMode.HappyFunTimeMode Then
+            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmDispatchEmergency.cmdAssignLocates_Click : System was unable to complete the operation", "ERROR IN frmDispatchEmergency.cmdAssignLocates_Click")
             End If
             Exit Sub

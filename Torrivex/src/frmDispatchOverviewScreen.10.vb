@@ -148,7 +148,7 @@ Partial Public Class frmDispatchOverviewScreen
         Catch ex As Exception
             ' Errors are reported only in debug mode. Otherwise the ticket is skipped with no
             ' message.
-            If GetDebugMode() = DebugMode.DEBUG_MODE_ON Then _
+            If GetDebugMode() = DebugModeTypes.reportError Then _
                 ReportError(ex, "FormatEmailBody : System was unable to complete the operation", "ERROR IN FormatEmailBody")
             Return String.Empty
         End Try
@@ -254,7 +254,7 @@ Partial Public Class frmDispatchOverviewScreen
             CreateNewAutolog(AssignmentID, UserID, eAutoLogType.LocatesAndSketchesPrint, "Locate and Sketches Printed", Now, False)
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DEBUG_MODE_ON Then _
+            If GetDebugMode() = DebugModeTypes.reportError Then _
                 ReportError(ex, "frmDispatchOverview.btnPrintTickets_Click : System was unable to complete the operation", "ERROR IN frmDispatchOverview.btnPrintTickets_Click")
         End Try
     End Sub
@@ -285,7 +285,7 @@ Partial Public Class frmDispatchOverviewScreen
             Return True
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DEBUG_MODE_ON Then _
+            If GetDebugMode() = DebugModeTypes.reportError Then _
                 ReportError(ex, "frmCompletions.RetrieveFileFromServer: System was unable to complete the operation", "ERROR IN frmCompletions.RetrieveFileFromServer")
             ' False means the file was not written, and the error is shown only in debug mode.
             Return False

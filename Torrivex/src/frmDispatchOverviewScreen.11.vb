@@ -54,7 +54,7 @@ Partial Public Class frmDispatchOverviewScreen
             End If
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "frmDispatchOverview.btnCancelTicket_Click : System was unable to complete the operation", "ERROR IN frmDispatchOverview.btnCancelTicket_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmDispatchOverview.btnCancelTicket_Click : System was unable to complete the operation", "ERROR IN frmDispatchOverview.btnCancelTicket_Click")
         Finally
             timerRefreshOverview.Start()
         End Try
@@ -75,7 +75,7 @@ Partial Public Class frmDispatchOverviewScreen
             ' queue an autolog for 360
             Queue360(AssignmentID, ThreeSixty.ThreeSixtyResponseType.SendNotes, "Ticket Cancelled" & Explanation)
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "frmDispatchOverview.btnCancelTicket_Click : System was unable to complete the operation", "ERROR IN frmDispatchOverview.btnCancelTicket_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmDispatchOverview.btnCancelTicket_Click : System was unable to complete the operation", "ERROR IN frmDispatchOverview.btnCancelTicket_Click")
         Finally
             timerRefreshOverview.Start()
         End Try
@@ -165,7 +165,7 @@ Partial Public Class frmDispatchOverviewScreen
             Dim frm As Form = New frmRouteSheet
             frm.Show()
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "frmMain.cmdViewReports_Click(ByVal: System was unable to complete the operation", "ERROR IN frmMain.cmdViewReports_Click(ByVal")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmMain.cmdViewReports_Click(ByVal: System was unable to complete the operation", "ERROR IN frmMain.cmdViewReports_Click(ByVal")
         Finally
         End Try
     End Sub
@@ -183,7 +183,7 @@ Partial Public Class frmDispatchOverviewScreen
                 PopulateDamages()
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, " cmdMarkDamageAsComplete_Click: System was unable to complete the operation", "ERROR IN ")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, " cmdMarkDamageAsComplete_Click: System was unable to complete the operation", "ERROR IN ")
         Finally
         End Try
     End Sub

@@ -270,7 +270,7 @@ Partial Public Class frmDispatchOverviewScreen
             RefreshFormData(True, False, False, grid.tag)
         Catch ex As Exception
             ' Outside debug mode 1 the error is swallowed with no message.
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmDispatchOverview.btnHold_Click : System was unable to complete the operation", "ERROR IN frmDispatchOverview.btnHold_Click")
             End If
         Finally
@@ -336,7 +336,7 @@ Partial Public Class frmDispatchOverviewScreen
                 End If
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, " LoadColumnInformation: System was unable to complete the operation", "ERROR IN LoadColumnInformation")
             End If
         End Try
@@ -378,7 +378,7 @@ Partial Public Class frmDispatchOverviewScreen
             Next
             dtColumns.WriteXml(Application.StartupPath & "\ColumnInformationDispatcher.xml")
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, " SaveColumnInformation: System was unable to complete the operation", "ERROR IN SaveColumnInformation")
             End If
         End Try
@@ -425,7 +425,7 @@ Partial Public Class frmDispatchOverviewScreen
             Next
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, " SetupGrid: System was unable to complete the operation", "ERROR IN SetupGrid")
             End If
         End Try

@@ -86,7 +86,7 @@ Partial Public Class frmDispatchOverviewScreen
                 ColumnWidth.Add("Completed By", 100)
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, " ReorderColumns: System was unable to complete the operation", "ERROR IN ReorderColumns")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, " ReorderColumns: System was unable to complete the operation", "ERROR IN ReorderColumns")
         End Try
     End Sub
     Private Sub ColumnDisplayIndexChanged(ByVal sender As Object, ByVal e As DataGridViewColumnEventArgs) Handles dgvActiveTickets.ColumnDisplayIndexChanged, dgvYourTickets_Processed.ColumnDisplayIndexChanged, dgvYourTickets_Unprocessed.ColumnDisplayIndexChanged, dgvTicketsSpecial.ColumnDisplayIndexChanged, dgvOverviewScreen.ColumnDisplayIndexChanged, dgvFax.ColumnDisplayIndexChanged, dgvFaxCheck.ColumnDisplayIndexChanged, dgvFaxed.ColumnDisplayIndexChanged, dgvSearch1.ColumnDisplayIndexChanged, dgvLookupRequired.ColumnDisplayIndexChanged
@@ -100,7 +100,7 @@ Partial Public Class frmDispatchOverviewScreen
             Next
             ColumnOrderDict(e.Column.Name) = e.Column.DisplayIndex
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, " ColumnDisplayIndexChanged: System was unable to complete the operation", "ERROR IN ColumnDisplayIndexChanged")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, " ColumnDisplayIndexChanged: System was unable to complete the operation", "ERROR IN ColumnDisplayIndexChanged")
         End Try
     End Sub
 
@@ -184,7 +184,7 @@ Partial Public Class frmDispatchOverviewScreen
             Dim d As DataTable = cnn.SelectTable(strSQL, True, False)
             Return d
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, " PopulateGrid: System was unable to complete the operation", "ERROR IN PopulateGrid")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, " PopulateGrid: System was unable to complete the operation", "ERROR IN PopulateGrid")
             Return Nothing
         Finally
         End Try
@@ -214,7 +214,7 @@ Partial Public Class frmDispatchOverviewScreen
             Dim dt As DataTable = cnn.SelectTable(str, True, False)
             dgvMyActivityLog.DataSource = dt
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, " PopulateMyActivityLog: System was unable to complete the operation", "ERROR IN PopulateMyActivityLog")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, " PopulateMyActivityLog: System was unable to complete the operation", "ERROR IN PopulateMyActivityLog")
         End Try
     End Sub
 
@@ -233,7 +233,7 @@ Partial Public Class frmDispatchOverviewScreen
                 End If
             Next
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, " SetupMyActivityLog: System was unable to complete the operation", "ERROR IN SetupMyActivityLog")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, " SetupMyActivityLog: System was unable to complete the operation", "ERROR IN SetupMyActivityLog")
         End Try
     End Sub
 
@@ -323,7 +323,7 @@ Partial Public Class frmDispatchOverviewScreen
 
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, " OpenTicket: System was unable to complete the operation", "ERROR IN OpenTicket")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, " OpenTicket: System was unable to complete the operation", "ERROR IN OpenTicket")
         End Try
     End Sub
 
@@ -349,7 +349,7 @@ Partial Public Class frmDispatchOverviewScreen
                 Next
             Next
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, " btnSaveRegions_Click: System was unable to complete the operation", "ERROR IN btnSaveRegions_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, " btnSaveRegions_Click: System was unable to complete the operation", "ERROR IN btnSaveRegions_Click")
             Exit Sub
         End Try
         cnn.ExecuteNonQuery("Truncate Table DispatchAreaGPS")

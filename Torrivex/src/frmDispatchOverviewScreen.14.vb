@@ -69,7 +69,7 @@ Partial Public Class frmDispatchOverviewScreen
             tcSearchControl.TabPages.Add(tpNew)
         Catch ex As Exception
             ' Outside debug mode the error is dropped without any message.
-            If GetDebugMode() = 1 Then ReportError(ex, " OpenTicket: System was unable to complete the operation", "ERROR IN OpenTicket") Else Exit Sub
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, " OpenTicket: System was unable to complete the operation", "ERROR IN OpenTicket") Else Exit Sub
         End Try
     End Sub
 
@@ -380,7 +380,7 @@ SkipBottom:
                 End If
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, " btnExportPDFS_Click: System was unable to complete the operation", "ERROR IN btnExportPDFS_Click") Else Exit Sub
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, " btnExportPDFS_Click: System was unable to complete the operation", "ERROR IN btnExportPDFS_Click") Else Exit Sub
         Finally
         End Try
     End Sub

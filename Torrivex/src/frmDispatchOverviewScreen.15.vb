@@ -155,7 +155,7 @@ Partial Public Class frmDispatchOverviewScreen
             Return NewPrimaryID
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "frmDispatchOverview.DuplicateTicket: System was unable to complete the operation", "ERROR IN frmDispatchOverview.DuplicateTicket")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmDispatchOverview.DuplicateTicket: System was unable to complete the operation", "ERROR IN frmDispatchOverview.DuplicateTicket")
         End Try
     End Function
 
@@ -203,7 +203,7 @@ Partial Public Class frmDispatchOverviewScreen
             End Using
             RefreshFormData(True, False, True, "Unused")
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, " Button17_Click: System was unable to complete the operation", "ERROR IN Opening private locate screen")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, " Button17_Click: System was unable to complete the operation", "ERROR IN Opening private locate screen")
         End Try
     End Sub
 
@@ -412,7 +412,7 @@ Partial Public Class frmDispatchOverviewScreen
             RefreshOpenedTickets()
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, " btnSplitTicketUtilities_Click: System was unable to complete the operation", "ERROR IN Splitting the selected tickets")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, " btnSplitTicketUtilities_Click: System was unable to complete the operation", "ERROR IN Splitting the selected tickets")
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -484,7 +484,7 @@ Partial Public Class frmDispatchOverviewScreen
             ' backed by its remaining utilities.
             RemoveOutdatedPolygonEntries(PrimaryID, AssignmentID)
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "frmDispatchOverview.SplitTicket : System was unable to complete the operation", "ERROR IN frmDispatchOverview.SplitTicket")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmDispatchOverview.SplitTicket : System was unable to complete the operation", "ERROR IN frmDispatchOverview.SplitTicket")
             Throw
         End Try
     End Sub
@@ -513,7 +513,7 @@ Partial Public Class frmDispatchOverviewScreen
                 End If
             Next
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "frmCompletions.RemoveOutdatedPolygonEntries: System was unable to complete the operation", "ERROR IN frmCompletions.RemoveOutdatedPolygonEntries")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.RemoveOutdatedPolygonEntries: System was unable to complete the operation", "ERROR IN frmCompletions.RemoveOutdatedPolygonEntries")
         End Try
     End Sub
 

@@ -54,7 +54,7 @@ Partial Public Class frmDispatchOverviewScreen
     Catch ex As Exception
       ' Outside debug mode the exception is dropped without a message. Finally still restores the
       ' cursor.
-      If GetDebugMode() = 1 Then
+      If GetDebugMode() = DebugModeTypes.reportError Then
         ReportError(ex, " btnMergeTicketUtilities_Click: System was unable to complete the operation", "ERROR IN Merging the selected tickets")
       End If
     Finally
@@ -159,7 +159,7 @@ Partial Public Class frmDispatchOverviewScreen
       ' after "this ticket".
       Return _results
     Catch ex As Exception
-      If GetDebugMode() = 1 Then
+      If GetDebugMode() = DebugModeTypes.reportError Then
         ReportError(ex, "frmDispatchOverview.MergeTicket : System was unable to complete the operation", "ERROR IN frmDispatchOverview.MergeTicket")
       End If
       Return "Error"
@@ -191,7 +191,7 @@ Partial Public Class frmDispatchOverviewScreen
 
       Return AuxiliaryID
     Catch ex As Exception
-      If GetDebugMode() = 1 Then
+      If GetDebugMode() = DebugModeTypes.reportError Then
         ReportError(ex, "frmDispatchOverview.reassignUtility :  System was unable to complete the operation", "ERROR IN frmDispatchOverview.reassignUtility")
       End If
       Return 0
@@ -210,7 +210,7 @@ Partial Public Class frmDispatchOverviewScreen
         Throw New Exception("Update tbCompletions_AuxiliaryDetails Failed" & _sql)
       End If
     Catch ex As Exception
-      If GetDebugMode() = 1 Then
+      If GetDebugMode() = DebugModeTypes.reportError Then
         ReportError(ex, "frmDispatchOverview.reassignUtility :  System was unable to complete the operation", "ERROR IN frmDispatchOverview.reassignUtility")
       End If
     End Try
@@ -235,7 +235,7 @@ Partial Public Class frmDispatchOverviewScreen
         Next
       End If
     Catch ex As Exception
-      If GetDebugMode() = 1 Then
+      If GetDebugMode() = DebugModeTypes.reportError Then
         ReportError(ex, "frmDispatchOverview.reassignUtility : System was unable to complete the operation", "ERROR IN frmDispatchOverview.reassignUtility")
       End If
     End Try
@@ -260,7 +260,7 @@ Partial Public Class frmDispatchOverviewScreen
         Next
       End If
     Catch ex As Exception
-      If GetDebugMode() = 1 Then
+      If GetDebugMode() = DebugModeTypes.reportError Then
         ReportError(ex, "frmDispatchOverview.reassignUtility :  System was unable to complete the operation", "ERROR IN frmDispatchOverview.reassignUtility")
       End If
     End Try
@@ -332,7 +332,7 @@ Partial Public Class frmDispatchOverviewScreen
       cnn.ExecuteNonQuery(UpdateSQLAssignmentsTable)
 
     Catch ex As Exception
-      If GetDebugMode() = 1 Then
+      If GetDebugMode() = DebugModeTypes.reportError Then
         ReportError(ex, "frmDispatchOverview.SendToLSP : System was unable to complete the operation", "ERROR IN frmDispatchOverview.SendToLSP")
       End If
     End Try

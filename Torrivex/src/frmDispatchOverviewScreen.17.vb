@@ -80,7 +80,7 @@ Partial Public Class frmDispatchOverviewScreen
         Catch ex As Exception
             ' Errors are reported only in debug mode 1, and cancel rows queued before the failure
             ' stay queued.
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmDispatchOverview.SendToLSP : System was unable to complete the operation", "ERROR IN frmDispatchOverview.SendToLSP")
             End If
         End Try

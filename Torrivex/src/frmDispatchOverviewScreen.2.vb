@@ -150,7 +150,7 @@ Partial Public Class frmDispatchOverviewScreen
 
             Return True
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, " PopulateDamages: System was unable to complete the operation", "ERROR IN PopulateDamages")
             End If
         Finally
@@ -190,7 +190,7 @@ Partial Public Class frmDispatchOverviewScreen
             End If
             Return False
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmDispatchOverview.HasBeenPrinted: System was unable to complete the operation", "ERROR IN frmDispatchOverview.HasBeenPrinted")
             End If
             ' Any error also reports not printed. The connection is closed in Finally on every
@@ -579,7 +579,7 @@ Partial Public Class frmDispatchOverviewScreen
         Catch ex As Exception
             Me.TopMost = False
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmDispatchOverviewScreen_Load: System was unable to complete the operation", "ERROR IN frmDispatchOverviewScreen_Load")
             End If
         Finally

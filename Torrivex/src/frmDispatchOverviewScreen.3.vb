@@ -312,7 +312,7 @@ Partial Public Class frmDispatchOverviewScreen
         Catch ex As Exception
             ' Outside command-line debug mode, errors are swallowed and the exit can stop part
             ' way.
-            If GetDebugMode() = DebugMode.DebugOn Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmDispatchOverview.cmdExit_Click: System was unable to complete the operation", "ERROR IN frmDispatchOverview.cmdExit_Click")
             End If
         End Try
@@ -505,7 +505,7 @@ Partial Public Class frmDispatchOverviewScreen
             Return True
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmDispatchOverview.RefreshFormData: System was unable to complete the operation", "ERROR IN ")
             End If
             ' False tells the caller the refresh failed. The cursor and the column flag are still

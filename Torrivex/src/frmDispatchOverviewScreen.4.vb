@@ -19,7 +19,7 @@ Partial Public Class frmDispatchOverviewScreen
                 BackgroundWorker1.RunWorkerAsync()
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "timerRefreshSummary_Tick : System was unable to complete the operation", "ERROR IN timerRefreshSummary_Tick")
             End If
         Finally
@@ -39,7 +39,7 @@ Partial Public Class frmDispatchOverviewScreen
                 End If
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "timerRefreshOverview_Tick : System was unable to complete the operation", "ERROR IN timerRefreshOverview_Tick")
             End If
         Finally
@@ -87,7 +87,7 @@ Partial Public Class frmDispatchOverviewScreen
             End If
             Return WAPCollection
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmDispatchOverview.GetAllWAPNumbersFromSelectedList: System was unable to complete the operation", "ERROR IN frmDispatchOverview.GetAllWAPNumbersFromSelectedList")
             End If
             Return Nothing
@@ -362,7 +362,7 @@ Partial Public Class frmDispatchOverviewScreen
                 timerRefreshOverview.Start()
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmDispatchOverview.cmdAssignLocates_Click : System was unable to complete the operation", "ERROR IN frmDispatchOverview.cmdAssignLocates_Click")
             End If
         Finally

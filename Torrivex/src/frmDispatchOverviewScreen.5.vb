@@ -79,7 +79,7 @@ Partial Public Class frmDispatchOverviewScreen
         Catch ex As Exception
             EnableSearchControls()
             txtSearchResultsFeedback.Text = "SEARCH COULD NOT BE COMPLETED"
-            If GetDebugMode() = 1 Then ReportError(ex, "frmDispatchOverview.SearchBy : System was unable to complete the operation", "ERROR IN frmDispatchOverview.SearchBy")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmDispatchOverview.SearchBy : System was unable to complete the operation", "ERROR IN frmDispatchOverview.SearchBy")
         Finally
             timerRefreshOverview.Start()
         End Try
@@ -142,7 +142,7 @@ Partial Public Class frmDispatchOverviewScreen
             End If
         Catch ex As Exception
             EnableSearchControls()
-            If GetDebugMode() = 1 Then ReportError(ex, "frmDispatchOverview.cmdFullSearch_Click: System was unable to complete the operation", "ERROR IN frmDispatchOverview.cmdFullSearch_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmDispatchOverview.cmdFullSearch_Click: System was unable to complete the operation", "ERROR IN frmDispatchOverview.cmdFullSearch_Click")
         Finally
             timerRefreshOverview.Start()
         End Try
@@ -224,7 +224,7 @@ Partial Public Class frmDispatchOverviewScreen
             Return True
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "SetCommonAppointmentDate: System was unable to complete the operation", "ERROR IN SetCommonAppointmentDate")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "SetCommonAppointmentDate: System was unable to complete the operation", "ERROR IN SetCommonAppointmentDate")
             Return False
         Finally
 
@@ -274,7 +274,7 @@ Partial Public Class frmDispatchOverviewScreen
             Return True
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "GroupTicketsTogether: System was unable to complete the operation", "ERROR IN GroupTicketsTogether")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "GroupTicketsTogether: System was unable to complete the operation", "ERROR IN GroupTicketsTogether")
             Return False
         Finally
 
@@ -323,7 +323,7 @@ Partial Public Class frmDispatchOverviewScreen
             End If
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "frmOverviewDispatch.PrintTickets (" & Button.Name & "): System was unable to complete the operation", "ERROR IN frmOverviewDispatch.PrintTickets")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmOverviewDispatch.PrintTickets (" & Button.Name & "): System was unable to complete the operation", "ERROR IN frmOverviewDispatch.PrintTickets")
         Finally
             Me.Cursor = Cursors.Default
             timerRefreshOverview.Start()
@@ -370,7 +370,7 @@ Partial Public Class frmDispatchOverviewScreen
             End If
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "cmdModifyExcavDate_Click: System was unable to complete the operation", "ERROR IN cmdModifyExcavDate_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "cmdModifyExcavDate_Click: System was unable to complete the operation", "ERROR IN cmdModifyExcavDate_Click")
         Finally
 
         End Try

@@ -99,7 +99,7 @@ Partial Public Class frmDispatchOverviewScreen
                             End If
                         Catch ex As InvalidCastException
                         Catch ex As Exception
-                            If GetDebugMode() = 1 Then ReportError(ex, "cmdUncomplete_Click: System was unable to mark document " & dro("DocumentID").ToString & " as invalid", "ERROR IN cmdUncomplete_Click")
+                            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "cmdUncomplete_Click: System was unable to mark document " & dro("DocumentID").ToString & " as invalid", "ERROR IN cmdUncomplete_Click")
                         End Try
                     End If
                 Next
@@ -121,7 +121,7 @@ Partial Public Class frmDispatchOverviewScreen
         Catch ex As Exception
             ' Outside debug mode 1, errors are swallowed with no message, and any rows already
             ' updated stay updated.
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "cmdUncomplete_Click: System was unable to complete the operation", "ERROR IN cmdUncomplete_Click")
             End If
         Finally
@@ -197,7 +197,7 @@ Partial Public Class frmDispatchOverviewScreen
             RefreshFormData(True, True, False, "Unused")
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "cmdMarkAsProcessed_Click: System was unable to complete the operation", "ERROR IN cmdMarkAsProcessed_Click")
             End If
         Finally
@@ -317,7 +317,7 @@ Partial Public Class frmDispatchOverviewScreen
 
             'Turn the search controls back on and report the error
             EnableSearchControls()
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmDispatchOverview.cmdRequestNumSearch_Click : System was unable to " &
                 "complete the operation", "ERROR IN frmDispatchOverview.cmdRequestNumSearch_Click")
             End If
@@ -370,7 +370,7 @@ Partial Public Class frmDispatchOverviewScreen
             Call RefreshFormData(True, False, True, "Unused") 'THIS SHOULD NOT AFFECT THE CURRENT ASSIGNMENT
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "btnFaxAbandon_Click: System was unable to complete the operation", "ERROR IN btnFaxAbandon_Click")
 
             End If
@@ -396,7 +396,7 @@ Partial Public Class frmDispatchOverviewScreen
             Return CLng(dataAdapt.SelectCommand.ExecuteScalar())
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "GetFaxID: System was unable to complete the operation", "ERROR IN GetFaxID")
             End If
             Return 0
@@ -421,7 +421,7 @@ Partial Public Class frmDispatchOverviewScreen
             Return CLng(dataAdapt.SelectCommand.ExecuteScalar())
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "GetEmailID: System was unable to complete the operation", "ERROR IN GetEmailID")
             End If
             Return 0
@@ -443,7 +443,7 @@ Partial Public Class frmDispatchOverviewScreen
             Return CLng(dataAdapt.SelectCommand.ExecuteScalar())
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "GetEmailID: System was unable to complete the operation", "ERROR IN GetEmailID")
             End If
             Return 0
@@ -487,7 +487,7 @@ Partial Public Class frmDispatchOverviewScreen
             Call RefreshFormData(True, False, True, "Unused") 'NO ACTIVE ASSIGNMENT SHOULD CHANGE DURING A LOCATORS ACTIONS SUCH AS FAXING
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "btnFaxAbandon_Click: System was unable to complete the operation", "ERROR IN btnFaxAbandon_Click")
 
             End If

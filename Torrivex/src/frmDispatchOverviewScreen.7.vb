@@ -92,7 +92,7 @@ Partial Public Class frmDispatchOverviewScreen
         Catch ex As Exception
             ' Outside debug mode 1 the error is not reported and the caller gets Nothing. Callers
             ' must handle a Nothing table.
-            If Not GetDebugMode() = 1 Then Return Nothing
+            If Not GetDebugMode() = DebugModeTypes.reportError Then Return Nothing
             ReportError(ex, "frmOverviewDispatch.PopulateFaxGrid: System was unable to complete the operation", "ERROR IN frmOverviewDispatch.PopulateFaxGrid")
             Return Nothing
         End Try
@@ -163,7 +163,7 @@ Partial Public Class frmDispatchOverviewScreen
 
             Return table
         Catch ex As Exception
-            If Not GetDebugMode() = 1 Then Return Nothing
+            If Not GetDebugMode() = DebugModeTypes.reportError Then Return Nothing
             ReportError(ex, "frmOverviewDispatch.PopulateFaxGridWithEmails: System was unable to complete the operation", "ERROR IN frmOverviewDispatch.PopulateFaxGridWithEmails")
             Return Nothing
         End Try
@@ -230,7 +230,7 @@ Partial Public Class frmDispatchOverviewScreen
 
             Return table
         Catch ex As Exception
-            If Not GetDebugMode() = 1 Then Return Nothing
+            If Not GetDebugMode() = DebugModeTypes.reportError Then Return Nothing
             ReportError(ex, "frmOverviewDispatch.PopulateFaxGridWithEmails: System was unable to complete the operation", "ERROR IN frmOverviewDispatch.PopulateFaxGridWithEmails")
             Return Nothing
         End Try
@@ -308,7 +308,7 @@ Partial Public Class frmDispatchOverviewScreen
             RefreshFormData(True, True, False, "Unused")
 
         Catch ex As Exception
-            If Not GetDebugMode() = 1 Then Exit Sub
+            If Not GetDebugMode() = DebugModeTypes.reportError Then Exit Sub
             ReportError(ex, "frmOverviewDispatch.cmdArchiveTickets_Click: System was unable to complete the operation", "ERROR IN frmOverviewDispatch.cmdArchiveTickets_Click")
         End Try
     End Sub
@@ -322,7 +322,7 @@ Partial Public Class frmDispatchOverviewScreen
             End If
 
         Catch ex As Exception
-            If Not GetDebugMode() = 1 Then Exit Sub
+            If Not GetDebugMode() = DebugModeTypes.reportError Then Exit Sub
             ReportError(ex, " tcOverviewScreen_SelectedIndexChanged: System was unable to complete the operation", "ERROR IN ")
         End Try
     End Sub
@@ -386,7 +386,7 @@ Partial Public Class frmDispatchOverviewScreen
             RefreshFormData(True, False, True, "Unused")
 
         Catch ex As Exception
-            If Not GetDebugMode() = 1 Then Exit Sub
+            If Not GetDebugMode() = DebugModeTypes.reportError Then Exit Sub
             ReportError(ex, "btnFaxAbandon_Click: System was unable to complete the operation", "ERROR IN btnFaxAbandon_Click")
         End Try
     End Sub
@@ -448,7 +448,7 @@ Partial Public Class frmDispatchOverviewScreen
             RefreshFormData(True, False, True, "Unused")
 
         Catch ex As Exception
-            If Not GetDebugMode() = 1 Then Exit Sub
+            If Not GetDebugMode() = DebugModeTypes.reportError Then Exit Sub
             ReportError(ex, "btnFaxAbandon_Click: System was unable to complete the operation", "ERROR IN btnFaxAbandon_Click")
         End Try
     End Sub

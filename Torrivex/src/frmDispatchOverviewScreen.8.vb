@@ -119,7 +119,7 @@ Partial Public Class frmDispatchOverviewScreen
 
         Catch ex As Exception
 
-            If GetDebugMode() = DebugMode.On Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "btnFaxNow_Click: System was unable to complete the operation", "ERROR IN btnFaxNow_Click")
             End If
         Finally
@@ -161,7 +161,7 @@ Partial Public Class frmDispatchOverviewScreen
             Call RefreshFormData(True, False, True, "Unused")
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.On Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "btnEmailNow_Click: System was unable to complete the operation", "ERROR IN btnEmailNow_Click")
             End If
         Finally
@@ -172,7 +172,7 @@ Partial Public Class frmDispatchOverviewScreen
             Dim newReport As New frmReports
             newReport.Show()
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.On Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmMain.cmdViewReports_Click(ByVal: System was unable to complete the operation", "ERROR IN frmMain.cmdViewReports_Click(ByVal")
             End If
         Finally
@@ -237,7 +237,7 @@ Partial Public Class frmDispatchOverviewScreen
             End If
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.On Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, " PopulateDamageDetails: System was unable to complete the operation", "ERROR IN ")
             End If
         Finally
@@ -258,7 +258,7 @@ Partial Public Class frmDispatchOverviewScreen
             Call PopulateDamageDetails(dgvDamages.SelectedRows(0).Cells("AssignmentID").Value)
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.On Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "fgDamages_Click: System was unable to complete the operation", "ERROR IN fgDamages_Click")
             End If
         Finally
@@ -281,7 +281,7 @@ Partial Public Class frmDispatchOverviewScreen
             DispatcherRemarks.Text = String.Empty
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.On Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, " BlankDamageDetails: System was unable to complete the operation", "ERROR IN BlankDamageDetails")
             End If
         Finally
@@ -305,7 +305,7 @@ Partial Public Class frmDispatchOverviewScreen
             End If
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.On Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, " cmdMarkDamageAsComplete_Click: System was unable to complete the operation", "ERROR IN ")
             End If
         Finally
@@ -328,7 +328,7 @@ Partial Public Class frmDispatchOverviewScreen
             End If
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.On Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, " SaveDamageDispatcherRemarks: System was unable to complete the operation", "ERROR IN SaveDamageDispatcherRemarks")
             End If
         Finally
@@ -357,7 +357,7 @@ Partial Public Class frmDispatchOverviewScreen
             Call RefreshFormData(True, False, True, "Unused")
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.On Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, " Button17_Click: System was unable to complete the operation", "ERROR IN Opening private locate screen")
             End If
         Finally
@@ -377,7 +377,7 @@ Partial Public Class frmDispatchOverviewScreen
             frmCustomerManager.ShowDialog()
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.On Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "cmdCustomerManager_Click: System was unable to complete the operation", "ERROR IN cmdCustomerManager_Click")
             End If
         Finally
@@ -414,7 +414,7 @@ Partial Public Class frmDispatchOverviewScreen
             Call RefreshFormData(True, False, True, "Unused")
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.On Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "btnHazardAbandon_Click: System was unable to complete the operation", "ERROR IN btnHazardAbandon_Click")
             End If
         Finally
@@ -452,7 +452,7 @@ Partial Public Class frmDispatchOverviewScreen
             Call RefreshFormData(True, False, True, "Unused")
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.On Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "btnHazardManual_Click: System was unable to complete the operation", "ERROR IN btnHazardManual_Click")
             End If
         Finally

@@ -193,7 +193,7 @@ Partial Public Class frmDispatchOverviewScreen
 
         Catch ex As Exception
             ' Errors are only shown in debug mode. Otherwise the caller just gets False.
-            If GetDebugMode() = DebugMode.DebugOn Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmLeadHand.PopulateLocatorSummary: System was unable to complete the operation", "ERROR IN frmLeadHand.PopulateLocatorSummary")
             End If
             Return False
@@ -243,7 +243,7 @@ Partial Public Class frmDispatchOverviewScreen
             RefreshFormData(True, False, True, "Unused")
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "btnEmailNow_Click: System was unable to complete the operation", "ERROR IN btnEmailNow_Click")
             End If
         End Try
@@ -278,7 +278,7 @@ Partial Public Class frmDispatchOverviewScreen
             RefreshFormData(True, True, False, "Unused")
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmDispatchOverview.btnPrintTickets_Click : System was unable to complete the operation", "ERROR IN frmDispatchOverview.btnPrintTickets_Click")
             End If
         Finally

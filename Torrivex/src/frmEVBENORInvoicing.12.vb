@@ -732,7 +732,7 @@ Partial Public Class frmEVBENORInvoicing
             Return BellTicketsDs.Tables(0)
         Catch ex As Exception
             ' Outside debug mode the error is swallowed and the caller only sees Nothing.
-            If GetDebugMode() = 1 Then ReportError(ex, "CreateNewBellLAc: System was unable to complete the operation", "ERROR IN CreateNewBellLAc")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "CreateNewBellLAc: System was unable to complete the operation", "ERROR IN CreateNewBellLAc")
             Return Nothing
         End Try
 

@@ -586,7 +586,7 @@ Partial Public Class frmEVBENORInvoicing
             End If
             CreateNewBellTorontoLac = LACREPORTds.Tables(0)
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = DebugMode.True Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "CreateNewBellTorontoLAc: System was unable to complete the operation", "ERROR IN CreateNewBellTorontoLAc")
             End If
             ' Any failure returns Nothing, and it is reported only in debug mode. Callers must

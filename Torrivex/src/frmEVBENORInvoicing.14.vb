@@ -93,7 +93,7 @@ Partial Public Class frmEVBENORInvoicing
             Refresh()
 
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "btnViewReport_click: System was unable to complete the operation", "ERROR IN btnViewReport_click")
             End If
         End Try
@@ -124,7 +124,7 @@ Partial Public Class frmEVBENORInvoicing
             End Using
             Process.Start(fileLocation)
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "ViewLACReport: System was unable to complete the operation", "ERROR IN ViewLACReport")
             End If
         End Try
@@ -155,7 +155,7 @@ Partial Public Class frmEVBENORInvoicing
             End Using
             Process.Start(fileLocation)
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "ViewLACReport: System was unable to complete the operation", "ERROR IN ViewLACReport")
             End If
         End Try
@@ -184,7 +184,7 @@ Partial Public Class frmEVBENORInvoicing
             End Using
             Process.Start(fileLocation)
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "ViewLACReport: System was unable to complete the operation", "ERROR IN ViewLACReport")
             End If
         End Try
@@ -213,7 +213,7 @@ Partial Public Class frmEVBENORInvoicing
             End Using
             Process.Start(fileLocation)
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "ViewLACReport: System was unable to complete the operation", "ERROR IN ViewLACReport")
             End If
         End Try
@@ -280,7 +280,7 @@ Partial Public Class frmEVBENORInvoicing
 
             frmCRVIewer.Show()
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "ViewInvoice: System was unable to complete the operation", "ERROR IN ViewInvoice")
             End If
         End Try
@@ -339,7 +339,7 @@ Partial Public Class frmEVBENORInvoicing
         Catch ex As Exception
             lblLacDetails.Text = "Marking failed"
             lblLacDetails.BackColor = SystemColors.Control
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "btnInvoice_Click: System was unable to complete the operation", "ERROR IN btnInvoice_Click")
             End If
         End Try
@@ -396,7 +396,7 @@ Partial Public Class frmEVBENORInvoicing
                 lblLacDetails.BackColor = SystemColors.Control
             End If
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "btnInvoice_Click: System was unable to complete the operation", "ERROR IN btnInvoice_Click")
             End If
         End Try

@@ -290,7 +290,7 @@ Partial Public Class frmEVBENORInvoicing
         Catch ex As Exception
             ' Errors are only reported in debug mode. Otherwise the caller just receives an empty
             ' string.
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "GetBellProductCode: System was unable to complete the operation", "ERROR IN GetBellProductCode")
             End If
 
@@ -483,7 +483,7 @@ Partial Public Class frmEVBENORInvoicing
             Return BellCode
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "GetBellProductCode: System was unable to complete the operation", "ERROR IN GetBellProductCode")
             End If
 
@@ -524,7 +524,7 @@ Partial Public Class frmEVBENORInvoicing
             Return LocAreaCode
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "GetBillingRate: System was unable to complete the operation", "ERROR IN GetBillingRate")
             End If
 

@@ -310,7 +310,7 @@ Partial Public Class frmEVBENORInvoicing
             Return CombinedDB
         Catch ex As Exception
             ' Outside debug mode the error is not shown, and the caller only sees Nothing.
-            If GetDebugMode() = DebugMode.DebugOn Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "CreateSuperReport: System was unable to complete the operation", "ERROR IN CreateSuperReport")
             End If
         End Try

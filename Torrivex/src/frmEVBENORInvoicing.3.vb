@@ -170,7 +170,7 @@ Partial Public Class frmEVBENORInvoicing
         Catch ex As Exception
             ' Outside debug mode the error is swallowed and the function returns Nothing, so
             ' callers must check for Nothing before using the table.
-            If GetDebugMode() = MsgBoxResult.Ok Then ReportError(ex, "CreateSuperReport: System was unable to complete the operation", "ERROR IN CreateSuperReport")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "CreateSuperReport: System was unable to complete the operation", "ERROR IN CreateSuperReport")
         End Try
     End Function
 

@@ -23,7 +23,7 @@ Partial Public Class frmEVBENORInvoicing
 
             Return rtrnValue
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "IsAfterHours: System was unable to complete the operation", "ERROR IN IsAfterHours")
             End If
             ' Any failure, including the holiday lookup, returns the hour and weekend result

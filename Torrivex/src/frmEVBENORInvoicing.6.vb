@@ -100,7 +100,7 @@ Partial Public Class frmEVBENORInvoicing
 
             Return firstCompleteDate
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugState.Debug Then
+            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "getFirstCompleteDate: System was unable to complete the operation", "ERROR IN getFirstCompleteDate")
                 Exit Function
             Else
@@ -127,7 +127,7 @@ Partial Public Class frmEVBENORInvoicing
             End If
             Return onPremise
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugState.Debug Then
+            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "getOnPremise: System was unable to complete the operation", "ERROR IN getOnPremise")
                 Exit Function
             Else
@@ -232,7 +232,7 @@ Partial Public Class frmEVBENORInvoicing
             Me.gridInvoices.DataSource = dtInvoices
 
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugState.Debug Then
+            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "LoadInvoicesListing: System was unable to complete the operation", "ERROR IN LoadInvoicesListing")
                 Exit Sub
             Else
@@ -403,7 +403,7 @@ Partial Public Class frmEVBENORInvoicing
 
             Return billingRate
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugState.Debug Then
+            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "GetBillingRate: System was unable to complete the operation", "ERROR IN GetBillingRate")
                 Return -1.0
             End If

@@ -145,7 +145,7 @@ Public Class frmFullSearchCriteria
             Me.Cursor = Cursors.Default
         Catch ex As Exception
             ' Errors are only reported in debug mode; otherwise they are dropped silently.
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmFullSearchCriteria.SetupSearchForm: System was unable to complete the operation", "ERROR IN frmFullSearchCriteria.SetupSearchForm")
             End If
         Finally
@@ -532,7 +532,7 @@ Public Class frmFullSearchCriteria
             ' bCancelled keeps its earlier value.
             Me.Close()
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmFullSearchCriteria.cmdAccept_Click: System was unable to complete the operation", "ERROR IN frmFullSearchCriteria.cmdAccept_Click")
             End If
         Finally

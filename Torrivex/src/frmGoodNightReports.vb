@@ -49,7 +49,7 @@ Public Class frmGoodNightReports
             loading = False
         Catch ex As Exception
             ' The error is reported only in debug mode. Otherwise the form just closes.
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 Call CodeConstructionTools.ReportError(ex, "frmGoodNightReports.frmGoodNightReports_Shown: System was unable to complete the operation", "ERROR IN frmGoodNightReports.frmGoodNightReports_Shown")
             End If
             Me.Close()

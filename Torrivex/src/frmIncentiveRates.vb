@@ -35,7 +35,7 @@ Public Class frmIncentiveRates
             Return True
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, _
                            "PopulateIncentiveRates: System was unable to complete the operation", "ERROR IN PopulateIncentiveRates")
             End If
@@ -86,7 +86,7 @@ Public Class frmIncentiveRates
 
             Return True
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, _
                            "cmdAccept_Click: System was unable to complete the operation", "ERROR IN cmdAccept_Click")
             End If

@@ -41,7 +41,7 @@ Public Class frmIncentiveRatesHourly
 
             Return True
         Catch ex As Exception
-            If GetDebugMode() = 1 Then : Call ReportError(ex, "PopulateIncentiveRates: System was unable to complete the operation", "ERROR IN PopulateIncentiveRates") : End If
+            If GetDebugMode() = DebugModeTypes.reportError Then : Call ReportError(ex, "PopulateIncentiveRates: System was unable to complete the operation", "ERROR IN PopulateIncentiveRates") : End If
             Return False
         Finally
         End Try
@@ -75,7 +75,7 @@ Public Class frmIncentiveRatesHourly
             MsgBox("Saved")
             Return True
         Catch ex As Exception
-            If GetDebugMode() = 1 Then : Call ReportError(ex, "cmdAccept_Click: System was unable to complete the operation", "ERROR IN cmdAccept_Click") : End If
+            If GetDebugMode() = DebugModeTypes.reportError Then : Call ReportError(ex, "cmdAccept_Click: System was unable to complete the operation", "ERROR IN cmdAccept_Click") : End If
             Return False
         Finally
         End Try

@@ -225,7 +225,7 @@ Partial Public Class frmLeadHand
             End With
 
         Catch ex As Exception
-            If GetDebugMode() = Debugmode.DevelopmentMode Then ReportError(ex, "PopulateTeamEvaluation: System was unable to complete the operation", "ERROR IN PopulateTeamEvaluation")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "PopulateTeamEvaluation: System was unable to complete the operation", "ERROR IN PopulateTeamEvaluation")
         Finally
 
             ' Runs on success and failure alike, so the wait cursor never sticks.
@@ -354,7 +354,7 @@ Partial Public Class frmLeadHand
             Return True
 
         Catch ex As Exception
-            If GetDebugMode() = Debugmode.DevelopmentMode Then ReportError(ex, "frmLeadHand.RefreshFormData: System was unable to complete the operation", "ERROR IN frmLeadHand.RefreshFormData")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmLeadHand.RefreshFormData: System was unable to complete the operation", "ERROR IN frmLeadHand.RefreshFormData")
             Return False
         Finally
 

@@ -43,7 +43,7 @@ Partial Public Class frmLeadHand
         Catch ex As Exception
             ' Errors are reported only when debug mode is 1. Otherwise they are swallowed, and
             ' exit stops at the step that failed.
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmLeadHand.cmdExit_Click: System was unable to complete the operation", "ERROR IN frmLeadHand.cmdExit_Click")
             End If
 
@@ -114,7 +114,7 @@ Partial Public Class frmLeadHand
             BuildContextMenuStrip()
 
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmLeadHand_Load: System was unable to complete the operation", "ERROR IN frmLeadHand_Load")
             End If
         End Try
@@ -326,7 +326,7 @@ Partial Public Class frmLeadHand
         Catch ex As Exception
             ' When debug mode is off the failure is silent, and the caller sees only the False
             ' return.
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmLeadHand.PopulateLocatorSummary: System was unable to complete the operation", "ERROR IN frmLeadHand.PopulateLocatorSummary")
             End If
 

@@ -205,7 +205,7 @@ Partial Public Class frmLeadHand
         Catch ex As Exception ' Catch
             ' TELL THE PROGRAMMER THAT AN ERROR HAS OCCURRED IF WE ARE
             ' IN DEBUG MODE
-            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.Mode.Debug Then
+            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmLeadHand.PopulateLocatorSummary: " + "System was unable to complete the operation", "ERROR IN frmLeadHand.PopulateLocatorSummary")
             End If
             Return False
@@ -341,7 +341,7 @@ Partial Public Class frmLeadHand
         Catch ex As Exception ' Catch
             ' TELL THE PROGRAMMER THAT AN ERROR HAS OCCURRED IF WE ARE
             ' IN DEBUG MODE
-            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.Mode.Debug Then
+            If CodeConstructionTools.GetDebugMode = CodeConstructionTools.DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmDispatchOverview.cmdReassignYourTickets_Click: " + "System was unable to complete the operation", "ERROR IN frmDispatchOverview.cmdReassignYourTickets_Click")
             End If
         Finally

@@ -112,7 +112,7 @@ Partial Public Class frmLeadHand
             Me.frmCompletion.LoadListViewWithRequestNumbers(0)
             Me.frmCompletion.DisplayAssignmentIfPossible(False)
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "cmdQuickAssign_Click: System was unable to complete the operation", "ERROR IN cmdQuickAssign_Click")
             End If
         Finally
@@ -161,7 +161,7 @@ Partial Public Class frmLeadHand
             cnnServerConnection.ExecuteNonQuery(strUpdateSQL)
             Return True
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "AssignLocateToLocator: System was unable to complete the operation", "ERROR IN AssignLocateToLocator")
             End If
         Finally
@@ -185,7 +185,7 @@ Partial Public Class frmLeadHand
             End If
             PopulateTeamEvaluation(selectedScope, calTeamPerformanceStartDate.SelectedDate, calTeamPerformanceEndDate.SelectedDate)
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, " cmdRegnerateEval_Click: System was unable to complete the operation", "ERROR IN cmdRegnerateEval_Click")
             End If
         Finally

@@ -34,7 +34,7 @@ Public Class frmLocateRegionManager
             End If
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmLocateRegionManager.UpdateRegionList: The system was unable to access the local database" & vbNewLine & _
                 "and is unable to start up. Please contact your " & vbNewLine & "support administrator for assistance", "ERROR IN UpdateSelectionList")
             End If
@@ -56,7 +56,7 @@ Public Class frmLocateRegionManager
             Dim Name = comboItem.name
             txtRegion.Text = Name
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmLocateRegionManager.cbSelectRegion_SelectedIndexChanged: System was unable to complete the operation", "ERROR IN frmUserManager.cbCustomers_SelectedIndexChanged")
             End If
         Finally
@@ -81,7 +81,7 @@ Public Class frmLocateRegionManager
                 Return True
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmLocateRegionManager.RegionExists: System was unable to complete the operation", "ERROR IN frmUserManager.cmdSave_Click")
             End If
         Finally
@@ -123,7 +123,7 @@ Public Class frmLocateRegionManager
             EmptyFileds()
             ExitForm()
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmLocateRegionManager.cmdSave_Click: System was unable to complete the operation", "ERROR IN frmUserManager.cmdSave_Click")
             End If
         Finally
@@ -154,7 +154,7 @@ Public Class frmLocateRegionManager
                 MsgBox(" No updates perfomed please enter a sub region.", vbOKOnly, "OPERATION NOT COMPLETED")
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmLocateRegionManager.UpdateRegion: System was unable to complete the operation", "ERROR IN frmUserManager.cmdSave_Click")
             End If
         Finally
@@ -179,7 +179,7 @@ Public Class frmLocateRegionManager
             UpdateRegionList()
             Result = True
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmLocateRegionManager.AddRegion: System was unable to complete the operation", "ERROR IN frmUserManager.cmdSave_Click")
             End If
         Finally
@@ -193,7 +193,7 @@ Public Class frmLocateRegionManager
             Dim sqlString As String = "SELECT MAX(RegionID) FROM tbAdmin_RegionList LIMIT 1;"
             Return cnn.SelectScalar(sqlString, True, False)
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmLocateRegionManager.AddRegion: System was unable to complete the operation", "ERROR IN frmUserManager.cmdSave_Click")
             End If
         Finally
@@ -206,7 +206,7 @@ Public Class frmLocateRegionManager
                                       & SubRegionName & "'," & RegionId & ");"
             cnn.ExecuteNonQuery(sqlString)
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmLocateRegionManager.AddRegion: System was unable to complete the operation", "ERROR IN frmUserManager.cmdSave_Click")
             End If
         Finally
@@ -223,7 +223,7 @@ Public Class frmLocateRegionManager
                 Return False
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmLocateRegionManager.SubRegionExists: System was unable to complete the operation", "ERROR IN frmUserManager.cmdSave_Click")
             End If
         Finally
@@ -236,7 +236,7 @@ Public Class frmLocateRegionManager
             PrivateLocate.PopulateRegion()
             ExitForm()
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmLocateRegionManager.btnExitRegion_Click: System was unable to complete the operation", "ERROR IN frmPrivateEntry.cmdExit_Click")
             End If
         Finally

@@ -125,7 +125,7 @@ Public Class frmLocatorOverview
             ' As in the other handlers, errors are reported only when debug mode is 1. Otherwise
             ' they are silent, and this function returns Nothing, which the caller binds as the
             ' grid's data.
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmLocatorOverview.PopulateGrid: System was unable to complete the operation", "ERROR IN frmLocatorOverview.PopulateGrid")
             End If
             Return Nothing
@@ -164,7 +164,7 @@ Public Class frmLocatorOverview
             End If
             Return True
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmLeadHand.RefreshFormData: System was unable to complete the operation", "ERROR IN frmLeadHand.RefreshFormData")
             End If
             Return False
@@ -177,7 +177,7 @@ Public Class frmLocatorOverview
             Me.frmCompletion.LoadListViewWithRequestNumbers(0)
             Return True
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmLeadHand.RefreshFormData: System was unable to complete the operation", "ERROR IN frmLeadHand.RefreshFormData")
             End If
             Return False
@@ -237,7 +237,7 @@ Public Class frmLocatorOverview
             'Set up the context menu strip
             BuildContextMenuStrip()
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmLocatorOverview_Load: System was unable to complete the operation", "ERROR IN frmLocatorOverview_Load")
             End If
         Finally
@@ -360,7 +360,7 @@ Public Class frmLocatorOverview
             Me.dgvLocatorSummary.Update()
             Return True
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmLeadHand.PopulateLocatorSummary: System was unable to complete the operation", "ERROR IN frmLeadHand.PopulateLocatorSummary")
             End If
             Return False
@@ -391,7 +391,7 @@ Public Class frmLocatorOverview
                 Me.Dispose()
             End If
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmLeadHand.cmdExit_Click: System was unable to complete the operation", "ERROR IN frmLeadHand.cmdExit_Click")
             End If
         End Try
@@ -427,7 +427,7 @@ Public Class frmLocatorOverview
                 frmCompletion.Activate()
             End If
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmLeadHand.fgOutstandingWork_Click: System was unable to complete the operation", "ERROR IN frmLeadHand.fgOutstandingWork_Click")
             End If
         Finally
@@ -501,7 +501,7 @@ Public Class frmLocatorOverview
                 wbMap.Document.InvokeScript("resizeMap", New Object() {wbMap.Width - 16, wbMap.Height - 16})
             End If
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmLocatorOverview.PopulateMap: System was unable to complete the operation", "ERROR IN frmLocatorOverview.PopulateMap")
             End If
         End Try
@@ -568,7 +568,7 @@ Public Class frmLocatorOverview
                 End If
             End If
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmLocatorOverview.RefreshLabels: System was unable to complete the operation", "ERROR IN frmLocatorOverview.RefreshLabels")
             End If
         Finally
@@ -608,7 +608,7 @@ Public Class frmLocatorOverview
                 End If
             End If
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, " LoadColumnInformation: System was unable to complete the operation", "ERROR IN LoadColumnInformation")
             End If
         End Try
@@ -637,7 +637,7 @@ Public Class frmLocatorOverview
             ' Overwrites the previous file in the startup folder.
             dt.WriteXml(Application.StartupPath & "\ColumnInformationLocator.xml")
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, " SaveColumnInformation: System was unable to complete the operation", "ERROR IN SaveColumnInformation")
             End If
         End Try
@@ -669,7 +669,7 @@ Public Class frmLocatorOverview
                 End If
             Next
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, " SetupGrid: System was unable to complete the operation", "ERROR IN SetupGrid")
             End If
         End Try
@@ -713,7 +713,7 @@ Public Class frmLocatorOverview
                     grid.Columns(pair.Key).DisplayIndex = pair.Value
                 End If
             Catch ex As Exception
-                If CodeConstructionTools.GetDebugMode = 1 Then
+                If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                     CodeConstructionTools.ReportError(ex, " ReorderColumns: System was unable to complete the operation", "ERROR IN ReorderColumns")
                 End If
             End Try
@@ -737,7 +737,7 @@ Public Class frmLocatorOverview
                 ColumnOrderDict.Item(e.Column.Name) = e.Column.DisplayIndex
             End If
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, " ColumnDisplayIndexChanged: System was unable to complete the operation", "ERROR IN ColumnDisplayIndexChanged")
             End If
         End Try
@@ -774,7 +774,7 @@ Public Class frmLocatorOverview
                 e.Graphics.DrawLine(rowSelectedPen, left, bottom, right, bottom)
             End If
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode = 1 Then
+            If CodeConstructionTools.GetDebugMode = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, " RowPostPaint: System was unable to complete the operation", "ERROR IN RowPostPaint")
             End If
         End Try
@@ -801,7 +801,7 @@ Public Class frmLocatorOverview
                 End If
             End If
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmLocatorOverview_Resize: System was unable to complete the operation", "ERROR IN frmLocatorOverview_Resize")
             End If
         End Try

@@ -160,7 +160,7 @@ Friend Class frmMain
             EnableValidCmdButtons()
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "frmMain.cmdUpload_Click: System was unable to complete the operation", "ERROR IN frmMain.cmdUpload_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "frmMain.cmdUpload_Click: System was unable to complete the operation", "ERROR IN frmMain.cmdUpload_Click")
         Finally
             ' The progress bar and label are reset on every path, including after an exception.
             prgsDownloadStatus.Visible = False
@@ -248,7 +248,7 @@ Friend Class frmMain
             End If
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "frmMain_Load: System was unable to complete the operation", "ERROR IN frmMain_Load")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "frmMain_Load: System was unable to complete the operation", "ERROR IN frmMain_Load")
         Finally
 
         End Try
@@ -284,7 +284,7 @@ Friend Class frmMain
 
             Next
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "LoadClearOptions: System was unable to complete the operation", "ERROR IN LoadClearOptions")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "LoadClearOptions: System was unable to complete the operation", "ERROR IN LoadClearOptions")
         End Try
 
 
@@ -589,7 +589,7 @@ Friend Class frmMain
             End Select
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "PositionButtons: System was unable to complete the operation", "ERROR IN PositionButtons")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "PositionButtons: System was unable to complete the operation", "ERROR IN PositionButtons")
         Finally
 
         End Try
@@ -607,7 +607,7 @@ Friend Class frmMain
             Me.Hide()
             newFrm.Show()
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "frmMain.cmdUpdateBillingRatesHourly_Click: System was unable to complete the operation", "ERROR IN frmMain.cmdUpdateBillingRatesHourly_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "frmMain.cmdUpdateBillingRatesHourly_Click: System was unable to complete the operation", "ERROR IN frmMain.cmdUpdateBillingRatesHourly_Click")
 
         Finally
 
@@ -622,7 +622,7 @@ Friend Class frmMain
             Me.Hide()
             newFrm.Show()
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "frmMain.cmdUpdateBillingRates_Click: System was unable to complete the operation", "ERROR IN frmMain.cmdUpdateBillingRates_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "frmMain.cmdUpdateBillingRates_Click: System was unable to complete the operation", "ERROR IN frmMain.cmdUpdateBillingRates_Click")
 
         Finally
 
@@ -637,7 +637,7 @@ Friend Class frmMain
             Me.Hide()
             newFrm.Show()
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "frmMain.cmdUpdateBillingRates_Click: System was unable to complete the operation", "ERROR IN frmMain.cmdUpdateBillingRates_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "frmMain.cmdUpdateBillingRates_Click: System was unable to complete the operation", "ERROR IN frmMain.cmdUpdateBillingRates_Click")
 
         Finally
 
@@ -653,7 +653,7 @@ Friend Class frmMain
             newFrm.Show()
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "frmMain.cmdUpdateBillingRates_Click: System was unable to complete the operation", "ERROR IN frmMain.cmdUpdateBillingRates_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "frmMain.cmdUpdateBillingRates_Click: System was unable to complete the operation", "ERROR IN frmMain.cmdUpdateBillingRates_Click")
 
         Finally
 
@@ -1043,7 +1043,7 @@ Friend Class frmMain
             DetermineIfUserDownloadFieldTickets = blnReturned
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "DetermineIfUserCanAddTickets: System was unable to complete the operation", "ERROR IN DetermineIfUserCanAddTickets")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "DetermineIfUserCanAddTickets: System was unable to complete the operation", "ERROR IN DetermineIfUserCanAddTickets")
             Return False
         Finally
 
@@ -1076,7 +1076,7 @@ Friend Class frmMain
             DetermineIfUserCanBill = blnReturned
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "DetermineIfUserCanBill: System was unable to complete the operation", "ERROR IN DetermineIfUserCanAddTickets")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "DetermineIfUserCanBill: System was unable to complete the operation", "ERROR IN DetermineIfUserCanAddTickets")
             Return False
         Finally
 
@@ -1138,7 +1138,7 @@ Friend Class frmMain
             Return blnReturned
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "DetermineIfUserCanSelfAssign: System was unable to complete the operation", "ERROR IN DetermineIfUserCanSelfAssign")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "DetermineIfUserCanSelfAssign: System was unable to complete the operation", "ERROR IN DetermineIfUserCanSelfAssign")
             Return False
         Finally
 
@@ -1174,7 +1174,7 @@ Friend Class frmMain
             Return blnReturned
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "DetermineIfUserCanViewGoodNight: System was unable to complete the operation", "ERROR IN DetermineIfUserCanViewGoodNight")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "DetermineIfUserCanViewGoodNight: System was unable to complete the operation", "ERROR IN DetermineIfUserCanViewGoodNight")
             Return False
         Finally
 
@@ -1210,7 +1210,7 @@ Friend Class frmMain
             Return blnReturned
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "DetermineIfUserCanAddHolidays: System was unable to complete the operation", "ERROR IN DetermineIfUserCanAddHolidays")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "DetermineIfUserCanAddHolidays: System was unable to complete the operation", "ERROR IN DetermineIfUserCanAddHolidays")
             Return False
         Finally
 
@@ -1246,7 +1246,7 @@ Friend Class frmMain
             DetermineIfUserCanAddTickets = False
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "DetermineIfUserCanAddTickets: System was unable to complete the operation", "ERROR IN DetermineIfUserCanAddTickets")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "DetermineIfUserCanAddTickets: System was unable to complete the operation", "ERROR IN DetermineIfUserCanAddTickets")
             Return False
         Finally
 
@@ -1276,7 +1276,7 @@ Friend Class frmMain
             DetermineIfUserCanDoDrawings = blnReturned
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "DetermineIfUserCanDoDrawings: System was unable to complete the operation", "ERROR IN DetermineIfUserCanDoDrawings")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "DetermineIfUserCanDoDrawings: System was unable to complete the operation", "ERROR IN DetermineIfUserCanDoDrawings")
             Return False
         Finally
 
@@ -1335,7 +1335,7 @@ Friend Class frmMain
             DetermineIfUserCanDoCompletions = blnReturned
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "frmMain.DetermineIfUserCanDoCompletions: System was unable to complete the operation", "ERROR IN frmMain.DetermineIfUserCanDoCompletions")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "frmMain.DetermineIfUserCanDoCompletions: System was unable to complete the operation", "ERROR IN frmMain.DetermineIfUserCanDoCompletions")
             Return False
         Finally
 
@@ -1361,7 +1361,7 @@ Friend Class frmMain
             Close()
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "frmMain.cmdLogOff_Click: System was unable to complete the operation", "ERROR IN frmMain.cmdLogOff_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "frmMain.cmdLogOff_Click: System was unable to complete the operation", "ERROR IN frmMain.cmdLogOff_Click")
 
         Finally
 
@@ -1383,7 +1383,7 @@ Friend Class frmMain
             newfrm.Show()
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "frmMain.cmdUserManager_Click: System was unable to complete the operation", "ERROR IN frmMain.cmdUserManager_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "frmMain.cmdUserManager_Click: System was unable to complete the operation", "ERROR IN frmMain.cmdUserManager_Click")
 
         Finally
 
@@ -1399,7 +1399,7 @@ Friend Class frmMain
             newfrm.Show()
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "frmMain.cmdUserManager_Click: System was unable to complete the operation", "ERROR IN frmMain.cmdUserManager_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "frmMain.cmdUserManager_Click: System was unable to complete the operation", "ERROR IN frmMain.cmdUserManager_Click")
 
         Finally
 
@@ -1414,7 +1414,7 @@ Friend Class frmMain
             newFrm.Show()
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "frmMain.cmdViewReports_Click(ByVal: System was unable to complete the operation", "ERROR IN frmMain.cmdViewReports_Click(ByVal")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "frmMain.cmdViewReports_Click(ByVal: System was unable to complete the operation", "ERROR IN frmMain.cmdViewReports_Click(ByVal")
 
         Finally
 
@@ -1446,7 +1446,7 @@ Friend Class frmMain
 
             End If
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "cmdRefreshSystemData_Click: System was unable to complete the operation", "ERROR IN cmdRefreshSystemData_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "cmdRefreshSystemData_Click: System was unable to complete the operation", "ERROR IN cmdRefreshSystemData_Click")
 
         Finally
 
@@ -1461,7 +1461,7 @@ Friend Class frmMain
             AuxFrm.Show()
             Me.Hide()
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "cmdCreateAuxilaryDrawing_Click: System was unable to complete the operation", "ERROR IN cmdCreateAuxilaryDrawing_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "cmdCreateAuxilaryDrawing_Click: System was unable to complete the operation", "ERROR IN cmdCreateAuxilaryDrawing_Click")
 
         Finally
 
@@ -1488,7 +1488,7 @@ Friend Class frmMain
             MsgBox("Operation completed, the database is reset.", MsgBoxStyle.Information, "OPERATION COMPLETED")
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "cmdBlankDatabase_Click: System was unable to complete the operation", "ERROR IN cmdBlankDatabase_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "cmdBlankDatabase_Click: System was unable to complete the operation", "ERROR IN cmdBlankDatabase_Click")
 
         Finally
 
@@ -1590,7 +1590,7 @@ Friend Class frmMain
             cmdDownloadWorkInTheField.Visible = True
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "cmdDownloadWorkInTheField_Click: System was unable to complete the operation", "ERROR IN cmdDownloadWorkInTheField_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "cmdDownloadWorkInTheField_Click: System was unable to complete the operation", "ERROR IN cmdDownloadWorkInTheField_Click")
             cmdDownloadWorkInTheField.Visible = True
         Finally
 
@@ -1635,7 +1635,7 @@ Friend Class frmMain
             End If
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "There has been an error generating Announcments: Please check your internet connection", "ERROR IN GenerateAnnouncements")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "There has been an error generating Announcments: Please check your internet connection", "ERROR IN GenerateAnnouncements")
         End Try
 
     End Function
@@ -1646,7 +1646,7 @@ Friend Class frmMain
             newfrm.Show()
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "frmMain.cmdAnnouncements_Click: System was unable to complete the operation", "ERROR IN frmMain.cmdAnnouncements_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "frmMain.cmdAnnouncements_Click: System was unable to complete the operation", "ERROR IN frmMain.cmdAnnouncements_Click")
 
         Finally
 
@@ -1660,7 +1660,7 @@ Friend Class frmMain
             newfrm.Show()
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "frmMain.cmdAnnouncements_Click: System was unable to complete the operation", "ERROR IN frmMain.cmdAnnouncements_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "frmMain.cmdAnnouncements_Click: System was unable to complete the operation", "ERROR IN frmMain.cmdAnnouncements_Click")
 
         Finally
 
@@ -1761,7 +1761,7 @@ Friend Class frmMain
             End If
             Me.Refresh()
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "frmMain.cmdDownloadAssignments.Click: System was unable to complete the operation", "ERROR IN frmMain.cmdDownloadAssignments.Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "frmMain.cmdDownloadAssignments.Click: System was unable to complete the operation", "ERROR IN frmMain.cmdDownloadAssignments.Click")
 
         Finally
             Me.Cursor = Cursors.Default
@@ -1918,7 +1918,7 @@ Friend Class frmMain
             cmdCancelDownload.Visible = False
             txtServerConnectionStatus.Text = "Cancelling Download at Next Checkpoint.........."
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, " cmdCancelDownload_Click: System was unable to complete the operation", "ERROR IN cmdCancelDownload_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, " cmdCancelDownload_Click: System was unable to complete the operation", "ERROR IN cmdCancelDownload_Click")
 
         Finally
 
@@ -1931,7 +1931,7 @@ Friend Class frmMain
 
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, " Run360ProgramUpdate: System was unable to complete the operation", "ERROR IN Run360ProgramUpdate")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, " Run360ProgramUpdate: System was unable to complete the operation", "ERROR IN Run360ProgramUpdate")
 
         Finally
 
@@ -1966,7 +1966,7 @@ Friend Class frmMain
             newfrm.Show()
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "frmMain.cmdUserManager_Click: System was unable to complete the operation", "ERROR IN frmMain.cmdUserManager_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "frmMain.cmdUserManager_Click: System was unable to complete the operation", "ERROR IN frmMain.cmdUserManager_Click")
 
         Finally
 
@@ -1981,7 +1981,7 @@ Friend Class frmMain
             rfrm.Show()
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "cmdRouteSheet_Click: System was unable to complete the operation", "ERROR IN cmdRouteSheet_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "cmdRouteSheet_Click: System was unable to complete the operation", "ERROR IN cmdRouteSheet_Click")
 
         Finally
 
@@ -2041,7 +2041,7 @@ Friend Class frmMain
             End If
 
         Catch s As Exception
-            If GetDebugMode() = 1 Then ReportError(s, "frmMain_Shown: System was unable to complete the operation", "ERROR IN frmMain_Shown")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "frmMain_Shown: System was unable to complete the operation", "ERROR IN frmMain_Shown")
         Finally
 
 

@@ -177,7 +177,7 @@ Public Class frmManageGroupings
 
         Catch excError As Exception
             ' Errors are shown only in debug mode, and the form stays open.
-            If GetDebugMode() = 1 Then ReportError(excError, "frmManageGroupings.cmdAssignTicketsToGroup_Click: System was unable to complete the operation", "ERROR IN frmManageGroupings.cmdAssignTicketsToGroup_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(excError, "frmManageGroupings.cmdAssignTicketsToGroup_Click: System was unable to complete the operation", "ERROR IN frmManageGroupings.cmdAssignTicketsToGroup_Click")
             Exit Sub
         Finally
         End Try
@@ -220,7 +220,7 @@ Public Class frmManageGroupings
             Next
 
         Catch excError As Exception
-            If GetDebugMode() = 1 Then ReportError(excError, "frmManageGroupings_Load: System was unable to complete the operation", "ERROR IN frmManageGroupings_Load")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(excError, "frmManageGroupings_Load: System was unable to complete the operation", "ERROR IN frmManageGroupings_Load")
             Exit Sub
         Finally
         End Try

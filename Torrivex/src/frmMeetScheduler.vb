@@ -147,7 +147,7 @@ Partial Public Class frmMeetScheduler
 
         Catch ex As Exception
             ' Outside debug mode a failure is silent, and the False return is the only signal.
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "Populate: System was unable to complete the operation", "ERROR IN Populate")
             End If
 
@@ -272,7 +272,7 @@ Partial Public Class frmMeetScheduler
 
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmMeetScheduler.cmdExit_Click: System was unable to complete the operation", "ERROR IN frmMeetScheduler.cmdExit_Click")
             End If
             ' After an exception the form stays open and _Cancelled keeps its previous value.
@@ -326,7 +326,7 @@ Partial Public Class frmMeetScheduler
             End If
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmDispatchOverviewScreen_Load: System was unable to complete the operation", "ERROR IN frmDispatchOverviewScreen_Load")
             End If
         End Try
@@ -362,7 +362,7 @@ Partial Public Class frmMeetScheduler
             End If
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "cmdAccept_Click: System was unable to complete the operation", "ERROR IN cmdAccept_Click")
             End If
         End Try
@@ -555,7 +555,7 @@ Partial Public Class frmMeetScheduler
             Next
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmMeetScheduler.AddUsersAppointmentSchedule: System was unable to complete the operation", "ERROR IN frmMeetScheduler.AddUsersAppointmentSchedule")
             End If
         End Try

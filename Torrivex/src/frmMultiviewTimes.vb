@@ -293,7 +293,7 @@ Public Class frmMultiviewTimes
             ' Any parse failure stops loading at that field, and the remaining pickers keep their
             ' defaults. The error is reported only when GetDebugMode() returns 1; otherwise it is
             ' ignored.
-            If GetDebugMode() = 1 Then ReportError(ex, "frmMultiviewTimes_Load: System was unable to complete the operation", "ERROR IN frmMultiviewTimes_Load")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmMultiviewTimes_Load: System was unable to complete the operation", "ERROR IN frmMultiviewTimes_Load")
         End Try
     End Sub
 

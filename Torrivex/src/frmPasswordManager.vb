@@ -76,7 +76,7 @@ line50:
             cmdCancel.PerformClick()
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "frmUserManager.cmdSave_Click: System was unable to complete the operation", "ERROR IN frmUserManager.cmdSave_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmUserManager.cmdSave_Click: System was unable to complete the operation", "ERROR IN frmUserManager.cmdSave_Click")
         Finally
 
         End Try

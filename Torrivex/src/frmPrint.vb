@@ -44,7 +44,7 @@ Public Class frmPrint
                 dotmatrix.Close()
                 dotmatrix.Dispose()
             End If
-            If GetDebugMode() = 1 Then ReportError(e, "Print: System was unable to complete the operation", "ERROR IN Print")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(e, "Print: System was unable to complete the operation", "ERROR IN Print")
         Finally
         End Try
 

@@ -238,7 +238,7 @@ Friend Class frmPrivateEntryDordeZo
 
             Return True
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then Call ReportError(ex, "frmPrivateEntry.SaveNewAssignment: System was unable to complete the operation", "ERROR IN frmPrivateEntry.SaveNewAssignment")
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, "frmPrivateEntry.SaveNewAssignment: System was unable to complete the operation", "ERROR IN frmPrivateEntry.SaveNewAssignment")
             Return False
         Finally
         End Try
@@ -257,7 +257,7 @@ Friend Class frmPrivateEntryDordeZo
             GetAssignmentID = cnn.SelectScalar(selectSQL, True, False)
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then Call ReportError(ex, "frmPrivateEntry.GetAssignmentID: The system was unable to access the local database" + vbCrLf + _
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, "frmPrivateEntry.GetAssignmentID: The system was unable to access the local database" + vbCrLf + _
                             "and is unable to start up. Please contact your " + vbCrLf + _
                             "support administrator for assistance", "ERROR IN UpdateSelectionList")
         Finally
@@ -286,7 +286,7 @@ Friend Class frmPrivateEntryDordeZo
             End If
             Return False
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then Call ReportError(ex, "UpdateSelectionList: The system was unable to access the local database" + vbCrLf + _
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, "UpdateSelectionList: The system was unable to access the local database" + vbCrLf + _
                             "and is unable to start up. Please contact your " + vbCrLf + _
                             "support administrator for assistance", "ERROR IN UpdateSelectionList")
             Return False
@@ -308,7 +308,7 @@ Friend Class frmPrivateEntryDordeZo
             Next
             Return True
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 Call ReportError(ex, "frmPrivateEntry.ClearAllTextboxesAndCheckboxes: System was unable to complete the operation", "ERROR IN frmPrivateEntry.ClearAllTextboxesAndCheckboxes")
             End If
             Return False
@@ -328,7 +328,7 @@ Friend Class frmPrivateEntryDordeZo
                 Exit Sub
             End If
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 Call ReportError(ex, "frmPrivateEntry.cmdExit_Click: System was unable to complete the operation", "ERROR IN frmPrivateEntry.cmdExit_Click")
             End If
         Finally
@@ -354,7 +354,7 @@ Friend Class frmPrivateEntryDordeZo
                 cbRegion.SelectedIndex = 0
             End If
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then Call ReportError(ex, "frmPrivateEntry.PopulateRegion: The system was unable to access the local database" + vbCrLf + _
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, "frmPrivateEntry.PopulateRegion: The system was unable to access the local database" + vbCrLf + _
                             "and is unable to start up. Please contact your " + vbCrLf + _
                             "support administrator for assistance", "ERROR IN UpdateSelectionList")
         Finally
@@ -378,7 +378,7 @@ Friend Class frmPrivateEntryDordeZo
                 cbSubRegion.SelectedIndex = 0
             End If
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then Call ReportError(ex, "PopulateSubRegion: The system was unable to access the local database" + vbCrLf + _
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, "PopulateSubRegion: The system was unable to access the local database" + vbCrLf + _
                             "and is unable to start up. Please contact your " + vbCrLf + _
                             "support administrator for assistance", "ERROR IN UpdateSelectionList")
         Finally
@@ -436,7 +436,7 @@ Friend Class frmPrivateEntryDordeZo
             Return True
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then Call ReportError(ex, " : System was unable to complete the operation", "ERROR IN ")
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, " : System was unable to complete the operation", "ERROR IN ")
             Return False
         Finally
             If frm IsNot Nothing Then frm.Dispose()
@@ -491,7 +491,7 @@ Friend Class frmPrivateEntryDordeZo
 
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 Call ReportError(ex, "frmPrivateEntry.cmdSave_Click: System was unable to complete the operation", "ERROR IN frmPrivateEntry.cmdSave_Click")
             End If
         Finally
@@ -568,7 +568,7 @@ Friend Class frmPrivateEntryDordeZo
 
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 Call ReportError(ex, "frmPrivateEntry.cbExcavatorID_SelectedIndexChanged: System was unable to complete the operation", "ERROR IN frmPrivateEntry.cbExcavatorID_SelectedIndexChanged")
             End If
         Finally
@@ -588,7 +588,7 @@ Friend Class frmPrivateEntryDordeZo
             frm.Dispose()
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 Call ReportError(ex, "frmPrivateEntry.cmdCustomerManager_Click: System was unable to complete the operation", "ERROR IN frmPrivateEntry.cmdCustomerManager_Click")
             End If
         Finally
@@ -607,7 +607,7 @@ Friend Class frmPrivateEntryDordeZo
             PopulateSubRegion(regionID)
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 Call ReportError(ex, "frmPrivateEntry.LocateRegionName_SelectedIndexChanged: System was unable to complete the operation", "ERROR IN frmPrivateEntry.LocateRegionName_SelectedIndexChanged")
             End If
         Finally
@@ -626,7 +626,7 @@ Friend Class frmPrivateEntryDordeZo
             frm.Dispose()
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 Call ReportError(ex, "frmPrivateEntry.cmdRegionManager_Click: System was unable to complete the operation", "ERROR IN frmPrivateEntry.cmdCustomerManager_Click")
             End If
         Finally
@@ -660,7 +660,7 @@ Friend Class frmPrivateEntryDordeZo
             Return Out
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 Call ReportError(ex, "frmPrivateEntry.CleanString: System was unable to complete the operation", "ERROR IN frmPrivateEntry.CleanString")
             End If
             Return input

@@ -99,7 +99,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
                         End If
                     Next
                 Catch ex As Exception
-                    If CodeConstructionTools.GetDebugMode() = 1 Then
+                    If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                         CodeConstructionTools.ReportError(ex, "frmPrivateEntry.frmPrivateEntry_Load: System was unable to complete the operation", "ERROR IN frmPrivateEntry.frmPrivateEntry_Load")
                     End If
                 End Try

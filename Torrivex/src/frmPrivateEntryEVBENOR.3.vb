@@ -300,7 +300,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
         Catch ex As Exception
             ' Errors are shown only in debug mode. Otherwise the caller gets False with no
             ' message.
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 Call ReportError(ex, "frmPrivateEntry.SaveNewAssignment: System was unable to complete the operation", "ERROR IN frmPrivateEntry.SaveNewAssignment")
             End If
             Return False

@@ -29,7 +29,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
             End If
 
         Catch ex As Exception
-            If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then
+            If VelviDex.CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 VelviDex.CodeConstructionTools.ReportError(ex, "frmPrivateEntry.cmdSave_Click: System was unable to complete the operation", _
                                                            "ERROR IN frmPrivateEntry.cmdSave_Click")
             End If
@@ -107,7 +107,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
             If Not formIsLoading = True Then WorkDoneFor.Text = ExcavatorChoice.name
 
         Catch ex As Exception
-            If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then
+            If VelviDex.CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 VelviDex.CodeConstructionTools.ReportError(ex, "frmPrivateEntry.cbExcavatorID_SelectedIndexChanged: System was unable to complete the operation", _
                                                            "ERROR IN frmPrivateEntry.cbExcavatorID_SelectedIndexChanged")
             End If
@@ -129,7 +129,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
             CM.ShowDialog()
             CM.Dispose()
         Catch ex As Exception
-            If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then
+            If VelviDex.CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 VelviDex.CodeConstructionTools.ReportError(ex, "frmPrivateEntry.cmdCustomerManager_Click: System was unable to complete the operation", _
                                                            "ERROR IN frmPrivateEntry.cmdCustomerManager_Click")
             End If
@@ -148,7 +148,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
             PopulateSubRegion(CInt(RegionID))
 
         Catch ex As Exception
-            If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then
+            If VelviDex.CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 VelviDex.CodeConstructionTools.ReportError(ex, "frmPrivateEntry.LocateRegionName_SelectedIndexChanged: System was unable to complete the operation", _
                                                            "ERROR IN frmPrivateEntry.LocateRegionName_SelectedIndexChanged")
             End If
@@ -168,7 +168,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
             LRM.ShowDialog()
             LRM.Dispose()
         Catch ex As Exception
-            If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then
+            If VelviDex.CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 VelviDex.CodeConstructionTools.ReportError(ex, "frmPrivateEntry.cmdRegionManager_Click: System was unable to complete the operation", _
                                                            "ERROR IN frmPrivateEntry.cmdCustomerManager_Click")
             End If

@@ -28,7 +28,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
             Next
             Return True
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "UpdateSelectionList: System was unable to complete the operation", "ERROR IN UpdateSelectionList")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "UpdateSelectionList: System was unable to complete the operation", "ERROR IN UpdateSelectionList")
             Return False
         End Try
     End Function
@@ -61,7 +61,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
             Next
             If cb.Items.Count <> 0 Then cb.SelectedIndex = 0
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "frmPrivateEntry.FillList: System was unable to complete the operation", "ERROR IN frmPrivateEntry.FillList")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmPrivateEntry.FillList: System was unable to complete the operation", "ERROR IN frmPrivateEntry.FillList")
         End Try
     End Sub
 
@@ -122,7 +122,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
                 ShowAppointment(frmMeet.AppointmentDate <> Nothing)
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "frmPrivateEntry.cmdAddAppointment_Click: System was unable to complete the operation", "ERROR IN frmPrivateEntry.cmdAddAppointment_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmPrivateEntry.cmdAddAppointment_Click: System was unable to complete the operation", "ERROR IN frmPrivateEntry.cmdAddAppointment_Click")
         Finally
             If frmMeet IsNot Nothing Then frmMeet.Dispose()
         End Try

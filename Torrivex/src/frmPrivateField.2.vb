@@ -361,7 +361,7 @@ end if
             CreateNewAutolog(CInt(NewAssignment), UserID, AutologTypes.PrivateCreated, "Private Created", Now, False)
             Return true
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = MsgBoxResult.Ok Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "frmPrivateEntry.SaveNewAssignment: System was unable to complete the operation", "ERROR IN frmPrivateEntry.SaveNewAssignment")
             End If
             Return False

@@ -48,7 +48,7 @@ Partial Friend Class frmPrivateField
 
         Catch ex As Exception
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmCompletions.SetupDetailDataGrid: System was unable to complete the operation", "ERROR IN frmCompletions.SetupDetailDataGrid")
             End If
 
@@ -112,7 +112,7 @@ Partial Friend Class frmPrivateField
             Return False
         Catch ex As Exception
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "UpdateSelectionList: The system was unable to access the local database" & vbCrLf & _
                 "and is unable to start up. Please contact your " & vbCrLf & _
                 "support administrator for assistance", "ERROR IN UpdateSelectionList")
@@ -162,7 +162,7 @@ Partial Friend Class frmPrivateField
         Return True
         Catch ex As Exception
 
-        If GetDebugMode() = 1 Then
+        If GetDebugMode() = DebugModeTypes.reportError Then
             ReportError(ex, "frmPrivateEntry.ClearAllTextboxesAndCheckboxes: System was unable to complete the operation", "ERROR IN frmPrivateEntry.ClearAllTextboxesAndCheckboxes")
         End If
 
@@ -182,7 +182,7 @@ Partial Friend Class frmPrivateField
             End If
         Catch ex As Exception
 
-        If GetDebugMode() = 1 Then
+        If GetDebugMode() = DebugModeTypes.reportError Then
             ReportError(ex, "frmPrivateEntry.cmdExit_Click: System was unable to complete the operation", "ERROR IN frmPrivateEntry.cmdExit_Click")
         End If
 
@@ -222,7 +222,7 @@ Partial Friend Class frmPrivateField
 
         Catch ex As Exception
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "PopulateRegion: The system was unable to access the local database" & vbCrLf & _
                 "and is unable to start up. Please contact your " & vbCrLf & _
                 "support administrator for assistance", "ERROR IN UpdateSelectionList")
@@ -283,7 +283,7 @@ Partial Friend Class frmPrivateField
             Return True
         Catch ex As Exception
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, " : System was unable to complete the operation", "ERROR IN ")
             End If
 
@@ -340,7 +340,7 @@ Partial Friend Class frmPrivateField
             If UserCategoryID = 1 Then _LocatorOverviewForm.RefreshAfterNewPrivate()
         Catch ex As Exception
 
-        If GetDebugMode() = 1 Then
+        If GetDebugMode() = DebugModeTypes.reportError Then
             ReportError(ex, "frmPrivateEntry.cmdSave_Click: System was unable to complete the operation", "ERROR IN frmPrivateEntry.cmdSave_Click")
         End If
 
@@ -405,7 +405,7 @@ Partial Friend Class frmPrivateField
 
         Catch ex As Exception
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmPrivateEntry.cbExcavatorID_SelectedIndexChanged: System was unable to complete the operation", "ERROR IN frmPrivateEntry.cbExcavatorID_SelectedIndexChanged")
             End If
 
@@ -433,7 +433,7 @@ Partial Friend Class frmPrivateField
 
         Catch ex As Exception
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmPrivateEntry.cmdCustomerManager_Click: System was unable to complete the operation", "ERROR IN frmPrivateEntry.cmdCustomerManager_Click")
             End If
 
@@ -456,7 +456,7 @@ Partial Friend Class frmPrivateField
             PopulateSubRegion(CInt(RegionID))
         Catch ex As Exception
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmPrivateEntry.LocateRegionName_SelectedIndexChanged: System was unable to complete the operation", "ERROR IN frmPrivateEntry.LocateRegionName_SelectedIndexChanged")
             End If
 
@@ -478,7 +478,7 @@ Partial Friend Class frmPrivateField
 
         Catch ex As Exception
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmPrivateEntry.cmdRegionManager_Click: System was unable to complete the operation", "ERROR IN frmPrivateEntry.cmdCustomerManager_Click")
             End If
 
@@ -516,7 +516,7 @@ Partial Friend Class frmPrivateField
             Return CleanedString
         Catch ex As Exception
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmPrivateEntry.CleanString: System was unable to complete the operation", "ERROR IN frmPrivateEntry.CleanString")
             End If
 
@@ -570,7 +570,7 @@ Partial Friend Class frmPrivateField
 
         Catch ex As Exception
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmPrivateEntry.PopulateRegion: The system was unable to access the local database" & vbCrLf & _
                 "and is unable to start up. Please contact your " & vbCrLf & _
                 "support administrator for assistance", "ERROR IN UpdateSelectionList")

@@ -259,7 +259,7 @@ Public Class frmReports
             End If
         Catch ex As Exception
             ' Errors are shown only when debug mode is 1; otherwise the click fails silently.
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmCompletions.HandleAdvancedReports: System was unable to complete the operation", "ERROR IN frmCompletions.HandleAdvancedReports")
             End If
             Return
@@ -311,7 +311,7 @@ Public Class frmReports
             rep.Produce()
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmCompletions.ReportButton_click: System was unable to complete the operation", "ERROR IN frmCompletions.ReportButton_click")
             End If
             Return

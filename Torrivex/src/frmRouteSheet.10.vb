@@ -355,7 +355,7 @@ Partial Public Class frmRouteSheet
 
         Catch ex As Exception
             ' Failures return Nothing, and the error is shown only when debug mode is 1.
-            If GetDebugMode() = 1 Then ReportError(ex, "CreateBellSummary: System was unable to complete the operation", "ERROR IN CreateBellSummary")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "CreateBellSummary: System was unable to complete the operation", "ERROR IN CreateBellSummary")
         Finally
 
         End Try
@@ -386,7 +386,7 @@ Partial Public Class frmRouteSheet
             Next
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "PopulateLocatorsListBox: System was unable to complete the operation", "ERROR IN PopulateLocatorsListBox")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "PopulateLocatorsListBox: System was unable to complete the operation", "ERROR IN PopulateLocatorsListBox")
         Finally
 
         End Try
@@ -429,7 +429,7 @@ Partial Public Class frmRouteSheet
             tcRouteSheets.DeselectTab(0) 'btwn can two tab pages share same grid? 
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "cmdCreateBellSummary_Click: System was unable to complete the operation", "ERROR IN ")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "cmdCreateBellSummary_Click: System was unable to complete the operation", "ERROR IN ")
         End Try
 
     End Sub

@@ -448,7 +448,7 @@ Partial Public Class frmRouteSheet
 
             ' Outside develop mode, any exception here is dropped without a message. That includes
             ' the ApplicationException raised for a missing table.
-            If GetDebugMode() = DebugMode.DebugOn Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
 
                 ReportError(ex, "cmdIncentiveProgramReport_click: System was unable to complete the operation", "ERROR IN cmdIncentiveProgramReport_click")
 
@@ -468,7 +468,7 @@ Partial Public Class frmRouteSheet
             Return
         Catch ex As Exception
 
-            If GetDebugMode() = DebugMode.DebugOn Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
 
                 ReportError(ex, " cmdExit_Click: System was unable to complete the operation", "ERROR IN cmdExit_Click")
 

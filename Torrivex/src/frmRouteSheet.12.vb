@@ -422,7 +422,7 @@ Partial Public Class frmRouteSheet
         Catch ex As Exception
             ' The error is only shown in debug mode. Otherwise the caller just gets Nothing and
             ' must handle it.
-            If GetDebugMode() = DebugMode.DebugON Then ReportError(ex, "CreateIncentiveReport2: System was unable to complete the operation", "ERROR IN CreateIncentiveReport2")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "CreateIncentiveReport2: System was unable to complete the operation", "ERROR IN CreateIncentiveReport2")
 
             Return Nothing
         Finally

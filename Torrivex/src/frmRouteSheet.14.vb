@@ -56,7 +56,7 @@ Partial Public Class frmRouteSheet
 
         Catch ex As Exception
             ' Errors are shown only when GetDebugMode() returns 1.
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "cmdIncentiveProgramReport_click: System was unable to complete the operation", "ERROR IN cmdIncentiveProgramReport_click")
             End If
         Finally

@@ -350,7 +350,7 @@ Partial Public Class frmRouteSheet
         Catch ex As Exception
             ' Errors are shown only in debug mode 1; otherwise the grid keeps the rows added
             ' before the failure.
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "PopulateUtilityGrid: System was unable to complete the operation", "ERROR IN PopulateUtilityGrid")
             End If
         End Try
@@ -611,7 +611,7 @@ Partial Public Class frmRouteSheet
         Catch ex As Exception
             ' Outside debug mode 1 a failure here is silent and the viewer keeps its previous
             ' report.
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "Button5_Click: System was unable to complete the operation", "ERROR IN Button5_Click")
             End If
         End Try

@@ -52,7 +52,7 @@ Partial Public Class frmRouteSheet
             CompTickets.Rows.Add(dr)
             dt = CompTickets
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "CompletedTicketsReport: System was unable to complete the operation", "ERROR IN CompletedTicketsReport")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "CompletedTicketsReport: System was unable to complete the operation", "ERROR IN CompletedTicketsReport")
             dt = Nothing
         End Try
         Return dt
@@ -96,7 +96,7 @@ Partial Public Class frmRouteSheet
             ' DeselectTab makes the tab after the first one current.
             tcRouteSheets.DeselectTab(0)
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "Button5_Click: System was unable to complete the operation", "ERROR IN Button5_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "Button5_Click: System was unable to complete the operation", "ERROR IN Button5_Click")
         End Try
     End Sub
 
@@ -174,7 +174,7 @@ Partial Public Class frmRouteSheet
             CompTickets.Rows.Add(dr)
             dt = CompTickets
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "CompletedTicketsReport: System was unable to complete the operation", "ERROR IN CompletedTicketsReport")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "CompletedTicketsReport: System was unable to complete the operation", "ERROR IN CompletedTicketsReport")
             dt = Nothing
         End Try
         Return dt

@@ -191,7 +191,7 @@ Partial Public Class frmRouteSheet
         Catch ex As Exception
             ' Outside debug mode any failure is dropped without a message, and the viewer keeps
             ' what it showed before.
-            If GetDebugMode() = DebugMode.DebugOn Then ReportError(ex, "Button11_Click: System was unable to complete the operation", "ERROR IN ChangeMarks")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "Button11_Click: System was unable to complete the operation", "ERROR IN ChangeMarks")
 
 
         End Try

@@ -79,7 +79,7 @@ Partial Public Class frmRouteSheet
             Call New MySqlDataAdapter(command).Fill(outstanding)
             Return outstanding
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "CreateOutstandingReport: System was unable to complete the operation", "ERROR IN CreateOutstandingReport")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "CreateOutstandingReport: System was unable to complete the operation", "ERROR IN CreateOutstandingReport")
             Return Nothing
         End Try
     End Function
@@ -115,7 +115,7 @@ Partial Public Class frmRouteSheet
                     Return CDbl(rates("Reassign"))
             End Select
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "GetBillingRate: System was unable to complete the operation", "ERROR IN GetBillingRate")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "GetBillingRate: System was unable to complete the operation", "ERROR IN GetBillingRate")
             Return -1.0
         End Try
     End Function

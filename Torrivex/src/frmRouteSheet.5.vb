@@ -465,7 +465,7 @@ Partial Public Class frmRouteSheet
         Catch ex As Exception
             ' The error is shown only in development mode. Otherwise the failure is silent apart
             ' from the Nothing result.
-            If (GetDebugMode() = DebugMode.DevelopmentMode) Then ReportError(ex, "CreateRouteSheet_SpecificLocator: System was unable to complete the operation", "ERROR IN CreateRouteSheet_SpecificLocator")
+            If (GetDebugMode() = DebugModeTypes.reportError) Then ReportError(ex, "CreateRouteSheet_SpecificLocator: System was unable to complete the operation", "ERROR IN CreateRouteSheet_SpecificLocator")
             CreateRouteSheet_Hamilton = Nothing
         Finally
         End Try

@@ -18,7 +18,7 @@ Partial Public Class frmRouteSheet
             Dim subregion As String = cnn.SelectScalar(sSQL, True, False)
             Return subregion
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "GetSubRegion: System was unable to complete the operation", "ERROR IN GetSubRegion")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "GetSubRegion: System was unable to complete the operation", "ERROR IN GetSubRegion")
             Return "ERROR"
         Finally
         End Try
@@ -46,7 +46,7 @@ Partial Public Class frmRouteSheet
             If dtHolidayCheck.Rows.Count = 1 Then blnAfterHours = True
             Return blnAfterHours
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "IsAfterHours: System was unable to complete the operation", "ERROR IN IsAfterHours")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "IsAfterHours: System was unable to complete the operation", "ERROR IN IsAfterHours")
             ' Any failure reports the result of the hour and weekend checks.
             Return blnAfterHours
         Finally
@@ -73,7 +73,7 @@ Partial Public Class frmRouteSheet
             If dtHolidayCheck.Rows.Count = 1 Then blnAfterHours = True
             Return blnAfterHours
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "IsAfterHours: System was unable to complete the operation", "ERROR IN IsAfterHours")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "IsAfterHours: System was unable to complete the operation", "ERROR IN IsAfterHours")
             ' Any failure reports the result of the locator hour and weekend checks.
             Return blnAfterHours
         Finally

@@ -422,7 +422,7 @@ cleanUp:
         Catch ex As Exception
             ' Any failure returns Nothing, and the error is only shown in debug mode, so callers
             ' must handle a Nothing result.
-            If GetDebugMode() = DebugMode.On Then ReportError(ex, "CreateRouteSheet_SpecificLocator: System was unable to complete the operation", "ERROR IN CreateRouteSheet_SpecificLocator")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "CreateRouteSheet_SpecificLocator: System was unable to complete the operation", "ERROR IN CreateRouteSheet_SpecificLocator")
             Return Nothing
         End Try
 

@@ -471,7 +471,7 @@ Partial Public Class frmRouteSheet
         Catch ex As Exception
             ' The error is reported only in debug mode. In every other mode the failure is silent,
             ' and the caller sees an empty code.
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "GetBellProductCode: System was unable to complete the operation", "ERROR IN GetBellProductCode")
             End If
             Return String.Empty

@@ -717,7 +717,7 @@ Partial Public Class frmRouteSheet
         Catch ex As Exception
             ' Any failure returns Nothing, and the error is only shown in debug mode, so callers
             ' must handle a Nothing result.
-            If CodeConstructionTools.GetDebugMode() = 1 Then CodeConstructionTools.ReportError(ex, "CreateNewBellLAc: System was unable to complete the operation", "ERROR IN CreateNewBellLAc")
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then CodeConstructionTools.ReportError(ex, "CreateNewBellLAc: System was unable to complete the operation", "ERROR IN CreateNewBellLAc")
             Return Nothing
         End Try
     End Function

@@ -61,7 +61,7 @@ Partial Public Class frmRouteSheet
         Catch ex As Exception
             ' Errors are shown only when GetDebugMode returns 1. Otherwise the click ends without
             ' a message.
-            If GetDebugMode() = 1 Then ReportError(ex, "btnAuditFixMitator_Click: System was unable to complete the operation", "ERROR IN btnAuditFixMitator_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "btnAuditFixMitator_Click: System was unable to complete the operation", "ERROR IN btnAuditFixMitator_Click")
         End Try
         'end button9_click sub
     End Sub
@@ -98,7 +98,7 @@ Partial Public Class frmRouteSheet
             End If
             tcRouteSheets.DeselectTab(0)
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "btnAuditFixMitator_Click: System was unable to complete the operation", "ERROR IN btnAuditFixMitator_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "btnAuditFixMitator_Click: System was unable to complete the operation", "ERROR IN btnAuditFixMitator_Click")
         End Try
         'end btnAuditFixMitator_click sub
     End Sub
@@ -124,7 +124,7 @@ Partial Public Class frmRouteSheet
                 CreateNewAutolog(CInt(r.Item("AssignmentID")), 848779, 59, "Changed Mitator " & UtilityString & " main to Field Clear", Now, False)
             Next
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "ChangeMarks: System was unable to complete the operation", "ERROR IN ChangeMarks")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "ChangeMarks: System was unable to complete the operation", "ERROR IN ChangeMarks")
         End Try
         'end ChangeMarks sub
     End Sub

@@ -61,7 +61,7 @@ Public Class frmRuralvsUrban
             Next
 
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then ReportError(ex, " frmAutoDispatch_Load: System was unable to complete the operation", "ERROR IN frmAutoDispatch_Load")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, " frmAutoDispatch_Load: System was unable to complete the operation", "ERROR IN frmAutoDispatch_Load")
         End Try
     End Sub
     Private Sub CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -92,7 +92,7 @@ Public Class frmRuralvsUrban
             ' The form closes only after every update has succeeded.
             Me.Close()
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.DebugOn Then Call ReportError(ex, " btnSave_Click: System was unable to complete the operation", "ERROR IN btnSave_Click")
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, " btnSave_Click: System was unable to complete the operation", "ERROR IN btnSave_Click")
         Finally
             ' The connection is closed on both success and failure.
             conn.Close()

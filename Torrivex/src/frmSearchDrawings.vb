@@ -42,7 +42,7 @@ Public Class frmSearchDrawings
                 MsgBox("The system could not find that Request Number in the server." & vbNewLine & "Please make sure the number is entered correctly and try again", MsgBoxStyle.OkOnly, "RequestNumber Not Found")
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "btnRequestSearch_Click: System was unable to complete the operation", "ERROR IN btnRequestSearch_Click")
             End If
         Finally
@@ -166,7 +166,7 @@ Public Class frmSearchDrawings
                 End If
             End With
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmCompletions.cmdViewDoc_Click: System was unable to complete the operation", "ERROR IN frmCompletions.cmdViewDoc_Click")
             End If
         Finally
@@ -236,7 +236,7 @@ Public Class frmSearchDrawings
                 MsgBox("The system could not find that House Number or  Street Namer in the server." & vbNewLine & "Please make sure the House Number or Street Name is entered correctly and try again", MsgBoxStyle.OkOnly, "House Number or Street Name Not Found")
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "btnRequestSearch_Click: System was unable to complete the operation", "ERROR IN btnRequestSearch_Click")
             End If
         Finally
@@ -319,7 +319,7 @@ Public Class frmSearchDrawings
             End If
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "btnRequestSearch_Click: System was unable to complete the operation", "ERROR IN btnRequestSearch_Click")
             End If
         End Try
@@ -355,7 +355,7 @@ Public Class frmSearchDrawings
                 End If
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "dgvTickets_CellMouseUp: System was unable to complete the operation", "ERROR IN dgvTickets_CellMouseUp")
             End If
         Finally

@@ -45,7 +45,7 @@ Public Class frmSelectPersonToAssignTicketTo
         Catch ex As Exception
             ' Outside debug mode a setup failure is swallowed, and the form opens with whatever
             ' was populated before the exception.
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmSelectPersonToAssignTicketTo_Load : System was unable to complete the operation", "ERROR IN frmSelectPersonToAssignTicketTo_Load")
             End If
         Finally
@@ -226,7 +226,7 @@ Public Class frmSelectPersonToAssignTicketTo
             End Select
             Return (True)
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmSelectPersonToAssignTicketTo.ConfigureForCurrentUserType: System was unable to complete the operation", "ERROR IN frmSelectPersonToAssignTicketTo.ConfigureForCurrentUserType")
             End If
             Return (False)
@@ -401,7 +401,7 @@ Public Class frmSelectPersonToAssignTicketTo
             ' and the outputs may be partly overwritten.
             Me.Close()
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmSelectPersonToAssignTicket.cmdAccept_Click : System was unable to complete the operation", "ERROR IN frmSelectPersonToAssignTicket.cmdAccept_Click")
             End If
         Finally

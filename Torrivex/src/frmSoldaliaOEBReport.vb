@@ -79,7 +79,7 @@ Public Class frmSoldaliaOEBReport
             Return dsData
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "GetStandardTable: System was unable to complete the operation", "ERROR IN GetStandardTable" & ex.StackTrace)
             End If
             ' Errors are reported only in debug mode 1. Otherwise the caller just gets Nothing.
@@ -167,7 +167,7 @@ Public Class frmSoldaliaOEBReport
             Return newtotals
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "CalculateTotals: System was unable to complete the operation", "ERROR IN CalculateTotals" & ex.StackTrace)
             End If
             Return Nothing
@@ -203,7 +203,7 @@ Public Class frmSoldaliaOEBReport
             Return standardCount
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "GetStandardTable: System was unable to complete the operation", "ERROR IN GetStandardTable" & ex.StackTrace)
             End If
             ' On failure the report is still shown, with zero emergencies.

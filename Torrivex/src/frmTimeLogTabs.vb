@@ -64,7 +64,7 @@ Public Class frmTimeLogTabs
             Next
             Return dt
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmDispatchOverview.PopulateGrid: System was unable to complete the operation", "ERROR IN frmDispatchOverview.PopulateGrid")
             End If
             Return Nothing
@@ -97,7 +97,7 @@ Public Class frmTimeLogTabs
             Next
             Return dt
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmDispatchOverview.PopulateGrid: System was unable to complete the operation", "ERROR IN frmDispatchOverview.PopulateGrid")
             End If
             Return Nothing
@@ -186,7 +186,7 @@ Public Class frmTimeLogTabs
             txtPayrollHours.Text = String.Empty
             MsgBox("Payroll adjustments saved")
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "GetAssignmentID: System was unable to complete the operation", "ERROR IN GetAssignmentID")
             End If
             ' Finally still runs, so the connection closes.
@@ -266,7 +266,7 @@ Public Class frmTimeLogTabs
             gridready = True
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "GetList: System was unable to complete the operation", "ERROR IN GetList")
             End If
         Finally
@@ -292,7 +292,7 @@ Public Class frmTimeLogTabs
             mydt.ReadXml(myms)
             Return mydt
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "LoadRequestDataXML: System was unable to complete the operation", "ERROR IN LoadRequestDataXML")
             End If
             Return Nothing
@@ -322,7 +322,7 @@ Public Class frmTimeLogTabs
             InvoiceID = InsertID
             Return InsertID
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "getInvoiceNumber: System was unable to complete the operation", "ERROR IN getInvoiceNumber")
             End If
             tnsx.Rollback()
@@ -341,7 +341,7 @@ Public Class frmTimeLogTabs
                 dgvInvoice.Rows(Row).Cells(Columns.Amount).Value = dgvInvoice.Rows(Row).Cells(Columns.Hours).Value * dgvInvoice.Rows(Row).Cells(Columns.Rate).Value
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "JobCollection.CalculateTotal(byval: System was unable to complete the operation", "ERROR IN JobCollection.CalculateTotal(byval" & ex.StackTrace)
             End If
         Finally
@@ -409,7 +409,7 @@ Public Class frmTimeLogTabs
             da.UpdateCommand = cmd
             da.UpdateCommand.ExecuteNonQuery()
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "UpdateXMLDocumentID: System was unable to complete the operation", "ERROR IN UpdateXMLDocumentID")
             End If
         Finally
@@ -464,7 +464,7 @@ Public Class frmTimeLogTabs
             If result <= 0 Then Return 0
             Return result
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "GetInvoiceID: System was unable to complete the operation", "ERROR IN GetInvoiceID")
             End If
             Return 0
@@ -578,7 +578,7 @@ Public Class frmTimeLogTabs
             gridready = True
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "GetList: System was unable to complete the operation", "ERROR IN GetList")
             End If
         Finally
@@ -610,7 +610,7 @@ Public Class frmTimeLogTabs
             gridready = True
             Return True
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "LoadRequest: System was unable to complete the operation", "ERROR IN LoadRequest")
             End If
         Finally
@@ -633,7 +633,7 @@ Public Class frmTimeLogTabs
             mydt.ReadXml(myms)
             Return mydt
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "LoadRequestDataXMLWorksheet: System was unable to complete the operation", "ERROR IN LoadRequestDataXMLWorksheet")
             End If
             Return Nothing
@@ -665,7 +665,7 @@ Public Class frmTimeLogTabs
             tnsx.Commit()
             Return InsertID
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "getInvoiceNumber: System was unable to complete the operation", "ERROR IN getInvoiceNumber")
             End If
             tnsx.Rollback()
@@ -682,7 +682,7 @@ Public Class frmTimeLogTabs
                 dgvWorksheet.Rows(Row).Cells(Columns.Amount).Value = dgvWorksheet.Rows(Row).Cells(Columns.Hours).Value * dgvWorksheet.Rows(Row).Cells(Columns.Rate).Value
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "JobCollection.CalculateTotal(byval: System was unable to complete the operation", "ERROR IN JobCollection.CalculateTotal(byval" & ex.StackTrace)
             End If
         Finally
@@ -757,7 +757,7 @@ Public Class frmTimeLogTabs
             Dim cmd As New MySqlCommand("update PrivateInvoice set DataFileID=" & DocID & " where ID=" & InvoiceID, cnn)
             cmd.ExecuteNonQuery()
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "UpdateXMLDocumentID: System was unable to complete the operation", "ERROR IN UpdateXMLDocumentID")
             End If
         Finally
@@ -809,7 +809,7 @@ Public Class frmTimeLogTabs
                 mystore.StoreFile(myfile, mySQL, "tbCompletions_Documents")
             End If
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "btnSave_Click: System was unable to complete the operation", "ERROR IN btnSave_Click")
             End If
         Finally
@@ -857,7 +857,7 @@ Public Class frmTimeLogTabs
             Next
             txtWAP.Text = tempstring
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "GetAssignmentID: System was unable to complete the operation", "ERROR IN GetAssignmentID")
             End If
             Exit Sub
@@ -889,7 +889,7 @@ Public Class frmTimeLogTabs
                     btnLoadSaved.BackColor = SystemColors.Control
                 End If
             Catch ex As Exception
-                If GetDebugMode() = 1 Then
+                If GetDebugMode() = DebugModeTypes.reportError Then
                     ReportError(ex, "GetAssignmentID: System was unable to complete the operation", "ERROR IN GetAssignmentID")
                 End If
 
@@ -913,7 +913,7 @@ Public Class frmTimeLogTabs
             Dim result As Long = dtAdapter.SelectCommand.ExecuteScalar
             Return result
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "GetAssignmentID: System was unable to complete the operation", "ERROR IN GetAssignmentID")
             End If
         Finally

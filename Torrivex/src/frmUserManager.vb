@@ -86,7 +86,7 @@ Public Class frmUserManager
             FirstName.Text = ""
             LastName.Text = ""
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
 
                 ReportError(ex, "frmUserManager.lstEmployee_SelectedIndexChanged: System was unable to complete the operation", "ERROR IN frmUserManager.lstEmployee_SelectedIndexChanged")
 
@@ -179,7 +179,7 @@ Public Class frmUserManager
 
         Catch ex As Exception
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
 
                 ReportError(ex, "frmUserManager.cmdSave_Click: System was unable to complete the operation", "ERROR IN frmUserManager.cmdSave_Click")
 
@@ -225,7 +225,7 @@ Public Class frmUserManager
 
         Catch ex As Exception
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
 
                 ReportError(ex, "frmUserManager.cmdDeleteUser_Click: System was unable to complete the operation", "ERROR IN frmUserManager.cmdDeleteUser_Click")
             End If
@@ -290,7 +290,7 @@ Public Class frmUserManager
 
         Catch ex As Exception
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
 
                 ReportError(ex, " frmUserManager.cmdAddUser_Click: System was unable to complete the operation", "ERROR IN frmUserManager.cmdAddUser_Click")
 

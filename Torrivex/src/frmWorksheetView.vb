@@ -68,7 +68,7 @@ Public Class frmWorksheetView
 
             Return True
         Catch ex As Exception
-            If VelviDex.CodeConstructionTools.GetDebugMode() = 1 Then VelviDex.CodeConstructionTools.ReportError(ex, "AddSupplementalDocumentToSever: System was unable to complete the operation", "ERROR IN AddSupplementalDocumentToSever")
+            If VelviDex.CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then VelviDex.CodeConstructionTools.ReportError(ex, "AddSupplementalDocumentToSever: System was unable to complete the operation", "ERROR IN AddSupplementalDocumentToSever")
             Return False
         Finally
         End Try

@@ -98,7 +98,7 @@ Module modGlobalFunctions
 
         Catch ex As Exception
             MsgBox(If(ex.InnerException IsNot Nothing, ex.InnerException.Message, ex.Message))
-            If GetDebugMode() = 1 Then ReportError(ex, "AutoDispatchTicket : System was unable to complete the operation", "ERROR IN AutoDispatchTicket")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "AutoDispatchTicket : System was unable to complete the operation", "ERROR IN AutoDispatchTicket")
         Finally
 
         End Try
@@ -171,7 +171,7 @@ Module modGlobalFunctions
             End If
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "registerComputerID: System was unable to complete the operation", "ERROR IN registerComputerID")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "registerComputerID: System was unable to complete the operation", "ERROR IN registerComputerID")
         End Try
     End Sub
 
@@ -282,7 +282,7 @@ Module modGlobalFunctions
             Return True
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "CreateNewAutolog: System was unable to complete the operation", "ERROR IN CreateNewAutolog")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "CreateNewAutolog: System was unable to complete the operation", "ERROR IN CreateNewAutolog")
             Return False
         End Try
     End Function
@@ -329,7 +329,7 @@ Module modGlobalFunctions
 
         Catch ex As Exception
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "PopulateLocatorsListBox: System was unable to complete the operation", "ERROR IN PopulateLocatorsListBox")
             End If
         Finally
@@ -370,7 +370,7 @@ Module modGlobalFunctions
 
         Catch ex As Exception
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "PopulateSubStatusListBox: System was unable to complete the operation", "ERROR IN PopulateSubStatusListBox")
             End If
         Finally
@@ -410,7 +410,7 @@ Module modGlobalFunctions
 
         Catch ex As Exception
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "PopulateLocatorsListBox: System was unable to complete the operation", "ERROR IN PopulateLocatorsListBox")
             End If
         Finally
@@ -450,7 +450,7 @@ Module modGlobalFunctions
 
         Catch ex As Exception
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "PopulateLocatorsListBox: System was unable to complete the operation", "ERROR IN PopulateLocatorsListBox")
             End If
         Finally
@@ -490,7 +490,7 @@ Module modGlobalFunctions
 
         Catch ex As Exception
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "PopulateListBoxWithLocateMuncicpality: System was unable to complete the operation", "ERROR IN PopulateListBoxWithLocateMuncicpality")
             End If
         Finally
@@ -531,7 +531,7 @@ Module modGlobalFunctions
 
         Catch ex As Exception
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "PopulateListBoxWithLocateRegion: System was unable to complete the operation", "ERROR IN PopulateListBoxWithLocateRegion")
             End If
         Finally
@@ -572,7 +572,7 @@ Module modGlobalFunctions
 
         Catch ex As Exception
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "PopulateLocatorsListBox: System was unable to complete the operation", "ERROR IN PopulateLocatorsListBox")
             End If
         Finally
@@ -613,7 +613,7 @@ Module modGlobalFunctions
 
         Catch ex As Exception
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "PopulateUtilityListBox: System was unable to complete the operation", "ERROR IN PopulateUtilityListBox")
             End If
         Finally
@@ -656,7 +656,7 @@ Module modGlobalFunctions
 
         Catch ex As Exception
 
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "PopulateLocatorsListBox: System was unable to complete the operation", "ERROR IN PopulateLocatorsListBox")
             End If
         Finally
@@ -685,7 +685,7 @@ Module modGlobalFunctions
             Next
             Return False
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "selectListBoxItem: System was unable to complete the operation", "ERROR IN selectListBoxItem")
             End If
             Return False

@@ -31,7 +31,7 @@ Module modStartup
 
         ' Under Mono an exception out of an event handler ends Application.Run; it is shown as ReportError shows
         ' errors and the program carries on, as under Windows Forms.
-        AddHandler Application.ThreadException, Sub(sender, e) If CodeConstructionTools.GetDebugMode() = 1 Then CodeConstructionTools.ReportError(e.Exception, "System was unable to complete the operation", "ERROR")
+        AddHandler Application.ThreadException, Sub(sender, e) If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then CodeConstructionTools.ReportError(e.Exception, "System was unable to complete the operation", "ERROR")
         Application.Run(frmLogin.DefInstance)
     End Sub
 

@@ -32,7 +32,7 @@ Partial Module modUpload
 
             Return True
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.On Then ReportError(ex, "modUpload_InsertNewAuxiliaryOnServer: System was unable to complete the operation", "ERROR IN modUpload_InsertNewAuxiliaryOnServer")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "modUpload_InsertNewAuxiliaryOnServer: System was unable to complete the operation", "ERROR IN modUpload_InsertNewAuxiliaryOnServer")
             Return False
         Finally
         End Try
@@ -56,7 +56,7 @@ Partial Module modUpload
 
             Return True
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.On Then ReportError(ex, "modUpload_UpdateDetailDataToServer: System was unable to complete the operation", "ERROR IN modUpload_UpdateDetailDataToServer")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "modUpload_UpdateDetailDataToServer: System was unable to complete the operation", "ERROR IN modUpload_UpdateDetailDataToServer")
             Return False
         Finally
         End Try
@@ -93,7 +93,7 @@ Partial Module modUpload
             Next
             Return True
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.On Then ReportError(ex, "modUpload_UpdateTableDataToServer: System was unable to complete the operation", "ERROR IN modUpload_UpdateTableDataToServer")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "modUpload_UpdateTableDataToServer: System was unable to complete the operation", "ERROR IN modUpload_UpdateTableDataToServer")
             Return False
         Finally
         End Try
@@ -181,7 +181,7 @@ Partial Module modUpload
             Next
             Return True
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.On Then ReportError(ex, "modUpload_UpdateAssignmentDataToServer: System was unable to complete the operation", "ERROR IN modUpload_UpdateAssignmentDataToServer")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "modUpload_UpdateAssignmentDataToServer: System was unable to complete the operation", "ERROR IN modUpload_UpdateAssignmentDataToServer")
             Return False
         Finally
         End Try
@@ -230,7 +230,7 @@ Partial Module modUpload
             If Not VerifyTableRefresh(tableName, 1) Then Return False
             Return True
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.On Then ReportError(ex, "modUpload_ReplaceLocalTable: System was unable to complete the operation", "ERROR IN modUpload_ReplaceLocalTable")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "modUpload_ReplaceLocalTable: System was unable to complete the operation", "ERROR IN modUpload_ReplaceLocalTable")
             Return False
         Finally
         End Try
@@ -262,7 +262,7 @@ Partial Module modUpload
                 Return True
             End If
         Catch ex As Exception
-            If GetDebugMode() = DebugMode.On Then ReportError(ex, "There has been an error rebuilding the User Table: Please check your internet connection", "ERROR IN modUpload_ReplaceLocalTable")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "There has been an error rebuilding the User Table: Please check your internet connection", "ERROR IN modUpload_ReplaceLocalTable")
             Return False
         Finally
 

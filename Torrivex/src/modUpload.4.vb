@@ -109,7 +109,7 @@ Partial Module modUpload
             End If
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then Call ReportError(ex, "modUpload_CopyServerTableToLocalTable: System was unable to complete the operation", "ERROR IN modUpload_CopyServerTableToLocalTable")
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, "modUpload_CopyServerTableToLocalTable: System was unable to complete the operation", "ERROR IN modUpload_CopyServerTableToLocalTable")
             Return ErrorMesg
         Finally
         End Try
@@ -183,7 +183,7 @@ Partial Module modUpload
 
             Return strSummary
         Catch ex As Exception
-            If GetDebugMode() = 1 Then Call ReportError(ex, " modUpload_GetSummaryInformation: System was unable to complete the operation", "ERROR IN modUpload_GetSummaryInformation")
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, " modUpload_GetSummaryInformation: System was unable to complete the operation", "ERROR IN modUpload_GetSummaryInformation")
             Return String.Empty
         Finally
         End Try
@@ -256,7 +256,7 @@ Partial Module modUpload
 
             Return True
         Catch ex As Exception
-            If GetDebugMode() = 1 Then Call ReportError(ex, "modUpload_ProcessNewAssignments: System was unable to complete the operation", "ERROR IN modUpload_ProcessNewAssignments")
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, "modUpload_ProcessNewAssignments: System was unable to complete the operation", "ERROR IN modUpload_ProcessNewAssignments")
             Return False
         Finally
         End Try
@@ -281,7 +281,7 @@ Partial Module modUpload
 
             Return primaryID
         Catch ex As Exception
-            If GetDebugMode() = 1 Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
 
                 Call ReportError(ex, "modUpload.AddNewPrimary: System was unable to complete the operation", "ERROR IN modUpload.AddNewPrimary")
                 MsgBox("Error creating a new primary entry for assignmentID " & iAssignmentID & ". The upload of new assignments is corrupted." & vbNewLine & vbNewLine & Err.Description, MsgBoxStyle.Critical, "ERROR UPLOADING ASSIGNMENTS")
@@ -317,7 +317,7 @@ Partial Module modUpload
             Next
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then Call ReportError(ex, "modUpload_AddNewCommonDetails: System was unable to complete the operation", "ERROR IN modUpload_AddNewCommonDetails")
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, "modUpload_AddNewCommonDetails: System was unable to complete the operation", "ERROR IN modUpload_AddNewCommonDetails")
             Throw
         Finally
         End Try
@@ -352,7 +352,7 @@ Partial Module modUpload
             Next
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then Call ReportError(ex, "modUpload_AddNewPrimaryDetails: System was unable to complete the operation", "ERROR IN modUpload_AddNewPrimaryDetails")
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, "modUpload_AddNewPrimaryDetails: System was unable to complete the operation", "ERROR IN modUpload_AddNewPrimaryDetails")
             Throw
         Finally
         End Try
@@ -386,7 +386,7 @@ Partial Module modUpload
             Next
 
         Catch ex As Exception
-            If GetDebugMode() = 1 Then Call ReportError(ex, "modUpload_AddNewAutologComments: System was unable to complete the operation", "ERROR IN modUpload_AddNewAutologComments")
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, "modUpload_AddNewAutologComments: System was unable to complete the operation", "ERROR IN modUpload_AddNewAutologComments")
         Finally
         End Try
     End Sub
@@ -407,7 +407,7 @@ Partial Module modUpload
                 modUpload_AddNewAuxilaryBillingRecords(newKey, iUtid, False)
             Next
         Catch ex As Exception
-            If GetDebugMode() = 1 Then Call ReportError(ex, "modUpload_AddNewAuxilaryLocateDetails: System was unable to complete the operation", "ERROR IN modUpload_AddNewAuxilaryLocateDetails")
+            If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, "modUpload_AddNewAuxilaryLocateDetails: System was unable to complete the operation", "ERROR IN modUpload_AddNewAuxilaryLocateDetails")
             Throw
         Finally
         End Try

@@ -88,7 +88,7 @@ Partial Module modUpload
 
 		Catch ex As Exception
 			' Errors are shown only when debug mode is 1 and are otherwise swallowed.
-			If GetDebugMode() = 1 Then
+			If GetDebugMode() = DebugModeTypes.reportError Then
 				ReportError(ex, "SyncReports: System was unable to complete the operation", "ERROR IN SyncReports")
 			Else
 				'No Frontend
@@ -144,7 +144,7 @@ Partial Module modUpload
 				End If
 			End If
 		Catch ex As Exception
-			If GetDebugMode() = 1 Then
+			If GetDebugMode() = DebugModeTypes.reportError Then
 				ReportError(ex, "modUpload_GetEmails: System was unable to complete the operation", "ERROR IN modUpload_GetEmails")
 			Else
 				'No Frontend
@@ -200,7 +200,7 @@ Partial Module modUpload
 				End If
 			End If
 		Catch ex As Exception
-			If GetDebugMode() = 1 Then
+			If GetDebugMode() = DebugModeTypes.reportError Then
 				ReportError(ex, "modUpload_GetUpdateOfDocumentID: System was unable to complete the operation", "ERROR IN modUpload_GetUpdateOfDocumentID")
 			Else
 				'No Frontend

@@ -30,7 +30,7 @@ Partial Module modUpload
             Next
             Return CreateLocalTable("tbCompletions_Documents", DocumentsConnectionString)
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "modUpload_BuildLocalDatabase: System was unable to complete the operation", "ERROR IN modUpload_BuildLocalDatabase")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "modUpload_BuildLocalDatabase: System was unable to complete the operation", "ERROR IN modUpload_BuildLocalDatabase")
             Return False
         End Try
     End Function
@@ -130,7 +130,7 @@ Partial Module modUpload
             report(8)
             Return True
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "modUpload_GetAssignments: System was unable to complete the operation", "ERROR IN modUpload_GetAssignments")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "modUpload_GetAssignments: System was unable to complete the operation", "ERROR IN modUpload_GetAssignments")
             Return False
         End Try
     End Function
@@ -182,7 +182,7 @@ Partial Module modUpload
             Next
             Return True
         Catch ex As Exception
-            If GetDebugMode() = 1 Then ReportError(ex, "modUpload_InsertNewPrimaryDetailsToServer: System was unable to complete the operation", "ERROR IN modUpload_InsertNewPrimaryDetailsToServer")
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "modUpload_InsertNewPrimaryDetailsToServer: System was unable to complete the operation", "ERROR IN modUpload_InsertNewPrimaryDetailsToServer")
             Return False
         End Try
     End Function

@@ -51,7 +51,7 @@ Partial Module modUpload
             End If
         Catch ex As Exception
             ' Failures here are reported only in debug mode and do not stop the upload.
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "UpdateExcavators: System was unable to complete the operation", "ERROR IN UpdateExcavators")
             End If
         End Try
@@ -390,7 +390,7 @@ Partial Module modUpload
                 End If
                 Return True
             Catch ex As Exception
-                If CodeConstructionTools.GetDebugMode() = 1 Then
+                If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                     CodeConstructionTools.ReportError(ex, "modUpload_PutAssignments: System was unable to complete the operation", "ERROR IN modUpload_PutAssignments")
                 End If
                 Return False
@@ -431,7 +431,7 @@ Partial Module modUpload
             End If
 
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "DeleteUtilitiesOnUpload: System was unable to complete the operation", "ERROR IN DeleteUtilitiesOnUpload")
             End If
             Return False
@@ -569,7 +569,7 @@ Partial Module modUpload
             If TicketNotificationMethodExcavator = 3 Then Return False
             Return True
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then
                 CodeConstructionTools.ReportError(ex, "shouldArchive: System was unable to complete the operation", "ERROR IN shouldArchive")
             End If
             Return False

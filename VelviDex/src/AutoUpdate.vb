@@ -88,7 +88,7 @@ Public Class AutoUpdate
             Return True
         Catch ex As Exception
             If form IsNot Nothing Then form.Dispose()
-            If GetDebugMode() = DebugLevel.Debug Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "AutoUpdate.UpdateMe(): System was unable to complete the operation", "ERROR IN AutoUpdate.UpdateMe()" & ex.StackTrace)
             End If
             Return False
@@ -107,7 +107,7 @@ Public Class AutoUpdate
             cnt.Parameters.AddWithValue("@Version", ApplicationVersion)
             Return cnt.ExecuteScalar
         Catch ex As Exception
-            If GetDebugMode() = DebugLevel.Debug Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "AutoUpdate.HowManyUpdates(): System was unable to complete the operation", "ERROR IN AutoUpdate.HowManyUpdates()" & ex.StackTrace)
             End If
             Return 0
@@ -120,7 +120,7 @@ Public Class AutoUpdate
         Try
             If IO.File.Exists(FileName) Then IO.File.Delete(FileName)
         Catch ex As Exception
-            If GetDebugMode() = DebugLevel.Debug Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "AutoUpdate.DeleteOldZip(): System was unable to complete the operation", "ERROR IN AutoUpdate.DeleteOldZip()")
             End If
         Finally
@@ -135,7 +135,7 @@ Public Class AutoUpdate
 
             End If
         Catch ex As Exception
-            If GetDebugMode() = DebugLevel.Debug Then
+            If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "UpdateMe: System was unable to complete the operation", "ERROR IN UpdateMe")
             End If
         Finally

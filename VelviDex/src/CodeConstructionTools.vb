@@ -7,28 +7,6 @@ Public Class CodeConstructionTools
     Enum DebugModeTypes
         reportError = 1
         runSilent = 2
-        ' The names callers compare GetDebugMode() with; each means reportError.
-        EnableDebugger = 1
-        DebugOn = 1
-        DevelopmentMode = 1
-        HappyFunTimeMode = 1
-        Enabled = 1
-        Debug_Mode_ON = 1
-        Debug = 1
-        [On] = 1
-        [True] = 1
-    End Enum
-    Enum DebugLevel
-        Debug = 1
-    End Enum
-    Enum DebugState
-        Debug = 1
-    End Enum
-    Enum DebugStateEnum
-        Release = 1
-    End Enum
-    Enum Mode
-        Debug = 1
     End Enum
     Enum RobustLevelTypes
         AbortOperationOnAnyError = 1

@@ -32,7 +32,7 @@ Public Class Registration
             Return "00:11:22:33:44:55"
 
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then CodeConstructionTools.ReportError(ex, "GetMacAddress: System was unable to complete the operation", "ERROR IN GetMacAddress")
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then CodeConstructionTools.ReportError(ex, "GetMacAddress: System was unable to complete the operation", "ERROR IN GetMacAddress")
             ' IsValid then fails on Nothing.Replace and returns False.
             Return Nothing
         Finally
@@ -58,7 +58,7 @@ Public Class Registration
             Next
             Return ret
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then CodeConstructionTools.ReportError(ex, "CalculatePass: System was unable to complete the operation", "ERROR IN CalculatePass")
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then CodeConstructionTools.ReportError(ex, "CalculatePass: System was unable to complete the operation", "ERROR IN CalculatePass")
             Return Nothing
         Finally
 
@@ -79,7 +79,7 @@ Public Class Registration
             Next
             Return ret
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then CodeConstructionTools.ReportError(ex, "CalculateSerial: System was unable to complete the operation", "ERROR IN CalculateSerial")
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then CodeConstructionTools.ReportError(ex, "CalculateSerial: System was unable to complete the operation", "ERROR IN CalculateSerial")
             Return Nothing
         Finally
 
@@ -101,7 +101,7 @@ Public Class Registration
                 Return False
             End If
         Catch ex As Exception
-            If CodeConstructionTools.GetDebugMode() = 1 Then CodeConstructionTools.ReportError(ex, "IsValid: System was unable to complete the operation", "ERROR IN IsValid")
+            If CodeConstructionTools.GetDebugMode() = DebugModeTypes.reportError Then CodeConstructionTools.ReportError(ex, "IsValid: System was unable to complete the operation", "ERROR IN IsValid")
             Return False
         Finally
 
