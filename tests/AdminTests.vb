@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports Torrivex
 
 ''' <summary>
-''' The main menu's admin screens and the locator's time logger (issue 4): each test opens the form as the
+''' The main menu's admin screens and the locator's time logger: each test opens the form as the
 ''' menu does, uses it as a user would and reads the result in the database.
 ''' </summary>
 <Collection("Database")>
@@ -38,7 +38,7 @@ Public Class AdminTests
     End Sub
 
     <Fact>
-    Public Sub J6_AddedUserIsSavedWithItsNamesHashedPasswordAndAutolog()
+    Public Sub AddedUserIsSavedWithItsNamesHashedPasswordAndAutolog()
         Dim f As New frmUserManagerImproved
         f.Show()
         Try
@@ -58,7 +58,7 @@ Public Class AdminTests
     End Sub
 
     <Fact>
-    Public Sub J6_ArchivedUserIsSavedAndOnlyTheArchivedListOffersUnarchive()
+    Public Sub ArchivedUserIsSavedAndOnlyTheArchivedListOffersUnarchive()
         db.Execute("INSERT INTO tbLogin_Users (UserID, UserCategoryID, FirstName, LastName) VALUES (9105, 1, 'Ann', 'Archivable') ON DUPLICATE KEY UPDATE Archived = 0")
         Dim f As New frmUserManagerImproved
         f.Show()
@@ -79,7 +79,7 @@ Public Class AdminTests
     End Sub
 
     <Fact>
-    Public Sub J7_AnnouncementIsAddedEditedAndDeleted()
+    Public Sub AnnouncementIsAddedEditedAndDeleted()
         Dim f As New frmAnnouncements
         f.Show()
         Try
@@ -108,7 +108,7 @@ Public Class AdminTests
     End Sub
 
     <Fact>
-    Public Sub J8_BillingRatesOfAUtilityAreShownAndUpdated()
+    Public Sub BillingRatesOfAUtilityAreShownAndUpdated()
         LogIn(9102, 7)
         ' The schema's rows of utility 14, which the screen edits.
         db.Execute("UPDATE tbBilling_Rates SET OneRate = FIELD(Type, 'AE', 'E', 'STANDARD', 'PRIORITY') WHERE UtilityID = 14")
@@ -126,7 +126,7 @@ Public Class AdminTests
     End Sub
 
     <Fact>
-    Public Sub J9_HourlyBillingRateIsSavedWhereItIsRead()
+    Public Sub HourlyBillingRateIsSavedWhereItIsRead()
         LogIn(9102, 7)
         db.Execute("REPLACE INTO tbBilling_HourlyRates (UtilityID, HourlyRate) VALUES (12, 80)")
         Dim f As New frmBillingRatesHourly
@@ -152,7 +152,7 @@ Public Class AdminTests
     End Sub
 
     <Fact>
-    Public Sub J10_IncentiveRatesGridIsSaved()
+    Public Sub IncentiveRatesGridIsSaved()
         LogIn(9102, 7)
         db.Execute("REPLACE INTO tbBilling_IncentiveRates (UtilityID, OneRate, Description) VALUES (12, 5, 'Milton')")
         Dim f As New frmIncentiveRates
@@ -165,7 +165,7 @@ Public Class AdminTests
     End Sub
 
     <Fact>
-    Public Sub J11_HourlyIncentiveRatesGridIsSaved()
+    Public Sub HourlyIncentiveRatesGridIsSaved()
         LogIn(9102, 7)
         db.Execute("REPLACE INTO tbBilling_HourlyIncentiveRates (UtilityID, HourlyRate) VALUES (12, 20)")
         Dim f As New frmIncentiveRatesHourly
@@ -176,7 +176,7 @@ Public Class AdminTests
     End Sub
 
     <Fact>
-    Public Sub J12_HolidaysAreAddedAndRemovedOnSave()
+    Public Sub HolidaysAreAddedAndRemovedOnSave()
         db.Execute("INSERT INTO tbAdmin_Holidays (Name, HolidayDate) VALUES ('Old Day', '2031-02-02')")
         Dim f As New frmHolidayTracker
         f.Show()
@@ -196,7 +196,7 @@ Public Class AdminTests
     End Sub
 
     <Fact>
-    Public Sub J13_GoodNightFilesOfAStationListTheirRequests()
+    Public Sub GoodNightFilesOfAStationListTheirRequests()
         db.Execute("INSERT INTO tbGoodNightFile (Filename, StationCode, DateFromFile) VALUES ('GN_OLD.txt', 'ZZGN1', NOW() - INTERVAL 400 DAY), ('GN_YDAY.txt', 'ZZGN2', NOW() - INTERVAL 1 DAY);" &
                    "INSERT INTO tbGoodNightRequest (RequestID, FileID, RequestNumber, FileReceived, FileProcessed) SELECT 1, FileID, CONCAT(Filename, '-1'), 1, 0 FROM tbGoodNightFile WHERE StationCode LIKE 'ZZGN%';" &
                    "INSERT INTO tbAdmin_UtilityPolygons (PolygonCode, UtilityID) VALUES ('ZZGN1', 7), ('ZZGN2', 7)")
@@ -226,7 +226,7 @@ Public Class AdminTests
     End Sub
 
     <Fact>
-    Public Sub J14_TaskDroppedOnAQuarterHourIsLoggedWithItsServiceAndMarksTheTicket()
+    Public Sub TaskDroppedOnAQuarterHourIsLoggedWithItsServiceAndMarksTheTicket()
         LogIn(9104, 1)
         NewTimeLogFile("j14")
         db.Execute("INSERT IGNORE INTO tbAdmin_PrimaryDetailFields (PrimaryDetailsFieldID, PrimaryDetailCategoryID, DisplayText) VALUES (9201, 1, 'Hydro marked');" &
@@ -260,7 +260,7 @@ Public Class AdminTests
     End Sub
 
     <Fact>
-    Public Sub J15_SyncSendsNewLogsWithTheirServicesAndFetchesNewTasks()
+    Public Sub SyncSendsNewLogsWithTheirServicesAndFetchesNewTasks()
         LogIn(9104, 1)
         NewTimeLogFile("j15")
         LocalTimeDB.ExecuteNonQuery("insert into TimeLogs (StartDate, EndDate, Address, Title, RequestNumber, Comments, UserID, AssignmentID, PrimaryID, isFieldCreated) " &
@@ -275,7 +275,7 @@ Public Class AdminTests
     End Sub
 
     <Fact>
-    Public Sub J16_ClearOptionsLoadForCompletionsWhenSetting35IsOn()
+    Public Sub ClearOptionsLoadForCompletionsWhenSetting35IsOn()
         LogIn(9101, 4)
         modGV.Settings(35) = 1
         db.Execute("INSERT INTO tbAdmin_ClearOptions (ImageFile, BillingCategoryID, Description, UserCategoryID) VALUES ('x.bmp', 5, 'J16 office clear', 4), ('y.bmp', 7, 'J16 field clear', 1)")
@@ -295,7 +295,7 @@ Public Class AdminTests
     End Sub
 
     <Fact>
-    Public Sub J23_EditedCustomerKeepsItsNewName_AndANamelessOneIsRefused()
+    Public Sub EditedCustomerKeepsItsNewName_AndANamelessOneIsRefused()
         LogIn(9101, 4)
         db.Execute("INSERT INTO tbAdmin_Excavators (ExcavatorName, ContactName, NotificationMethod) VALUES ('J23 OLD NAME', 'Jo', 2)")
         Dim id = CInt(db.Scalar("SELECT MAX(ExcavatorID) FROM tbAdmin_Excavators"))
@@ -318,7 +318,7 @@ Public Class AdminTests
     End Sub
 
     <Fact>
-    Public Sub J23_TheFirstCustomerOfANewDatabaseIsAdded()
+    Public Sub TheFirstCustomerOfANewDatabaseIsAdded()
         Dim fresh = db.CreateDatabase("fresh")
         db.LoadSchema(fresh)
         cnnServerConnection = New VelviDex.MySQLDB(TestDatabase.ConnectionStringFor(fresh))
@@ -337,7 +337,7 @@ Public Class AdminTests
     End Sub
 
     <Fact>
-    Public Sub J12_RemoveRightAfterAddTakesBackTheHolidayAdded()
+    Public Sub RemoveRightAfterAddTakesBackTheHolidayAdded()
         db.Execute("INSERT INTO tbAdmin_Holidays (Name, HolidayDate) VALUES ('Canada Day', '2033-07-01'), ('Labour Day', '2033-09-05')")
         Dim f As New frmHolidayTracker
         f.Show()

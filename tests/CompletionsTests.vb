@@ -1,7 +1,7 @@
 Imports Torrivex
 
 ''' <summary>
-''' The completions screen (issue 6): each test opens frmCompletions as the program does for an office
+''' The completions screen: each test opens frmCompletions as the program does for an office
 ''' user (server database) or a locator (local SQLite database filled by the main menu's download), uses
 ''' it as a user would and reads the result in the databases.
 ''' </summary>
@@ -256,7 +256,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J01_J02_OfficeUserOpensTheScreenListsHisTicketAndBrowsesEveryTab()
+    Public Sub OfficeUserOpensTheScreenListsHisTicketAndBrowsesEveryTab()
         Dim id = NewTicket(Office)
         Dim f = Open(Office)
         Assert.Equal(id, CLng(f.dgvNavigationSideBar.Rows(0).Cells(0).Value))
@@ -271,7 +271,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J03_ASecondOfficeUserOnlyViewsALockedTicket()
+    Public Sub ASecondOfficeUserOnlyViewsALockedTicket()
         Dim id = NewTicket(Office)
         Open(Office)
         db.Execute("UPDATE tbCompletions_Assignments SET CurrentLocatorID = " & Other & " WHERE AssignmentID = " & id)
@@ -286,7 +286,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J04_J05_OfficeEditsRemarksCommentsCopyStatusAndBilling()
+    Public Sub OfficeEditsRemarksCommentsCopyStatusAndBilling()
         Dim id = NewTicket(Office)
         Dim f = Open(Office)
         f.DispatcherRemarks.Text = "Dog in yard"
@@ -304,7 +304,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J23_OfficeCompletionStoresStatusBillingPdfAndQueuesTheExcavatorsEmail()
+    Public Sub OfficeCompletionStoresStatusBillingPdfAndQueuesTheExcavatorsEmail()
         Dim id = NewTicket(Office, reportType:=14)
         Dim f = Open(Office)
         Tick(f, "MARKED")
@@ -319,7 +319,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J23_CompletingWithoutChoosingWhoCompletedIsRefused()
+    Public Sub CompletingWithoutChoosingWhoCompletedIsRefused()
         Dim id = NewTicket(Office)
         Dim f = Open(Office)
         f.cbLocators.SelectedIndex = -1
@@ -328,7 +328,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J07_SigningOutWithNoSignInTimeIsRefused_ThenTimesAreSaved()
+    Public Sub SigningOutWithNoSignInTimeIsRefused_ThenTimesAreSaved()
         Dim id = NewTicket(Locator)
         Dim f = OpenAsLocator()
         Assert.Contains("You must record a valid sign in time before you can sign out", Answering("OK", Sub() f.cmdRecordTimeOut.PerformClick()))
@@ -340,7 +340,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J20_J27_J28_J39_LocatorDrawsCompletesAndPrints_StatusBillingAutologAndPdfInTheLocalDatabase()
+    Public Sub LocatorDrawsCompletesAndPrints_StatusBillingAutologAndPdfInTheLocalDatabase()
         Dim id = NewTicket(Locator)
         Dim f = OpenAsLocator()
         UserName = "Tester " : modGV.Settings(60) = 1 ' a user with no last name, as the login joins it, and "First L." names on the report
@@ -384,7 +384,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J08_ChangingTheExcavationDateAsksWhoApprovedItAndLogsIt()
+    Public Sub ChangingTheExcavationDateAsksWhoApprovedItAndLogsIt()
         Dim id = NewTicket(Office)
         Dim f = Open(Office)
         Dim said = Dialogs(Of Form)(Sub() f.calExcavationDate.SelectedDate = Today.AddDays(5), "Yes", "Bob the owner")
@@ -394,7 +394,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J10_ChangingTheSubStatusKeepsTheExplanationInTheAutolog()
+    Public Sub ChangingTheSubStatusKeepsTheExplanationInTheAutolog()
         Dim id = NewTicket(Office)
         Dim f = Open(Office)
         Pick(f.SubStatus, 4)
@@ -404,7 +404,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J11_ChangingTheCallTypeThroughItsDialog()
+    Public Sub ChangingTheCallTypeThroughItsDialog()
         Dim id = NewTicket(Office)
         modGV.Settings(EnumSettings.e_UpdateCallType) = 1
         Dim f = Open(Office)
@@ -418,7 +418,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J15_ReassigningToALocatorHandsTheTicketOver()
+    Public Sub ReassigningToALocatorHandsTheTicketOver()
         Dim id = NewTicket(Office)
         Dim f = Open(Office)
         Dialogs(Of frmSelectPersonToAssignTicketTo)(Sub() Click(f, f.cmdReassignLocate), fill:=Sub(d)
@@ -433,7 +433,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J25_OfficeClearCompletesTheTicketInTheBackgroundWithTheClearedBillingAndPdf()
+    Public Sub OfficeClearCompletesTheTicketInTheBackgroundWithTheClearedBillingAndPdf()
         Dim id = NewTicket(Office)
         Dim f = Open(Office)
         UserName = "Tester " : modGV.Settings(60) = 1 ' a user with no last name, as the login joins it, and "First L." names on the report
@@ -446,7 +446,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J34_J36_J40_J41_OfficeAddsAndRemovesADocumentNotesTheAutologAndLogsACall()
+    Public Sub OfficeAddsAndRemovesADocumentNotesTheAutologAndLogsACall()
         Dim id = NewTicket(Office)
         Dim f = Open(Office)
         Dim file = Path.Combine(db.Folder, "form.pdf")
@@ -461,7 +461,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J13_J14_AddingAUtilityGivesItsBillingRows_RemovingItDeletesThem()
+    Public Sub AddingAUtilityGivesItsBillingRows_RemovingItDeletesThem()
         Dim id = NewTicket(Office)
         db.Execute("INSERT IGNORE INTO tbAdmin_UtilityBillingDetails (UtilityID, UtilityBillingCatID) VALUES (11, 1), (11, 5)")
         modGV.Settings(EnumSettings.e_VerifyUtilities) = 1
@@ -484,7 +484,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J17_J18_J19_LocatorMarksInTheFieldNeedsAssistanceAndOnGoing()
+    Public Sub LocatorMarksInTheFieldNeedsAssistanceAndOnGoing()
         Dim id = NewTicket(Locator)
         Dim f = OpenAsLocator()
         Dim status = Function() CLng(Local("SELECT LocateStatusID FROM tbCompletions_Assignments WHERE AssignmentID = " & id))
@@ -501,7 +501,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J21_J22_OfficeVerifiesTheCompletionInfoAndMarksTheTicketReadyForDispatch()
+    Public Sub OfficeVerifiesTheCompletionInfoAndMarksTheTicketReadyForDispatch()
         Dim id = NewTicket(Office)
         modGV.Settings(MySettings.LocateFormEnabled) = 1
         modGV.Settings(EnumSettings.e_VerifyUtilities) = 1
@@ -514,7 +514,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J24_OfficeOnGoingArchivesThePrimaryAndOpensANewOne()
+    Public Sub OfficeOnGoingArchivesThePrimaryAndOpensANewOne()
         Dim id = NewTicket(Office)
         Dim f = Open(Office)
         Tick(f, "MARKED")
@@ -524,7 +524,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J29_J33_J36_J37_LocatorRemovesADrawingAndManagesItsDocuments()
+    Public Sub LocatorRemovesADrawingAndManagesItsDocuments()
         Dim id = NewTicket(Locator)
         Dim f = OpenAsLocator()
         Click(f, f.cmdAddPrimaryDrawing)
@@ -548,7 +548,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J45_ClosingSavesTheTicketAndReleasesTheLock()
+    Public Sub ClosingSavesTheTicketAndReleasesTheLock()
         Dim id = NewTicket(Office)
         Dim f = Open(Office)
         f.DispatcherRemarks.Text = "closing"
@@ -559,7 +559,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J35_LocatorTakesAPhotoWithTheCameraAndItBecomesADocument()
+    Public Sub LocatorTakesAPhotoWithTheCameraAndItBecomesADocument()
         Dim id = NewTicket(Locator)
         Dim f = OpenAsLocator()
         Dialogs(Of frmCaptureImage)(Sub() Click(f, f.btnTakePicture), reply:="front of house", fill:=Sub(d)
@@ -573,7 +573,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J38_OfficeQueuesTheTicketToANewEmailAndAFaxWhoseStatusIsLoggedOnTheTicket()
+    Public Sub OfficeQueuesTheTicketToANewEmailAndAFaxWhoseStatusIsLoggedOnTheTicket()
         Dim id = NewTicket(Office)
         db.Execute("INSERT INTO tbCompletions_Documents (AssignmentID, Description, FileName, DocumentTypeID, isSendable) VALUES (" & id & ", 'form', 'form.pdf', 2, 1)")
         modGV.Settings(25) = 1
@@ -594,7 +594,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J32_PreviewingAuxiliarySheetsWithNoDrawingShowsTheBlankSheet()
+    Public Sub PreviewingAuxiliarySheetsWithNoDrawingShowsTheBlankSheet()
         NewTicket(Locator)
         Dim f = OpenAsLocator()
         Dim said = Dialogs(Of Form)(Sub() f.tabControl_Completions.SelectedTab = f.tpAuxilaryDrawings)
@@ -603,7 +603,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J30_J31_LocatorFindsAnotherTicketsImageAndMakesItADrawing()
+    Public Sub LocatorFindsAnotherTicketsImageAndMakesItADrawing()
         Dim other = NewTicket(Office)
         Dim request = CStr(Server(other, "RequestNumber"))
         Dim id = NewTicket(Locator)
@@ -629,7 +629,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J43_AnImageFromMultiViewBecomesAnAuxiliaryDrawingOpenedWithIt()
+    Public Sub AnImageFromMultiViewBecomesAnAuxiliaryDrawingOpenedWithIt()
         Dim id = NewTicket(Locator)
         modGV.Settings(EnumSettings.e_ShowPrimaryDrawing) = 1
         Dim f = OpenAsLocator()
@@ -663,7 +663,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J26_OfficeClearsWithACompletionMethodStampingTheDrawing()
+    Public Sub OfficeClearsWithACompletionMethodStampingTheDrawing()
         Dim id = NewTicket(Office)
         db.Execute("INSERT INTO tbAdmin_ClearOptions (ImageFile, BillingCategoryID, Description, UserCategoryID) VALUES ('clear.jpg', 5, 'Clear - no facilities', 4)")
         Directory.CreateDirectory(Path.Combine(Application.StartupPath, "images", "Stamps"))
@@ -686,7 +686,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J09_OfficeSetsAnAppointmentThroughTheMeetSchedulerAndCancelsIt()
+    Public Sub OfficeSetsAnAppointmentThroughTheMeetSchedulerAndCancelsIt()
         Dim id = NewTicket(Office)
         Dim f = Open(Office)
         Dim meet = Today.AddDays(1).AddHours(10)
@@ -702,7 +702,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J46_StandAloneAuxiliaryDrawingIsDrawnSavedAndPreviewed()
+    Public Sub StandAloneAuxiliaryDrawingIsDrawnSavedAndPreviewed()
         VelviDex.Settings.AuxiliaryReportFile = "\Reports\AuxiliarySheet.rpt"
         Dim aux = frmAuxiliaryDrawing.GetInstance()
         aux.Show()
@@ -723,7 +723,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J12_OfficeCorrectsARequestNumber_LettersAreRefused()
+    Public Sub OfficeCorrectsARequestNumber_LettersAreRefused()
         Dim id = NewTicket(Office)
         db.Execute("UPDATE tbCompletions_Assignments SET CallTypeID = " & CallTypes.NewTickets & " WHERE AssignmentID = " & id)
         Dim f = Open(Office)
@@ -734,7 +734,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J16_SendingToTheLspQueuesTheStationAndHandsTheTicketOver()
+    Public Sub SendingToTheLspQueuesTheStationAndHandsTheTicketOver()
         Dim id = NewTicket(Office)
         db.Execute("INSERT IGNORE INTO tbAdmin_LSPSettings (LSPID, Name, isEmail, BillingCategoryID) VALUES (8101, 'EVBENOR LSP', 0, 14);" &
                    "INSERT INTO tbAdmin_UtilityPolygons (PolygonCode, UtilityID, LSPID) VALUES ('BELL8101', 1, 8101);" &
@@ -753,7 +753,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J44_ClickingUpdateOfOpensTheRelatedTicket_AnUnknownNumberIsReported()
+    Public Sub ClickingUpdateOfOpensTheRelatedTicket_AnUnknownNumberIsReported()
         Dim older = NewTicket(Other)
         Dim request = CStr(Server(older, "RequestNumber"))
         Dim id = NewTicket(Office)
@@ -769,7 +769,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J06_MultiviewActivityTimesAreEnteredInTheirDialogAndSaved()
+    Public Sub MultiviewActivityTimesAreEnteredInTheirDialogAndSaved()
         Dim id = NewTicket(Office)
         Dim names = {"EM Start Time", "EM End Time", "GPR Start Time", "GPR End Time", "Dimensioned Start Time", "Dimensioned End Time",
                      "Paperwork Start Time", "Paperwork End Time", "TTC Co-ordinating Start Time", "TTC Co-ordinating End Time"}
@@ -791,7 +791,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J02_OneClickOnAnotherTicketOfTheListShowsIt()
+    Public Sub OneClickOnAnotherTicketOfTheListShowsIt()
         NewTicket(Office) : NewTicket(Office)
         Dim f = Open(Office)
         Dim grid = f.dgvNavigationSideBar
@@ -805,7 +805,7 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
-    Public Sub J26_CreateAuxiliaryDrawingAddsTheDrawingWithoutAnErrorForm()
+    Public Sub CreateAuxiliaryDrawingAddsTheDrawingWithoutAnErrorForm()
         VelviDex.CodeConstructionTools.DebugMode = VelviDex.CodeConstructionTools.DebugModeTypes.reportError ' the program's own mode
         Dim aux As New frmAuxiliaryDrawing ' as the main menu's Create Auxiliary Drawing opens it the first time
         forms.Add(aux)

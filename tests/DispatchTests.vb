@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports Torrivex
 
 ''' <summary>
-''' The dispatcher's screens (issue 7): each test opens the form as the program does, uses it as a
+''' The dispatcher's screens: each test opens the form as the program does, uses it as a
 ''' user would (controls, buttons, dialogs) and reads the result in the server database.
 ''' </summary>
 <Collection("Database")>
@@ -127,7 +127,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D1_UnassignedQueueListsTicketsWithCountersAndColours()
+    Public Sub UnassignedQueueListsTicketsWithCountersAndColours()
         Dim emergency = NewTicket(callType:=1)
         Dim f = Overview()
         Try
@@ -142,7 +142,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D3_AssignToALocator_SetsLocatorStatusAndAutolog()
+    Public Sub AssignToALocator_SetsLocatorStatusAndAutolog()
         Dim ticket = NewTicket()
         Dim f = Overview()
         Try
@@ -165,7 +165,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D4_AutoDispatchGivesTheTicketToTheExcavatorsOrTheAreasLocator()
+    Public Sub AutoDispatchGivesTheTicketToTheExcavatorsOrTheAreasLocator()
         Dim byExcavator = NewTicket(excavator:=9002), byArea = NewTicket()
         Dim f = Overview()
         Try
@@ -180,7 +180,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D3_AssigningWithNothingSelectedIsRefusedWithItsMessage()
+    Public Sub AssigningWithNothingSelectedIsRefusedWithItsMessage()
         NewTicket()
         Dim f = Overview()
         Try
@@ -205,7 +205,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D8_SearchBySubNumRequestNumberLocatorAndFullCriteria()
+    Public Sub SearchBySubNumRequestNumberLocatorAndFullCriteria()
         Dim ticket = NewTicket(), other = NewTicket()
         Dim request = CStr(Field(ticket, "RequestNumber")), subNum = CStr(Field(ticket, "PrimaryID", "tbCompletions_Primary"))
         Dim f = Overview()
@@ -237,7 +237,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D8_SearchingForTextInTheSubNumBoxIsRefusedWithItsMessage()
+    Public Sub SearchingForTextInTheSubNumBoxIsRefusedWithItsMessage()
         Dim f = Overview("tpSearchScreen")
         Try
             f.txtSearchID.Text = "abc"
@@ -248,7 +248,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D10_CancelWithAReason_ArchivesLogsAndQueuesThe360Note()
+    Public Sub CancelWithAReason_ArchivesLogsAndQueuesThe360Note()
         modGV.Settings(94) = 1
         Polygons()
         db.Execute("UPDATE tbAdmin_UtilityPolygons SET Password360 = 1 WHERE PolygonCode = 'BELL01'")
@@ -267,7 +267,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D11_PutOnHold()
+    Public Sub PutOnHold()
         Dim ticket = NewTicket()
         Dim f = Overview()
         Try
@@ -281,7 +281,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D12_ArchiveRefusesOpenTickets_ThenArchivesUnarchivesUncompletesAndProcesses()
+    Public Sub ArchiveRefusesOpenTickets_ThenArchivesUnarchivesUncompletesAndProcesses()
         Dim ticket = NewTicket()
         Dim f = Overview()
         Try
@@ -315,7 +315,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D13_BulkRemarkAndCustomAutolog()
+    Public Sub BulkRemarkAndCustomAutolog()
         Dim first = NewTicket(), second = NewTicket()
         Dim f = Overview()
         Try
@@ -336,7 +336,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D14_GroupTwoOfMyTickets()
+    Public Sub GroupTwoOfMyTickets()
         Dim first = NewTicket(), second = NewTicket()
         modGV.Settings(5) = 0
         Dim f = Overview("tpSearchScreen")
@@ -356,7 +356,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D2_ActiveTicketsFilteredByLocator_WithWorkloadSummary()
+    Public Sub ActiveTicketsFilteredByLocator_WithWorkloadSummary()
         Dim mine = NewTicket(), other = NewTicket()
         db.Execute("UPDATE tbCompletions_Assignments SET CurrentLocatorID = 9004 WHERE AssignmentID = " & mine)
         Dim f = Overview("tpActive")
@@ -373,7 +373,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D5_MoveAnNnxIntoAnAreaAndAddANewOne()
+    Public Sub MoveAnNnxIntoAnAreaAndAddANewOne()
         nextRequest += 1
         Dim nnx = "T" & nextRequest
         db.Execute("INSERT INTO DispatchNNX (NNX, AreaID) VALUES ('" & nnx & "', 0)")
@@ -393,7 +393,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D6_PriorityDispatchAddsAContractorAndGivesItALocator()
+    Public Sub PriorityDispatchAddsAContractorAndGivesItALocator()
         nextRequest += 1
         Dim code = CStr(nextRequest)
         Dim f As New frmPriorityDispatch
@@ -415,7 +415,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D7_SubRegionGivenToALeadHand()
+    Public Sub SubRegionGivenToALeadHand()
         db.Execute("INSERT INTO DispatchLookup (SubRegion, SubDivision, LeadhandID) VALUES ('WELLAND', 'NORTH END', 0)")
         Dim id = CInt(db.Scalar("SELECT MAX(ID) FROM DispatchLookup"))
         Dim f As New frmAutoDispatch
@@ -443,7 +443,7 @@ Public Class DispatchTests
     End Function
 
     <Fact>
-    Public Sub D15_SplitMovesAUtilityToANewTicket()
+    Public Sub SplitMovesAUtilityToANewTicket()
         Polygons()
         Dim ticket = NewTicket()
         Dim f = Overview("tpActive")
@@ -465,7 +465,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D15_MergeTakesTheOtherTicketsUtilityAndDetails_AndCancelsIt()
+    Public Sub MergeTakesTheOtherTicketsUtilityAndDetails_AndCancelsIt()
         Polygons()
         Dim keep = NewTicket()
         Dim other = NewTicket(request:=CLng(Field(keep, "RequestNumber")))
@@ -486,7 +486,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D16_FailedFaxMarkedAsSentManually()
+    Public Sub FailedFaxMarkedAsSentManually()
         Dim ticket = NewTicket()
         db.Execute("INSERT IGNORE INTO ThirdParty VALUES (9001, 'EXCAVATOR');" &
                    "INSERT INTO FaxQueue (PrimaryID, AssignmentID, FaxNumber, StatusID, ThirdPartyID) SELECT PrimaryID, AssignmentID, '9055551234', 2, 9001 FROM tbCompletions_Primary WHERE AssignmentID = " & ticket)
@@ -504,7 +504,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D17_FaxCheckSeparatesCompletedTicketsWithAndWithoutAFaxLog()
+    Public Sub FaxCheckSeparatesCompletedTicketsWithAndWithoutAFaxLog()
         Dim faxed = NewTicket(), notFaxed = NewTicket()
         db.Execute("UPDATE tbCompletions_Assignments SET FaxNumber = '9055551234' WHERE AssignmentID IN (" & faxed & "," & notFaxed & ");" &
                    "UPDATE tbCompletions_Primary SET DateCompleted = NOW() WHERE AssignmentID IN (" & faxed & "," & notFaxed & ");" &
@@ -520,7 +520,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D19_DotMatrixPrintLogsThePrinterAsTheUser()
+    Public Sub DotMatrixPrintLogsThePrinterAsTheUser()
         Dim ticket = NewTicket()
         modGV.Settings(5) = 0
         Dim f = Overview("tpSearchScreen")
@@ -536,7 +536,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D21_DamageDetailsAndMarkComplete()
+    Public Sub DamageDetailsAndMarkComplete()
         db.Execute("INSERT INTO tbCompletions_DamageReports (RequestNumber, LocateStatusID, EntryDate, Remarks) VALUES ('D1', 0, NOW(), 'cut cable')")
         Dim damage = CLng(db.Scalar("SELECT MAX(AssignmentID) FROM tbCompletions_DamageReports"))
         Dim f = Overview("tpDamages")
@@ -551,7 +551,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D23_MapReferenceMarkedRural()
+    Public Sub MapReferenceMarkedRural()
         nextRequest += 1
         db.Execute("INSERT INTO IncentiveMapReferences (MapReference, isRural) VALUES ('R" & nextRequest & "', 0)")
         Dim id = CInt(db.Scalar("SELECT MAX(MapReferenceID) FROM IncentiveMapReferences"))
@@ -568,7 +568,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D24_MyActivityLogShowsTodaysEntries()
+    Public Sub MyActivityLogShowsTodaysEntries()
         Dim ticket = NewTicket()
         db.Execute("INSERT INTO tbCompletions_Autolog (AssignmentID, UserID, DescID, Explaination, logDate) VALUES (" & ticket & ", 9001, 48, 'called the excavator', NOW())")
         Dim f = Overview("tpMyActivityLog")
@@ -581,7 +581,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D25_LookupTicketSentToTheLsp()
+    Public Sub LookupTicketSentToTheLsp()
         Dim ticket = NewTicket()
         db.Execute("INSERT IGNORE INTO tbAdmin_LSPSettings (LSPID, Name, isEmail) VALUES (9001, 'LOCATES INC', 0);" &
                    "INSERT INTO tbAdmin_UtilityPolygons (PolygonCode, UtilityID, LSPID) SELECT 'LSP01', 7, 9001 FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM tbAdmin_UtilityPolygons WHERE PolygonCode = 'LSP01');" &
@@ -601,7 +601,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub E1_AfterHoursSelfAssign()
+    Public Sub AfterHoursSelfAssign()
         Dim first = NewTicket(), ticket = NewTicket()
         LogIn(9003, 1, "Liz Locator")
         Dim f As New frmDispatchEmergency
@@ -619,7 +619,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub L1_LeadHandQuickAssignsNewWorkToATeamMember()
+    Public Sub LeadHandQuickAssignsNewWorkToATeamMember()
         Dim ticket = NewTicket()
         db.Execute("UPDATE tbCompletions_Assignments SET CurrentLocatorID = 9002 WHERE AssignmentID = " & ticket)
         LogIn(9002, 2, "Lee Leadhand")
@@ -637,7 +637,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub L2_TeamPerformanceTotalsIncludeTheLastLocator()
+    Public Sub TeamPerformanceTotalsIncludeTheLastLocator()
         For Each locator In {9003, 9004}
             Dim ticket = NewTicket()
             db.Execute("UPDATE tbCompletions_Primary SET CompletingLocatorID = " & locator & ", DateCompleted = NOW() - INTERVAL 1 DAY WHERE AssignmentID = " & ticket & ";" &
@@ -664,7 +664,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub F1_FtpClientUploadsTo_AndReportsAFailedUpload()
+    Public Sub FtpClientUploadsTo_AndReportsAFailedUpload()
         Dim root = Path.Combine(Path.GetTempPath(), "ftp" & nextRequest)
         Directory.CreateDirectory(Path.Combine(root, "incoming"))
         Process.Start("chown", "ftp " & Path.Combine(root, "incoming")).WaitForExit()
@@ -689,7 +689,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D18_OocPrintLogsThePrintAndColoursTheTicketPrinted()
+    Public Sub OocPrintLogsThePrintAndColoursTheTicketPrinted()
         modGV.Settings(67) = 1
         Dim ticket = NewTicket()
         Dim f = Overview()
@@ -704,7 +704,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D18_EachQueuedPagePrintsItsOwnTicket()
+    Public Sub EachQueuedPagePrintsItsOwnTicket()
         modGV.Settings(67) = 1
         Dim tickets = {NewTicket(), NewTicket()}
         Dim f = Overview()
@@ -728,7 +728,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D26_D28_ColumnWidthIsSavedOnLeavingAndKeptNextTime()
+    Public Sub ColumnWidthIsSavedOnLeavingAndKeptNextTime()
         Dim layout = Path.Combine(Application.StartupPath, "ColumnInformationDispatcher.xml")
         NewTicket()
         Dim f = Overview()
@@ -747,7 +747,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub O1_LocatorSeesTheDownloadedTicketInTheirOverview()
+    Public Sub LocatorSeesTheDownloadedTicketInTheirOverview()
         Dim ticket = NewTicket()
         db.Execute("UPDATE tbCompletions_Assignments SET CurrentLocatorID = 9003, LocateStatusID = 17 WHERE AssignmentID = " & ticket)
         LogIn(9003, 1, "Liz Locator")
@@ -767,7 +767,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D20_SearchResultsExportedToCsv()
+    Public Sub SearchResultsExportedToCsv()
         Dim ticket = NewTicket()
         Dim csv = Path.Combine(Path.GetTempPath(), "search" & ticket & ".csv")
         Dim f = Overview("tpSearchScreen")
@@ -788,7 +788,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D9_DoubleClickOpensTheTicketInACompletionsWindow()
+    Public Sub DoubleClickOpensTheTicketInACompletionsWindow()
         For Each folder In {"images", "Reports", "Drawings"} ' the runner is the program here
             My.Computer.FileSystem.CopyDirectory(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, folder), Path.Combine(Application.StartupPath, folder), True)
         Next
@@ -807,7 +807,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D27_CustomerManagerOpensFromTheOverview()
+    Public Sub CustomerManagerOpensFromTheOverview()
         Dim f = Overview()
         Dim opened As Boolean
         Try
@@ -822,7 +822,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub L1_ReturnToDispatchLogsTheReasonAsked()
+    Public Sub ReturnToDispatchLogsTheReasonAsked()
         Dim ticket = NewTicket()
         db.Execute("UPDATE tbCompletions_Assignments SET CurrentLocatorID = 9002 WHERE AssignmentID = " & ticket)
         LogIn(9002, 2, "Lee Leadhand")
@@ -842,7 +842,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D3_TicketsGivenToMyselfThenNoOneStayInTheQueues()
+    Public Sub TicketsGivenToMyselfThenNoOneStayInTheQueues()
         Dim ticket = NewTicket()
         Dim f = Overview()
         Try
@@ -866,7 +866,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D16_AFaxTheProgramQueuedShowsInFaxMaintenance()
+    Public Sub AFaxTheProgramQueuedShowsInFaxMaintenance()
         Dim ticket = NewTicket()
         Dim queue As New FaxQueue
         queue.AddStatus(queue.AddFax(CLng(Field(ticket, "PrimaryID", "tbCompletions_Primary")), "9055551234", ticket), FaxQueue.FaxStatus.NOPDFs)
@@ -879,7 +879,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub D17_FaxCheckShowsTheDayChosen()
+    Public Sub FaxCheckShowsTheDayChosen()
         Dim ticket = NewTicket()
         db.Execute("UPDATE tbCompletions_Assignments SET FaxNumber = '9055551234' WHERE AssignmentID = " & ticket & ";" &
                    "UPDATE tbCompletions_Primary SET DateCompleted = CURDATE() - INTERVAL 3 DAY + INTERVAL 10 HOUR WHERE AssignmentID = " & ticket)
@@ -893,7 +893,7 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
-    Public Sub O2_APrivateEnteredInTheFieldFillsABlankTicketOfTheReadmesStepAndTheOfficeFindsItAfterTheUpload()
+    Public Sub APrivateEnteredInTheFieldFillsABlankTicketOfTheReadmesStepAndTheOfficeFindsItAfterTheUpload()
         Dim readme = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "README.md"))
         db.Execute(Text.RegularExpressions.Regex.Match(readme, "INSERT INTO tbCompletions_Assignments \(ExcavatorID[^""]*").Value)
         LogIn(9003, 1, "Liz Locator")

@@ -48,7 +48,7 @@ Public Class PatchControlTests
     End Function
 
     <Fact>
-    Public Sub P1_AppliesThePatchRunsTheManifestAndRestarts()
+    Public Sub AppliesThePatchRunsTheManifestAndRestarts()
         Dim ran = RunPatchControl("999999", "1", Path.Combine(folder, "Torrivex.exe"), "True")
         Assert.Equal("version 2", IO.File.ReadAllText(Path.Combine(folder, "docs", "readme.txt")))
         Assert.Contains("setup.exe", ran)
@@ -57,7 +57,7 @@ Public Class PatchControlTests
     End Sub
 
     <Fact>
-    Public Sub P2_P3_RecordsTheUpdateForTheLastUser()
+    Public Sub RecordsTheUpdateForTheLastUser()
         db.PointSettings(Nothing, Path.Combine(folder, "settings.dat")).Save()
         db.PointSettings()
         IO.File.WriteAllText(Path.Combine(folder, "localSettings.dat"), "<U2><ConfigValues><OptionName>LastUserID</OptionName><OptionValue>12</OptionValue></ConfigValues></U2>")
@@ -66,7 +66,7 @@ Public Class PatchControlTests
     End Sub
 
     <Fact>
-    Public Sub P4_TheUpdateStartsPatchControlWhichAppliesThePatchAndRestartsTheProgram()
+    Public Sub TheUpdateStartsPatchControlWhichAppliesThePatchAndRestartsTheProgram()
         Dim restart = Process.GetCurrentProcess().ProcessName & ".exe"
         IO.File.Copy(GetType(MarkerProgram).Assembly.Location, Path.Combine(folder, restart))
         MySqlHelper.ExecuteNonQuery(db.ConnectionString, "INSERT INTO AutoUpdate (VersionNumber, Patch) VALUES ('9.0.0', @Patch)", New MySqlParameter("@Patch", IO.File.ReadAllBytes(Path.Combine(folder, "Patch1.zip"))))

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports Torrivex
 
 ''' <summary>
-''' The planner, time-log tabs, meets and private-locate screens (issue 8): each test opens the screen as the
+''' The planner, time-log tabs, meets and private-locate screens: each test opens the screen as the
 ''' program does, uses it as a user would (controls, buttons, drops, dialogs) and reads the result in the database.
 ''' </summary>
 <Collection("Database")>
@@ -64,7 +64,7 @@ Public Class PlannerTests
     End Function
 
     <Fact>
-    Public Sub J1_J2_ATilePlannedOnALocatorDayIsMovedAndUnplanned()
+    Public Sub ATilePlannedOnALocatorDayIsMovedAndUnplanned()
         Dim id = NewTicket()
         Dim view As New PlannerView(Nothing)
         view.Show()
@@ -103,7 +103,7 @@ Public Class PlannerTests
     End Function
 
     <Fact>
-    Public Sub J3_J4_InstructionsAndTimesFromNoonAreSavedOnThePlannedTask()
+    Public Sub InstructionsAndTimesFromNoonAreSavedOnThePlannedTask()
         Dim id = NewTicket(9302)
         Dim view As PlannerView = Nothing
         ' a task of an office user on the same day is in no column and must not hide the locators' columns
@@ -149,7 +149,7 @@ Public Class PlannerTests
     End Sub
 
     <Fact>
-    Public Sub J5_ViewTicketOpensTheTicketInTheCompletionsScreen()
+    Public Sub ViewTicketOpensTheTicketInTheCompletionsScreen()
         Dim id = NewTicket(9302)
         Dim overview As New frmDispatchOverviewScreen
         Dim view As PlannerView = Nothing
@@ -167,7 +167,7 @@ Public Class PlannerTests
     End Sub
 
     <Fact>
-    Public Sub J6_DuplicateTicketCopiesAPrivateUnderItsSubRequestNumber()
+    Public Sub DuplicateTicketCopiesAPrivateUnderItsSubRequestNumber()
         Dim source = NewTicket(9302)
         Dim view As New PlannerView(Nothing)
         view.Show()
@@ -189,7 +189,7 @@ Public Class PlannerTests
     End Sub
 
     <Fact>
-    Public Sub J7_TheLocatorSeesThePlannedTaskInTheTimeLogger()
+    Public Sub TheLocatorSeesThePlannedTaskInTheTimeLogger()
         Dim id = NewTicket()
         Dim view As New PlannerView(Nothing)
         view.Show()
@@ -226,7 +226,7 @@ Public Class PlannerTests
     End Function
 
     <Fact>
-    Public Sub J8_J9_TravelIsAssignedToARequestThenPartlyMovedToAnother()
+    Public Sub TravelIsAssignedToARequestThenPartlyMovedToAnother()
         Dim first = NewTicket(9302), second = NewTicket(9302)
         Dim log = TravelLog()
         Dim tabs As New frmTimeLogTabs
@@ -274,7 +274,7 @@ Public Class PlannerTests
     End Sub
 
     <Fact>
-    Public Sub J10_APayrollAdjustmentIsLoggedAtNoonWithItsServiceItem()
+    Public Sub APayrollAdjustmentIsLoggedAtNoonWithItsServiceItem()
         Dim tabs As New frmTimeLogTabs
         tabs.Show()
         Try
@@ -309,7 +309,7 @@ Public Class PlannerTests
     End Function
 
     <Fact>
-    Public Sub J11_TheInvoiceTabListsTheJobsWorkWithBlockTotalsAndStoresThePdf()
+    Public Sub TheInvoiceTabListsTheJobsWorkWithBlockTotalsAndStoresThePdf()
         Dim wap = "PRIV" & nextRequest
         Dim id = LoggedPrivateJob(wap)
         Dim tabs As New frmTimeLogTabs
@@ -333,7 +333,7 @@ Public Class PlannerTests
     End Sub
 
     <Fact>
-    Public Sub J12_AWorksheetIsSavedReloadedAndFiledAsPdfOnItsTicket()
+    Public Sub AWorksheetIsSavedReloadedAndFiledAsPdfOnItsTicket()
         Dim schema = Path.Combine(Application.StartupPath, "Reports", "WelrolorInvoice.xsd")
         Directory.CreateDirectory(Path.GetDirectoryName(schema))
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Reports", "WelrolorInvoice.xsd"), schema, True)
@@ -379,7 +379,7 @@ Public Class PlannerTests
     End Function
 
     <Fact>
-    Public Sub J13_J14_J15_AnOfficePrivateWithAMeetIsSavedAndTheMeetShowsOnTheCalendar()
+    Public Sub AnOfficePrivateWithAMeetIsSavedAndTheMeetShowsOnTheCalendar()
         Dim f = OfficeEntry()
         Dim meet = Today.AddDays(1).AddHours(10)
         WhenShown(Of frmMeetScheduler)(Sub(m)
@@ -423,7 +423,7 @@ Public Class PlannerTests
     End Sub
 
     <Fact>
-    Public Sub J15_APrivateWithoutCustomerIsRefusedWithTheFormsListOfErrors()
+    Public Sub APrivateWithoutCustomerIsRefusedWithTheFormsListOfErrors()
         Dim before = db.Scalar("SELECT MAX(AssignmentID) FROM tbCompletions_Assignments")
         Dim f As New frmPrivateEntryEVBENOR
         f.Show()
@@ -439,7 +439,7 @@ Public Class PlannerTests
     End Sub
 
     <Fact>
-    Public Sub J16_AGoMetroPrivateIsSavedWithItsMetrolinksNumber()
+    Public Sub AGoMetroPrivateIsSavedWithItsMetrolinksNumber()
         Dim f As New frmPrivateEntryDordeZo
         f.Show()
         f.cbExcavatorID.SelectedItem = Item(f.cbExcavatorID, 9301)
@@ -455,7 +455,7 @@ Public Class PlannerTests
     End Sub
 
     <Fact>
-    Public Sub J17_AFieldPrivateFillsTheLowestBlankTicketWithItsFlagsAsOneOrZero()
+    Public Sub AFieldPrivateFillsTheLowestBlankTicketWithItsFlagsAsOneOrZero()
         NewTicket(9302, excavator:=0)
         Dim blank = CLng(db.Scalar("SELECT AssignmentID FROM tbCompletions_Assignments WHERE ExcavatorID = 0 ORDER BY AssignmentID LIMIT 1"))
         UserID = 9302 : UserCategoryID = 1
@@ -474,7 +474,7 @@ Public Class PlannerTests
     End Sub
 
     <Fact>
-    Public Sub J18_ARegionAndMunicipalityAddedFromAPrivateEntryReachItsLists()
+    Public Sub ARegionAndMunicipalityAddedFromAPrivateEntryReachItsLists()
         Dim region = "PLAN" & nextRequest
         Dim entry As New frmPrivateEntryEVBENOR
         entry.Show()

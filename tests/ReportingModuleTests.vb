@@ -48,7 +48,7 @@ Public Class ReportingModuleTests
     End Sub
 
     <Fact>
-    Public Sub R1_ListsTheReportsOfACategoryAndLevelWithTheirParameters()
+    Public Sub ListsTheReportsOfACategoryAndLevelWithTheirParameters()
         Dim list = New ReportSource(New MySQLDB(TestDatabase.ConnectionStringFor(reports))).GetList(2, 1)
         Assert.Equal(1, list.Count)
         Dim report As IReport = list("Sales")
@@ -59,7 +59,7 @@ Public Class ReportingModuleTests
     End Sub
 
     <Fact>
-    Public Sub R3_ParametersFormTakesADateAndAListChoice()
+    Public Sub ParametersFormTakesADateAndAListChoice()
         Dim report = SalesReport()
         Dim asked As Boolean
         WhenShown(Of ParameterForm)(AddressOf FillIn, Sub() asked = Factory.GetParametersWinForm(report).getParameterValues())
@@ -70,7 +70,7 @@ Public Class ReportingModuleTests
     End Sub
 
     <Fact>
-    Public Sub R4_R5_ProduceShowsTheLocatorsRowsInTheCrystalViewer()
+    Public Sub ProduceShowsTheLocatorsRowsInTheCrystalViewer()
         Dim local As New SQLiteDB("Data Source=" & Path.Combine(folder, "local.db") & ";Version=3;")
         local.ExecuteNonQuery("create table if not exists Sales (Day datetime, LocatorID integer, Amount integer); delete from Sales")
         For Each sale In {({#2/28/2024#, 8, 1}), ({#3/5/2024 8:00:00 AM#, 8, 2}), ({#3/12/2024#, 8, 3})}
@@ -97,7 +97,7 @@ Public Class ReportingModuleTests
     End Sub
 
     <Fact>
-    Public Sub R6_WebOutputWritesTheSessionsXmlOverOdbc()
+    Public Sub WebOutputWritesTheSessionsXmlOverOdbc()
         Dim report = SalesReport()
         CType(report.Parameters("1"), Parameter).Value = "2024-03-05"
         CType(report.Parameters("2"), Parameter).Value = "8"
@@ -110,7 +110,7 @@ Public Class ReportingModuleTests
     End Sub
 
     <Fact>
-    Public Sub R7_ReportingSettingsLoadTheSavedOptions()
+    Public Sub ReportingSettingsLoadTheSavedOptions()
         Dim file = Path.Combine(folder, "reporting.xml")
         db.PointSettings(reports, file).Save()
         Settings.DBName = "other"
@@ -120,7 +120,7 @@ Public Class ReportingModuleTests
     End Sub
 
     <Fact>
-    Public Sub R8_TheScreenThatAskedForTheReportIsEnabledAfterItsParameters()
+    Public Sub TheScreenThatAskedForTheReportIsEnabledAfterItsParameters()
         Dim screen As New Form
         screen.Show()
         Try
@@ -132,7 +132,7 @@ Public Class ReportingModuleTests
     End Sub
 
     <Fact>
-    Public Sub R9_AReportRowAddedWithoutItsTemplateLeavesItsCategoryListed()
+    Public Sub AReportRowAddedWithoutItsTemplateLeavesItsCategoryListed()
         db.LoadSchema()
         db.Execute("INSERT IGNORE INTO tbReports (ReportID, Name, Query, File, FileBytes) VALUES (7201, 'With72', 'select 1', 'with72.rpt', 'template');" &
                    "INSERT IGNORE INTO tbReports (ReportID, Name, Query, File) VALUES (7202, 'Without72', 'select 1', 'without72.rpt');" &

@@ -2,7 +2,7 @@ Imports CrystalDecisions.Windows.Forms
 Imports Torrivex
 
 ''' <summary>
-''' Reports, route sheets and invoicing (issue 9): each test opens the screen as the program does, sets
+''' Reports, route sheets and invoicing: each test opens the screen as the program does, sets
 ''' it as a user would, presses the button and reads the report the viewer shows, the file written or
 ''' the rows stored in the server database. Tickets are of March 2019, away from the other areas' data.
 ''' </summary>
@@ -130,34 +130,34 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
     End Sub
 
     <Theory>
-    <InlineData("RS1", "cmdCreateRouteSheet", "rbHamiliton", 0, "RequestNumber", "20197101-71001,20197102-71002,20197106-71006,20197107-71007,20197105-71005")>
-    <InlineData("RS1", "cmdCreateRouteSheet", "rbNiagram", 0, "RequestNumber", "20197103_71003")>
-    <InlineData("RS2", "cmdCreateBellSummary", "", 0, "Employee", "Lou Locator,Zoe Zimmer")>
-    <InlineData("RS3", "cmdCreateLACReport", "", 12, "RequestNum", "20197101,20197103,20197105")>
-    <InlineData("RS4", "cmdCreateBillingSummary", "", 12, "RequestNumber", "20197101,20197103,20197105")>
-    <InlineData("RS4", "cmdCreateBillingSummary", "", 26, "RequestNumber", "20197105")>
-    <InlineData("RS5", "cmdLateReport", "", 12, "RequestNum", "20197105")>
-    <InlineData("RS6", "cmdOutstandingReport", "", 12, "RequestNumber", "20197104")>
-    <InlineData("RS7", "cmdLACWeeklyReport", "", 12, "UtilityName", "LAC Group")>
-    <InlineData("RS8", "cmdStreetLighting", "", 12, "RequestNumber", "20197101")>
-    <InlineData("RS9", "btnTownSoldaliaSt", "", 0, "RequestNumber", "20197105")>
-    <InlineData("RS10", "btnRegHaltonSt", "", 0, "RequestNumber", "20197105")>
-    <InlineData("RS11", "cmdIncentiveProgramReport", "rbHamiliton", 0, "RequestNumber", "20197101-71001,20197106-71006,20197107-71007,20197105-71005")>
-    <InlineData("RS12", "Button2", "rbHamiliton", 0, "RequestNumber", "20197101-71001,20197106-71006,20197107-71007,20197105-71005")>
-    <InlineData("RS13", "btnIncentive2", "", 0, "RequestNumber", "20197101,20197102,20197103,20197107,20197105")>
-    <InlineData("RS14", "btnIncentivePerTicket", "", 0, "RequestNumber", "20197101,20197102,20197103,20197107,20197105")>
-    <InlineData("RS15", "btnBrateroBilling", "", 0, "RequestNumber", "20197102")>
-    <InlineData("RS16", "btnCalvilix", "", 0, "RequestNumber", "20197101")>
-    <InlineData("RS17", "Button3", "", 0, "RequestNumber", "20197105")>
-    <InlineData("RS18", "Button1", "", 12, "RequestNumber", "20197101,20197103,20197105")>
-    <InlineData("RS19", "Button4", "", 39, "RequestNumber", "20197107")>
-    <InlineData("RS22", "Button5", "", 12, "Created", "4")>
-    <InlineData("RS23", "btnDegreeLateness", "", 12, "OneTwo", "1")>
-    <InlineData("RS24", "Button8", "", 0, "RequestNumber", "20197101,20197105,20197101,20197103,20197105,20197107")>
-    <InlineData("RS26", "Button9", "", 0, "RequestNumber", "20197107")>
-    <InlineData("RS27", "btnAuditFixHalton", "", 0, "RequestNumber", "20197107")>
-    <InlineData("RS28", "Button10", "", 0, "NewTickets", "4")>
-    Public Sub RouteSheetButtonShowsItsReport(ByVal job As String, ByVal button As String, ByVal radio As String, ByVal utility As Integer, ByVal field As String, ByVal expected As String)
+    <InlineData("cmdCreateRouteSheet", "rbHamiliton", 0, "RequestNumber", "20197101-71001,20197102-71002,20197106-71006,20197107-71007,20197105-71005")>
+    <InlineData("cmdCreateRouteSheet", "rbNiagram", 0, "RequestNumber", "20197103_71003")>
+    <InlineData("cmdCreateBellSummary", "", 0, "Employee", "Lou Locator,Zoe Zimmer")>
+    <InlineData("cmdCreateLACReport", "", 12, "RequestNum", "20197101,20197103,20197105")>
+    <InlineData("cmdCreateBillingSummary", "", 12, "RequestNumber", "20197101,20197103,20197105")>
+    <InlineData("cmdCreateBillingSummary", "", 26, "RequestNumber", "20197105")>
+    <InlineData("cmdLateReport", "", 12, "RequestNum", "20197105")>
+    <InlineData("cmdOutstandingReport", "", 12, "RequestNumber", "20197104")>
+    <InlineData("cmdLACWeeklyReport", "", 12, "UtilityName", "LAC Group")>
+    <InlineData("cmdStreetLighting", "", 12, "RequestNumber", "20197101")>
+    <InlineData("btnTownSoldaliaSt", "", 0, "RequestNumber", "20197105")>
+    <InlineData("btnRegHaltonSt", "", 0, "RequestNumber", "20197105")>
+    <InlineData("cmdIncentiveProgramReport", "rbHamiliton", 0, "RequestNumber", "20197101-71001,20197106-71006,20197107-71007,20197105-71005")>
+    <InlineData("Button2", "rbHamiliton", 0, "RequestNumber", "20197101-71001,20197106-71006,20197107-71007,20197105-71005")>
+    <InlineData("btnIncentive2", "", 0, "RequestNumber", "20197101,20197102,20197103,20197107,20197105")>
+    <InlineData("btnIncentivePerTicket", "", 0, "RequestNumber", "20197101,20197102,20197103,20197107,20197105")>
+    <InlineData("btnBrateroBilling", "", 0, "RequestNumber", "20197102")>
+    <InlineData("btnCalvilix", "", 0, "RequestNumber", "20197101")>
+    <InlineData("Button3", "", 0, "RequestNumber", "20197105")>
+    <InlineData("Button1", "", 12, "RequestNumber", "20197101,20197103,20197105")>
+    <InlineData("Button4", "", 39, "RequestNumber", "20197107")>
+    <InlineData("Button5", "", 12, "Created", "4")>
+    <InlineData("btnDegreeLateness", "", 12, "OneTwo", "1")>
+    <InlineData("Button8", "", 0, "RequestNumber", "20197101,20197105,20197101,20197103,20197105,20197107")>
+    <InlineData("Button9", "", 0, "RequestNumber", "20197107")>
+    <InlineData("btnAuditFixHalton", "", 0, "RequestNumber", "20197107")>
+    <InlineData("Button10", "", 0, "NewTickets", "4")>
+    Public Sub RouteSheetButtonShowsItsReport(ByVal button As String, ByVal radio As String, ByVal utility As Integer, ByVal field As String, ByVal expected As String)
         Dim f = Open(Of frmRouteSheet)()
         If radio <> "" Then Find(Of RadioButton)(f, radio).Checked = True
         If utility > 0 Then Pick(f.cbUtility, utility)
@@ -180,7 +180,7 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
     End Sub
 
     <Fact>
-    Public Sub RS1_SpecificLocatorRouteSheetAndBillingOfBellSummaryCountLastRow()
+    Public Sub SpecificLocatorRouteSheetAndBillingOfBellSummaryCountLastRow()
         Dim f = Open(Of frmRouteSheet)()
         f.rbSelectedLocator.Checked = True
         Pick(f.cbSpecificLocator, 7103)
@@ -194,7 +194,7 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
     End Sub
 
     <Fact>
-    Public Sub RS20_RS21_Area8ReportsKeepTicketsInsideTheArea()
+    Public Sub Area8ReportsKeepTicketsInsideTheArea()
         Dim areas = Path.Combine(Application.StartupPath, "Reports", "GPSAreas.xml")
         Dim points As New DataSet
         points.ReadXml(areas)
@@ -213,7 +213,7 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
     End Sub
 
     <Fact>
-    Public Sub RS25_NewBellLacWritesTheWeeklyXmlToTheExportFolder()
+    Public Sub NewBellLacWritesTheWeeklyXmlToTheExportFolder()
         Dim f = Open(Of frmRouteSheet)()
         Press(f, "btnNewBellLAC")
         Dim lac As New DataSet
@@ -237,7 +237,7 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
     End Sub
 
     <Fact>
-    Public Sub RS26_YesMovesTheHaltonWaterMarkToFieldClearAndLogsIt()
+    Public Sub YesMovesTheHaltonWaterMarkToFieldClearAndLogsIt()
         Dim f = Open(Of frmRouteSheet)()
         Dim asked = Press(f, "Button9", "Yes")
         Assert.StartsWith("Torrivex: Attention:: Do you wish to change the billing information", asked.Single())
@@ -250,7 +250,7 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
     End Sub
 
     <Fact>
-    Public Sub RS29_RS30_RS31_RS32_BatchFilesPerSelectedUtility()
+    Public Sub BatchFilesPerSelectedUtility()
         Dim f = Open(Of frmRouteSheet)()
         f.tcRouteSheets.SelectedTab = f.btnResetLates
         SelectRows(f.fgLateUtilities, 12)
@@ -281,22 +281,22 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
     End Function
 
     <Theory>
-    <InlineData("AL1", "btnBellClears", "BellClears.csv", "20197101")>
-    <InlineData("AL2", "btnZeroUnits", "ZeroUnits.csv", "20197103")>
-    <InlineData("AL3", "btnSuperOutstanding", "WorkForceSuperOutstanding.csv", "20197104")>
-    <InlineData("AL4", "btnExport", "WorkForceExport.csv", "20197105")>
-    <InlineData("AL5", "btnSuperNotInvoiced", "InvoiceSuperPreCheck.csv", "20197105")>
-    <InlineData("AL7", "btnLacReceived", "WeeklyLACReceived.csv", "20197103")>
-    <InlineData("AL8", "Button3", "CancelledTickets.csv", "20197108")>
-    <InlineData("AL9", "btnPrivate", "AuditPrivate.csv", "20197101")>
-    Public Sub AlroniaReportWritesItsCsv(ByVal job As String, ByVal button As String, ByVal file As String, ByVal ticket As String)
+    <InlineData("btnBellClears", "BellClears.csv", "20197101")>
+    <InlineData("btnZeroUnits", "ZeroUnits.csv", "20197103")>
+    <InlineData("btnSuperOutstanding", "WorkForceSuperOutstanding.csv", "20197104")>
+    <InlineData("btnExport", "WorkForceExport.csv", "20197105")>
+    <InlineData("btnSuperNotInvoiced", "InvoiceSuperPreCheck.csv", "20197105")>
+    <InlineData("btnLacReceived", "WeeklyLACReceived.csv", "20197103")>
+    <InlineData("Button3", "CancelledTickets.csv", "20197108")>
+    <InlineData("btnPrivate", "AuditPrivate.csv", "20197101")>
+    Public Sub AlroniaReportWritesItsCsv(ByVal button As String, ByVal file As String, ByVal ticket As String)
         Dim f = Open(Of frmAlroniaReports)()
         SelectRows(f.fgLateUtilities, 26)
         Assert.Contains("""" & ticket & """", String.Join(vbLf, RunCsv(f, button, file)))
     End Sub
 
     <Fact>
-    Public Sub AL6_AL10_SuperInvoiceMarksLinesInvoicedStoresAndReopensTheFile()
+    Public Sub SuperInvoiceMarksLinesInvoicedStoresAndReopensTheFile()
         Dim f = Open(Of frmAlroniaReports)()
         SelectRows(f.fgLateUtilities, 26)
         Dim lines = RunCsv(f, "Button1", "Invoice" & Now.ToString("dMMMyyyy") & ".csv", "OK")
@@ -312,10 +312,10 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
     End Sub
 
     <Theory>
-    <InlineData("AE3", "btnSuperOutstanding", "WorkForceSuperOutstanding.csv", "20197104")>
-    <InlineData("AE4", "btnExport", "WorkForceExport.csv", "20197101")>
-    <InlineData("AE5", "btnSuperNotInvoiced", "InvoiceSuperPreCheck.csv", "20197101")>
-    Public Sub EvbenorAlroniaReportWritesItsCsv(ByVal job As String, ByVal button As String, ByVal file As String, ByVal ticket As String)
+    <InlineData("btnSuperOutstanding", "WorkForceSuperOutstanding.csv", "20197104")>
+    <InlineData("btnExport", "WorkForceExport.csv", "20197101")>
+    <InlineData("btnSuperNotInvoiced", "InvoiceSuperPreCheck.csv", "20197101")>
+    Public Sub EvbenorAlroniaReportWritesItsCsv(ByVal button As String, ByVal file As String, ByVal ticket As String)
         Dim lines = RunCsv(Open(Of frmAlroniaEVBENORReports)(), button, file)
         Assert.Contains("""" & ticket & """", String.Join(vbLf, lines))
     End Sub
@@ -329,7 +329,7 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
     End Sub
 
     <Fact>
-    Public Sub EI1_EI4_InvoicingRunStoresEachUtilitysFilesAndListsThem()
+    Public Sub InvoicingRunStoresEachUtilitysFilesAndListsThem()
         Dim f = Open(Of frmEVBENORInvoicing)()
         SelectRows(f.fgLateUtilities, 12, 26)
         RunInvoicing(f)
@@ -340,7 +340,7 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
     End Sub
 
     <Fact>
-    Public Sub EI1_LacOutputsOfSoldaliaAndBellShowEachTicketsTimeOfCompletionAndHoursOnPremise()
+    Public Sub LacOutputsOfSoldaliaAndBellShowEachTicketsTimeOfCompletionAndHoursOnPremise()
         Dim f = Open(Of frmEVBENORInvoicing)(month:=4)
         SelectRows(f.fgLateUtilities, 26, 2, 6)
         ' 20197110 as an emergency (sent on 1 April, reached the next day), the last ticket of each Bell LAC, is late.
@@ -368,7 +368,7 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
     End Sub
 
     <Fact>
-    Public Sub EI2_EI3_StoredInvoiceOpensAndMarksItsTicketsInvoicedThenUndoes()
+    Public Sub StoredInvoiceOpensAndMarksItsTicketsInvoicedThenUndoes()
         Dim f = Open(Of frmEVBENORInvoicing)()
         If f.gridInvoices.Rows.Count = 0 Then
             SelectRows(f.fgLateUtilities, 26)
@@ -388,7 +388,7 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
     End Sub
 
     <Fact>
-    Public Sub DC1_DamagesReportKeepsEveryUtilityWithItsRatio()
+    Public Sub DamagesReportKeepsEveryUtilityWithItsRatio()
         Dim f = Open(Of frmRouteSheet)()
         Press(f, "btnDamagesCompliance")
         Dim d = Application.OpenForms.OfType(Of frmDamageComplianceReport).First()
@@ -412,7 +412,7 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
     End Sub
 
     <Fact>
-    Public Sub SO1_SoldaliaOebReportCountsTheMonthsTicketsByDaysLate()
+    Public Sub SoldaliaOebReportCountsTheMonthsTicketsByDaysLate()
         Dim f = Open(Of frmRouteSheet)()
         Dim report As DataTable = Nothing
         Dialogs.WhenShown(Of frmSoldaliaOEBDate)(Sub(pick)
@@ -428,7 +428,7 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
     End Sub
 
     <Fact>
-    Public Sub R1_R2_CategoryListsItsReportsAndAReportShowsItsRows()
+    Public Sub CategoryListsItsReportsAndAReportShowsItsRows()
         db.Execute("INSERT IGNORE INTO tbAdmin_ReportCategories VALUES (71, 'Tickets 71', 'Ticket reports');" &
                    "INSERT IGNORE INTO tbReports (ReportID, Name, Description, Query, QueryName, SubTitle, File, FileBytes) VALUES (71, 'Completed71', 'Completed since', 'select RequestNumber from tbCompletions_Primary join tbCompletions_Assignments using (AssignmentID) where AssignmentID > 71000 and DateCompleted >= ''[71]'' order by RequestNumber', 'Done', 'Since [71]', 'completed71.rpt', 'x');" &
                    "INSERT IGNORE INTO tbReport_Categories VALUES (71, 71, 1); INSERT IGNORE INTO tbReport_Parameters (ParameterID, Type, Prompt, Name) VALUES (71, 1, 'Since', 'Since');" &
@@ -447,18 +447,18 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
     End Sub
 
     <Theory>
-    <InlineData("R3a", "WeldeDorHydroLocates", "frmMonthSelector")>
-    <InlineData("R3b", "TellatroLSP", "frmMonthSelector")>
-    <InlineData("R3c", "BillingReport", "frmDateRangeSelector")>
-    <InlineData("R3d", "VelvoTroMonthlySummary", "frmMonthSelector")>
-    <InlineData("R3e", "LanralixMonthlyHydro", "frmMonthYearPolygon")>
-    <InlineData("R3f", "RalmetroMonthlySummary", "frmMonthSelector")>
-    <InlineData("R3g", "LocatorCompletions", "frmDateRangeSelector")>
-    <InlineData("R3h", "BradarioCompletions", "frmMonthSelector")>
-    <InlineData("R3i", "BillingErrors", "frmMonthSelector")>
-    Public Sub R3_AdvancedReportShowsMarch2019(ByVal job As String, ByVal name As String, ByVal selector As String)
+    <InlineData(1, "WeldeDorHydroLocates", "frmMonthSelector")>
+    <InlineData(2, "TellatroLSP", "frmMonthSelector")>
+    <InlineData(3, "BillingReport", "frmDateRangeSelector")>
+    <InlineData(4, "VelvoTroMonthlySummary", "frmMonthSelector")>
+    <InlineData(5, "LanralixMonthlyHydro", "frmMonthYearPolygon")>
+    <InlineData(6, "RalmetroMonthlySummary", "frmMonthSelector")>
+    <InlineData(7, "LocatorCompletions", "frmDateRangeSelector")>
+    <InlineData(8, "BradarioCompletions", "frmMonthSelector")>
+    <InlineData(9, "BillingErrors", "frmMonthSelector")>
+    Public Sub AdvancedReportShowsMarch2019(ByVal id As Integer, ByVal name As String, ByVal selector As String)
         modGV.Settings(16) = 1
-        db.Execute("INSERT IGNORE INTO tbReports_Advanced (ID, LastChanged, FileName, Name, ButtonName, Description) VALUES (7100 + " & job.Last().ToString().GetHashCode() Mod 90 & ", '2000-01-01', '" & name & ".zip', '" & name & "', '" & name & "', '" & job & "')")
+        db.Execute("INSERT IGNORE INTO tbReports_Advanced (ID, LastChanged, FileName, Name, ButtonName, Description) VALUES (" & 7100 + id & ", '2000-01-01', '" & name & ".zip', '" & name & "', '" & name & "', '" & name & "')")
         File.WriteAllText(Path.Combine(Application.StartupPath, "Reports", name & ".rpt"), "")
         Dim f As New frmReports
         f.Show()
@@ -479,11 +479,11 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
                                                                             End Sub, Sub() AllControls(s).OfType(Of Button)().First().PerformClick())
                                    End Sub, Sub() Find(Of Button)(f, name).PerformClick(), selector))
         Assert.NotNull(report)
-        If job = "R3f" Then Assert.Equal(report.Rows(0)("Total"), CStr(Enumerable.Range(0, 6).Sum(Function(i) CInt(report.Rows(0)(i)))))
+        If name = "RalmetroMonthlySummary" Then Assert.Equal(report.Rows(0)("Total"), CStr(Enumerable.Range(0, 6).Sum(Function(i) CInt(report.Rows(0)(i)))))
     End Sub
 
     <Fact>
-    Public Sub RS29_RouteSheetListsEveryUtilityWithTheDateOfItsLateFile()
+    Public Sub RouteSheetListsEveryUtilityWithTheDateOfItsLateFile()
         Directory.CreateDirectory(late)
         File.WriteAllText(Path.Combine(late, "Late_MiltonHydro.pdf"), "")
         Dim f = Open(Of frmRouteSheet)()
@@ -492,7 +492,7 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
     End Sub
 
     <Fact>
-    Public Sub RS3_RS25_LacReportsShowTheTimeOfCompletionAndTheHoursOnPremise()
+    Public Sub LacReportsShowTheTimeOfCompletionAndTheHoursOnPremise()
         Dim f = Open(Of frmRouteSheet)()
         Pick(f.cbUtility, 12)
         Press(f, "cmdCreateLACReport")

@@ -1,7 +1,7 @@
 Imports Torrivex
 
 ''' <summary>
-''' Torrivex's start, login, main menu, options and the password change (issue 3), through the program's own forms.
+''' Torrivex's start, login, main menu, options and the password change, through the program's own forms.
 ''' </summary>
 <Collection("Database")>
 Public Class StartMenuTests
@@ -59,7 +59,7 @@ Public Class StartMenuTests
     End Function
 
     <Fact>
-    Public Sub J1_StartReachesTheServerAndRefusesAWrongOne()
+    Public Sub StartReachesTheServerAndRefusesAWrongOne()
         Assert.True(modStartup_ConnectToServerDatabase())
         ServerConnectionString = ServerConnectionString.Replace(db.Name, db.Name & "_missing")
         Assert.False(modStartup_ConnectToServerDatabase())
@@ -67,7 +67,7 @@ Public Class StartMenuTests
     End Sub
 
     <Fact>
-    Public Sub J2_LoginSetsTheUserRemembersItAndShowsTheMenu()
+    Public Sub LoginSetsTheUserRemembersItAndShowsTheMenu()
         Try
             LogIn(9401, "Super4pass")
             Assert.Equal(9401, UserID)
@@ -82,7 +82,7 @@ Public Class StartMenuTests
     End Sub
 
     <Fact>
-    Public Sub J2_WrongPasswordAndUnknownCategoryAreRefused()
+    Public Sub WrongPasswordAndUnknownCategoryAreRefused()
         Dim login As New frmLogin
         Settings(12) = 1
         Assert.Equal("", login.CheckLogin(UserRow(9401), "Super4pass"))
@@ -115,7 +115,7 @@ Public Class StartMenuTests
     End Sub
 
     <Fact>
-    Public Sub J3_FirstLoginOpensThePasswordChangeInsteadOfTheMenu()
+    Public Sub FirstLoginOpensThePasswordChangeInsteadOfTheMenu()
         Try
             Assert.Contains("FIRST LOG IN", LogIn(9402, "Start4pass"))
             Dim change = Application.OpenForms.OfType(Of frmPasswordManager).Single()
@@ -127,7 +127,7 @@ Public Class StartMenuTests
     End Sub
 
     <Fact>
-    Public Sub J4_ChangedPasswordIsSavedHashedAndTheMenuComesBack()
+    Public Sub ChangedPasswordIsSavedHashedAndTheMenuComesBack()
         Try
             LogIn(9401, "Super4pass")
             frmMain.DefInstance.cmdChangePassword.PerformClick()
@@ -144,7 +144,7 @@ Public Class StartMenuTests
     End Sub
 
     <Fact>
-    Public Sub J5_TodaysAnnouncementsForTheCategoryPopUpAtLogin()
+    Public Sub TodaysAnnouncementsForTheCategoryPopUpAtLogin()
         db.Execute("INSERT INTO tbAdmin_Announcements (StartDate, EndDate, Message, UserCategoryID) VALUES (CURDATE(), CURDATE(), 'Supervisors: meeting at nine', 4), (CURDATE(), CURDATE(), 'Locators only', 1)")
         Try
             Dim shown = LogIn(9401, "Super4pass")
@@ -156,7 +156,7 @@ Public Class StartMenuTests
     End Sub
 
     <Fact>
-    Public Sub J22_OptionsSaveTheDatabaseSettingsToTheLoadedFile()
+    Public Sub OptionsSaveTheDatabaseSettingsToTheLoadedFile()
         Dim file = IO.Path.Combine(db.Folder, "settings.dat")
         AppSettings = New LocalSettings(file)
         db.PointSettings()
@@ -175,7 +175,7 @@ Public Class StartMenuTests
     End Sub
 
     <Fact>
-    Public Sub J30_LogOffShowsTheLoginAgainWithoutThePassword()
+    Public Sub LogOffShowsTheLoginAgainWithoutThePassword()
         Try
             LogIn(9401, "Super4pass")
             Dim menu = frmMain.DefInstance

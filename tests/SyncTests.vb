@@ -1,7 +1,7 @@
 Imports Torrivex
 
 ''' <summary>
-''' The locator's download and upload and the administrator's local-database buttons (issue 5): each
+''' The locator's download and upload and the administrator's local-database buttons: each
 ''' test clicks the main menu's button as the user would and reads the local SQLite and the server.
 ''' </summary>
 <Collection("Database")>
@@ -96,7 +96,7 @@ Public Class SyncTests
     End Sub
 
     <Fact>
-    Public Sub J17_DownloadBuildsTheLocalDatabaseInServerOrderAndCopiesTheLocatorsTickets()
+    Public Sub DownloadBuildsTheLocalDatabaseInServerOrderAndCopiesTheLocatorsTickets()
         Dim first = NewTicket(), second = NewTicket()
         Dim map = Path.Combine(db.Folder, "map.pdf")
         File.WriteAllText(map, "map")
@@ -117,7 +117,7 @@ Public Class SyncTests
     End Sub
 
     <Fact>
-    Public Sub J17_CancelledDownloadLeavesNoHalfCopiedDatabase()
+    Public Sub CancelledDownloadLeavesNoHalfCopiedDatabase()
         NewTicket()
         Dim m = OpenMenu(Locator, 1)
         Click(m.cmdDownloadAssignments, done:=Function() True)
@@ -127,7 +127,7 @@ Public Class SyncTests
     End Sub
 
     <Fact>
-    Public Sub J18_DownloadInTheFieldAddsTheNewTicketAndKeepsTheWorkHeld()
+    Public Sub DownloadInTheFieldAddsTheNewTicketAndKeepsTheWorkHeld()
         Dim first = NewTicket(), second = NewTicket()
         Download()
         cnn.ExecuteNonQuery("update tbCompletions_Assignments set LocateStatusID = 20 where AssignmentID = " & first)
@@ -141,7 +141,7 @@ Public Class SyncTests
     End Sub
 
     <Fact>
-    Public Sub J19_UploadSendsTheOfflineCompletionOnceAndClearsTheLocalDatabase()
+    Public Sub UploadSendsTheOfflineCompletionOnceAndClearsTheLocalDatabase()
         Dim done = NewTicket(), open = NewTicket()
         Download()
         ' What the completion screen stores locally when the locator marks the ticket completed.
@@ -174,7 +174,7 @@ Public Class SyncTests
     End Sub
 
     <Fact>
-    Public Sub J19_UploadOfADrawingWhoseNativeFileCannotBeStoredFailsAndKeepsTheLocalWork()
+    Public Sub UploadOfADrawingWhoseNativeFileCannotBeStoredFailsAndKeepsTheLocalWork()
         Dim done = NewTicket()
         Download()
         Dim primary = Local("select PrimaryID from tbCompletions_Primary where AssignmentID = " & done)
@@ -197,7 +197,7 @@ Public Class SyncTests
     End Sub
 
     <Fact>
-    Public Sub J20_RefreshSystemDataReplacesTheLocalAdminTables()
+    Public Sub RefreshSystemDataReplacesTheLocalAdminTables()
         db.Execute("INSERT IGNORE INTO tbAdmin_AutologDesc VALUES (8501, 'SYNC REFRESHED')")
         Dim m = OpenMenu(Admin, 5)
         Click(m.cmdRefreshSystemData, "Yes")
@@ -208,7 +208,7 @@ Public Class SyncTests
     End Sub
 
     <Fact>
-    Public Sub J21_EraseDropsEveryLocalTableAndLeavesTheServer()
+    Public Sub EraseDropsEveryLocalTableAndLeavesTheServer()
         NewTicket()
         Download()
         Dim serverTickets = db.Scalar("select count(*) from tbCompletions_Assignments")

@@ -48,7 +48,7 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V1_SelectTableFillsADataTable_AndReportsSqlErrors()
+    Public Sub SelectTableFillsADataTable_AndReportsSqlErrors()
         Dim table As DataTable = server.SelectTable("select * from Items order by ID")
         Assert.Equal({"a", "b"}, table.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Name"))).ToArray())
         Dim bad As DBResult = server.SelectTable("select nope from Items")
@@ -58,7 +58,7 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V2_V16_SelectScalarComparesAndConverts()
+    Public Sub SelectScalarComparesAndConverts()
         Dim sum As DBResult = server.SelectScalar("select sum(Qty) from Items")
         Assert.True(sum.success)
         Assert.True(sum = 7)
@@ -69,20 +69,20 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V3_SelectWithoutLimitGivesADataSetForSeveralStatements()
+    Public Sub SelectWithoutLimitGivesADataSetForSeveralStatements()
         Dim both As DataSet = server.SelectTableWithoutLimit("select * from Items; select 1")
         Assert.Equal(2, both.Tables.Count)
         Assert.Equal(2, both.Tables(0).Rows.Count)
     End Sub
 
     <Fact>
-    Public Sub V4_SelectTableOrderedSortsOnTheClient()
+    Public Sub SelectTableOrderedSortsOnTheClient()
         Dim table = server.SelectTableOrdered("select Name from Items", "Name DESC")
         Assert.Equal("b", table.Rows(0)("Name"))
     End Sub
 
     <Fact>
-    Public Sub V5_NonQueryDeleteAndEmpty_ReturnFalseOnBadSql()
+    Public Sub NonQueryDeleteAndEmpty_ReturnFalseOnBadSql()
         Assert.True(server.ExecuteNonQuery("insert into Items (Name) values ('c')"))
         Assert.False(server.ExecuteNonQuery("insert into Nowhere values (1)"))
         Assert.True(server.Delete("Items", "Name = 'a'"))
@@ -92,7 +92,7 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V6_GatheredSqlRunsAsOneBatch()
+    Public Sub GatheredSqlRunsAsOneBatch()
         MySQLDB.SQLGathering = True
         server.ExecuteNonQuery("insert into Items (Name) values ('c')")
         server.ExecuteNonQuery("insert into Items (Name) values ('d')")
@@ -102,7 +102,7 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V7_V8_ParameterisedAndKeyedInserts()
+    Public Sub ParameterisedAndKeyedInserts()
         Dim id = server.ExecuteParameterizedNonQuery("insert into Items (Name) values (@n)", New Dictionary(Of String, Object) From {{"@n", "x"}}, True)
         Assert.Equal("x", Scalar("select Name from Items where ID = " & id))
         Assert.Equal(1L, server.ExecuteParameterizedNonQuery("update Items set Qty = @q where ID = " & id, New Dictionary(Of String, String) From {{"@q", "9"}}, False))
@@ -111,7 +111,7 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V9_V10_RowsWithNullsInsertAndUpdate()
+    Public Sub RowsWithNullsInsertAndUpdate()
         Dim table As DataTable = server.SelectTable("select * from Items where ID = -1")
         Dim row = table.NewRow()
         row("Name") = "n"
@@ -126,21 +126,21 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V11_DeleteWithTombKeepsACopy()
+    Public Sub DeleteWithTombKeepsACopy()
         Assert.True(server.DeleteWithTomb("Items", "Name = 'a'"))
         Assert.Equal("a", Scalar("select Name from Items_tomb"))
         Assert.Equal(1L, Scalar("select count(*) from Items"))
     End Sub
 
     <Fact>
-    Public Sub V12_StoredProcedureTakesEachParameter()
+    Public Sub StoredProcedureTakesEachParameter()
         Exec("DROP PROCEDURE IF EXISTS AddUp; CREATE PROCEDURE AddUp(IN a INT, IN b INT) SELECT a + b AS Total")
         Dim result = server.StoredProcedure("AddUp", New SQLParameter("a", "2"), New SQLParameter("b", "3"))
         Assert.Equal(5L, CLng(result.Tables(0).Rows(0)("Total")))
     End Sub
 
     <Fact>
-    Public Sub V13_ManualOpenHoldsOneTransactionUntilClose()
+    Public Sub ManualOpenHoldsOneTransactionUntilClose()
         Assert.True(server.ManualOpen(True))
         server.ExecuteParameterizedNonQuery("insert into Items (Name) values (@n)", New Dictionary(Of String, Object) From {{"@n", "t"}}, False)
         Assert.Equal(0L, Scalar("select count(*) from Items where Name = 't'"))
@@ -149,7 +149,7 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V14_DateTextIsReadBackByTheServer()
+    Public Sub DateTextIsReadBackByTheServer()
         Dim moment = #3/5/2024 7:08:09 PM#
         Assert.Equal("2024-03-05", server.ConvertDateOnly(moment))
         server.ExecuteNonQuery("update Items set Seen = '" & server.ConvertDateAndTime(moment) & "' where Name = 'a'")
@@ -157,7 +157,7 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V15_SQLiteFileDoesEveryCall()
+    Public Sub SQLiteFileDoesEveryCall()
         Dim file = Path.Combine(db.Folder, "libs.db")
         Dim local As New SQLiteDB("Data Source=" & file & ";Version=3;")
         Assert.True(local.ExecuteNonQuery("create table if not exists Items (ID integer primary key, Name text, Qty integer, Seen datetime); delete from Items; create table if not exists Items_tomb (ID integer, Name text, Qty integer, Seen datetime)"))
@@ -176,7 +176,7 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V17_V18_DocumentsAreStoredCompressedAndReadBack()
+    Public Sub DocumentsAreStoredCompressedAndReadBack()
         Exec("CREATE TABLE IF NOT EXISTS Docs (ID INT, File LONGBLOB); DELETE FROM Docs")
         Dim content = Text.Encoding.UTF8.GetBytes(New String("z"c, 5000))
         Dim files As New DBFile()
@@ -190,7 +190,7 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V19_SettingsSaveAndLoadEveryOption()
+    Public Sub SettingsSaveAndLoadEveryOption()
         Dim file = Path.Combine(db.Folder, "libs.settings.xml")
         Dim saved = db.PointSettings(libs, file)
         Settings.Company = "Acme"
@@ -203,7 +203,7 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V20_NewVersionIsFoundForABuildVersion()
+    Public Sub NewVersionIsFoundForABuildVersion()
         Exec("CREATE TABLE IF NOT EXISTS AutoUpdate (ID INT AUTO_INCREMENT PRIMARY KEY, ApplicationId INT, VersionNumber VARCHAR(20), Patch LONGBLOB); DELETE FROM AutoUpdate;" &
              "INSERT INTO AutoUpdate (ApplicationId, VersionNumber, Patch) VALUES (1, '1.0.1', 'zip')")
         Assert.True(New AutoUpdate().NewVersionAvailable("1.0.0+4bc3a904c4539fcc"))
@@ -211,7 +211,7 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V21_UpdateMeDownloadsThePatchAndStartsPatchControl()
+    Public Sub UpdateMeDownloadsThePatchAndStartsPatchControl()
         Exec("CREATE TABLE IF NOT EXISTS AutoUpdate (ID INT AUTO_INCREMENT PRIMARY KEY, ApplicationId INT, VersionNumber VARCHAR(20), Patch LONGBLOB); DELETE FROM AutoUpdate;" &
              "INSERT INTO AutoUpdate (ApplicationId, VersionNumber, Patch) VALUES (1, '1.0.1', 'zip'), (1, '1.0.2', 'zap')")
         Dim folder = Directory.CreateDirectory(Path.Combine(db.Folder, "update")).FullName
@@ -230,7 +230,7 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V22_ActivationRefusesAnUnknownCompanyCode()
+    Public Sub ActivationRefusesAnUnknownCompanyCode()
         Exec("CREATE TABLE IF NOT EXISTS CompanyCodes (CompanyID INT, Code VARCHAR(50), Licenses INT);" &
              "CREATE TABLE IF NOT EXISTS ActiveComputers (ComputerID INT AUTO_INCREMENT PRIMARY KEY, CompanyID INT, ComputerSignature VARCHAR(255))")
         Dim refused, active As Boolean
@@ -251,7 +251,7 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V23_RegistrationRefusesACodeItCannotMatch()
+    Public Sub RegistrationRefusesACodeItCannotMatch()
         CodeConstructionTools.DebugMode = CodeConstructionTools.DebugModeTypes.runSilent
         Try
             Assert.False(New Registration().IsValid(""))
@@ -262,7 +262,7 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V24_CheckMeRegistersThePcOnceThenLogsLogins()
+    Public Sub CheckMeRegistersThePcOnceThenLogsLogins()
         Exec("CREATE TABLE IF NOT EXISTS tbLogin_Computers (ComputerID INT AUTO_INCREMENT PRIMARY KEY, UserID INT, VolumeSerial VARCHAR(255), LastLogin DATETIME);" &
              "CREATE TABLE IF NOT EXISTS tbLogin_Login (ComputerID INT, UserID INT)")
         PointMySettings()
@@ -277,7 +277,7 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V25_ReportErrorShowsTheBugFormAndLogsTheRecord()
+    Public Sub ReportErrorShowsTheBugFormAndLogsTheRecord()
         Dim folder = Directory.CreateDirectory(Path.Combine(db.Folder, "bug")).FullName
         File.Delete(Path.Combine(folder, "Errors.log"))
         CodeConstructionTools.ApplicationStartupPath = folder
@@ -304,7 +304,7 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V26_V34_DisplayErrorGoesToTheChosenNotifier()
+    Public Sub DisplayErrorGoesToTheChosenNotifier()
         Dim log = Path.Combine(db.Folder, "display.log")
         File.Delete(log)
         CodeConstructionTools.ChangeNotification(New NotifyLog(log))
@@ -319,7 +319,7 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V28_V31_VelviDexErrorFansOutToACollection()
+    Public Sub VelviDexErrorFansOutToACollection()
         Dim logs = {Path.Combine(db.Folder, "1.log"), Path.Combine(db.Folder, "2.log")}
         Dim notifiers As New Collection
         For Each log In logs
@@ -336,7 +336,7 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V29_MsgBoxNotifierShowsTheMessage()
+    Public Sub MsgBoxNotifierShowsTheMessage()
         Dim caption As String = Nothing
         WhenShown(Of Form)(Sub(box)
                                caption = box.Text
@@ -346,7 +346,7 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V30_ListBoxNotifiersAddTimedColouredLines()
+    Public Sub ListBoxNotifiersAddTimedColouredLines()
         Using form As New Form()
             Dim list As New ColourListbox()
             form.Controls.Add(list)
@@ -365,7 +365,7 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V33_EmailNotifierSendsTheMessageOverSmtp()
+    Public Sub EmailNotifierSendsTheMessageOverSmtp()
         Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         listener.Start()
         Dim received As New Text.StringBuilder()
@@ -407,7 +407,7 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V32_DownloadNotifiersWriteTheirRows()
+    Public Sub DownloadNotifiersWriteTheirRows()
         db.LoadSchema()
         PointMySettings(db.Name)
         NotificationFactory.getNotifyDownload(3).Notify("a.xml")
@@ -419,7 +419,7 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V36_SelectScalarOfAColumnGivesItsValue()
+    Public Sub SelectScalarOfAColumnGivesItsValue()
         Dim local As New SQLiteDB("Data Source=" & Path.Combine(db.Folder, "scalar.db") & ";Version=3;")
         local.ExecuteNonQuery("create table if not exists Items (Name text, Qty integer); delete from Items; insert into Items values ('c', 3)")
         Assert.Equal("a", CStr(server.SelectScalar("Items", "Name", "Qty = 2")))
@@ -427,7 +427,7 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V35_SQLiteWritesNullCellsAsNull()
+    Public Sub SQLiteWritesNullCellsAsNull()
         Dim local As New SQLiteDB("Data Source=" & Path.Combine(db.Folder, "nulls.db") & ";Version=3;")
         local.ExecuteNonQuery("create table if not exists Items (ID integer primary key, Name text, Qty integer, Seen datetime); delete from Items")
         ' Server rows whose Seen is NULL, copied down as a locator's download copies them.
@@ -445,7 +445,7 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
-    Public Sub V37_TimeLoggerShowsASyncedLogThatHasNoComments()
+    Public Sub TimeLoggerShowsASyncedLogThatHasNoComments()
         db.LoadSchema()
         Torrivex.cnnServerConnection = New MySQLDB(db.ConnectionString)
         Torrivex.cnn = Torrivex.cnnServerConnection
