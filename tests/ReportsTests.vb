@@ -370,10 +370,8 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
     <Fact>
     Public Sub StoredInvoiceOpensAndMarksItsTicketsInvoicedThenUndoes()
         Dim f = Open(Of frmEVBENORInvoicing)()
-        If f.gridInvoices.Rows.Count = 0 Then
-            SelectRows(f.fgLateUtilities, 26)
-            RunInvoicing(f)
-        End If
+        SelectRows(f.fgLateUtilities, 26)
+        RunInvoicing(f)
         Dim row = f.gridInvoices.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Utility").Value) = "26")
         Dim grid = f.gridInvoices
         grid.GetType().GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New DataGridViewCellEventArgs(1, row.Index)})
