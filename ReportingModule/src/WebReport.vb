@@ -140,11 +140,11 @@ Public Class WebReport
     ''' </summary>
     ''' <remarks>since the production behaviour is it self, delagated, this script is calling the OTHER class' </remarks>
     Public Function Produce() As Boolean Implements IReport.Produce
-        Dim WheropertiesClauseSuccess As Boolean = CreateWhereClause()
+        Dim WhereClauseSuccess As Boolean = CreateWhereClause()
 
         CreateSubTitle()
         'Only try and report if wheree clause was succesfull
-        If WheropertiesClauseSuccess Then
+        If WhereClauseSuccess Then
             Return ProductionBehaviour.Produce()
         End If
 
