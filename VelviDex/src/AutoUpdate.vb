@@ -4,8 +4,8 @@ Public Class AutoUpdate
     Public Function NewVersionAvailable(ByVal ApplicationVersion As String) As Boolean
         Try
             Dim ReturnValue As Boolean = False
-            Dim ApplicationCount As List(Of Integer) = Me.AvailableVersionList(ApplicationVersion)
-            If ApplicationCount.Count > 0 Then
+            Dim NewVersionIDs As List(Of Integer) = Me.AvailableVersionList(ApplicationVersion)
+            If NewVersionIDs.Count > 0 Then
                 ReturnValue = True
             End If
             Return ReturnValue
@@ -38,8 +38,8 @@ Public Class AutoUpdate
         Dim form As AutoPatch = Nothing
         Try
             Dim UpdateDataAdapter As MySqlDataAdapter
-            Dim taskManager As String
-            Dim LocalPath As Integer
+            Dim PatchControlArguments As String
+            Dim PatchCount As Integer
             Dim UpdateDataSet As DataSet
 
             form = New AutoPatch
@@ -69,11 +69,11 @@ Public Class AutoUpdate
                 Return False
             End If
 
-            LocalPath = 0
+            PatchCount = 0
             For Each row As DataRow In UpdateDataSet.Tables(0).Rows
-                LocalPath += 1
+                PatchCount += 1
                 Dim ByteArr As Byte()
-                Using fsnew As IO.FileStream = New IO.FileStream(ApplicationStartupPath & "\Patch" & LocalPath & ".zip", IO.FileMode.Create, IO.FileAccess.Write)
+                Using fsnew As IO.FileStream = New IO.FileStream(ApplicationStartupPath & "\Patch" & PatchCount & ".zip", IO.FileMode.Create, IO.FileAccess.Write)
                     ByteArr = CType(row.Item("Patch"), Byte())
                     fsnew.Write(ByteArr, 0, ByteArr.Length)
                 End Using
@@ -83,8 +83,8 @@ Public Class AutoUpdate
 
             Dim p As Process = Process.GetCurrentProcess
             ' Path.Combine, not "\": under Mono a program started by a "\" path misses its .exe.config.
-            taskManager = """" & p.Id & """" & " " & """" & LocalPath & """" & " " & """" & IO.Path.Combine(ApplicationStartupPath, p.ProcessName & ".exe") & """" & " " & """" & RestartProgram & """" & " " & """" & UpdateDataSet.Tables(0).Rows(UpdateDataSet.Tables(0).Rows.Count - 1).Item("VersionNumber") & """"
-            Process.Start(IO.Path.Combine(ApplicationStartupPath, "PatchControl.exe"), taskManager)
+            PatchControlArguments = """" & p.Id & """" & " " & """" & PatchCount & """" & " " & """" & IO.Path.Combine(ApplicationStartupPath, p.ProcessName & ".exe") & """" & " " & """" & RestartProgram & """" & " " & """" & UpdateDataSet.Tables(0).Rows(UpdateDataSet.Tables(0).Rows.Count - 1).Item("VersionNumber") & """"
+            Process.Start(IO.Path.Combine(ApplicationStartupPath, "PatchControl.exe"), PatchControlArguments)
             Return True
         Catch ex As Exception
             If form IsNot Nothing Then form.Dispose()

@@ -27,8 +27,8 @@ Public Class CodeTimer
             ' progress across the application.
             Dim TimeDiff As TimeSpan = Now() - Start_Time
             Dim st = New StackTrace(True)
-            Dim CurrentFunction As String = st.GetFrame(1).GetFileName()
-            Dim FileName As String = CurrentFunction.Substring(CurrentFunction.LastIndexOf("\") + 1)
+            Dim CallerFile As String = st.GetFrame(1).GetFileName()
+            Dim FileName As String = CallerFile.Substring(CallerFile.LastIndexOf("\") + 1)
             Dim Line As Object = st.GetFrame(1).GetFileLineNumber()
             previousLine = st.GetFrame(1).GetFileLineNumber()
             PreviousTime = TimeDiff

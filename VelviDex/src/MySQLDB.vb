@@ -269,11 +269,11 @@ Public Class MySQLDB
         Try
             adapter = New MySqlDataAdapter(selectSQL, ConnectionString)
             adapter.SelectCommand.CommandTimeout = 6000
-            Dim allNewsTable As New DataTable
-            adapter.Fill(allNewsTable)
-            Dim allNewsView As DataView = New DataView(allNewsTable)
-            allNewsView.Sort = OrderByClause
-            SelectTableOrdered = allNewsView.ToTable
+            Dim resultTable As New DataTable
+            adapter.Fill(resultTable)
+            Dim sortedView As DataView = New DataView(resultTable)
+            sortedView.Sort = OrderByClause
+            SelectTableOrdered = sortedView.ToTable
         Catch ex As MySqlException
             '//could not connect to MySQL
             SelectTableOrdered = Nothing

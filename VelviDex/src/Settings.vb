@@ -79,7 +79,7 @@ Public Class Settings
         Try
             ' Every public shared field must be a Setting with a value, so Load has to run first.
             ' Otherwise the cast or value read throws and Save returns False.
-            Dim RegistryValues As FieldInfo() = Me.GetType.GetFields(BindingFlags.Static Or BindingFlags.Public Or BindingFlags.FlattenHierarchy)
+            Dim SettingFields As FieldInfo() = Me.GetType.GetFields(BindingFlags.Static Or BindingFlags.Public Or BindingFlags.FlattenHierarchy)
 
             Dim ConfigValues As DataTable = New DataTable("ConfigValues")
             ' Reusing a saved schema keeps the file's columns consistent. Without one, two string
@@ -91,7 +91,7 @@ Public Class Settings
                 ConfigValues.Columns.Add("OptionValue", GetType(String))
             End If
 
-            For Each field In RegistryValues
+            For Each field In SettingFields
                 Dim Row As DataRow = ConfigValues.NewRow
                 Row("OptionName") = field.Name
                 Dim value As Setting = DirectCast(field.GetValue(Me), Setting)
@@ -116,7 +116,7 @@ Public Class Settings
         SettingsXSD = settingsFileLocation.Replace(settingsFileLocation.Substring(settingsFileLocation.LastIndexOf(".")), ".xsd")
         Dim Result As Boolean = False
         Try 'We load by field, so if a person adds a new setting we can still load the most recent version!
-            Dim RegistryValues As FieldInfo() = Me.GetType.GetFields(BindingFlags.Static Or BindingFlags.Public Or BindingFlags.FlattenHierarchy)
+            Dim SettingFields As FieldInfo() = Me.GetType.GetFields(BindingFlags.Static Or BindingFlags.Public Or BindingFlags.FlattenHierarchy)
             Dim ConfigValues As DataTable = New DataTable("ConfigValues")
 
             If File.Exists(SettingsXSD) Then
@@ -130,7 +130,7 @@ Public Class Settings
             If File.Exists(SettingsFile) Then
                 ConfigValues.ReadXml(SettingsFile)
             End If
-            For Each fieldinfo In RegistryValues
+            For Each fieldinfo In SettingFields
                 ' Only the first matching row is used if a name appears more than once.
                 Dim row As DataRow() = ConfigValues.Select("OptionName = '" & fieldinfo.Name & "'")
                 ' A missing row or a DBNull value loads as "", so no field is left Nothing.
