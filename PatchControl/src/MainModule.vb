@@ -16,8 +16,8 @@ Friend Class MainModule
             Dim PatchForm As New Form1
             PatchForm.Show()
             Try
-                Dim prcw As Process = Process.GetProcessById(CInt(sArgs(0)))
-                prcw.WaitForExit(30000)
+                Dim callerProcess As Process = Process.GetProcessById(CInt(sArgs(0)))
+                callerProcess.WaitForExit(30000)
                 PatchForm.ProgressBar1.Increment(10)
             Catch
             End Try
@@ -59,19 +59,19 @@ Friend Class MainModule
         Dim manifest As New DataSet
         manifest.ReadXml(programs)
         Dim dt As DataTable = manifest.Tables(0)
-        Dim exitCode As Integer
+        Dim progressStep As Integer
         For Each dr As DataRow In dt.Rows
             Dim p As System.Diagnostics.Process = Process.Start(Application.StartupPath() & "\" & dr(0))
             p.WaitForExit(30000)
-            exitCode = 20 / dt.Rows.Count
-            PatchForm.ProgressBar1.Increment(exitCode)
+            progressStep = 20 / dt.Rows.Count
+            PatchForm.ProgressBar1.Increment(progressStep)
         Next
         PatchForm.ProgressBar1.Value = 50
         Try
             For Each dr As DataRow In dt.Rows
                 File.Delete(Application.StartupPath() & "\" & dr(0))
-                exitCode = 20 / dt.Rows.Count
-                PatchForm.ProgressBar1.Increment(exitCode)
+                progressStep = 20 / dt.Rows.Count
+                PatchForm.ProgressBar1.Increment(progressStep)
             Next
             PatchForm.ProgressBar1.Value = 70
         Catch
