@@ -93,9 +93,9 @@ Public Class ParameterForm
 
 
                     Case Parameter.TypeofParam.PString
-                        Dim tb As ComboBox = DirectCast(control, ComboBox)
+                        Dim cb As ComboBox = DirectCast(control, ComboBox)
                         Dim p As Parameter = Report.Parameters.Item(control.Name.Replace("Parameter", ""))
-                        Dim SelectedObject As ParametersWinForm.cbItem = DirectCast(tb.SelectedItem, ParametersWinForm.cbItem)
+                        Dim SelectedObject As ParametersWinForm.cbItem = DirectCast(cb.SelectedItem, ParametersWinForm.cbItem)
 
                         ' With no item selected this throws. The catch then clears Successfull and
                         ' the form stays open.
