@@ -25,7 +25,7 @@ Public Class CrystalDesktopView
         Try
 
             Dim table As DataTable = New DataTable
-            table = CType(_DB.SelectTable(report.Query, True, False), DataTable)
+            table = _DB.SelectTable(report.Query, True, False)
 
             Dim rpt As New CrystalReportForm
             If Not IsNothing(table) Then

@@ -53,7 +53,7 @@ Implements IGetParameters
                             Dim aDateTime As DateTimePicker = New DateTimePicker
                             aDateTime.Location = New Point(leftMargin, topMargin + 30)
                             aDateTime.Size = New System.Drawing.Size(dateControlSizeX, dateControlSizeY)
-                            aDateTime.Name = "Parameter" & CStr(aParameter.ID)
+                            aDateTime.Name = "Parameter" & aParameter.ID
                             form.Group.Controls.Add(aDateTime)
 
                         End If
@@ -64,7 +64,7 @@ Implements IGetParameters
                             Dim aText As TextBox = New TextBox
                             aText.Location = New Point(leftMargin, topMargin + 30)
                             aText.Size = New System.Drawing.Size(dateControlSizeX, dateControlSizeY)
-                            aText.Name = "Parameter" & CStr(aParameter.ID)
+                            aText.Name = "Parameter" & aParameter.ID
                             form.Group.Controls.Add(aText)
                         End If
 
@@ -73,7 +73,7 @@ Implements IGetParameters
                             Dim aCB As ComboBox = New ComboBox
                             aCB.Location = New Point(leftMargin, topMargin + 30)
                             aCB.Size = New System.Drawing.Size(dateControlSizeX, dateControlSizeY)
-                            aCB.Name = "Parameter" & CStr(aParameter.ID) 'new name issuse
+                            aCB.Name = "Parameter" & aParameter.ID 'new name issuse
                             PopulateCombo(aCB, aParameter.Query, aParameter.IDColumn, aParameter.NameColumn)
                             form.Group.Controls.Add(aCB)
                         End If

@@ -77,7 +77,7 @@ Public Class AutoUpdate
                     ByteArr = CType(row.Item("Patch"), Byte())
                     fsnew.Write(ByteArr, 0, ByteArr.Length)
                 End Using
-                form.ProgressBar1.Increment(100 / CInt(UpdateDataSet.Tables(0).Rows.Count))
+                form.ProgressBar1.Increment(100 / UpdateDataSet.Tables(0).Rows.Count)
             Next
             form.lblStatus.Text = "Download Complete"
 
