@@ -48,7 +48,7 @@ Public Class AutoUpdate
             Me.PatchControlPatch(ApplicationStartupPath)
 
             ConnectionOREADER.Open()
-            Dim AppList As New List(Of Integer)
+            Dim AppList As List(Of Integer)
             Dim SqlList As String = ""
 
             AppList = Me.AvailableVersionList(ApplicationVersion)

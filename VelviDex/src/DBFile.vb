@@ -29,8 +29,7 @@ Public Class DBFile
             myData = ZetaCompressionLibrary.CompressionHelper.CompressBytes(myData)
             myconn.Open()
             mycmd.Connection = myconn
-            Dim myQuery As String = Query
-            mycmd.CommandText = myQuery
+            mycmd.CommandText = Query
             ' 2000 seconds, to allow large blobs.
             mycmd.CommandTimeout = 2000
             mycmd.Parameters.AddWithValue("?File", myData)
@@ -56,12 +55,10 @@ Public Class DBFile
         Dim myconn As New MySqlConnection
         myconn.ConnectionString = "Server=" & Settings.DocumentsDBServer & ";Port=" & Settings.DocumentsDBPort & ";Database=" & Settings.DocumentsDBName & ";Uid=" & Settings.DocumentsDBUsername & ";Pwd=" & Settings.DocumentsDBPassword & ";Connect Timeout=60;pooling=true;"
         Try
-            Dim myData() As Byte = File
-            myData = ZetaCompressionLibrary.CompressionHelper.CompressBytes(myData)
+            Dim myData() As Byte = ZetaCompressionLibrary.CompressionHelper.CompressBytes(File)
             myconn.Open()
             mycmd.Connection = myconn
-            Dim myQuery As String = Query
-            mycmd.CommandText = myQuery
+            mycmd.CommandText = Query
             mycmd.CommandTimeout = 2000
             mycmd.Parameters.AddWithValue("?File", myData)
             mycmd.Parameters.AddWithValue("?ID", 0)
@@ -85,10 +82,9 @@ Public Class DBFile
         Try
             Dim mycmd As New MySqlCommand
             myConn.ConnectionString = "Server=" & Settings.DocumentsDBServer & ";Port=" & Settings.DocumentsDBPort & ";Database=" & Settings.DocumentsDBName & ";Uid=" & Settings.DocumentsDBUsername & ";Pwd=" & Settings.DocumentsDBPassword & ";Connect Timeout=60;pooling=true;"
-            Dim myQuery As String = Query
             myConn.Open()
             mycmd.Connection = myConn
-            mycmd.CommandText = myQuery
+            mycmd.CommandText = Query
             mycmd.CommandTimeout = 2000
             ' A NULL column comes back as DBNull, which cannot convert to Byte(), so it ends in
             ' the Catch block.
@@ -118,10 +114,9 @@ Public Class DBFile
         Try
             Dim mycmd As New MySqlCommand
             myConn.ConnectionString = "Server=" & Settings.DocumentsDBServer & ";Port=" & Settings.DocumentsDBPort & ";Database=" & Settings.DocumentsDBName & ";Uid=" & Settings.DocumentsDBUsername & ";Pwd=" & Settings.DocumentsDBPassword & ";Connect Timeout=60;pooling=true;"
-            Dim myQuery As String = Query
             myConn.Open()
             mycmd.Connection = myConn
-            mycmd.CommandText = myQuery
+            mycmd.CommandText = Query
             mycmd.CommandTimeout = 2000
             Dim RowData() As Byte = mycmd.ExecuteScalar()
             myConn.Close()

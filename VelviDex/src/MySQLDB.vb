@@ -289,8 +289,7 @@ Public Class MySQLDB
             Connection.Open()
             Dim cmd As New MySqlCommand(InsertSQL & ";select last_insert_id()", Connection)
             cmd.CommandTimeout = 300
-            Dim row As Long = cmd.ExecuteScalar
-            Return row
+            Return cmd.ExecuteScalar
         Catch ex As Exception
             Return -1
         Finally
@@ -330,8 +329,7 @@ Public Class MySQLDB
                 cmd.Parameters.AddWithValue("@p" & i, values(i))
             Next
             cmd.CommandTimeout = 300
-            Dim newRow As Long = cmd.ExecuteScalar
-            Return newRow
+            Return cmd.ExecuteScalar
         Catch ex As Exception
             Return -1
         Finally
@@ -491,7 +489,7 @@ Public Class MySQLDB
                 Connection = New MySqlConnection(ConnectionString)
                 Connection.Open()
             End If
-            Dim cmd As New MySqlCommand
+            Dim cmd As MySqlCommand
             cmd = New MySqlCommand(ProcedureName)
             cmd.Connection = Connection
             cmd.CommandType = CommandType.StoredProcedure

@@ -8,13 +8,11 @@ Public Class NotificationFactory
 
 
     Public Shared Function getNotifyListbox(ByVal Listbox As ListBox) As iNotification
-        Dim Notify As NotifyListbox = New NotifyListbox(Listbox)
-        Return Notify
+        Return New NotifyListbox(Listbox)
     End Function
 
     Public Shared Function getNotifyColourListbox(ByVal listbox As ColourListbox, colour As System.Drawing.Brush) As iNotification
-        Dim notify As New NotifyColourListbox(listbox, colour)
-        Return notify
+        Return New NotifyColourListbox(listbox, colour)
     End Function
     ''' <summary>
     ''' The collection is kept by reference, so notifiers added to it later also receive
@@ -27,13 +25,11 @@ Public Class NotificationFactory
     End Function
 
     Public Shared Function getNotifyMsgBox() As iNotification
-        Dim Notify As New NotifyMsgBox
-        Return Notify
+        Return New NotifyMsgBox
     End Function
 
     Public Shared Function getNotifyNone() As iNotification
-        Dim Notify As NotifyNone = New NotifyNone
-        Return Notify
+        Return New NotifyNone
     End Function
 
     ''' <summary>
@@ -41,8 +37,7 @@ Public Class NotificationFactory
     ''' request number is known.
     ''' </summary>
     Public Shared Function getNotifyDownload(ByVal fileTypeid As Integer) As iNotification
-        Dim Notify As NofityFTPDownload = New NofityFTPDownload(fileTypeid)
-        Return Notify
+        Return New NofityFTPDownload(fileTypeid)
     End Function
 
     ''' <summary>
@@ -50,15 +45,13 @@ Public Class NotificationFactory
     ''' message is sent.
     ''' </summary>
     Public Shared Function getNotifyFTPProcess(filetypeid As Integer, RequestNumber As Integer, CallTypeID As Integer) As iNotification
-        Dim notify As New NotifyFTPProcess(filetypeid, RequestNumber, CallTypeID)
-        Return notify
+        Return New NotifyFTPProcess(filetypeid, RequestNumber, CallTypeID)
     End Function
     ''' <summary>
     ''' Returns the concrete type rather than iNotification.
     ''' </summary>
     Public Shared Function getNotifyEmail(ByVal ToAddress As Collection, ByVal Subject As String) As NotifyEmail
-        Dim Notify As NotifyEmail = New NotifyEmail(ToAddress, Subject)
-        Return Notify
+        Return New NotifyEmail(ToAddress, Subject)
     End Function
     ''' <summary>
     ''' The NotifyFTPImageDL constructor ignores its argument, so the request number has to be
@@ -71,15 +64,12 @@ Public Class NotificationFactory
     End Function
     'Returns a new instance of a notify log Object
     Public Shared Function getNotifyLog() As iNotification
-        Dim Notify As NotifyLog = New NotifyLog()
-        Return Notify
+        Return New NotifyLog()
     End Function
     ''' <summary>
     ''' File is not checked here. A missing file only fails silently when Notify plays it.
     ''' </summary>
     Public Shared Function getNotifySound(File As String) As iNotification
-        Dim notify As New NotifySound(File)
-
-        Return notify
+        Return New NotifySound(File)
     End Function
 End Class

@@ -260,9 +260,7 @@ Public Class SQLiteDB
 			Dim comm2 As SQLiteCommand
 			comm2 = New SQLiteCommand("Select last_insert_rowid()", Connection)
 
-			Dim result As Long = comm2.ExecuteScalar
-
-			Return result
+			Return comm2.ExecuteScalar
 		Catch ex As Exception
 			Return -1
 		Finally
@@ -414,8 +412,7 @@ Public Class SQLiteDB
 			Dim comm2 As SQLiteCommand
 			comm2 = New SQLiteCommand("Select last_insert_rowid()", Connection)
 
-			Dim result As Long = comm2.ExecuteScalar
-			Return result
+			Return comm2.ExecuteScalar
 		Catch ex As Exception
 			Return -1
 		Finally

@@ -74,7 +74,6 @@ Public Class Settings
     Private SettingsXSD As String = "settings.xsd"
 
     Public Function Save() As Boolean
-        Dim Result As Boolean = False
         'the data tables are an easy means to persist data to an arbitrary datastore format
         Try
             ' Every public shared field must be a Setting with a value, so Load has to run first.
@@ -102,11 +101,9 @@ Public Class Settings
             ' set, or relative to the current directory.
             ConfigValues.WriteXmlSchema(SettingsXSD)
             ConfigValues.WriteXml(SettingsFile)
-            Result = True
-            Return Result
+            Return True
         Catch ex As Exception
-            Result = False
-            Return Result
+            Return False
         End Try
     End Function
     Public Function Load(ByVal settingsFileLocation As String) As Boolean
@@ -114,7 +111,6 @@ Public Class Settings
         ' The location must contain a "."; otherwise Substring throws here, outside the Try.
         ' Example: "C:\cfg\settings.xml" gives "C:\cfg\settings.xsd".
         SettingsXSD = settingsFileLocation.Replace(settingsFileLocation.Substring(settingsFileLocation.LastIndexOf(".")), ".xsd")
-        Dim Result As Boolean = False
         Try 'We load by field, so if a person adds a new setting we can still load the most recent version!
             Dim SettingFields As FieldInfo() = Me.GetType.GetFields(BindingFlags.Static Or BindingFlags.Public Or BindingFlags.FlattenHierarchy)
             Dim ConfigValues As DataTable = New DataTable("ConfigValues")
@@ -141,11 +137,9 @@ Public Class Settings
 
                 End If
             Next
-            Result = True
-            Return Result
+            Return True
         Catch ex As Exception
-            Result = False
-            Return Result
+            Return False
         End Try
     End Function
 End Class
