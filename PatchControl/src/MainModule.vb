@@ -44,9 +44,7 @@ Friend Class MainModule
             End If
 
         Catch argex As Exception
-            Dim err As Exception = argex
-
-            MsgBox(err.Message & err.StackTrace)
+            MsgBox(argex.Message & argex.StackTrace)
             MsgBox("Invalid Arguments")
         End Try
 

@@ -24,7 +24,7 @@ Public Class CrystalDesktopView
 
         Try
 
-            Dim table As DataTable = New DataTable
+            Dim table As DataTable
             table = _DB.SelectTable(report.Query, True, False)
 
             Dim rpt As New CrystalReportForm

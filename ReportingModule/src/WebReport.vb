@@ -45,7 +45,7 @@ Public Class WebReport
                 EndOfString = sqlString.IndexOf("]")
                 While Location <> -1
                     Dim ParameterName As String = sqlString.Substring(Location + 1, EndOfString - (Location + 1))
-                    Dim Parameter As New Parameter
+                    Dim Parameter As Parameter
                     Parameter = classParameters(ParameterName)
                     sqlString = sqlString.Replace("[" & ParameterName & "]", Parameter.Value)
                     Location = sqlString.IndexOf("[")
