@@ -53,26 +53,26 @@ Public Class Setting
             Return 0
         End Try
     End Operator
-    Public Shared Operator /(ByVal MySQLres As Setting, ByVal number As Integer) As Integer
+    Public Shared Operator /(ByVal setting As Setting, ByVal number As Integer) As Integer
         ' Non-numeric text yields 0.
-        If IsNumeric(MySQLres.value) Then
+        If IsNumeric(setting.value) Then
             ' The late-bound division gives a Double that is rounded to Integer, e.g. "7" / 2 =
             ' 3.5 returns 4.
-            Return MySQLres.value / number
+            Return setting.value / number
         End If
         Return 0
     End Operator
 
-    Public Shared Operator +(ByVal MySQLres As Setting, ByVal number As Integer) As Integer
-        If IsNumeric(MySQLres.value) Then
-            Return MySQLres.value + number
+    Public Shared Operator +(ByVal setting As Setting, ByVal number As Integer) As Integer
+        If IsNumeric(setting.value) Then
+            Return setting.value + number
         End If
         Return 0
     End Operator
 
-    Public Shared Operator =(ByVal MySQLres As Setting, ByVal number As Integer) As Boolean
-        If IsNumeric(MySQLres.value) Then
-            If CDbl(MySQLres.value) = number Then
+    Public Shared Operator =(ByVal setting As Setting, ByVal number As Integer) As Boolean
+        If IsNumeric(setting.value) Then
+            If CDbl(setting.value) = number Then
                 Return True
             End If
         End If
@@ -81,37 +81,37 @@ Public Class Setting
     ''' <summary>
     ''' Non-numeric text always counts as not equal to a number.
     ''' </summary>
-    Public Shared Operator <>(ByVal MySQLres As Setting, ByVal number As Integer) As Boolean
-        If IsNumeric(MySQLres.value) Then
-            If CDbl(MySQLres.value) = number Then
+    Public Shared Operator <>(ByVal setting As Setting, ByVal number As Integer) As Boolean
+        If IsNumeric(setting.value) Then
+            If CDbl(setting.value) = number Then
                 Return False
             End If
         End If
         Return True
     End Operator
 
-    Public Shared Operator =(ByVal MySQLres As Setting, ByVal word As String) As Boolean
+    Public Shared Operator =(ByVal setting As Setting, ByVal word As String) As Boolean
         ' Compares the text form, so a value already converted to Boolean True matches "True".
-        If MySQLres.value.ToString = word Then
+        If setting.value.ToString = word Then
             Return True
         End If
         Return False
     End Operator
 
-    Public Shared Operator <>(ByVal MySQLres As Setting, ByVal word As String) As Boolean
-        If MySQLres.value.ToString = word Then
+    Public Shared Operator <>(ByVal setting As Setting, ByVal word As String) As Boolean
+        If setting.value.ToString = word Then
             Return False
         End If
         Return True
     End Operator
 
-    Public Shared Operator =(ByVal MySQLres As Setting, ByVal bool As Boolean) As Boolean
+    Public Shared Operator =(ByVal setting As Setting, ByVal bool As Boolean) As Boolean
         Dim Bool2 As Boolean = False
         ' Like the Boolean conversion, this stores the parsed Boolean; text that is not a Boolean
         ' never equals either flag.
-        If Boolean.TryParse(MySQLres.value, Bool2) Then
-            MySQLres.value = Bool2
-            If bool = MySQLres.value Then
+        If Boolean.TryParse(setting.value, Bool2) Then
+            setting.value = Bool2
+            If bool = setting.value Then
                 Return True
             Else
                 Return False
@@ -122,11 +122,11 @@ Public Class Setting
 
     End Operator
 
-    Public Shared Operator <>(ByVal MySQLres As Setting, ByVal bool As Boolean) As Boolean
+    Public Shared Operator <>(ByVal setting As Setting, ByVal bool As Boolean) As Boolean
         Dim convert As Boolean = False
         ' Text that is not a Boolean always counts as unequal to either flag.
-        If Boolean.TryParse(MySQLres.value.ToString, convert) Then
-            If bool <> MySQLres.value Then
+        If Boolean.TryParse(setting.value.ToString, convert) Then
+            If bool <> setting.value Then
                 Return True
             Else
                 Return False
@@ -135,8 +135,8 @@ Public Class Setting
             Return True
         End If
     End Operator
-    Public Shared Operator &(ByVal mySqlres As Setting, ByVal word As String) As String
-        Return CStr(mySqlres) & word
+    Public Shared Operator &(ByVal setting As Setting, ByVal word As String) As String
+        Return CStr(setting) & word
     End Operator
 
     Public Function Split(ByVal p1 As String)
