@@ -7,8 +7,8 @@ Imports MySql.Data.MySqlClient
 ''' </summary>
 Public Class ParametersWinForm
 Implements IGetParameters
-    Private Const dateControlSizeX As Integer = 120
-    Private Const dateControlSizeY As Integer = 12
+    Private Const controlSizeX As Integer = 120
+    Private Const controlSizeY As Integer = 12
     Private form As ParameterForm
     Private classReport As IReport
 
@@ -52,7 +52,7 @@ Implements IGetParameters
                         If aParameter.type = Parameter.TypeofParam.PDate Then
                             Dim aDateTime As DateTimePicker = New DateTimePicker
                             aDateTime.Location = New Point(leftMargin, topMargin + 30)
-                            aDateTime.Size = New System.Drawing.Size(dateControlSizeX, dateControlSizeY)
+                            aDateTime.Size = New System.Drawing.Size(controlSizeX, controlSizeY)
                             aDateTime.Name = "Parameter" & aParameter.ID
                             form.Group.Controls.Add(aDateTime)
 
@@ -63,7 +63,7 @@ Implements IGetParameters
                         If aParameter.type = Parameter.TypeofParam.PInteger Or aParameter.type = Parameter.TypeofParam.PString Then
                             Dim aText As TextBox = New TextBox
                             aText.Location = New Point(leftMargin, topMargin + 30)
-                            aText.Size = New System.Drawing.Size(dateControlSizeX, dateControlSizeY)
+                            aText.Size = New System.Drawing.Size(controlSizeX, controlSizeY)
                             aText.Name = "Parameter" & aParameter.ID
                             form.Group.Controls.Add(aText)
                         End If
@@ -72,7 +72,7 @@ Implements IGetParameters
                         If aParameter.type = Parameter.TypeofParam.PDropDown Then
                             Dim aCB As ComboBox = New ComboBox
                             aCB.Location = New Point(leftMargin, topMargin + 30)
-                            aCB.Size = New System.Drawing.Size(dateControlSizeX, dateControlSizeY)
+                            aCB.Size = New System.Drawing.Size(controlSizeX, controlSizeY)
                             aCB.Name = "Parameter" & aParameter.ID 'new name issuse
                             PopulateCombo(aCB, aParameter.Query, aParameter.IDColumn, aParameter.NameColumn)
                             form.Group.Controls.Add(aCB)
