@@ -187,7 +187,7 @@ Partial Public Class frmRouteSheet
                     ' hourly rate times the main flush quantity.
                     For Each Utility As Integer In BillingDictionary
                         isPiggyBack = isIncentiveProject(drTemp("PrimaryID"), drTemp("UtilityID"), arrUtilitiesMarking(Utility))
-                        tmpIncentiveRate += GetIncentiveRate(dtIncentiveRates, CInt(Utility), CInt(tmpCurbLine), bIncreaseIncentiveRate, CBool(False), CStr(drIncentive("Type")), isPiggyBack) * arrUtilitiesMarking(Utility)
+                        tmpIncentiveRate += GetIncentiveRate(dtIncentiveRates, Utility, tmpCurbLine, bIncreaseIncentiveRate, False, CStr(drIncentive("Type")), isPiggyBack) * arrUtilitiesMarking(Utility)
 
                         'Now pay the hourly guys.
                         tmpIncentiveRate += (GetHourlyIncentiveRate(CType(Utility, Utilities)) * dblIncentiveBill)
@@ -199,7 +199,7 @@ Partial Public Class frmRouteSheet
                         'in our incentivePerTicket we are going to bill 1 for each Hourly Utility Marked.  As long as the hourly utility was marked only once
                         'this is essentially correct.  It appears that incentive is only interested in the FIRST Hourly Utility marked on the ticket anyways.
                         'If the hourly utility was marked 3 times it should be billed at 3 x the single rate.
-                        tmpIntIen += (GetIncentiveRate(dtIncentiveRates, CInt(Utility), CInt(tmpCurbLine), bIncreaseIncentiveRate, True, CStr(drIncentive("Type")), isPiggyBack) * arrHourlyUtility(Utility))
+                        tmpIntIen += (GetIncentiveRate(dtIncentiveRates, Utility, tmpCurbLine, bIncreaseIncentiveRate, True, CStr(drIncentive("Type")), isPiggyBack) * arrHourlyUtility(Utility))
                     Next
                     drIncentive("ClearNum") = intClearCurbBill
                     drIncentive("ClearBill") = tmpIntIen
@@ -421,7 +421,7 @@ Partial Public Class frmRouteSheet
 
                 Dim tmpIncentiveRate As Double = 0
                 For Each Utility As Integer In BillingDictionary
-                    tmpIncentiveRate += GetIncentiveRate(dtIncentiveRates, CInt(Utility), CInt(tmpCurbLine), bIncreaseIncentiveRate, CBool(False), CStr(drIncentive("Type")), isPiggyBack) * arrUtilitiesMarking(Utility)
+                    tmpIncentiveRate += GetIncentiveRate(dtIncentiveRates, Utility, tmpCurbLine, bIncreaseIncentiveRate, False, CStr(drIncentive("Type")), isPiggyBack) * arrUtilitiesMarking(Utility)
 
                     'Now pay the hourly guys.
                     tmpIncentiveRate += (GetHourlyIncentiveRate(CType(Utility, Utilities)) * dblIncentiveBill)
@@ -432,7 +432,7 @@ Partial Public Class frmRouteSheet
                     'in our incentivePerTicket we are going to bill 1 for each Hourly Utility Marked.  As long as the hourly utility was marked only once
                     'this is essentially correct.  It appears that incentive is only interested in the FIRST Hourly Utility marked on the ticket anyways.
                     'If the hourly utility was marked 3 times it should be billed at 3 x the single rate.
-                    tmpIntIen += (GetIncentiveRate(dtIncentiveRates, CInt(Utility), CInt(tmpCurbLine), bIncreaseIncentiveRate, True, CStr(drIncentive("Type")), isPiggyBack) * arrHourlyUtility(Utility))
+                    tmpIntIen += (GetIncentiveRate(dtIncentiveRates, Utility, tmpCurbLine, bIncreaseIncentiveRate, True, CStr(drIncentive("Type")), isPiggyBack) * arrHourlyUtility(Utility))
                 Next
                 drIncentive("ClearNum") = intClearCurbBill
                 drIncentive("ClearBill") = tmpIntIen

@@ -316,7 +316,7 @@ Partial Public Class frmRouteSheet
             Dim query As String = "Select * from tbAdmin_Utilities order by UtilityName ASC"
             ' Ordered by UtilityName, so the index stored in UtilityPosition follows the
             ' alphabetical row order.
-            Dim utilitiesTable As DataTable = CType(cnnServerConnection.SelectTable(query, True, False), DataTable)
+            Dim utilitiesTable As DataTable = cnnServerConnection.SelectTable(query, True, False)
             Dim i As Integer = 0
             For Each row As DataRow In utilitiesTable.Rows
                 Dim UtilityID As Integer = row("UtilityID")
