@@ -15,8 +15,7 @@ Partial Public Class frmRouteSheet
             ' returns the same "ERROR" marker as a failed lookup.
             If Not Long.TryParse(subRegionId, subRegionNumber) Then Return "ERROR"
             sSQL = "SELECT SubRegionDesc FROM tbAdmin_SubRegionsList WHERE SubRegionID = " & subRegionNumber.ToString()
-            Dim subregion As String = cnn.SelectScalar(sSQL, True, False)
-            Return subregion
+            Return cnn.SelectScalar(sSQL, True, False)
         Catch ex As Exception
             If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "GetSubRegion: System was unable to complete the operation", "ERROR IN GetSubRegion")
             Return "ERROR"

@@ -129,10 +129,7 @@ Partial Public Class frmRouteSheet
                 "where PrimaryID=" & PrimaryID & " and XSDFieldName='Incentive_Project' limit 0,1"
 
 
-                Dim res As Boolean = cnnServerConnection.SelectScalar(sql, True, False)
-
-
-                Return res
+                Return cnnServerConnection.SelectScalar(sql, True, False)
 
             End If
         Catch ex As Exception

@@ -267,8 +267,7 @@ Partial Public Class frmRouteSheet
                         If ticketCallType = CallType.Emergency Then
                             ' Emergencies are split on the transmit time, not on the completion
                             ' time.
-                            Dim afterHours As Boolean = IsAfterHours(transmitDate)
-                            If afterHours = True Then dr("NumAEEmergency") = dr("NumAEEmergency") + 1 Else dr("NumStandardEmergency") = dr("NumStandardEmergency") + 1
+                            If IsAfterHours(transmitDate) = True Then dr("NumAEEmergency") = dr("NumAEEmergency") + 1 Else dr("NumStandardEmergency") = dr("NumStandardEmergency") + 1
 
                         ElseIf ticketCallType = CallType.Standard Or ticketCallType = CallType.ProjectWork Or ticketCallType = CallType.Planning Then
 

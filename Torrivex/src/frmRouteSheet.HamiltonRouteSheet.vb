@@ -196,9 +196,7 @@ Partial Public Class frmRouteSheet
                     oDR("Address") = oDRSource("LocateAddress")
                     oDR("Excavator") = oDRSource("ExcavatorName")
 
-                    Dim subRegion As String = GetSubRegion(oDRSource("SubRegionID"))
-
-                    oDR("Municipality") = subRegion
+                    oDR("Municipality") = GetSubRegion(oDRSource("SubRegionID"))
 
                     enCallType = CType((oDRSource("CallTypeID")), CallType)
                     enLocateStatus = CType((oDRSource("LocateStatusID")), LocateStatusType)

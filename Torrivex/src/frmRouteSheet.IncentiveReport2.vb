@@ -278,8 +278,7 @@ Partial Public Class frmRouteSheet
                 locateCallType = incomingRow("CallTypeID")
                 billingRow("Type") = "ERROR"
                 If locateCallType = CallType.Emergency Then
-                    Dim isAH As Boolean = IsLocatorAfterHours(transmitdate)
-                    If isAH Then
+                    If IsLocatorAfterHours(transmitdate) Then
                         billingRow("Type") = "AFTER HOURS EMERGENCY"
                     Else
                         billingRow("Type") = "EMERGENCY"

@@ -143,8 +143,7 @@ Partial Public Class frmRouteSheet
                     End If
                     dr3("NumOfUtilities") = NumberOfUtilities
                     If IsDBNull(dr3("DateCompleted")) = False Then
-                        Dim completedtime As DateTime = lastCompletedDate
-                        dr3("TimeCompleted") = FormatDateTime(completedtime, DateFormat.ShortTime)
+                        dr3("TimeCompleted") = FormatDateTime(lastCompletedDate, DateFormat.ShortTime)
                     Else
                         dr3("TimeCompleted") = String.Empty
                     End If

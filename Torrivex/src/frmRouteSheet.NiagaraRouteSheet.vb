@@ -152,10 +152,8 @@ skipVoucher:
                     lRow("Address") = DR.Item("LocateAddress")
                     lRow("Excavator") = DR.Item("ExcavatorName")
 
-                    Dim subRegionName As String = GetSubRegion(DR.Item("SubRegionID"))
-
                     ' The subregion name replaces the "Niagara" value set above.
-                    lRow("Municipality") = subRegionName 'subregion
+                    lRow("Municipality") = GetSubRegion(DR.Item("SubRegionID")) 'subregion
 
                     ' Hydro and water amounts are added with += from several utilities, so they
                     ' need a numeric start. Other amount columns are assigned with = and may stay

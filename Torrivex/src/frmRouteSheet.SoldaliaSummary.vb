@@ -358,10 +358,9 @@ Partial Public Class frmRouteSheet
 
             ci = cbUtility.SelectedItem
             'It shouldn't matter, just need the Utilities list in the entries
-            Dim dtTotals As DataTable = CreateNewBellLac(-1, False, True)
             ' WriteXml with a file path replaces any existing file there. A write failure, such as
             ' lacking access to the export folder, is caught below.
-            dtTotals.WriteXml(IO.Path.Combine(LocalSettings.ReportExportFolder, "BellWeeklyLacReport.xml"))
+            CreateNewBellLac(-1, False, True).WriteXml(IO.Path.Combine(LocalSettings.ReportExportFolder, "BellWeeklyLacReport.xml"))
         Catch ex As Exception
             MsgBox(ex.Message & ex.StackTrace)
         End Try
