@@ -196,14 +196,14 @@ Partial Public Class frmRouteSheet
                     ' typeint, tempTICKETTYPE and tempRenegotiated were set when dr3 was started
                     ' on the previous pass, so here they still describe dr3.
                     Select Case typeint
-                        Case 1
+                        Case CallTypes.Emergency
                             numEmergAll = numEmergAll + 1
                             If IsAfterHours(dr3("TransmitDate")) Then
                                 numEmerg = numEmerg + 1
                             Else
                                 numStandardWOEmerg = numStandardWOEmerg + 1
                             End If
-                        Case 2, 3, 4, 5, 6
+                        Case CallTypes.Highpriority To CallTypes.EmergencyEvening
                             If tempTICKETTYPE <> tempRenegotiated Then
                                 numPriorityWORevised = numPriorityWORevised + 1
                             End If
@@ -211,24 +211,24 @@ Partial Public Class frmRouteSheet
                         ' Case 8 is Project tickets (see the mapping below) and is reported as
                         ' numProjects. Case 12 is SewerLateral and is reported as numSewer. Case
                         ' 10, Planning, adds to none of these counts.
-                        Case 8
+                        Case CallTypes.Project
                             If tempTICKETTYPE <> tempRenegotiated Then
                                 numSewerWORevised = numSewerWORevised + 1
                             End If
                             numSewerWOEmerg = numSewerWOEmerg + 1
-                        Case 7
+                        Case CallTypes.Standard
                             If tempTICKETTYPE <> tempRenegotiated Then
                                 numStandardWORevised = numStandardWORevised + 1
                             End If
                             numStandardAll = numStandardAll + 1
-                        Case 12
+                        Case CallTypes.SewerLateral
                             numPlanningWOEmerg = numPlanningWOEmerg + 1
                     End Select
 
                     TotalRecords = TotalRecords + 1
                     ' Types 7 to 10 are Standard, Project, Private and Planning. Private is always
                     ' Y, so only Standard, Project and Planning can add here.
-                    If CBool(dr3("LocatedBeforeWorkBeginDate") = "N" And typeint >= 7 And typeint < 11) Then
+                    If CBool(dr3("LocatedBeforeWorkBeginDate") = "N" And typeint >= CallTypes.Standard And typeint < CallTypes.EveningShift) Then
                         ActualLates = ActualLates + 1
                         ' lastRequest is advanced only after the next ticket starts, so here it is
                         ' still dr3's request number.
@@ -236,7 +236,7 @@ Partial Public Class frmRouteSheet
 
                     End If
 
-                    If CBool(dr3("LocatedBeforeWorkBeginDate") = "N" And typeint >= 2 And typeint <= 6) Then
+                    If CBool(dr3("LocatedBeforeWorkBeginDate") = "N" And typeint >= CallTypes.Highpriority And typeint <= CallTypes.EmergencyEvening) Then
                         PCLates = PCLates + 1
                     End If
                     If IsDBNull(dr3("EmergArrivedWithinTwoHrs")) = False Then
@@ -302,19 +302,19 @@ Partial Public Class frmRouteSheet
                 ' An unknown CallTypeID shows its request number and leaves TicketType and
                 ' LocatedBeforeWorkBeginDate unset.
                 Select Case CInt(dt1Temp3.Rows(rownumber).Item("CallTypeID"))
-                    Case 1   'Emergency
+                    Case CallTypes.Emergency   'Emergency
                         dr3("TicketType") = "Emergency"
                         dr3("LocatedBeforeWorkBeginDate") = "Y"
 
-                    Case 9  'Private
+                    Case CallTypes.Private  'Private
                         dr3("TicketType") = "Private"
                         dr3("LocatedBeforeWorkBeginDate") = "Y"
 
-                    Case 12
+                    Case CallTypes.SewerLateral
                         dr3("TicketType") = "SewerLateral"
                         dr3("LocatedBeforeWorkBeginDate") = "Y"
 
-                    Case 8  'Project
+                    Case CallTypes.Project  'Project
                         dr3("TicketType") = "Project"
                         ' DateCompleted and RenegotiatedDate both hold whole dates here, so Y
                         ' means the ticket was completed on a calendar day before
@@ -325,7 +325,7 @@ Partial Public Class frmRouteSheet
                         Else
                             dr3("LocatedBeforeWorkBeginDate") = "N"
                         End If
-                    Case 7
+                    Case CallTypes.Standard
                         dr3("TicketType") = "Standard"
                         If DateDiff(DateInterval.Minute, CType(dr3("DateCompleted"), Date), CDate(dr3("RenegotiatedDate"))) > 0 Then
                             dr3("LocatedBeforeWorkBeginDate") = "Y"
@@ -333,7 +333,7 @@ Partial Public Class frmRouteSheet
                             dr3("LocatedBeforeWorkBeginDate") = "N"
                         End If
 
-                    Case 2, 3, 4, 5, 6
+                    Case CallTypes.Highpriority To CallTypes.EmergencyEvening
                         dr3("TicketType") = "Priority"
                         Dim tocompare As DateTime = CType(dr3("DateCompleted"), Date)
                         Dim renegotiatedcompare As DateTime = CDate(dr3("RenegotiatedDate"))
@@ -344,7 +344,7 @@ Partial Public Class frmRouteSheet
                         Else
                             dr3("LocatedBeforeWorkBeginDate") = "N"
                         End If
-                    Case 10 ' 10 is planning
+                    Case CallTypes.Planning ' 10 is planning
                         dr3("TicketType") = "Planning"
                         If DateDiff(DateInterval.Minute, CType(dr3("DateCompleted"), Date), CDate(dr3("RenegotiatedDate"))) > 0 Then
                             dr3("LocatedBeforeWorkBeginDate") = "Y"
@@ -516,40 +516,40 @@ Partial Public Class frmRouteSheet
                     ds3.Tables(0).Rows.Add(dr3)
                 End If
                 Select Case typeint
-                    Case 1
+                    Case CallTypes.Emergency
                         numEmergAll = numEmergAll + 1
                         If IsAfterHours(dr3("TransmitDate")) Then
                             numEmerg = numEmerg + 1
                         Else
                             numStandardWOEmerg = numStandardWOEmerg + 1
                         End If
-                    Case 2, 3, 4, 5, 6
+                    Case CallTypes.Highpriority To CallTypes.EmergencyEvening
                         If tempTICKETTYPE <> tempRenegotiated Then
                             numPriorityWORevised = numPriorityWORevised + 1
                         End If
                         numPriorityAll = numPriorityAll + 1
-                    Case 8
+                    Case CallTypes.Project
                         If tempTICKETTYPE <> tempRenegotiated Then
                             numSewerWORevised = numSewerWORevised + 1
                         End If
                         numSewerWOEmerg = numSewerWOEmerg + 1
-                    Case 7
+                    Case CallTypes.Standard
                         If tempTICKETTYPE <> tempRenegotiated Then
                             numStandardWORevised = numStandardWORevised + 1
                         End If
                         numStandardAll = numStandardAll + 1
-                    Case 12
+                    Case CallTypes.SewerLateral
                         numPlanningWOEmerg = numPlanningWOEmerg + 1
                 End Select
 
                 TotalRecords = TotalRecords + 1
 
-                If CBool(dr3("LocatedBeforeWorkBeginDate") = "N" And typeint >= 7 And typeint < 11) Then
+                If CBool(dr3("LocatedBeforeWorkBeginDate") = "N" And typeint >= CallTypes.Standard And typeint < CallTypes.EveningShift) Then
                     ActualLates = ActualLates + 1
                     StringLates = StringLates & vbCrLf & lastRequest
 
                 End If
-                If CBool(dr3("LocatedBeforeWorkBeginDate") = "N" And typeint >= 2 And typeint <= 6) Then
+                If CBool(dr3("LocatedBeforeWorkBeginDate") = "N" And typeint >= CallTypes.Highpriority And typeint <= CallTypes.EmergencyEvening) Then
                     PCLates = PCLates + 1
                 End If
                 If IsDBNull(dr3("EmergArrivedWithinTwoHrs")) = False Then

@@ -244,7 +244,7 @@ Partial Public Class frmRouteSheet
                         End If
 
                         Select Case CTType
-                            Case 1
+                            Case CallTypes.Emergency
                                 numEmerg = numEmerg + 1
                                 Dim blnafterhrs As Boolean = IsAfterHours(thisRow("TransmitDate"))
                                 If blnafterhrs Then
@@ -252,24 +252,24 @@ Partial Public Class frmRouteSheet
                                 Else
                                     numStandardEmerg = numStandardEmerg + 1
                                 End If
-                            Case 2, 3, 4, 5, 6
+                            Case CallTypes.Highpriority To CallTypes.EmergencyEvening
                                 ' Revised means the original excavation date and the renegotiated
                                 ' date differ, compared as short date text.
                                 If tmpWorkBeginDate <> tmpRPDDate Then
                                     numPriorityRevised = numPriorityRevised + 1
                                 End If
                                 numPriority = numPriority + 1
-                            Case 8
+                            Case CallTypes.Project
                                 If tmpWorkBeginDate <> tmpRPDDate Then
                                     numProjRevised = numProjRevised + 1
                                 End If
                                 numProjects = numProjects + 1
-                            Case 7
+                            Case CallTypes.Standard
                                 If tmpWorkBeginDate <> tmpRPDDate Then
                                     numStandardsRevised = numStandardsRevised + 1
                                 End If
                                 numStandard = numStandard + 1
-                            Case 12
+                            Case CallTypes.SewerLateral
                                 numSewer = numSewer + 1
                         End Select
 
@@ -277,14 +277,14 @@ Partial Public Class frmRouteSheet
 
                         ' Lates for call types 7 through 10 are counted together; Priority lates,
                         ' call types 2 through 6, are kept apart on the next check.
-                        If thisRow("LocatedBeforeWorkBeginDate") = "N" And (CTType >= 7) And (CTType < 11) Then
+                        If thisRow("LocatedBeforeWorkBeginDate") = "N" And (CTType >= CallTypes.Standard) And (CTType < CallTypes.EveningShift) Then
                             numLates = numLates + 1
                             ' prevRequestNum still holds the closing ticket's number here because
                             ' it is only overwritten further down, after the new ticket has
                             ' started.
                             CsvOut = CsvOut & vbCrLf & prevRequestNum
                         End If
-                        If thisRow("LocatedBeforeWorkBeginDate") = "N" And (CTType >= 2) And (CTType <= 6) Then
+                        If thisRow("LocatedBeforeWorkBeginDate") = "N" And (CTType >= CallTypes.Highpriority) And (CTType <= CallTypes.EmergencyEvening) Then
                             numPriorityLates = numPriorityLates + 1
                         End If
 
@@ -348,13 +348,13 @@ Partial Public Class frmRouteSheet
                 Select Case CInt(row("CallTypeID"))
                     ' Emergency and sewer lateral tickets are never late by date; emergencies are
                     ' judged on arrival time instead.
-                    Case 1
+                    Case CallTypes.Emergency
                         thisRow("TicketType") = "Emergency"
                         thisRow("LocatedBeforeWorkBeginDate") = "Y"
-                    Case 12
+                    Case CallTypes.SewerLateral
                         thisRow("TicketType") = "SewerLateral"
                         thisRow("LocatedBeforeWorkBeginDate") = "Y"
-                    Case 8
+                    Case CallTypes.Project
                         thisRow("TicketType") = "Project"
                         ' Both values were stored as short dates, so the time of day is gone:
                         ' completion on the renegotiated day gives a difference of 0 minutes and
@@ -364,14 +364,14 @@ Partial Public Class frmRouteSheet
                         Else
                             thisRow("LocatedBeforeWorkBeginDate") = "N"
                         End If
-                    Case 7
+                    Case CallTypes.Standard
                         thisRow("TicketType") = "Standard"
                         If DateDiff(DateInterval.Minute, thisRow("DateCompleted"), thisRow("RenegotiatedDate")) > 0 Then
                             thisRow("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             thisRow("LocatedBeforeWorkBeginDate") = "N"
                         End If
-                    Case 2, 3, 4, 5, 6
+                    Case CallTypes.Highpriority To CallTypes.EmergencyEvening
                         thisRow("TicketType") = "Priority"
                         Dim compDate As Date = thisRow("DateCompleted")
                         Dim wbDate As Date = thisRow("RenegotiatedDate")
@@ -382,7 +382,7 @@ Partial Public Class frmRouteSheet
                         Else
                             thisRow("LocatedBeforeWorkBeginDate") = "N"
                         End If
-                    Case 10
+                    Case CallTypes.Planning
                         thisRow("TicketType") = "Planning"
                         If DateDiff(DateInterval.Minute, thisRow("DateCompleted"), thisRow("RenegotiatedDate")) > 0 Then
                             thisRow("LocatedBeforeWorkBeginDate") = "Y"
@@ -573,7 +573,7 @@ Partial Public Class frmRouteSheet
                     End If
 
                     Select Case CTType
-                        Case 1
+                        Case CallTypes.Emergency
                             numEmerg = numEmerg + 1
                             Dim blnafterhrs As Boolean = IsAfterHours(thisRow("TransmitDate"))
                             If blnafterhrs Then
@@ -581,32 +581,32 @@ Partial Public Class frmRouteSheet
                             Else
                                 numStandardEmerg = numStandardEmerg + 1
                             End If
-                        Case 2, 3, 4, 5, 6
+                        Case CallTypes.Highpriority To CallTypes.EmergencyEvening
                             If tmpWorkBeginDate <> tmpRPDDate Then
                                 numPriorityRevised = numPriorityRevised + 1
                             End If
                             numPriority = numPriority + 1
-                        Case 8
+                        Case CallTypes.Project
                             If tmpWorkBeginDate <> tmpRPDDate Then
                                 numProjRevised = numProjRevised + 1
                             End If
                             numProjects = numProjects + 1
-                        Case 7
+                        Case CallTypes.Standard
                             If tmpWorkBeginDate <> tmpRPDDate Then
                                 numStandardsRevised = numStandardsRevised + 1
                             End If
                             numStandard = numStandard + 1
-                        Case 12
+                        Case CallTypes.SewerLateral
                             numSewer = numSewer + 1
                     End Select
 
                     numIncomplete = numIncomplete + 1
 
-                    If thisRow("LocatedBeforeWorkBeginDate") = "N" And (CTType >= 7) And (CTType < 11) Then
+                    If thisRow("LocatedBeforeWorkBeginDate") = "N" And (CTType >= CallTypes.Standard) And (CTType < CallTypes.EveningShift) Then
                         numLates = numLates + 1
                         CsvOut = CsvOut & vbCrLf & prevRequestNum
                     End If
-                    If thisRow("LocatedBeforeWorkBeginDate") = "N" And (CTType >= 2) And (CTType <= 6) Then
+                    If thisRow("LocatedBeforeWorkBeginDate") = "N" And (CTType >= CallTypes.Highpriority) And (CTType <= CallTypes.EmergencyEvening) Then
                         numPriorityLates = numPriorityLates + 1
                     End If
 

@@ -251,7 +251,7 @@ Partial Public Class frmRouteSheet
                     ' finished ticket's values here. They are overwritten only after this block,
                     ' so this counting must stay before the new row is started.
                     Select Case origTicketType
-                        Case 1
+                        Case CallTypes.Emergency
                             totalEmergencyLocatedAtLeaset8WRK += 1
                             Dim AfterHoursEmerg As Boolean = IsAfterHours(drPrimary("TransmitDate"))
                             If AfterHoursEmerg Then
@@ -259,24 +259,24 @@ Partial Public Class frmRouteSheet
                             Else
                                 totalStandardEmergLocatedAtLeaset8WRK += 1
                             End If
-                        Case 2, 3, 4, 5, 6
+                        Case CallTypes.Highpriority To CallTypes.EmergencyEvening
                             ' Compares the short-date strings, so only a change of day counts as
                             ' revised, not a change of time.
                             If cleanWorkbegindate <> cleanRenegotiatedDate Then
                                 totalPriorityLocatedAtLeaset8WRKRevised += 1
                             End If
                             totalPriorityLocatedAtLeaset8WRK += 1
-                        Case 8
+                        Case CallTypes.Project
                             If cleanWorkbegindate <> cleanRenegotiatedDate Then
                                 totalProjectsLocatedAtLeaset8WRKRevised += 1
                             End If
                             totalProjectsLocatedAtLeaset8WRK += 1
-                        Case 7
+                        Case CallTypes.Standard
                             If cleanWorkbegindate <> cleanRenegotiatedDate Then
                                 totalstandardLocatedAtLeaset8WRKRevised += 1
                             End If
                             totalstandardLocatedAtLeaset8WRK += 1
-                        Case 12
+                        Case CallTypes.SewerLateral
                             totalSewer += 1
                     End Select
 
@@ -284,12 +284,12 @@ Partial Public Class frmRouteSheet
 
                     ' Late counts cover types 7 to 10. Type 9 is always set to "Y" and so is never
                     ' counted here. Priority types 2 to 6 are counted separately below.
-                    If drPrimary("LocatedBeforeWorkBeginDate") = "N" And origTicketType >= 7 And origTicketType < 11 Then
+                    If drPrimary("LocatedBeforeWorkBeginDate") = "N" And origTicketType >= CallTypes.Standard And origTicketType < CallTypes.EveningShift Then
                         lateTickets += 1
                         txt = txt & vbNewLine & lastRequestNum
                     End If
 
-                    If drPrimary("LocatedBeforeWorkBeginDate") = "N" And origTicketType >= 2 And origTicketType <= 6 Then
+                    If drPrimary("LocatedBeforeWorkBeginDate") = "N" And origTicketType >= CallTypes.Highpriority And origTicketType <= CallTypes.EmergencyEvening Then
                         totalPriorityWithEmerg += 1
                     End If
 
@@ -348,16 +348,16 @@ Partial Public Class frmRouteSheet
                 ' unknown CallTypeID only shows its request number and leaves TicketType and
                 ' LocatedBeforeWorkBeginDate unset.
                 Select Case CInt(rowPrimary("CallTypeID"))
-                    Case 1
+                    Case CallTypes.Emergency
                         drPrimary("TicketType") = "Emergency"
                         drPrimary("LocatedBeforeWorkBeginDate") = "Y"
-                    Case 9
+                    Case CallTypes.Private
                         drPrimary("TicketType") = "Private"
                         drPrimary("LocatedBeforeWorkBeginDate") = "Y"
-                    Case 12
+                    Case CallTypes.SewerLateral
                         drPrimary("TicketType") = "SewerLateral"
                         drPrimary("LocatedBeforeWorkBeginDate") = "Y"
-                    Case 8
+                    Case CallTypes.Project
                         drPrimary("TicketType") = "Project"
                         ' DateCompleted and RenegotiatedDate were stored as short-date strings, so
                         ' CDate gives midnight for both and only whole days count. If completed
@@ -368,14 +368,14 @@ Partial Public Class frmRouteSheet
                         Else
                             drPrimary("LocatedBeforeWorkBeginDate") = "N"
                         End If
-                    Case 7
+                    Case CallTypes.Standard
                         drPrimary("TicketType") = "Standard"
                         If DateDiff(DateInterval.Minute, CDate(drPrimary("DateCompleted")), CDate(drPrimary("RenegotiatedDate"))) > 0 Then
                             drPrimary("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             drPrimary("LocatedBeforeWorkBeginDate") = "N"
                         End If
-                    Case 2, 3, 4, 5, 6
+                    Case CallTypes.Highpriority To CallTypes.EmergencyEvening
                         drPrimary("TicketType") = "Priority"
 
                         Dim completedDate, revisedWorkBeginDate As Date
@@ -390,7 +390,7 @@ Partial Public Class frmRouteSheet
                         Else
                             drPrimary("LocatedBeforeWorkBeginDate") = "N"
                         End If
-                    Case 10
+                    Case CallTypes.Planning
                         drPrimary("TicketType") = "Planning"
                         If DateDiff(DateInterval.Minute, CDate(drPrimary("DateCompleted")), CDate(drPrimary("RenegotiatedDate"))) > 0 Then
                             drPrimary("LocatedBeforeWorkBeginDate") = "Y"
@@ -586,7 +586,7 @@ Partial Public Class frmRouteSheet
 
                 Select Case origTicketType
 
-                    Case 1
+                    Case CallTypes.Emergency
                         totalEmergencyLocatedAtLeaset8WRK += 1
                         Dim AfterHoursEmerg As Boolean = IsAfterHours(drPrimary("TransmitDate"))
                         If AfterHoursEmerg Then
@@ -594,32 +594,32 @@ Partial Public Class frmRouteSheet
                         Else
                             totalStandardEmergLocatedAtLeaset8WRK += 1
                         End If
-                    Case 2, 3, 4, 5, 6
+                    Case CallTypes.Highpriority To CallTypes.EmergencyEvening
                         If cleanWorkbegindate <> cleanRenegotiatedDate Then
                             totalPriorityLocatedAtLeaset8WRKRevised += 1
                         End If
                         totalPriorityLocatedAtLeaset8WRK += 1
-                    Case 8
+                    Case CallTypes.Project
                         If cleanWorkbegindate <> cleanRenegotiatedDate Then
                             totalProjectsLocatedAtLeaset8WRKRevised += 1
                         End If
                         totalProjectsLocatedAtLeaset8WRK += 1
-                    Case 7
+                    Case CallTypes.Standard
                         If cleanWorkbegindate <> cleanRenegotiatedDate Then
                             totalstandardLocatedAtLeaset8WRKRevised += 1
                         End If
                         totalstandardLocatedAtLeaset8WRK += 1
-                    Case 12
+                    Case CallTypes.SewerLateral
                         totalSewer += 1
                 End Select
                 totalRecs += 1
 
-                If drPrimary("LocatedBeforeWorkBeginDate") = "N" And origTicketType >= 7 And origTicketType < 11 Then
+                If drPrimary("LocatedBeforeWorkBeginDate") = "N" And origTicketType >= CallTypes.Standard And origTicketType < CallTypes.EveningShift Then
                     lateTickets += 1
                     txt = txt & vbNewLine & lastRequestNum
                 End If
 
-                If drPrimary("LocatedBeforeWorkBeginDate") = "N" And origTicketType >= 2 And origTicketType <= 6 Then
+                If drPrimary("LocatedBeforeWorkBeginDate") = "N" And origTicketType >= CallTypes.Highpriority And origTicketType <= CallTypes.EmergencyEvening Then
                     totalPriorityWithEmerg += 1
                 End If
                 If Not IsDBNull(drPrimary("EmergArrivedWithinTwoHrs")) Then
