@@ -454,7 +454,7 @@ Partial Public Class frmRouteSheet
 
         ' Utility 26 uses a different table builder. Both branches load the same LacReport.rpt, so
         ' both tables must fit its fields.
-        If utilityID = 26 Then
+        If utilityID = Utilities.Soldalia Then
             reportTable = CreateLacSummarySoldalia(Me.calStartDate.SelectedDate, Me.calEndDate.SelectedDate, -1, utilityID, _
                                                   False, True, "")
             reportPath = Application.StartupPath & "\Reports\LacReport.rpt"

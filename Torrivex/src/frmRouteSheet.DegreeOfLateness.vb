@@ -370,11 +370,11 @@ Partial Public Class frmRouteSheet
             ' Select Case takes the first matching branch. 26, 56–59 and 38–55 each go to their
             ' own builder, and every other listed ID goes to CreateSummary.
             Select Case c
-                Case 26
+                Case Utilities.Soldalia
                     SoldaliaTable = CreateSoldaliaSummary(calStartDate.SelectedDate, calEndDate.SelectedDate, UtilityID, c, "")
-                Case 21
+                Case Utilities.Rogers
                     SoldaliaTable = CreateSummaryTaltario(UtilityID, c, "")
-                Case 23
+                Case Utilities.BobMelritor
                     SoldaliaTable = CreateSummaryBobMelritor(UtilityID, c, "")
                 Case 56, 57, 58, 59
                     SoldaliaTable = CreateBHSummary(UtilityID, c, "")

@@ -8,7 +8,7 @@ Partial Public Class frmRouteSheet
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTownSoldaliaSt.Click
         ' Both street-lighting buttons pass utility 26 and differ only in the name and the .rpt
         ' file.
-        Dim utility As Integer = 26
+        Dim utility As Integer = Utilities.Soldalia
         Dim reporter As New ReportDocument
         Dim tblReport As DataTable
         tblReport = CreateStreetLighting_SoldaliaTown(utility, "Town of Soldalia")
@@ -34,7 +34,7 @@ Partial Public Class frmRouteSheet
     End Sub
 
     Private Sub btnRegMitatorSt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRegHaltonSt.Click
-        Dim utility As Integer = 26
+        Dim utility As Integer = Utilities.Soldalia
         Dim reporter As New ReportDocument
         Dim tblReport As DataTable
         tblReport = CreateStreetLighting_RegionMitator(utility, "Region of Mitator")
@@ -64,7 +64,7 @@ Partial Public Class frmRouteSheet
 
         ' Utility 1 is split by the same excavator filter. This button keeps ExcavatorID=28092 and
         ' btnCalvilix takes the rest with <>28092, so the two literals must stay identical.
-        BrateroPlaceHolderTable = CreateSummary(-1, 1, " and tbCompletions_Assignments.ExcavatorID=28092 ")
+        BrateroPlaceHolderTable = CreateSummary(-1, Utilities.CalvilixGas, " and tbCompletions_Assignments.ExcavatorID=28092 ")
 
         Me.CrystalReportViewer1.Visible = True
         oBrateroReport = New ReportDocument
@@ -92,7 +92,7 @@ Partial Public Class frmRouteSheet
         Dim oBrateroReport As ReportDocument
         Dim oCalvilixReport As ReportDocument
 
-        CalvilixPlaceHolderTable = CreateSummary(-1, 1, " and tbCompletions_Assignments.ExcavatorID<>28092 ")
+        CalvilixPlaceHolderTable = CreateSummary(-1, Utilities.CalvilixGas, " and tbCompletions_Assignments.ExcavatorID<>28092 ")
 
         Me.CrystalReportViewer1.Visible = True
         oBrateroReport = New ReportDocument
@@ -122,7 +122,7 @@ Partial Public Class frmRouteSheet
         Dim oCalvilixReport As ReportDocument
 
         ' Utility 23 with an empty filter clause.
-        SoldaliaTownPlaceHolderTable = CreateSummarySyroRenMainFlush(-1, 23, "")
+        SoldaliaTownPlaceHolderTable = CreateSummarySyroRenMainFlush(-1, Utilities.BobMelritor, "")
 
         Me.CrystalReportViewer1.Visible = True
         oBrateroReport = New ReportDocument
@@ -172,7 +172,7 @@ Partial Public Class frmRouteSheet
         End If
 
         ' Utility 1 is refused here; its summaries come from btnBrateroBilling and btnCalvilix.
-        If utility.ID = 1 Then
+        If utility.ID = Utilities.CalvilixGas Then
             MsgBox("Can't use this button to do calvilix billing")
             Exit Sub
         End If
@@ -200,7 +200,7 @@ Partial Public Class frmRouteSheet
             Throw New ApplicationException
         End If
 
-        If selectedUtility = 5 Then
+        If selectedUtility = Utilities.Cogeco Then
             If Not IsNothing(secondTable) Then
                 oSecondReport.SetDataSource(secondTable)
                 Me.CrystalReportViewer2.DisplayGroupTree = True
@@ -234,7 +234,7 @@ Partial Public Class frmRouteSheet
             Exit Sub
         End If
 
-        If utility.ID = 1 Then
+        If utility.ID = Utilities.CalvilixGas Then
             MsgBox("Can't used this button to do calvilix billing")
             Exit Sub
         End If
@@ -262,7 +262,7 @@ Partial Public Class frmRouteSheet
             Throw New ApplicationException
         End If
 
-        If selectedUtility = 5 Then
+        If selectedUtility = Utilities.Cogeco Then
             If Not IsNothing(secondTable) Then
                 oSecondReport.SetDataSource(secondTable)
                 Me.CrystalReportViewer2.DisplayGroupTree = True
@@ -399,7 +399,7 @@ Partial Public Class frmRouteSheet
 
             End If
 
-            If utility.ID = 26 Then
+            If utility.ID = Utilities.Soldalia Then
                 ' ID 26 uses the Soldalia variant. The late export passes True as the fifth
                 ' argument, where the detail export passes False.
                 reportTable = CreateLacSummarySoldalia(args.StartDate, args.EndDate, -1, utility.ID, True, True, utility.name)
@@ -516,7 +516,7 @@ Partial Public Class frmRouteSheet
 
             End If
 
-            If utility.ID = 26 Then
+            If utility.ID = Utilities.Soldalia Then
                 reportTable = CreateLacSummarySoldalia(args.StartDate, args.EndDate, -1, utility.ID, False, True, utility.name)
 
             Else

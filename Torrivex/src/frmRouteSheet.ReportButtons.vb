@@ -23,7 +23,7 @@ Partial Public Class frmRouteSheet
         End If
         ' Utility 1 is refused before any data is built, so none of the builders below ever sees
         ' ID 1.
-        If CDbl(myItem.ID) = 1 Then
+        If CDbl(myItem.ID) = Utilities.CalvilixGas Then
             MsgBox("Can't used this button to do calvilix billing")
             Return
         End If
@@ -37,19 +37,19 @@ Partial Public Class frmRouteSheet
         ' The utility ID picks the data builder. Only utility 26 uses the calendar start and end
         ' dates; every other builder gets -1 and a text fragment.
         Select Case intUtilityID
-            Case 5
+            Case Utilities.Cogeco
                 ' Utility 5 is split by polygon code into two tables, CPVS1 and CPVS2. The second
                 ' table feeds CrystalReportViewer2 further down.
                 myData = CreateSummary(-1, intUtilityID, "  and polygonCode = 'CPVS1'")
                 myData2 = CreateSummary(-1, intUtilityID, "  and polygonCode = 'CPVS2'")
 
-            Case 26
+            Case Utilities.Soldalia
                 myData = CreateSoldaliaSummary(calStartDate.SelectedDate, calEndDate.SelectedDate, -1, intUtilityID, "")
 
-            Case 21
+            Case Utilities.Rogers
                 myData = CreateSummaryTaltario(-1, intUtilityID, "")
 
-            Case 23
+            Case Utilities.BobMelritor
                 myData = CreateSummaryBobMelritor(-1, intUtilityID, "")
 
 
@@ -80,7 +80,7 @@ Partial Public Class frmRouteSheet
                 myReport.Load(Application.StartupPath & "\Reports\SummaryReport_CurbOnly.rpt")
 
                 myReport2.Load(Application.StartupPath & "\Reports\SummaryReport_CurbOnly.rpt")
-            Case 23
+            Case Utilities.BobMelritor
                 myReport.Load(Application.StartupPath & "\Reports\BobSummaryReport_NoClear.rpt")
 
                 myReport2.Load(Application.StartupPath & "\Reports\BobSummaryReport_NoClear.rpt")
@@ -116,7 +116,7 @@ Partial Public Class frmRouteSheet
 
         ' Only utility 5 has a second table, so for every other utility CrystalReportViewer2 keeps
         ' whatever it showed before.
-        If intUtilityID = 5 Then
+        If intUtilityID = Utilities.Cogeco Then
 
             If Not IsNothing(myData2) Then
 
@@ -162,7 +162,7 @@ Partial Public Class frmRouteSheet
         intUtilityID = CInt(myItem.ID)
         Me.Cursor = Cursors.WaitCursor
         ' Utility 26 has its own late-ticket builder. The dates come from both calendars.
-        If intUtilityID = 26 Then
+        If intUtilityID = Utilities.Soldalia Then
             myData = CreateLacSummarySoldalia(calStartDate.SelectedDate, calEndDate.SelectedDate, -1, intUtilityID, True, True, "")
         Else
             myData = CreateLacSummary(calStartDate.SelectedDate, calEndDate.SelectedDate, -1, intUtilityID, True, True, "")
@@ -321,7 +321,7 @@ Partial Public Class frmRouteSheet
 
         ' Utilities 12 and 26 use the Milton builder and layout. All others use the general
         ' street-lighting report.
-        If myItem.ID = 12 Or myItem.ID = 26 Then
+        If myItem.ID = Utilities.MiltonHydro Or myItem.ID = Utilities.Soldalia Then
 
             Dim myDataTable As DataTable
             myDataTable = CreateStreetLighting_Alnodor(myItem.ID, myItem.name)
