@@ -394,7 +394,7 @@ Partial Public Class frmRouteSheet
     ''' <summary>
     ''' Mirrors the chosen start date into the text box.
     ''' </summary>
-    Private Sub calRouteSheetDate_AfterUpdate() Handles calStartDate.SelectedDateChanged
+    Private Sub calStartDate_AfterUpdate() Handles calStartDate.SelectedDateChanged
         StartDate.Text = calStartDate.SelectedDate
     End Sub
 

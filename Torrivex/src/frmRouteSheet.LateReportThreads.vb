@@ -5,7 +5,7 @@ Imports System.ComponentModel
 Partial Public Class frmRouteSheet
     Inherits System.Windows.Forms.Form
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTownSoldaliaSt.Click
+    Private Sub btnTownSoldaliaSt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTownSoldaliaSt.Click
         ' Both street-lighting buttons pass utility 26 and differ only in the name and the .rpt
         ' file.
         Dim utility As Integer = Utilities.Soldalia
@@ -114,7 +114,7 @@ Partial Public Class frmRouteSheet
         tcRouteSheets.DeselectTab(0)
     End Sub
 
-    Private Sub Button3_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
 
         Dim SoldaliaTownPlaceHolderTable As DataTable = Nothing
         Dim RegionOfMitatorPlaceHolderTable As DataTable = Nothing
@@ -154,7 +154,7 @@ Partial Public Class frmRouteSheet
 
     End Sub
 
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
         Dim ClearCurbPlaceHolderTable As DataTable = Nothing
         Dim secondTable As DataTable = Nothing

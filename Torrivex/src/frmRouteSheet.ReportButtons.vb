@@ -203,7 +203,7 @@ Partial Public Class frmRouteSheet
     ''' With no utility selected, the outstanding report runs for all utilities. It passes -1 as the
     ''' ID and labels the rows "ALL".
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOutstandingReport.Click
+    Private Sub cmdOutstandingReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOutstandingReport.Click
         Dim myData As DataTable
         Dim UtilityCb As DataRow
         Dim intUtilityID As Integer
