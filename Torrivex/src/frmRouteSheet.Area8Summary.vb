@@ -239,17 +239,17 @@ Partial Public Class frmRouteSheet
             ' number into one ticket. The query orders only by date and request number, so a group
             ' is split if another locator's rows fall between them.
             Do While i < dtCompletions.Rows.Count AndAlso drR.Item("CompletingLocatorID") = prevLocaterid AndAlso drR.Item("DateCompleted") = prevDate AndAlso drR.Item("RequestNumber") = prevLocatorID
-                Dim iNA As Integer
-                ' iNA is 0 only when the category raises the rate and a value is present.
+                Dim doesNotCount As Integer
+                ' doesNotCount is 0 only when the category raises the rate and a value is present.
                 If (DoesCountToIncreaseBillingRate(drR.Item("UtilityBillingCatID"))) AndAlso (Not (IsDBNull(drR.Item("FieldValue")))) Then
-                    iNA = 0
+                    doesNotCount = 0
                 Else
-                    iNA = 1
+                    doesNotCount = 1
                 End If
                 ' A utility counts toward the tier when it is the billed utility, or when its
                 ' category raises the rate and its value is non-zero. OrElse keeps a DBNull value
                 ' from being compared with 0.
-                If (((iNA <> 0) OrElse (drR.Item("FieldValue") = 0)) And drR.Item("UtilityID") <> utilityID) Then
+                If (((doesNotCount <> 0) OrElse (drR.Item("FieldValue") = 0)) And drR.Item("UtilityID") <> utilityID) Then
                 Else
                     ' Records presence rather than quantity, so several lines for one utility
                     ' still count once. UtilityID must not exceed _EVBENORTotalUtilities or this index

@@ -325,17 +325,17 @@ Partial Public Class frmRouteSheet
             'Loop through the rows that constitute the same bill and add them to the transaction.
             Do While index < activeDT.Rows.Count AndAlso activeDR("CompletingLocatorID") = currentLocatorID AndAlso activeDR("DateCompleted") = currentDate AndAlso activeDR("RequestNumber") = currentRequestNumber
                 'setting BORE
-                Dim boreCheck As Integer
+                Dim doesNotCount As Integer
                 If DoesCountToIncreaseBillingRate(activeDR("UtilityBillingCatID")) AndAlso Not IsDBNull(activeDR("FieldValue")) Then
-                    boreCheck = 0
+                    doesNotCount = 0
                 Else
-                    boreCheck = 1
+                    doesNotCount = 1
                 End If
                 ' A row marks its utility as counted when it is the selected utility, or when its
                 ' category raises the rate with a non-null, non-zero value. OrElse keeps
-                ' FieldValue = 0 from being evaluated on a DBNull value, because boreCheck is
+                ' FieldValue = 0 from being evaluated on a DBNull value, because doesNotCount is
                 ' already 1 in that case.
-                If (boreCheck <> 0 OrElse activeDR("FieldValue") = 0) And activeDR("UtilityID") <> utilityID Then
+                If (doesNotCount <> 0 OrElse activeDR("FieldValue") = 0) And activeDR("UtilityID") <> utilityID Then
                     'if the utility is not the current utility then ignore it. 
                 Else
                     'does the utilty count as 1 (field marked)

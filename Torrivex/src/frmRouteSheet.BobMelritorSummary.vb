@@ -63,7 +63,7 @@ Partial Public Class frmRouteSheet
 
         Dim CallStrategy() As Integer
 
-        Dim LocatorChanged As Integer
+        Dim doesNotCount As Integer
         Dim NewRow As DataRow = Nothing
         Dim OldRequest As String = "-1"
         Dim OldLocator As Integer = -1
@@ -253,16 +253,16 @@ Partial Public Class frmRouteSheet
             While (index2min < ds2.Rows.Count AndAlso (rowChanged("CompletingLocatorID") = OldLocator) AndAlso (rowChanged("DateCompleted") = OldDate) AndAlso (rowChanged("RequestNumber") = OldRequest))
 
                 If (DoesCountToIncreaseBillingRate(rowChanged("UtilityBillingCatID")) = True) AndAlso Not IsDBNull(rowChanged("FieldValue")) Then
-                    LocatorChanged = 0
+                    doesNotCount = 0
                 Else
-                    LocatorChanged = 1
+                    doesNotCount = 1
                 End If
 
 
                 ' A utility other than the selected one counts toward the tier only when its
                 ' category raises the rate and its value is nonzero. The selected utility always
                 ' marks its own slot, so any group with units or clears counts at least 1.
-                If (LocatorChanged OrElse (rowChanged("FieldValue") = 0)) And (rowChanged("UtilityID") <> utilityID) Then
+                If (doesNotCount OrElse (rowChanged("FieldValue") = 0)) And (rowChanged("UtilityID") <> utilityID) Then
 
                 Else
                     CallStrategy(rowChanged("UtilityID")) = 1

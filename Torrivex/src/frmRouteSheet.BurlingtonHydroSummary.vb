@@ -307,24 +307,24 @@ Partial Public Class frmRouteSheet
             ' number with the ticket's first row.
             While J < objtbl.Rows.Count AndAlso currentRow.Item("CompletingLocatorID") = locid AndAlso currentRow.Item("DateCompleted") = lastcompdate AndAlso currentRow.Item("RequestNumber") = lastprimaryid
 
-                Dim BillCat As Integer
+                Dim doesNotCount As Integer
 
-                ' BillCat is 0 only for a category that counts toward the rate and has a value.
+                ' doesNotCount is 0 only for a category that counts toward the rate and has a value.
                 ' Otherwise it is 1.
                 If DoesCountToIncreaseBillingRate(currentRow.Item("UtilityBillingCatID")) Then
                     If IsDBNull(currentRow.Item("FieldValue")) = False Then
-                        BillCat = 0
+                        doesNotCount = 0
                     Else
-                        BillCat = 1
+                        doesNotCount = 1
                     End If
                 Else
-                    BillCat = 1
+                    doesNotCount = 1
                 End If
 
                 ' Another utility's row that does not raise the rate only feeds numUnits. Every
                 ' other row, including the billed utility's own rows, flags its utility for the
                 ' tier count.
-                If (BillCat OrElse (currentRow.Item("FieldValue") = 0)) And (currentRow.Item("UtilityID") <> utilityID) Then
+                If (doesNotCount OrElse (currentRow.Item("FieldValue") = 0)) And (currentRow.Item("UtilityID") <> utilityID) Then
                     'this utility does not affect billing for the utility we are doing billing for
 
                     If currentRow.Item("FieldValue") <> 0 And (currentRow.Item("UtilityBillingCatID") = 3 Or currentRow.Item("UtilityBillingCatID") = 4) Then

@@ -362,7 +362,7 @@ Partial Public Class frmRouteSheet
                 dr3("RequestNum") = dt1Temp3.Rows(rownumber).Item("RequestNumber")
                 dr3("ExcavatorName") = dt1Temp3.Rows(rownumber).Item("ExcavatorName")
                 dr3("Dash") = dt1Temp3.Rows(rownumber).Item("PrimaryID")
-                Dim previousline As Integer
+                Dim doesNotCount As Integer
                 dr3("LocateCo") = "EVBENOR"
                 ' These values are captured before the inner loop so it can tell where this
                 ' ticket's rows end.
@@ -417,15 +417,15 @@ Partial Public Class frmRouteSheet
                         End If
                     End If
                     If DoesCountToIncreaseBillingRate(dt1Temp3.Rows(rownumber).Item("UtilityBillingCatID")) AndAlso IsDBNull(dt1Temp3.Rows(rownumber).Item("FieldValue")) = False Then
-                        previousline = 0
+                        doesNotCount = 0
                     Else
-                        previousline = 1
+                        doesNotCount = 1
                     End If
                     ' The requested utility is always flagged, even with a zero or null value.
                     ' Another utility is flagged only when its line counts toward the billing rate
                     ' and has a non-zero value. Example: a line for the requested utility plus
                     ' counting, non-zero lines for two others gives NumberOfUtilities 3.
-                    If (previousline <> 0 OrElse dt1Temp3.Rows(rownumber).Item("FieldValue") = 0) And dt1Temp3.Rows(rownumber).Item("UtilityID") <> utilityID Then
+                    If (doesNotCount <> 0 OrElse dt1Temp3.Rows(rownumber).Item("FieldValue") = 0) And dt1Temp3.Rows(rownumber).Item("UtilityID") <> utilityID Then
                     Else
                         ' UtilityID is used directly as the index, so every UtilityID must lie
                         ' between 0 and _EVBENORTotalUtilities. Otherwise the lookup throws and

@@ -458,18 +458,18 @@ Partial Public Class frmRouteSheet
 
                     End If
 
-                    Dim Lessthan1 As Integer
+                    Dim doesNotCount As Integer
                     If DoesCountToIncreaseBillingRate(row("UtilityBillingCatID")) AndAlso Not IsDBNull(row("FieldValue")) Then
-                        Lessthan1 = 0
+                        doesNotCount = 0
                     Else
-                        Lessthan1 = 1
+                        doesNotCount = 1
                     End If
                     ' A row marks its utility as present unless it belongs to another utility and
                     ' either its category does not raise the billing rate, its value is null, or
                     ' its value is 0. Rows of the selected utility always count. OrElse means
-                    ' FieldValue is only compared when Lessthan1 is 0, which happens only when
+                    ' FieldValue is only compared when doesNotCount is 0, which happens only when
                     ' FieldValue is not null.
-                    If ((Lessthan1 OrElse row("FieldValue") = 0) And row("UtilityID") <> utilityID) Then
+                    If ((doesNotCount OrElse row("FieldValue") = 0) And row("UtilityID") <> utilityID) Then
                     Else
                         ' The array is indexed by UtilityID, so an ID above
                         ' _EVBENORTotalUtilities throws and ends the report through the Catch.

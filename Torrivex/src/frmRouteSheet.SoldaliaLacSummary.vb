@@ -471,19 +471,19 @@ Partial Public Class frmRouteSheet
 
                     End If
 
-                    Dim hasnt As Integer
+                    Dim doesNotCount As Integer
                     If (DoesCountToIncreaseBillingRate(rowPrimary("UtilityBillingCatID")) AndAlso Not IsDBNull(rowPrimary("FieldValue"))) Then
-                        hasnt = 0
+                        doesNotCount = 0
                     Else
-                        hasnt = 1
+                        doesNotCount = 1
                     End If
 
 
                     ' A utility counts toward the ticket's number of utilities when it is the
                     ' requested utility, whatever its value. Any other utility counts only when
-                    ' its category raises the billing rate and its value is not zero. hasnt is
+                    ' its category raises the billing rate and its value is not zero. doesNotCount is
                     ' used as a Boolean, where nonzero means true.
-                    If (hasnt OrElse (rowPrimary("FieldValue") = 0)) And rowPrimary("UtilityID") <> utilityID Then
+                    If (doesNotCount OrElse (rowPrimary("FieldValue") = 0)) And rowPrimary("UtilityID") <> utilityID Then
                         'DO NOTHING / ADD NOTHING
                     Else
                         utilcheck(rowPrimary("UtilityID")) = 1

@@ -217,19 +217,19 @@ Partial Public Class frmRouteSheet
                     AndAlso dtMark.Rows(RowMarker)("RequestNumber") = lsDashDateCompleted
                 'RequestNumber+DateCompleted+LocatorID form a single completion
 
-                Dim metercategory As Boolean
-                ' metercategory is False only when the category raises the rate and FieldValue is
+                Dim doesNotCount As Boolean
+                ' doesNotCount is False only when the category raises the rate and FieldValue is
                 ' present.
                 If DoesCountToIncreaseBillingRate(dr("UtilityBillingCatID")) AndAlso Not IsDBNull(dr("FieldValue")) Then
-                    metercategory = False
+                    doesNotCount = False
                 Else
-                    metercategory = True 'Location not metered, doesn't count as increase, or cleared without ranges of markings
+                    doesNotCount = True 'Location not metered, doesn't count as increase, or cleared without ranges of markings
                 End If
 
-                ' OrElse matters here. FieldValue is compared only when metercategory is False,
+                ' OrElse matters here. FieldValue is compared only when doesNotCount is False,
                 ' which means it is not DBNull. Other utilities raise the tier only with a nonzero
                 ' metered value. The selected utility is always flagged.
-                If (metercategory OrElse dr("FieldValue") = 0) And dr("UtilityID") <> utilityID Then
+                If (doesNotCount OrElse dr("FieldValue") = 0) And dr("UtilityID") <> utilityID Then
                     'next Completion
                 Else
                     utilityList(dr("UtilityID")) = 1

@@ -227,17 +227,17 @@ Partial Public Class frmRouteSheet
             While counter < assignments.Rows.Count AndAlso row1.Item("CompletingLocatorID") = lastLocatorid _
             AndAlso row1.Item("DateCompleted") = lastDateCompleted AndAlso row1.Item("RequestNumber") = lastRequestNumber
 
-                Dim countToIncreaseTotalUtils As Integer
+                Dim doesNotCount As Integer
                 If DoesCountToIncreaseBillingRate(row1("UtilityBillingCatID")) AndAlso Not IsDBNull(row1("FieldValue")) Then
-                    countToIncreaseTotalUtils = 0
+                    doesNotCount = 0
                 Else
-                    countToIncreaseTotalUtils = 1
+                    doesNotCount = 1
                 End If
 
                 ' The billed utility is always marked. Another utility is marked only when its
-                ' category counts and its value is nonzero. Note that countToIncreaseTotalUtils is
+                ' category counts and its value is nonzero. Note that doesNotCount is
                 ' 0 exactly when the line does count.
-                If ((countToIncreaseTotalUtils OrElse row1("FieldValue") = 0) And (row1("UtilityID") <> utilityID)) Then
+                If ((doesNotCount OrElse row1("FieldValue") = 0) And (row1("UtilityID") <> utilityID)) Then
 
                 Else
                     ' Setting 1 rather than adding means a utility appearing on several lines is

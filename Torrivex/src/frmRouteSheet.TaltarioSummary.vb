@@ -274,18 +274,18 @@ Partial Public Class frmRouteSheet
             ' first, so the last row is not compared again after the table runs out.
             While counter < dtable.Rows.Count AndAlso nextrow.Item("CompletingLocatorID") = prevlocator AndAlso nextrow.Item("DateCompleted") = prevcomplete AndAlso nextrow.Item("RequestNumber") = prevreq
                 'logic for numUtilities
-                Dim cntvalue As Integer
-                ' A cntvalue of 0 marks a category that raises the rate and has a value, so its
+                Dim doesNotCount As Integer
+                ' A doesNotCount of 0 marks a category that raises the rate and has a value, so its
                 ' utility is eligible for the count.
                 If (DoesCountToIncreaseBillingRate(nextrow.Item("UtilityBillingCatID")) = True AndAlso Not IsDBNull(nextrow.Item("FieldValue"))) Then
-                    cntvalue = 0
+                    doesNotCount = 0
                 Else
-                    cntvalue = 1
+                    doesNotCount = 1
                 End If
                 ' Another utility adds to the count only when its category raises the rate and its
                 ' value is present and nonzero. The requested utility always counts, so any group
                 ' with units has a total of at least 1.
-                If (cntvalue <> 0 OrElse nextrow.Item("FieldValue") = 0) And nextrow.Item("UtilityID") <> utilityID Then
+                If (doesNotCount <> 0 OrElse nextrow.Item("FieldValue") = 0) And nextrow.Item("UtilityID") <> utilityID Then
 
                 Else
                     ' Setting a flag rather than adding makes a utility count once, however many
