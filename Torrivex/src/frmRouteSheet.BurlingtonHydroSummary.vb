@@ -114,9 +114,9 @@ Partial Public Class frmRouteSheet
 
         End If
 
-        Dim r1 As Integer = 0
-        Dim r2 As Integer = 0
-        Dim r3 As Integer = 0
+        Dim rowUtilityID As Integer = 0
+        Dim utilityTier As Integer = 0
+        Dim lastUtilityTier As Integer = 0
 
         ' Each pass first finishes the ticket read on the previous pass, then reads the next
         ' ticket.
@@ -124,21 +124,21 @@ Partial Public Class frmRouteSheet
 
             'if we just finished the last completion, copy over the stuff we just read in in
             If (Not prevrow Is Nothing) Then
-                ' r2 is the number of distinct utilities flagged among IDs 42, 46, 50, 54 and
+                ' utilityTier is the number of distinct utilities flagged among IDs 42, 46, 50, 54 and
                 ' 56-59, capped at 6. It picks the rate tier and the One..Six columns. Example:
-                ' 42, 56 and 57 flagged gives r2 = 3, which fills ThreeUtility and ThreeBill.
-                r2 = 0
+                ' 42, 56 and 57 flagged gives utilityTier = 3, which fills ThreeUtility and ThreeBill.
+                utilityTier = 0
                 For r = 56 To 59
-                    r2 = r2 + EVBENORAddress(r)
+                    utilityTier = utilityTier + EVBENORAddress(r)
                 Next
 
-                r2 = r2 + EVBENORAddress(42)
-                r2 = r2 + EVBENORAddress(46)
-                r2 = r2 + EVBENORAddress(50)
-                r2 = r2 + EVBENORAddress(54)
+                utilityTier = utilityTier + EVBENORAddress(42)
+                utilityTier = utilityTier + EVBENORAddress(46)
+                utilityTier = utilityTier + EVBENORAddress(50)
+                utilityTier = utilityTier + EVBENORAddress(54)
 
-                If r2 > 6 Then
-                    r2 = 6
+                If utilityTier > 6 Then
+                    utilityTier = 6
                 End If
 
                 ' A ticket with nothing counted, or one marked not billable (incBill False), is
@@ -171,68 +171,68 @@ Partial Public Class frmRouteSheet
 
                     ' Rates depend on the tier and on the Type text set when the ticket was read.
                     ' Only the Units and Other lookups are checked for -1.
-                    Dim r4 As Double = GetBillingRate(utilityID, r2, prevrow("Type"), RateType.Units)
-                    Dim r5 As Double = GetBillingRate(utilityID, r2, prevrow("Type"), RateType.Other)
-                    Dim r6 As Double = GetBillingRate(utilityID, r2, prevrow("Type"), RateType.Curb)
-                    Dim r7 As Double = GetBillingRate(utilityID, r2, prevrow("Type"), RateType.Reassign)
-                    Dim r8 As Double = GetBillingRate(utilityID, r2, prevrow("Type"), RateType.UnmarkedClear)
+                    Dim unitRate As Double = GetBillingRate(utilityID, utilityTier, prevrow("Type"), RateType.Units)
+                    Dim otherRate As Double = GetBillingRate(utilityID, utilityTier, prevrow("Type"), RateType.Other)
+                    Dim curbRate As Double = GetBillingRate(utilityID, utilityTier, prevrow("Type"), RateType.Curb)
+                    Dim reassignRate As Double = GetBillingRate(utilityID, utilityTier, prevrow("Type"), RateType.Reassign)
+                    Dim unmarkedClearRate As Double = GetBillingRate(utilityID, utilityTier, prevrow("Type"), RateType.UnmarkedClear)
 
 
-                    If (r4 = -1 Or r5 = -1) Then
+                    If (unitRate = -1 Or otherRate = -1) Then
                         MsgBox("Error in computing rate. Unable to complete request")
                         Return Nothing
                     End If
 
-                    If r2 = 1 Then
+                    If utilityTier = 1 Then
                         ' The clear count is shared across numUnits + 1. Example: lastUtilities 4
-                        ' and numUnits 1 give ClearNum 2 and ClearBill 2 * r5.
+                        ' and numUnits 1 give ClearNum 2 and ClearBill 2 * otherRate.
                         prevrow.Item("ClearNum") = lastUtilities / (numUnits + 1)
-                        prevrow.Item("ClearBill") = (lastUtilities / (numUnits + 1)) * r5
+                        prevrow.Item("ClearBill") = (lastUtilities / (numUnits + 1)) * otherRate
                     Else
                         prevrow.Item("ClearNum") = 0
                         prevrow.Item("ClearBill") = 0
                     End If
 
                     prevrow.Item("CurbNum") = numField
-                    prevrow.Item("CurbBill") = numField * r6
+                    prevrow.Item("CurbBill") = numField * curbRate
 
                     prevrow.Item("ReassignNum") = lastUtilitiesBillingOC
-                    prevrow.Item("ReassignBill") = lastUtilitiesBillingOC * r7
+                    prevrow.Item("ReassignBill") = lastUtilitiesBillingOC * reassignRate
 
                     prevrow.Item("UnmarkedNum") = numOC
-                    prevrow.Item("UnmarkedBill") = numOC * r8
+                    prevrow.Item("UnmarkedBill") = numOC * unmarkedClearRate
 
-                    Select Case r2
+                    Select Case utilityTier
 
                         Case 1
                             prevrow.Item("OneUtility") = UtilityBilling
-                            prevrow.Item("OneBill") = UtilityBilling * r4
+                            prevrow.Item("OneBill") = UtilityBilling * unitRate
 
                         Case 2
                             prevrow.Item("TwoUtility") = UtilityBilling
-                            prevrow.Item("TwoBill") = UtilityBilling * r4
+                            prevrow.Item("TwoBill") = UtilityBilling * unitRate
 
                         Case 3
                             prevrow.Item("ThreeUtility") = UtilityBilling
-                            prevrow.Item("ThreeBill") = UtilityBilling * r4
+                            prevrow.Item("ThreeBill") = UtilityBilling * unitRate
 
                         Case 4
                             prevrow.Item("FourUtility") = UtilityBilling
-                            prevrow.Item("FourBill") = UtilityBilling * r4
+                            prevrow.Item("FourBill") = UtilityBilling * unitRate
 
                         Case 5
                             prevrow.Item("FiveUtility") = UtilityBilling
-                            prevrow.Item("FiveBill") = UtilityBilling * r4
+                            prevrow.Item("FiveBill") = UtilityBilling * unitRate
 
-                        ' r2 is capped at 6 above, so only 6 reaches this branch.
+                        ' utilityTier is capped at 6 above, so only 6 reaches this branch.
                         Case 6, 7, 8, 9
                             prevrow.Item("SixUtility") = UtilityBilling
-                            prevrow.Item("SixBill") = UtilityBilling * r4
+                            prevrow.Item("SixBill") = UtilityBilling * unitRate
 
-                        ' When r2 is 0 no tier column is filled, but the row is still added below
+                        ' When utilityTier is 0 no tier column is filled, but the row is still added below
                         ' with the other amounts.
                         Case Else
-                            MsgBox("Error, invalid number of utilities:" & r2 & " units:" & UtilityBilling & " other:" & lastUtilities & " bill:" & incBill)
+                            MsgBox("Error, invalid number of utilities:" & utilityTier & " units:" & UtilityBilling & " other:" & lastUtilities & " bill:" & incBill)
                     End Select
 
                     Summary.Tables(0).Rows.Add(prevrow)
@@ -328,8 +328,8 @@ Partial Public Class frmRouteSheet
                     'this utility does not affect billing for the utility we are doing billing for
 
                     If currentRow.Item("FieldValue") <> 0 And (currentRow.Item("UtilityBillingCatID") = 3 Or currentRow.Item("UtilityBillingCatID") = 4) Then
-                        r1 = CInt(currentRow.Item("UtilityID"))
-                        If r1 = 42 Or r1 = 46 Or r1 = 50 Or r1 = 54 Or (r1 >= 56 And r1 <= 59) Then
+                        rowUtilityID = CInt(currentRow.Item("UtilityID"))
+                        If rowUtilityID = 42 Or rowUtilityID = 46 Or rowUtilityID = 50 Or rowUtilityID = 54 Or (rowUtilityID >= 56 And rowUtilityID <= 59) Then
                             numUnits = numUnits + 1
                         End If
                     End If
@@ -366,7 +366,7 @@ Partial Public Class frmRouteSheet
                         'unmarked clear have different utility prices, so keep track
                         numOC = numOC + currentRow.Item("FieldValue")
                     Else
-                        ' Any other category counts as units, priced at the tier rate r4.
+                        ' Any other category counts as units, priced at the tier rate unitRate.
                         UtilityBilling = UtilityBilling + currentRow.Item("FieldValue")
                     End If
                 End If
@@ -384,18 +384,18 @@ Partial Public Class frmRouteSheet
         If (Not prevrow Is Nothing) Then
             'need to count up EVBENOR from last locate
 
-            r3 = 0
+            lastUtilityTier = 0
             For r = 56 To 59
-                r3 = r3 + EVBENORAddress(r)
+                lastUtilityTier = lastUtilityTier + EVBENORAddress(r)
             Next
 
-            r3 = r3 + EVBENORAddress(42)
-            r3 = r3 + EVBENORAddress(46)
-            r3 = r3 + EVBENORAddress(50)
-            r3 = r3 + EVBENORAddress(54)
+            lastUtilityTier = lastUtilityTier + EVBENORAddress(42)
+            lastUtilityTier = lastUtilityTier + EVBENORAddress(46)
+            lastUtilityTier = lastUtilityTier + EVBENORAddress(50)
+            lastUtilityTier = lastUtilityTier + EVBENORAddress(54)
 
-            If r3 > 6 Then
-                r3 = 6
+            If lastUtilityTier > 6 Then
+                lastUtilityTier = 6
             End If
 
             If ((UtilityBilling > 0) Or lastUtilities > 0 Or numField > 0 Or lastUtilitiesBillingOC > 0 Or numOC > 0) And incBill Then
@@ -423,20 +423,20 @@ Partial Public Class frmRouteSheet
                 prevrow.Item("UnmarkedNum") = 0
                 prevrow.Item("UnmarkedBill") = 0
 
-                Dim r4 As Double = GetBillingRate(utilityID, r3, prevrow("Type"), RateType.Units)
-                Dim r5 As Double = GetBillingRate(utilityID, r3, prevrow("Type"), RateType.Other)
-                Dim r6 As Double = GetBillingRate(utilityID, r3, prevrow("Type"), RateType.Curb)
-                Dim r7 As Double = GetBillingRate(utilityID, r3, prevrow("Type"), RateType.Reassign)
-                Dim r8 As Double = GetBillingRate(utilityID, r3, prevrow("Type"), RateType.UnmarkedClear)
+                Dim unitRate As Double = GetBillingRate(utilityID, lastUtilityTier, prevrow("Type"), RateType.Units)
+                Dim otherRate As Double = GetBillingRate(utilityID, lastUtilityTier, prevrow("Type"), RateType.Other)
+                Dim curbRate As Double = GetBillingRate(utilityID, lastUtilityTier, prevrow("Type"), RateType.Curb)
+                Dim reassignRate As Double = GetBillingRate(utilityID, lastUtilityTier, prevrow("Type"), RateType.Reassign)
+                Dim unmarkedClearRate As Double = GetBillingRate(utilityID, lastUtilityTier, prevrow("Type"), RateType.UnmarkedClear)
 
-                If (r4 = -1 Or r5 = -1) Then
+                If (unitRate = -1 Or otherRate = -1) Then
                     MsgBox("Error in computing rate. Unable to complete request")
                     Return Nothing
                 End If
 
-                If (r3 = 0) Then
+                If (lastUtilityTier = 0) Then
                     prevrow.Item("ClearNum") = lastUtilities / (numUnits + 1)
-                    prevrow.Item("ClearBill") = (lastUtilities / (numUnits + 1)) * r5
+                    prevrow.Item("ClearBill") = (lastUtilities / (numUnits + 1)) * otherRate
                 Else
                     prevrow.Item("ClearNum") = 0
                     prevrow.Item("ClearBill") = 0
@@ -445,39 +445,39 @@ Partial Public Class frmRouteSheet
                 prevrow.Item("ClearNum") = lastUtilities
 
                 prevrow.Item("CurbNum") = numField
-                prevrow.Item("CurbBill") = numField * r6
+                prevrow.Item("CurbBill") = numField * curbRate
 
                 prevrow.Item("ReassignNum") = lastUtilitiesBillingOC
-                prevrow.Item("ReassignBill") = lastUtilitiesBillingOC * r7
+                prevrow.Item("ReassignBill") = lastUtilitiesBillingOC * reassignRate
 
                 prevrow.Item("UnmarkedNum") = numOC
-                prevrow.Item("UnmarkedBill") = numOC * r8
+                prevrow.Item("UnmarkedBill") = numOC * unmarkedClearRate
 
-                Select Case r3
+                Select Case lastUtilityTier
 
                     Case 1
                         prevrow.Item("OneUtility") = UtilityBilling
-                        prevrow.Item("OneBill") = UtilityBilling * r4
+                        prevrow.Item("OneBill") = UtilityBilling * unitRate
 
                     Case 2
                         prevrow.Item("TwoUtility") = UtilityBilling
-                        prevrow.Item("TwoBill") = UtilityBilling * r4
+                        prevrow.Item("TwoBill") = UtilityBilling * unitRate
 
                     Case 3
                         prevrow.Item("ThreeUtility") = UtilityBilling
-                        prevrow.Item("ThreeBill") = UtilityBilling * r4
+                        prevrow.Item("ThreeBill") = UtilityBilling * unitRate
 
                     Case 4
                         prevrow.Item("FourUtility") = UtilityBilling
-                        prevrow.Item("FourBill") = UtilityBilling * r4
+                        prevrow.Item("FourBill") = UtilityBilling * unitRate
 
                     Case 5
                         prevrow.Item("FiveUtility") = UtilityBilling
-                        prevrow.Item("FiveBill") = UtilityBilling * r4
+                        prevrow.Item("FiveBill") = UtilityBilling * unitRate
 
                     Case 6, 7, 8, 9
                         prevrow.Item("SixUtility") = UtilityBilling
-                        prevrow.Item("SixBill") = UtilityBilling * r4
+                        prevrow.Item("SixBill") = UtilityBilling * unitRate
 
                     Case Else
                         MsgBox("Error, invalid number of utilities")
