@@ -29,7 +29,7 @@ Partial Public Class frmRouteSheet
         dtStartDate = calStartDate.SelectedDate
         dtEndDate = calEndDate.SelectedDate
 
-        Dim strSDate, strEDate As String
+        Dim strSDate, strSubRegionName As String
         Dim strRequestNumber, strMapReference As String
         Dim UtilityBilling, intPrimaryCompletingLocatorID, intClearCurbBill As Integer
         Dim arrUtilitiesMarking() As Integer
@@ -47,7 +47,7 @@ Partial Public Class frmRouteSheet
         Dim CLU As Integer
         Dim arrHourlyUtility() As Integer
         Dim arrValidLocate() As Integer
-        Dim intDateCompleted As Date
+        Dim ticketDateCompleted As Date
         Dim intCounter As Integer
         Dim isPiggyBack As Boolean
         Dim intObjectCounter As Integer
@@ -116,9 +116,9 @@ Partial Public Class frmRouteSheet
         isPiggyBack = False
         strMapRef = String.Empty
         strMapReference = String.Empty
-        strEDate = String.Empty
+        strSubRegionName = String.Empty
         intPrimaryCompletingLocatorID = -1
-        intDateCompleted = Nothing
+        ticketDateCompleted = Nothing
 
         intClearCurbBill = 0
         Dim BillingDictionary As New Collection
@@ -154,15 +154,15 @@ Partial Public Class frmRouteSheet
             ' Each pass first writes out the ticket built on the previous pass and then starts a
             ' new one. On the first pass drIncentive is Nothing, so nothing is written.
             If drIncentive IsNot Nothing Then
-                Dim tmpCurbLine As Integer = 0
+                Dim utilityTier As Integer = 0
                 For i As Integer = 0 To arrValidLocate.Length - 1
                     ' Each utility with a billable locate sets its flag to 1, so this sum is the
                     ' number of distinct billable utilities on the ticket. It picks which
                     ' One..Five column set receives the counts, and seven utilities land in the
                     ' Five columns.
-                    tmpCurbLine += arrValidLocate(i)
+                    utilityTier += arrValidLocate(i)
                 Next
-                If tmpCurbLine > 5 Then tmpCurbLine = 5
+                If utilityTier > 5 Then utilityTier = 5
 
                 ' Tickets with no main flush, utility or clear/curb quantity are left out. Ifirst
                 ' is set True for every ticket, so that term never excludes one.
@@ -187,26 +187,26 @@ Partial Public Class frmRouteSheet
                     ' hourly rate times the main flush quantity.
                     For Each Utility As Integer In BillingDictionary
                         isPiggyBack = isIncentiveProject(drTemp("PrimaryID"), drTemp("UtilityID"), arrUtilitiesMarking(Utility))
-                        tmpIncentiveRate += GetIncentiveRate(dtIncentiveRates, Utility, tmpCurbLine, bIncreaseIncentiveRate, False, CStr(drIncentive("Type")), isPiggyBack) * arrUtilitiesMarking(Utility)
+                        tmpIncentiveRate += GetIncentiveRate(dtIncentiveRates, Utility, utilityTier, bIncreaseIncentiveRate, False, CStr(drIncentive("Type")), isPiggyBack) * arrUtilitiesMarking(Utility)
 
                         'Now pay the hourly guys.
                         tmpIncentiveRate += (GetHourlyIncentiveRate(CType(Utility, Utilities)) * dblIncentiveBill)
                     Next
 
-                    Dim tmpIntIen As Double = 0
+                    Dim clearBill As Double = 0
                     For Each Utility As Integer In HourlyUtilityDictionary
                         'Now Lets Deal With The Hourly Utility Markouts
                         'in our incentivePerTicket we are going to bill 1 for each Hourly Utility Marked.  As long as the hourly utility was marked only once
                         'this is essentially correct.  It appears that incentive is only interested in the FIRST Hourly Utility marked on the ticket anyways.
                         'If the hourly utility was marked 3 times it should be billed at 3 x the single rate.
-                        tmpIntIen += (GetIncentiveRate(dtIncentiveRates, Utility, tmpCurbLine, bIncreaseIncentiveRate, True, CStr(drIncentive("Type")), isPiggyBack) * arrHourlyUtility(Utility))
+                        clearBill += (GetIncentiveRate(dtIncentiveRates, Utility, utilityTier, bIncreaseIncentiveRate, True, CStr(drIncentive("Type")), isPiggyBack) * arrHourlyUtility(Utility))
                     Next
                     drIncentive("ClearNum") = intClearCurbBill
-                    drIncentive("ClearBill") = tmpIntIen
+                    drIncentive("ClearBill") = clearBill
 
                     ' With one utility and any main flush quantity, OneUtility holds the main
                     ' flush quantity instead of the marked count, and OneClearBill is not set.
-                    Select Case tmpCurbLine
+                    Select Case utilityTier
                         Case 1
                             If dblIncentiveBill > 0 Then
                                 drIncentive("OneUtility") = dblIncentiveBill
@@ -214,21 +214,21 @@ Partial Public Class frmRouteSheet
                             Else
                                 drIncentive("OneUtility") = UtilityBilling
                                 drIncentive("OneBill") = tmpIncentiveRate
-                                drIncentive("OneClearBill") = tmpIntIen
+                                drIncentive("OneClearBill") = clearBill
                             End If
 
                         Case 2
                             drIncentive("TwoUtility") = UtilityBilling
                             drIncentive("TwoBill") = tmpIncentiveRate
-                            drIncentive("TwoClearBill") = tmpIntIen
+                            drIncentive("TwoClearBill") = clearBill
                         Case 3
                             drIncentive("ThreeUtility") = UtilityBilling
                             drIncentive("ThreeBill") = tmpIncentiveRate
-                            drIncentive("ThreeClearBill") = tmpIntIen
+                            drIncentive("ThreeClearBill") = clearBill
                         Case 4
                             drIncentive("FourUtility") = UtilityBilling
                             drIncentive("FourBill") = tmpIncentiveRate
-                            drIncentive("FourClearBill") = tmpIntIen
+                            drIncentive("FourClearBill") = clearBill
                         Case 5, 6, 7, 8, 9
                             drIncentive("FiveUtility") = UtilityBilling
                             drIncentive("FiveBill") = tmpIncentiveRate
@@ -277,9 +277,9 @@ Partial Public Class frmRouteSheet
 
 
             intPrimaryCompletingLocatorID = CInt(drTemp("CompletingLocatorID"))
-            intDateCompleted = drTemp("DateCompleted")
+            ticketDateCompleted = drTemp("DateCompleted")
             strRequestNumber = drTemp("RequestNumber")
-            strEDate = drTemp("LocateSubRegionName")
+            strSubRegionName = drTemp("LocateSubRegionName")
             If Not IsDBNull(drTemp("LocateSubDivision")) Then
                 strMapRef = drTemp("LocateSubDivision")
             Else
@@ -333,7 +333,7 @@ Partial Public Class frmRouteSheet
             ' are grouped only while they stay adjacent, which relies on the ORDER BY of
             ' DateCompleted and RequestNumber.
             While intRow < dtLocates.Rows.Count AndAlso dtLocates.Rows(intRow)("CompletingLocatorID") = intPrimaryCompletingLocatorID AndAlso _
-            dtLocates.Rows(intRow)("DateCompleted") = intDateCompleted AndAlso _
+            dtLocates.Rows(intRow)("DateCompleted") = ticketDateCompleted AndAlso _
             dtLocates.Rows(intRow)("RequestNumber") = strRequestNumber
 
                 ' The null test must come before the "= 0" comparison. The OrElse chain stops
@@ -398,11 +398,11 @@ Partial Public Class frmRouteSheet
         ' The last ticket is never written inside the loop, so it is written here. This block
         ' repeats the one inside the loop, and both must change together.
         If drIncentive IsNot Nothing Then
-            Dim tmpCurbLine As Integer = 0
+            Dim utilityTier As Integer = 0
             For i As Integer = 0 To arrValidLocate.Length - 1
-                tmpCurbLine += arrValidLocate(i)
+                utilityTier += arrValidLocate(i)
             Next
-            If tmpCurbLine > 5 Then tmpCurbLine = 5
+            If utilityTier > 5 Then utilityTier = 5
 
             If (dblIncentiveBill > 0 Or UtilityBilling > 0 Or intClearCurbBill > 0) And Ifirst = True Then
 
@@ -421,23 +421,23 @@ Partial Public Class frmRouteSheet
 
                 Dim tmpIncentiveRate As Double = 0
                 For Each Utility As Integer In BillingDictionary
-                    tmpIncentiveRate += GetIncentiveRate(dtIncentiveRates, Utility, tmpCurbLine, bIncreaseIncentiveRate, False, CStr(drIncentive("Type")), isPiggyBack) * arrUtilitiesMarking(Utility)
+                    tmpIncentiveRate += GetIncentiveRate(dtIncentiveRates, Utility, utilityTier, bIncreaseIncentiveRate, False, CStr(drIncentive("Type")), isPiggyBack) * arrUtilitiesMarking(Utility)
 
                     'Now pay the hourly guys.
                     tmpIncentiveRate += (GetHourlyIncentiveRate(CType(Utility, Utilities)) * dblIncentiveBill)
                 Next
-                Dim tmpIntIen As Double = 0
+                Dim clearBill As Double = 0
                 For Each Utility As Integer In HourlyUtilityDictionary
                     'Now Lets Deal With The Hourly Utility Markouts
                     'in our incentivePerTicket we are going to bill 1 for each Hourly Utility Marked.  As long as the hourly utility was marked only once
                     'this is essentially correct.  It appears that incentive is only interested in the FIRST Hourly Utility marked on the ticket anyways.
                     'If the hourly utility was marked 3 times it should be billed at 3 x the single rate.
-                    tmpIntIen += (GetIncentiveRate(dtIncentiveRates, Utility, tmpCurbLine, bIncreaseIncentiveRate, True, CStr(drIncentive("Type")), isPiggyBack) * arrHourlyUtility(Utility))
+                    clearBill += (GetIncentiveRate(dtIncentiveRates, Utility, utilityTier, bIncreaseIncentiveRate, True, CStr(drIncentive("Type")), isPiggyBack) * arrHourlyUtility(Utility))
                 Next
                 drIncentive("ClearNum") = intClearCurbBill
-                drIncentive("ClearBill") = tmpIntIen
+                drIncentive("ClearBill") = clearBill
 
-                Select Case tmpCurbLine
+                Select Case utilityTier
                     Case 1
                         If dblIncentiveBill > 0 Then
                             drIncentive("OneUtility") = dblIncentiveBill
@@ -445,21 +445,21 @@ Partial Public Class frmRouteSheet
                         Else
                             drIncentive("OneUtility") = UtilityBilling
                             drIncentive("OneBill") = tmpIncentiveRate
-                            drIncentive("OneClearBill") = tmpIntIen
+                            drIncentive("OneClearBill") = clearBill
                         End If
 
                     Case 2
                         drIncentive("TwoUtility") = UtilityBilling
                         drIncentive("TwoBill") = tmpIncentiveRate
-                        drIncentive("TwoClearBill") = tmpIntIen
+                        drIncentive("TwoClearBill") = clearBill
                     Case 3
                         drIncentive("ThreeUtility") = UtilityBilling
                         drIncentive("ThreeBill") = tmpIncentiveRate
-                        drIncentive("ThreeClearBill") = tmpIntIen
+                        drIncentive("ThreeClearBill") = clearBill
                     Case 4
                         drIncentive("FourUtility") = UtilityBilling
                         drIncentive("FourBill") = tmpIncentiveRate
-                        drIncentive("FourClearBill") = tmpIntIen
+                        drIncentive("FourClearBill") = clearBill
                     Case 5, 6, 7, 8, 9
                         drIncentive("FiveUtility") = UtilityBilling
                         drIncentive("FiveBill") = tmpIncentiveRate
