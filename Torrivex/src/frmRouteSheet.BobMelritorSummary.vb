@@ -84,7 +84,7 @@ Partial Public Class frmRouteSheet
         Dim Flush As Double = 0
         Dim ClearNums As Integer = 0
         Dim billable As Boolean = True
-        Dim index2min As Integer = 0
+        Dim rowIndex As Integer = 0
         ' Seeds the current row. On an empty result the loop never runs, NewRow stays Nothing, and
         ' an empty table is returned.
         If ds2.Rows.Count > 0 Then
@@ -92,7 +92,7 @@ Partial Public Class frmRouteSheet
         End If
 
 
-        While index2min < ds2.Rows.Count  'Each row corresponds to a utility for a particular call on a explicit locator
+        While rowIndex < ds2.Rows.Count  'Each row corresponds to a utility for a particular call on a explicit locator
 
             ' Each group's row is written only when the next group starts, so the group just read
             ' sits in NewRow until this point. The last group never reaches here and is written
@@ -250,7 +250,7 @@ Partial Public Class frmRouteSheet
 
             ' Consumes every row with the same locator, completion date and request number, and
             ' stops at the end of the data.
-            While (index2min < ds2.Rows.Count AndAlso (rowChanged("CompletingLocatorID") = OldLocator) AndAlso (rowChanged("DateCompleted") = OldDate) AndAlso (rowChanged("RequestNumber") = OldRequest))
+            While (rowIndex < ds2.Rows.Count AndAlso (rowChanged("CompletingLocatorID") = OldLocator) AndAlso (rowChanged("DateCompleted") = OldDate) AndAlso (rowChanged("RequestNumber") = OldRequest))
 
                 If (DoesCountToIncreaseBillingRate(rowChanged("UtilityBillingCatID")) = True) AndAlso Not IsDBNull(rowChanged("FieldValue")) Then
                     doesNotCount = 0
@@ -310,11 +310,11 @@ Partial Public Class frmRouteSheet
 
                 End If
 
-                index2min += 1
+                rowIndex += 1
                 ' At the end, rowChanged keeps the last row so the key test above never indexes
                 ' past the table.
-                If index2min < ds2.Rows.Count Then
-                    rowChanged = ds2.Rows(index2min)
+                If rowIndex < ds2.Rows.Count Then
+                    rowChanged = ds2.Rows(rowIndex)
                 End If
             End While
 

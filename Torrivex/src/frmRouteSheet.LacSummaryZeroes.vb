@@ -48,7 +48,7 @@ Partial Public Class frmRouteSheet
             Dim numFourUtilities As Integer
             Dim numFiveUtilities As Integer
             Dim BilledUnit As Double
-            Dim SkipPa As Boolean
+            Dim previouslyCharged As Boolean
             Dim tmpMarked As Boolean
             Dim tmpCleared As Boolean
             Dim clearNum As Integer
@@ -63,17 +63,17 @@ Partial Public Class frmRouteSheet
 
             ' Completed only affects the query for all locators; a single locator's query filters
             ' on that locator id instead.
-            Dim m As String = String.Empty
+            Dim locatorCondition As String = String.Empty
             If Completed Then
-                m = " tbCompletions_Primary.CompletingLocatorID is not null "
+                locatorCondition = " tbCompletions_Primary.CompletingLocatorID is not null "
             Else
-                m = " tbCompletions_Primary.CompletingLocatorID is null "
+                locatorCondition = " tbCompletions_Primary.CompletingLocatorID is null "
             End If
 
             If locatorid = -1 Then
 
                 strComm = " SELECT tbCompletions_Assignments.OriginalExcavationDate, tbCompletions_Assignments.CallDate, tbCompletions_Assignments.LocateSubDivision,  tbCompletions_Assignments.ExcavationDate,tbCompletions_Assignments.LocateSubRegionName, tbCompletions_Assignments.AssignmentID, tbCompletions_Primary.DateCompleted, tbCompletions_Assignments.CallTypeID,  tbCompletions_Assignments.LocateStatusID, tbCompletions_Assignments.SubRegionID,  tbCompletions_Assignments.TransmitDate, tbCompletions_Primary.TimeIn, tbCompletions_Primary.Timeout, tbCompletions_Primary.CompletingLocatorID,  tbLogin_Users.LastName, tbLogin_Users.FirstName, tbCompletions_Assignments.RequestNumber,  tbCompletions_Assignments.CallTypeID, tbCompletions_AuxiliaryDetails.PrimaryID,  tbCompletions_AuxiliaryDetails.UtilityID, " & _
-                "tbAdmin_Utilities.UtilityName,  tbAdmin_UtilityBillingCategories.UtilityBillingCatID, tbCompletions_Billing.FieldValue,  tbCompletions_Assignments.LocateAddress, tbAdmin_Excavators.ExcavatorName FROM  (tbLogin_Users INNER JOIN (((((tbCompletions_Assignments INNER JOIN tbCompletions_Primary  ON tbCompletions_Assignments.AssignmentID = tbCompletions_Primary.AssignmentID)  INNER JOIN tbCompletions_AuxiliaryDetails ON tbCompletions_Primary.PrimaryID =  tbCompletions_AuxiliaryDetails.PrimaryID) INNER JOIN tbCompletions_Billing ON  tbCompletions_AuxiliaryDetails.AuxiliaryDetailID = tbCompletions_Billing.AuxiliaryDetailID)  INNER JOIN tbAdmin_UtilityBillingCategories ON tbCompletions_Billing.UtilityBillingCatID =  tbAdmin_UtilityBillingCategories.UtilityBillingCatID) INNER JOIN tbAdmin_Utilities ON  tbCompletions_AuxiliaryDetails.UtilityID = tbAdmin_Utilities.UtilityID) ON  tbLogin_Users.UserID = tbCompletions_Primary.CompletingLocatorID) INNER JOIN  tbAdmin_Excavators ON tbCompletions_Assignments.ExcavatorID = tbAdmin_Excavators.ExcavatorID  WHERE " & m & " and " & dateRange & " ORDER BY tbCompletions_Primary.DateCompleted, tbCompletions_Assignments.RequestNumber"
+                "tbAdmin_Utilities.UtilityName,  tbAdmin_UtilityBillingCategories.UtilityBillingCatID, tbCompletions_Billing.FieldValue,  tbCompletions_Assignments.LocateAddress, tbAdmin_Excavators.ExcavatorName FROM  (tbLogin_Users INNER JOIN (((((tbCompletions_Assignments INNER JOIN tbCompletions_Primary  ON tbCompletions_Assignments.AssignmentID = tbCompletions_Primary.AssignmentID)  INNER JOIN tbCompletions_AuxiliaryDetails ON tbCompletions_Primary.PrimaryID =  tbCompletions_AuxiliaryDetails.PrimaryID) INNER JOIN tbCompletions_Billing ON  tbCompletions_AuxiliaryDetails.AuxiliaryDetailID = tbCompletions_Billing.AuxiliaryDetailID)  INNER JOIN tbAdmin_UtilityBillingCategories ON tbCompletions_Billing.UtilityBillingCatID =  tbAdmin_UtilityBillingCategories.UtilityBillingCatID) INNER JOIN tbAdmin_Utilities ON  tbCompletions_AuxiliaryDetails.UtilityID = tbAdmin_Utilities.UtilityID) ON  tbLogin_Users.UserID = tbCompletions_Primary.CompletingLocatorID) INNER JOIN  tbAdmin_Excavators ON tbCompletions_Assignments.ExcavatorID = tbAdmin_Excavators.ExcavatorID  WHERE " & locatorCondition & " and " & dateRange & " ORDER BY tbCompletions_Primary.DateCompleted, tbCompletions_Assignments.RequestNumber"
 
             Else
                 strComm = " SELECT tbCompletions_Assignments.ExcavationDate, tbCompletions_Primary.PrimaryID, tbCompletions_Primary.DateCompleted, tbCompletions_Assignments.CallTypeID,tbCompletions_Assignments.LocateStatusID, tbCompletions_Assignments.SubRegionID, tbCompletions_Assignments.TransmitDate, tbCompletions_Primary.CompletingLocatorID, tbLogin_Users.LastName, tbLogin_Users.FirstName, tbCompletions_Assignments.RequestNumber,  tbCompletions_Assignments.CallTypeID, tbCompletions_AuxiliaryDetails.UtilityID, tbAdmin_Utilities.UtilityName, tbAdmin_UtilityBillingCategories.UtilityBillingCatID, tbCompletions_Billing.FieldValue, tbCompletions_Assignments.LocateAddress, tbAdmin_Excavators.ExcavatorName FROM (tbLogin_Users INNER JOIN (((((tbCompletions_Assignments INNER JOIN tbCompletions_Primary ON tbCompletions_Assignments.AssignmentID = tbCompletions_Primary.AssignmentID) INNER JOIN tbCompletions_AuxiliaryDetails ON tbCompletions_Primary.PrimaryID = tbCompletions_AuxiliaryDetails.PrimaryID) INNER JOIN tbCompletions_Billing ON tbCompletions_AuxiliaryDetails.AuxiliaryDetailID = tbCompletions_Billing.AuxiliaryDetailID) INNER JOIN tbAdmin_UtilityBillingCategories ON tbCompletions_Billing.UtilityBillingCatID = tbAdmin_UtilityBillingCategories.UtilityBillingCatID) INNER JOIN tbAdmin_Utilities ON tbCompletions_AuxiliaryDetails.UtilityID = tbAdmin_Utilities.UtilityID) ON tbLogin_Users.UserID = tbCompletions_Primary.CompletingLocatorID) INNER JOIN tbAdmin_Excavators ON tbCompletions_Assignments.ExcavatorID = tbAdmin_Excavators.ExcavatorID       WHERE tbCompletions_Primary.CompletingLocatorID = " & locatorid & " and " & dateRange & " ORDER BY tbLogin_Users.LastName, tbLogin_Users.FirstName, tbCompletions_Assignments.RequestNumber, tbCompletions_AuxiliaryDetails.PrimaryID, tbCompletions_AuxiliaryDetails.UtilityID, tbAdmin_UtilityBillingCategories.FieldTypeCat"
@@ -112,7 +112,7 @@ Partial Public Class frmRouteSheet
             numFourUtilities = 0
             numFiveUtilities = 0
             BilledUnit = 0
-            SkipPa = False
+            previouslyCharged = False
             tmpMarked = False
             tmpCleared = False
             numMarked = 0
@@ -191,7 +191,7 @@ Partial Public Class frmRouteSheet
                         thisRow("FirstCompletedDate") = FormatDateTime(thisRow("DateCompleted"), DateFormat.ShortDate)
 
                         ' A ticket flagged as previously charged shows 0 billed units.
-                        If SkipPa = True Then
+                        If previouslyCharged = True Then
                             thisRow("BilledUnits") = 0
                         Else
                             thisRow("BilledUnits") = BilledUnit
@@ -304,7 +304,7 @@ Partial Public Class frmRouteSheet
                 ' flags are reset here so nothing from the closed ticket carries into the one
                 ' starting now.
                 BilledUnit = 0
-                SkipPa = False
+                previouslyCharged = False
 
                 For t = 0 To numUtilitiesInTicket.Length - 1
                     numUtilitiesInTicket(t) = 0
@@ -446,7 +446,7 @@ Partial Public Class frmRouteSheet
                         End If
 
                         If row("UtilityBillingCatID") = BillingCategories.PreviouslyCharged And row("FieldValue") = 1 Then
-                            SkipPa = True
+                            previouslyCharged = True
                             ' numPC and NumDashes count rows, not tickets, across every ticket
                             ' read.
                             numPC = numPC + 1
@@ -533,7 +533,7 @@ Partial Public Class frmRouteSheet
 
                     thisRow("FirstCompletedDate") = FormatDateTime(thisRow("DateCompleted"), DateFormat.ShortDate)
 
-                    If SkipPa = True Then
+                    If previouslyCharged = True Then
                         thisRow("BilledUnits") = 0
                     Else
                         thisRow("BilledUnits") = BilledUnit

@@ -26,7 +26,7 @@ Partial Public Class frmRouteSheet
         Dim endDate As DateTime = calEndDate.SelectedDate
         ' Start is inclusive from midnight, and end is exclusive at midnight of the end date.
         ' Tickets completed during the end date itself fall outside the range.
-        Dim stexp As String = " DateCompleted >= '" & startDate.Year & "-" & startDate.Month & "-" & startDate.Day & "  00:00:00' and DateCompleted < '" & endDate.Year & "-" & endDate.Month & "-" & endDate.Day & "  00:00:00'"
+        Dim dateClause As String = " DateCompleted >= '" & startDate.Year & "-" & startDate.Month & "-" & startDate.Day & "  00:00:00' and DateCompleted < '" & endDate.Year & "-" & endDate.Month & "-" & endDate.Day & "  00:00:00'"
         Dim i As Integer
 
         Dim localCmd As String = String.Empty
@@ -53,7 +53,7 @@ Partial Public Class frmRouteSheet
                 " tbCompletions_AuxiliaryDetails.UtilityID = tbAdmin_Utilities.UtilityID) ON " & _
                 " tbLogin_Users.UserID = tbCompletions_Primary.CompletingLocatorID) INNER JOIN " & _
                 " tbAdmin_Excavators ON tbCompletions_Assignments.ExcavatorID = tbAdmin_Excavators.ExcavatorID " & _
-                " WHERE tbCompletions_Primary.CompletingLocatorID is not null and " & stexp & whereClause
+                " WHERE tbCompletions_Primary.CompletingLocatorID is not null and " & dateClause & whereClause
         If locatorid <> -1 Then
             localCmd &= " and tbCompletions_Primary.CompletingLocatorID=" & locatorid
         End If

@@ -40,7 +40,7 @@ Partial Public Class frmRouteSheet
             Dim standardEmerg As Integer = 0
             Dim emerg As Integer = 0
             Dim totalPriorityWithEmerg As Integer = 0
-            Dim pc As Integer = 0
+            Dim numPC As Integer = 0
             Dim txt As String = ""
             Dim totalRecs As Integer = 0
             'Status message
@@ -111,7 +111,7 @@ Partial Public Class frmRouteSheet
             Next
             Dim z As Integer
             Dim tempLacCounter As Integer = 0
-            Dim na As Integer = 0
+            Dim numNA As Integer = 0
             Dim mainEmerg As Integer = 0
             'Cleared By Co
             Dim clearmark As Integer = 0
@@ -134,7 +134,7 @@ Partial Public Class frmRouteSheet
             Dim fiveutilities As Integer = 0
             Dim sixUtilities As Integer = 0
             Dim currentBilledunits As Integer = 0
-            Dim primaryBilledUnits As Boolean = False
+            Dim previouslyCharged As Boolean = False
             Dim locatedDuringEmergencyAfterHr As Boolean = False
             Dim printOne As Boolean = False
             Dim totalMarked As Integer = 0
@@ -153,7 +153,7 @@ Partial Public Class frmRouteSheet
                 ' A ticket is written and counted only if it had billed units for the requested
                 ' utility or was marked previously charged. Tickets with neither are dropped from
                 ' both the table and every total.
-                If Not drPrimary Is Nothing AndAlso ((currentBilledunits > 0) Or primaryBilledUnits) Then
+                If Not drPrimary Is Nothing AndAlso ((currentBilledunits > 0) Or previouslyCharged) Then
                     'we have at least 1 utility on this completion and we have a new request
                     numOfUtilities = 0
                     For z = 0 To (utilcheck.Length - 1)
@@ -210,11 +210,11 @@ Partial Public Class frmRouteSheet
                     drPrimary("FirstCompletedDate") = FormatDateTime(drPrimary("DateCompleted"), DateFormat.ShortDate)
                     'End set
 
-                    If primaryBilledUnits Then
+                    If previouslyCharged Then
                         ' A previously charged ticket always shows 0 billed units, even when units
                         ' were recorded on it.
                         drPrimary("BilledUnits") = 0
-                    Else 'primaryBilledUnits = False
+                    Else 'previouslyCharged = False
                         drPrimary("BilledUnits") = currentBilledunits
                     End If
 
@@ -304,7 +304,7 @@ Partial Public Class frmRouteSheet
                 ' Per-ticket state is reset before the next ticket's rows are read. Otherwise
                 ' units, utilities and flags would carry over to it.
                 currentBilledunits = 0
-                primaryBilledUnits = False
+                previouslyCharged = False
                 For z = 0 To (utilcheck.Length - 1)
                     utilcheck(z) = 0
                 Next
@@ -461,11 +461,11 @@ Partial Public Class frmRouteSheet
                             ' also added to currentBilledunits. The ticket is then still written,
                             ' but its BilledUnits is forced to 0.
                             If rowPrimary("UtilityBillingCatID") = BillingCategories.PreviouslyCharged And rowPrimary("FieldValue") = 1 Then
-                                primaryBilledUnits = True
-                                pc += 1
+                                previouslyCharged = True
+                                numPC += 1
                             End If
                             If rowPrimary("UtilityBillingCatID") = BillingCategories.NotApplicable And rowPrimary("FieldValue") = 0 Then
-                                na += 1
+                                numNA += 1
                             End If
                         End If
 
@@ -496,7 +496,7 @@ Partial Public Class frmRouteSheet
             End While
             ' This finishes the last ticket, which the loop leaves open. Unlike the in-loop block,
             ' non-emergency types get a blank arrival flag.
-            If Not drPrimary Is Nothing AndAlso ((currentBilledunits > 0) Or primaryBilledUnits) Then
+            If Not drPrimary Is Nothing AndAlso ((currentBilledunits > 0) Or previouslyCharged) Then
                 '***ForLastRecord            'we have at least 1 utility on this completion and we have a new request
                 Dim totalNumUtilities As Integer = 0
                 For z = 0 To (utilcheck.Length - 1)
@@ -548,9 +548,9 @@ Partial Public Class frmRouteSheet
                 drPrimary("FirstCompletedDate") = FormatDateTime(drPrimary("DateCompleted"), DateFormat.ShortDate)
                 'End set
 
-                If primaryBilledUnits Then
+                If previouslyCharged Then
                     drPrimary("BilledUnits") = 0
-                Else 'primaryBilledUnits = False
+                Else 'previouslyCharged = False
                     drPrimary("BilledUnits") = currentBilledunits
                 End If
 
@@ -639,7 +639,7 @@ Partial Public Class frmRouteSheet
                 "EmergLates:" & standardEmerg & vbNewLine & _
                 "AterHoursLates:" & emerg & vbNewLine & _
                 "PriorityLates:" & totalPriorityWithEmerg & vbNewLine & _
-                " numPC " & pc & vbNewLine & _
+                " numPC " & numPC & vbNewLine & _
                 " numStandard " & totalstandardLocatedAtLeaset8WRK & "Revised " & totalstandardLocatedAtLeaset8WRKRevised & vbNewLine & _
                 " numProjects " & totalProjectsLocatedAtLeaset8WRK & "Revised " & totalProjectsLocatedAtLeaset8WRKRevised & vbNewLine & _
                 " numPriority " & totalPriorityLocatedAtLeaset8WRK & "Revised " & totalPriorityLocatedAtLeaset8WRKRevised & vbNewLine & _
@@ -647,7 +647,7 @@ Partial Public Class frmRouteSheet
                 " numAfterEmerg " & totalAfterEmergencyLocatedAtLeaset8WRK & "Revised " & totalEmergencyLocatedAtLeaset8WRKRevised & vbNewLine & _
                 " numStandardEmerg " & totalStandardEmergLocatedAtLeaset8WRK & "Revised " & totalEmergencyLocatedAtLeaset8WRKRevised & vbNewLine & _
                 " numSewer " & totalSewer & vbNewLine & _
-                " numNA " & na & vbNewLine & vbNewLine & _
+                " numNA " & numNA & vbNewLine & vbNewLine & _
                 " one utilities " & oneutility & vbNewLine & _
                 " two utilities " & twoutilites & vbNewLine & _
                 " three utilities " & threeutilities & vbNewLine & _

@@ -17,11 +17,11 @@ Partial Public Class frmRouteSheet
 
         Dim marked As String = String.Empty
         ' Month and day are not zero-padded, so single-digit parts show as one digit.
-        Dim u2xdate As String = StartDate.Year & "-" & StartDate.Month & "-" & StartDate.Day & "  00:00:00"
-        Dim u2xDateTo As String = EndDate.Year & "-" & EndDate.Month & "-" & EndDate.Day & "  00:00:00"
+        Dim fromDate As String = StartDate.Year & "-" & StartDate.Month & "-" & StartDate.Day & "  00:00:00"
+        Dim toDate As String = EndDate.Year & "-" & EndDate.Month & "-" & EndDate.Day & "  00:00:00"
         ' The end bound is strict and set at midnight, so completions on EndDate itself are not
         ' included.
-        Dim selClause As String = " DateCompleted >= '" & u2xdate & "' and DateCompleted < '" & u2xDateTo & "'"
+        Dim selClause As String = " DateCompleted >= '" & fromDate & "' and DateCompleted < '" & toDate & "'"
         'Primary ID needed for the ability to check for dates, so utility name will differ between two entries
         'Then keep utility count flooring of 5
         'Then account for clears

@@ -13,11 +13,11 @@ Partial Public Class frmRouteSheet
     ''' rate cannot be found.
     ''' </summary>
     Private Function CreateSummarySyroRenMainFlush(ByVal locatorid As Integer, ByVal utilityID As Integer, Optional ByVal whereClause As String = "") As DataTable
-        Dim bo As DataSet = New DataSet
-        bo.ReadXml(Application.StartupPath & "\Reports\XSD\MelvazoSummaryReport.xsd")
+        Dim summarySet As DataSet = New DataSet
+        summarySet.ReadXml(Application.StartupPath & "\Reports\XSD\MelvazoSummaryReport.xsd")
         ' Reading the schema supplies the column layout, and Clear removes any rows the file
         ' carried.
-        bo.Tables(0).Clear()
+        summarySet.Tables(0).Clear()
 
         Dim bDate As String
         ' The start day is inclusive from midnight and the end day is exclusive. Choosing the same
@@ -172,12 +172,12 @@ Partial Public Class frmRouteSheet
                         Case Else
                             MsgBox("Error, invalid number of utilities:" & numUtil & " units:" & unitBill & " other:" & k & " bill:" & doesBill)
                     End Select
-                    bo.Tables(0).Rows.Add(row3)
+                    summarySet.Tables(0).Rows.Add(row3)
                 End If
             End If
             ' The counters are reset here because they hold the totals of the request just
             ' finished.
-            row3 = bo.Tables(0).NewRow()
+            row3 = summarySet.Tables(0).NewRow()
 
             unitBill = 0
             numBill = 0
@@ -349,10 +349,10 @@ Partial Public Class frmRouteSheet
                     Case Else
                         MsgBox("Error, invalid number of utilities")
                 End Select
-                bo.Tables(0).Rows.Add(row3)
+                summarySet.Tables(0).Rows.Add(row3)
             End If
         End If
-        Return bo.Tables(0)
+        Return summarySet.Tables(0)
 
     End Function
 
