@@ -347,9 +347,9 @@ Partial Public Class frmRouteSheet
 
     Private Sub Button8_Click(sender As System.Object, e As System.EventArgs) Handles Button8.Click
         Dim ReportFile As String
-        Dim UtilityID As Integer
+        Dim LocatorID As Integer
         Dim objLocator As New ComboItem
-        UtilityID = -1
+        LocatorID = -1
         Dim dt As DataTable
         'VERIFY INSPECTOR NAME IS NOT EMPTY....
         If rbSelectedLocator.Checked = True And cbSpecificLocator.SelectedText = String.Empty Then
@@ -359,36 +359,36 @@ Partial Public Class frmRouteSheet
                        "continue with the current operation.  Current no one is selected. ", MsgBoxStyle.Critical, "ERROR: NO LOCATOR SELECTED")
                 Exit Sub
             Else
-                UtilityID = objLocator.ID
+                LocatorID = objLocator.ID
             End If
         End If
         Dim UtilityIDs As Object = {4, 11, 26, 12, 28, 29, 30, 38, 39, 40, 41, 42, 43, 44, 45, 46, 47, 48, 49, 50, 51, 52, 53, 54, 55, 56, 57, 58, 59, 67}
         Dim dtUser As DataTable = cnn.SelectTable("Select UserID from tbLogin_Users where UserCategoryID=1", True, False)
-        Dim SoldaliaTable As DataTable = Nothing
+        Dim utilitySummary As DataTable = Nothing
         Dim FinalSummaryTable As DataTable = Nothing
         For Each c As Integer In UtilityIDs
             ' Select Case takes the first matching branch. 26, 56–59 and 38–55 each go to their
             ' own builder, and every other listed ID goes to CreateSummary.
             Select Case c
                 Case Utilities.Soldalia
-                    SoldaliaTable = CreateSoldaliaSummary(calStartDate.SelectedDate, calEndDate.SelectedDate, UtilityID, c, "")
+                    utilitySummary = CreateSoldaliaSummary(calStartDate.SelectedDate, calEndDate.SelectedDate, LocatorID, c, "")
                 Case Utilities.Rogers
-                    SoldaliaTable = CreateSummaryTaltario(UtilityID, c, "")
+                    utilitySummary = CreateSummaryTaltario(LocatorID, c, "")
                 Case Utilities.BobMelritor
-                    SoldaliaTable = CreateSummaryBobMelritor(UtilityID, c, "")
+                    utilitySummary = CreateSummaryBobMelritor(LocatorID, c, "")
                 Case 56, 57, 58, 59
-                    SoldaliaTable = CreateBHSummary(UtilityID, c, "")
+                    utilitySummary = CreateBHSummary(LocatorID, c, "")
                 Case 38 To 55
-                    SoldaliaTable = CreateMitatorRegionSummary(UtilityID, c, "")
+                    utilitySummary = CreateMitatorRegionSummary(LocatorID, c, "")
                 Case Else
-                    SoldaliaTable = CreateSummary(UtilityID, c, "")
+                    utilitySummary = CreateSummary(LocatorID, c, "")
             End Select
             ' The first table returned becomes the accumulator itself. Later tables merge into it,
             ' and Merge adds any of their columns it lacks.
             If IsNothing(FinalSummaryTable) Then
-                FinalSummaryTable = SoldaliaTable
+                FinalSummaryTable = utilitySummary
             Else
-                FinalSummaryTable.Merge(SoldaliaTable)
+                FinalSummaryTable.Merge(utilitySummary)
 
             End If
         Next

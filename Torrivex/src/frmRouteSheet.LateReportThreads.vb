@@ -574,7 +574,7 @@ Partial Public Class frmRouteSheet
 
 
 
-            Dim ClearCurbPlaceHolderTable As DataTable
+            Dim completedTicketsTable As DataTable
 
             Dim strCreatedCompleted As String
 
@@ -591,13 +591,13 @@ Partial Public Class frmRouteSheet
             selectedUtility = utility.ID
 
             ' Uses the calendar date range, unlike the summary buttons, which take no dates.
-            ClearCurbPlaceHolderTable = CompletedTicketsReport(selectedUtility, utility.name, calStartDate.SelectedDate, calEndDate.SelectedDate)
+            completedTicketsTable = CompletedTicketsReport(selectedUtility, utility.name, calStartDate.SelectedDate, calEndDate.SelectedDate)
             strCreatedCompleted = Application.StartupPath & "\Reports\CreatedCompleted.rpt"
-            If Not IsNothing(ClearCurbPlaceHolderTable) Then
+            If Not IsNothing(completedTicketsTable) Then
                 Me.CrystalReportViewer1.Visible = True
                 Dim oReport As New ReportDocument
                 oReport.Load(strCreatedCompleted)
-                oReport.SetDataSource(ClearCurbPlaceHolderTable)
+                oReport.SetDataSource(completedTicketsTable)
                 Me.CrystalReportViewer1.DisplayGroupTree = True
                 Me.CrystalReportViewer1.DisplayToolbar = True
                 Me.CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None

@@ -147,7 +147,7 @@ Partial Public Class frmRouteSheet
 
     Private Sub cmdLateReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLateReport.Click
         Dim myData As DataTable
-        Dim UtilityCb As DataRow
+        Dim reportRow As DataRow
         Dim intUtilityID As Integer
         Dim myItem As New ComboItem
         Dim strUtility As String
@@ -172,10 +172,10 @@ Partial Public Class frmRouteSheet
         ' Every row gets the same utility name and the current value of numRecords as its ticket
         ' count. The report then shows that figure, not a count of these rows.
         If Not IsNothing(myData) Then
-            For Each UtilityCb In myData.Rows
+            For Each reportRow In myData.Rows
 
-                UtilityCb.Item("utilityName") = strUtility
-                UtilityCb.Item("numTickets") = numRecords
+                reportRow.Item("utilityName") = strUtility
+                reportRow.Item("numTickets") = numRecords
             Next
             CrystalReportViewer1.Visible = True
             Dim myReport As New ReportDocument
@@ -205,7 +205,7 @@ Partial Public Class frmRouteSheet
     ''' </summary>
     Private Sub cmdOutstandingReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOutstandingReport.Click
         Dim myData As DataTable
-        Dim UtilityCb As DataRow
+        Dim reportRow As DataRow
         Dim intUtilityID As Integer
         Dim myItem As New ComboItem
         Dim strUtility As String
@@ -233,9 +233,9 @@ Partial Public Class frmRouteSheet
             strUtility = myItem.name
         End If
         If Not IsNothing(myData) Then
-            For Each UtilityCb In myData.Rows
+            For Each reportRow In myData.Rows
 
-                UtilityCb.Item("utilityName") = strUtility
+                reportRow.Item("utilityName") = strUtility
             Next
             CrystalReportViewer1.Visible = True
             Dim myReport As New ReportDocument
