@@ -224,7 +224,7 @@ Partial Public Class frmDispatchOverviewScreen
             For Each row As DataGridViewRow In dgView.SelectedRows
                 ' update excavation date if chosen to
                 If frm.ChangeExcavationDate = True Then
-                    cnn.ExecuteNonQuery("Update tbCompletions_Assignments Set ExcavationDate = """ & Replace(Replace(CStr(cnnServerConnection.ConvertDateAndTime(frm.tbExcavationDate.Text)), "\", "\\"), """", """""") & """ Where AssignmentID = " & row.Cells("AssignmentID").Value)
+                    cnn.ExecuteNonQuery("Update tbCompletions_Assignments Set ExcavationDate = """ & Replace(Replace(cnnServerConnection.ConvertDateAndTime(frm.tbExcavationDate.Text), "\", "\\"), """", """""") & """ Where AssignmentID = " & row.Cells("AssignmentID").Value)
                     CreateNewAutolog(row.Cells("AssignmentID").Value, UserID, 1, frm.ExcavationDateExplanation, Now, False)
                 End If
 

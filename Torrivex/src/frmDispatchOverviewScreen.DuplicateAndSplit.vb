@@ -145,8 +145,8 @@ Partial Public Class frmDispatchOverviewScreen
             cnnDocConnection.ExecuteNonQuery(qrystring)
 
             ' Both the original and the new ticket get a log entry.
-            CreateNewAutolog(CInt(AssignmentID), UserID, CStr(62), "Ticket duplicated", Now, False)
-            CreateNewAutolog(CInt(NewAssignmentID), UserID, CStr(62), "Duplicated from another ticket", Now, False)
+            CreateNewAutolog(CInt(AssignmentID), UserID, 62, "Ticket duplicated", Now, False)
+            CreateNewAutolog(CInt(NewAssignmentID), UserID, 62, "Duplicated from another ticket", Now, False)
 
             RefreshVisableGrid()
             If OpenNewOne Then
@@ -312,7 +312,7 @@ Partial Public Class frmDispatchOverviewScreen
                     ' ".
                     Try
                         SplitTicket(splitPrimaryID, splitAssignmentID, selectedUtilityIDs, splitExplanation)
-                        CreateNewAutolog(CInt(splitAssignmentID), UserID, CStr(52), "Split: " & splitExplanation, Now, False)
+                        CreateNewAutolog(CInt(splitAssignmentID), UserID, 52, "Split: " & splitExplanation, Now, False)
                     Catch
                         ' SplitTicket has reported the failure; the split is not logged.
                     End Try
@@ -475,7 +475,7 @@ Partial Public Class frmDispatchOverviewScreen
                             Else
                                 Throw New Exception("SplitTicket - Ticket Missing AssignmentPolygons entry")
                             End If
-                            CreateNewAutolog(CInt(newAssignmentID), UserID, CStr(52), "Split: " & sExplanation, Now, False)
+                            CreateNewAutolog(CInt(newAssignmentID), UserID, 52, "Split: " & sExplanation, Now, False)
                         End If
                     Next
                 End If

@@ -65,7 +65,7 @@ Partial Public Class frmDispatchOverviewScreen
         'ContextMenuStrip has property 'SourceControl' which we will use to to back 
         'cast to the control type which we had assigned the ContextMenuStrip to.  
         'In our case, it is 'DataGridView'.
-        Dim DataGridView As Object = DirectCast(ToolStrip.SourceControl, Object)
+        Dim DataGridView As Object = ToolStrip.SourceControl
 
         'Used to Hide the Column based on the Text of the Menu Item.  Text and Display Name
         'on the Column Must correspond.  It's the easiest way and makes sense.
@@ -560,11 +560,11 @@ Partial Public Class frmDispatchOverviewScreen
                 For Each ctl As Control In Me.tcOverviewScreen.Controls
 
                     If TypeOf ctl Is TabPage Then
-                        For Each ctl2 As Control In (CType(ctl, Control)).Controls
+                        For Each ctl2 As Control In ctl.Controls
                             If TypeOf ctl2 Is Button Then
-                                If (CType(ctl2, Control)).Name <> "cmdFullSearch" AndAlso (CType(ctl2, Control)).Name <> "cmdIDSearch" AndAlso (CType(ctl2, Control)).Name <> "cmdRequestNumSearch" AndAlso (CType(ctl2, Control)).Name <> "cmdSearchForLocatorOrLeadHand" Then
+                                If ctl2.Name <> "cmdFullSearch" AndAlso ctl2.Name <> "cmdIDSearch" AndAlso ctl2.Name <> "cmdRequestNumSearch" AndAlso ctl2.Name <> "cmdSearchForLocatorOrLeadHand" Then
 
-                                    CType(ctl2, Control).Enabled = False
+                                    ctl2.Enabled = False
                                 End If
                             End If
                         Next

@@ -153,20 +153,20 @@ Partial Public Class frmDispatchOverviewScreen
             If tcOverviewScreen.SelectedTab.Name = "tpSearchScreen" Then
                 For Each searchCTL As Control In tcSearchControl.SelectedTab.Controls
                     If searchCTL.GetType() Is GetType(DataGridView) Then
-                        returnGrid = CType(searchCTL, DataGridView)
+                        returnGrid = searchCTL
                         Exit For
                     ElseIf searchCTL.GetType() Is GetType(CustomDataGridView) Then
-                        returnGrid = CType(searchCTL, CustomDataGridView)
+                        returnGrid = searchCTL
                         Exit For
                     End If
                 Next
                 Exit For
             Else
                 If ctl.GetType() Is GetType(DataGridView) Then
-                    returnGrid = CType(ctl, DataGridView)
+                    returnGrid = ctl
                     Exit For
                 ElseIf ctl.GetType() Is GetType(CustomDataGridView) Then
-                    returnGrid = CType(ctl, CustomDataGridView)
+                    returnGrid = ctl
                     Exit For
                 End If
             End If
@@ -289,7 +289,7 @@ Partial Public Class frmDispatchOverviewScreen
             cnn.ExecuteNonQuery(strSQL)
             ' The autolog and the 360 notice are in the same Try as the update, so neither runs if
             ' the update throws.
-            CreateNewAutolog(AssignmentID, UserID, CStr(9), "Ticket has been Placed On Hold", Now, False)
+            CreateNewAutolog(AssignmentID, UserID, 9, "Ticket has been Placed On Hold", Now, False)
             Queue360(AssignmentID, ThreeSixty.ThreeSixtyResponseType.SendNotes, "On Hold")
 
         Catch ex As Exception

@@ -288,11 +288,11 @@ Partial Public Class frmDispatchOverviewScreen
                     frmCompletionCollection.Item(0).Show()
                     frmCompletionCollection.Item(0).UpdateAssignment()
                     frmCompletionCollection.Item(0).UnloadCompletionsForm()
-                    If CType(frmCompletionCollection(0), frmCompletions).LoadAssignment(CLng(AssignmentID), CLng(PrimaryID)) Then
-                        CType(frmCompletionCollection(0), frmCompletions).DisplayAssignmentIfPossible(True)
-                        CType(frmCompletionCollection(0), frmCompletions).UpdateDisplay()
-                        CType(frmCompletionCollection(0), frmCompletions).RestoreWindowState()
-                        CType(frmCompletionCollection(0), frmCompletions).Activate()
+                    If frmCompletionCollection(0).LoadAssignment(CLng(AssignmentID), CLng(PrimaryID)) Then
+                        frmCompletionCollection(0).DisplayAssignmentIfPossible(True)
+                        frmCompletionCollection(0).UpdateDisplay()
+                        frmCompletionCollection(0).RestoreWindowState()
+                        frmCompletionCollection(0).Activate()
                     Else
                         MsgBox("Due to a connection issue, the requested ticket was not loaded", , "Connection Issue")
                     End If

@@ -357,7 +357,7 @@ Partial Public Class frmDispatchOverviewScreen
 
                         Dim SQL As String = "Update tbCompletions_Primary Set tbCompletions_Primary.Archived = 0 where tbCompletions_Primary.PrimaryID = " & SubNumb
                         cnnServerConnection.ExecuteNonQuery(SQL)
-                        CreateNewAutolog(CInt(AssignmentID), UserID, CStr(EnumTaskTypes.ttDispatch), " Ticket UnArchived By User ", Now, False)
+                        CreateNewAutolog(CInt(AssignmentID), UserID, EnumTaskTypes.ttDispatch, " Ticket UnArchived By User ", Now, False)
                     End If
                 Next
                 Me.DontReorderColumns = True
