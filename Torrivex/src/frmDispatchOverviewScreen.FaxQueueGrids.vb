@@ -86,9 +86,7 @@ Partial Public Class frmDispatchOverviewScreen
 
             ' The table comes straight from the DBResult. No column or row checks are done here.
             Dim result As DBResult = cnnServerConnection.SelectTable(strsql, True, False)
-            Dim table As DataTable = result.result
-
-            Return table
+            Return result.result
         Catch ex As Exception
             ' Outside debug mode 1 the error is not reported and the caller gets Nothing. Callers
             ' must handle a Nothing table.
@@ -159,9 +157,7 @@ Partial Public Class frmDispatchOverviewScreen
             Dim strsql As String = strSelect & whereClause & " " & orderbyClause
 
             Dim result As DBResult = cnnServerConnection.SelectTable(strsql, True, False)
-            Dim table As DataTable = result.result
-
-            Return table
+            Return result.result
         Catch ex As Exception
             If Not GetDebugMode() = DebugModeTypes.reportError Then Return Nothing
             ReportError(ex, "frmOverviewDispatch.PopulateFaxGridWithEmails: System was unable to complete the operation", "ERROR IN frmOverviewDispatch.PopulateFaxGridWithEmails")
@@ -226,9 +222,7 @@ Partial Public Class frmDispatchOverviewScreen
             Dim strsql As String = strSelect & whereClause & " " & orderbyClause
 
             Dim result As DBResult = cnnServerConnection.SelectTable(strsql, True, False)
-            Dim table As DataTable = result.result
-
-            Return table
+            Return result.result
         Catch ex As Exception
             If Not GetDebugMode() = DebugModeTypes.reportError Then Return Nothing
             ReportError(ex, "frmOverviewDispatch.PopulateFaxGridWithEmails: System was unable to complete the operation", "ERROR IN frmOverviewDispatch.PopulateFaxGridWithEmails")

@@ -234,9 +234,7 @@ Partial Public Class frmDispatchOverviewScreen
                 strThisSubNum = dgvrThisRow.Cells("SubNum").Value
 
                 Dim oFaxQ As New FaxQueue
-                Dim strFaxID As Long
-                strFaxID = GetHazardEmailID(CLng(strThisSubNum))
-                oFaxQ.EditHazardEmailforPriority(strFaxID, MainMapHazardEmail.Emergency)
+                oFaxQ.EditHazardEmailforPriority(GetHazardEmailID(CLng(strThisSubNum)), MainMapHazardEmail.Emergency)
             Next
 
             ' The data is refreshed once, after all priorities are changed.

@@ -181,8 +181,7 @@ Partial Public Class frmDispatchOverviewScreen
                  & groupbyClause _
                  & OrderByClause
 
-            Dim d As DataTable = cnn.SelectTable(strSQL, True, False)
-            Return d
+            Return cnn.SelectTable(strSQL, True, False)
         Catch ex As Exception
             If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, " PopulateGrid: System was unable to complete the operation", "ERROR IN PopulateGrid")
             Return Nothing

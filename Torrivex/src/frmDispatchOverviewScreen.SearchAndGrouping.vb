@@ -210,9 +210,7 @@ Partial Public Class frmDispatchOverviewScreen
                     For Each frmCompletion As frmCompletions In frmCompletionCollection
                         Dim assign As Assignment = frmCompletion.Assignment
                         If Not assign Is Nothing Then
-                            Dim primaryRecord As Primary
-                            primaryRecord = frmCompletion.Primary
-                            frmCompletion.LoadAssignment(assign.GetFieldValue("AssignmentID"), primaryRecord.GetFieldValue("PrimaryID"))
+                            frmCompletion.LoadAssignment(assign.GetFieldValue("AssignmentID"), frmCompletion.Primary.GetFieldValue("PrimaryID"))
 
                             frmCompletion.UpdateDisplay()
                         End If
@@ -263,8 +261,7 @@ Partial Public Class frmDispatchOverviewScreen
             For Each frmCompletion As frmCompletions In frmCompletionCollection
                 Dim assign As Assignment = frmCompletion.Assignment
                 If Not assign Is Nothing Then
-                    Dim primaryRecord As Primary = frmCompletion.Primary
-                    frmCompletion.LoadAssignment(assign.GetFieldValue("AssignmentID"), primaryRecord.GetFieldValue("PrimaryID"))
+                    frmCompletion.LoadAssignment(assign.GetFieldValue("AssignmentID"), frmCompletion.Primary.GetFieldValue("PrimaryID"))
 
                     frmCompletion.UpdateDisplay()
                 End If
