@@ -24,10 +24,10 @@ Partial Public Class frmDispatchOverviewScreen
             ' Setting 19 equal to 1 adds InternalMapRef and setting 83 equal to 1 adds Township. A
             ' missing key counts as off. With both on, extraColumns holds both columns in that
             ' order.
-            If Settings.ContainsKey(19) AndAlso Settings(19) = 1 Then
+            If Settings.ContainsKey(Setting.ShowMapRefInApps) AndAlso Settings(Setting.ShowMapRefInApps) = 1 Then
                 extraColumns = " tbCompletions_Assignments.InternalMapRef, "
             End If
-            If Settings.ContainsKey(83) AndAlso Settings(83) = 1 Then
+            If Settings.ContainsKey(Setting.ShowTownshipInAppsPages) AndAlso Settings(Setting.ShowTownshipInAppsPages) = 1 Then
                 extraColumns &= " tbCompletions_Assignments.Township, "
             End If
 
@@ -100,10 +100,10 @@ Partial Public Class frmDispatchOverviewScreen
     Private Function PopulateFaxGridWithEmails(ByVal grid As CustomDataGridView, ByVal whereClause As String, Optional ByVal orderbyClause As String = "", Optional ByVal selectedTickets As ArrayList = Nothing) As DataTable
         Try
             Dim extraColumns As String = ""
-            If Settings.ContainsKey(19) AndAlso Settings(19) = 1 Then
+            If Settings.ContainsKey(Setting.ShowMapRefInApps) AndAlso Settings(Setting.ShowMapRefInApps) = 1 Then
                 extraColumns = " tbCompletions_Assignments.InternalMapRef, "
             End If
-            If Settings.ContainsKey(83) AndAlso Settings(83) = 1 Then
+            If Settings.ContainsKey(Setting.ShowTownshipInAppsPages) AndAlso Settings(Setting.ShowTownshipInAppsPages) = 1 Then
                 extraColumns &= " tbCompletions_Assignments.Township, "
             End If
 
@@ -168,10 +168,10 @@ Partial Public Class frmDispatchOverviewScreen
     Private Function PopulateFaxGridWithHazardEmails(ByVal grid As CustomDataGridView, ByVal whereClause As String, Optional ByVal orderbyClause As String = "", Optional ByVal selectedTickets As ArrayList = Nothing) As DataTable
         Try
             Dim extraColumns As String = ""
-            If Settings.ContainsKey(19) AndAlso Settings(19) = 1 Then
+            If Settings.ContainsKey(Setting.ShowMapRefInApps) AndAlso Settings(Setting.ShowMapRefInApps) = 1 Then
                 extraColumns = " tbCompletions_Assignments.InternalMapRef, "
             End If
-            If Settings.ContainsKey(83) AndAlso Settings(83) = 1 Then
+            If Settings.ContainsKey(Setting.ShowTownshipInAppsPages) AndAlso Settings(Setting.ShowTownshipInAppsPages) = 1 Then
                 extraColumns &= " tbCompletions_Assignments.Township, "
             End If
             ' Hazard rows always carry FaxGridType 2. The FaxID column here holds

@@ -322,7 +322,7 @@ Partial Public Class frmDispatchOverviewScreen
             ' With setting 37 on, categories 3 and 4 get the auto-dispatch buttons only when
             ' AutoDispatchType is 0, while category 6 always gets them. With it off, Area and
             ' ManagerArea are permanently hidden unless setting 95 is 1.
-            If Settings.ContainsKey(37) AndAlso Settings(37) = 1 Then
+            If Settings.ContainsKey(guSetting.AutoDispatchEnabled) AndAlso Settings(guSetting.AutoDispatchEnabled) = 1 Then
                 If UserCategoryID = 4 _
                     OrElse UserCategoryID = 3 Then
                     If AutoDispatchType = 0 Then
@@ -334,8 +334,8 @@ Partial Public Class frmDispatchOverviewScreen
                     btnAutoDispatchLookup.Visible = True
                 End If
             Else
-                If Settings.ContainsKey(95) Then
-                    If Settings(95) = 1 Then
+                If Settings.ContainsKey(EnumSettings.e_ManagerArea) Then
+                    If Settings(EnumSettings.e_ManagerArea) = 1 Then
                     Else
                         AlwaysHiddenColumns.Add("Area")
                         AlwaysHiddenColumns.Add("ManagerArea")
@@ -509,8 +509,8 @@ Partial Public Class frmDispatchOverviewScreen
 
             ' Township and InternalMapRef are hidden both when their setting is 0 and when the
             ' setting is absent.
-            If Settings.ContainsKey(19) Then
-                If Settings(19) = 0 Then
+            If Settings.ContainsKey(Setting.ShowMapRefInApps) Then
+                If Settings(Setting.ShowMapRefInApps) = 0 Then
                     AlwaysHiddenColumns.Add("InternalMapRef")
                     HiddenColumns.Add("InternalMapRef")
                 End If
@@ -519,8 +519,8 @@ Partial Public Class frmDispatchOverviewScreen
                 HiddenColumns.Add("InternalMapRef")
 
             End If
-            If Settings.ContainsKey(83) Then
-                If Settings(83) = 0 Then
+            If Settings.ContainsKey(Setting.ShowTownshipInAppsPages) Then
+                If Settings(Setting.ShowTownshipInAppsPages) = 0 Then
                     AlwaysHiddenColumns.Add("Township")
                     HiddenColumns.Add("Township")
                 End If

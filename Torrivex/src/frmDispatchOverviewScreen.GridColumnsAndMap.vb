@@ -68,12 +68,12 @@ Partial Public Class frmDispatchOverviewScreen
         End Using
         Dim strLocations As String = ""
 
-        If Settings.ContainsKey(19) AndAlso
-           Settings(19) = 1 Then
+        If Settings.ContainsKey(Setting.ShowMapRefInApps) AndAlso
+           Settings(Setting.ShowMapRefInApps) = 1 Then
             strLocations = " tbCompletions_Assignments.InternalMapRef, "
         End If
-        If Settings.ContainsKey(83) AndAlso
-           Settings(83) = 1 Then
+        If Settings.ContainsKey(Setting.ShowTownshipInAppsPages) AndAlso
+           Settings(Setting.ShowTownshipInAppsPages) = 1 Then
             strLocations &= " tbCompletions_Assignments.Township, "
         End If
 

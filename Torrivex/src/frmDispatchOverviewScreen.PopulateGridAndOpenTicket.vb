@@ -107,17 +107,17 @@ Partial Public Class frmDispatchOverviewScreen
     Private Function PopulateGrid(ByVal grid As CustomDataGridView, ByVal WhereClause As String, Optional ByVal OrderByClause As String = "", Optional ByVal groupbyClause As String = "") As DataTable
         Try
             Dim IMRString As String = ""
-            If Settings.ContainsKey(19) AndAlso Settings(19) = 1 Then
+            If Settings.ContainsKey(Setting.ShowMapRefInApps) AndAlso Settings(Setting.ShowMapRefInApps) = 1 Then
                 IMRString = " tbCompletions_Assignments.InternalMapRef, "
             End If
 
-            If Settings.ContainsKey(83) AndAlso Settings(83) = 1 Then
+            If Settings.ContainsKey(Setting.ShowTownshipInAppsPages) AndAlso Settings(Setting.ShowTownshipInAppsPages) = 1 Then
                 IMRString = IMRString + " tbCompletions_Assignments.Township, "
             End If
 
             Dim AreaID As String = ""
             Dim Areas As String = ""
-            If Settings.ContainsKey(37) AndAlso Settings(37) = 1 Then
+            If Settings.ContainsKey(guSetting.AutoDispatchEnabled) AndAlso Settings(guSetting.AutoDispatchEnabled) = 1 Then
                 AreaID = " DispatchNNX.AreaID, DispatchAreas.AreaNameShort as 'Area', DispatchManagerAreas.ManagerAreaName as 'ManagerArea', "
                 Areas = " JOIN DispatchNNX on NNX = MapReference Join DispatchAreas on DispatchAreas.AreaID = DispatchNNX.AreaID Join DispatchManagerAreas Using(ManagerAreaID) "
             End If
@@ -125,7 +125,7 @@ Partial Public Class frmDispatchOverviewScreen
             'joined or infield fields
             Dim joinedAreaID As String = ""
             Dim joinedAreas As String = ""
-            If Settings.ContainsKey(95) AndAlso Settings(95) = 1 Then
+            If Settings.ContainsKey(EnumSettings.e_ManagerArea) AndAlso Settings(EnumSettings.e_ManagerArea) = 1 Then
                 joinedAreaID = " DispatchAreas.AreaNameShort as Area, DispatchManagerAreas.ManagerAreaName as ManagerArea, "
                 joinedAreas = "left join DispatchAreas using(AreaID) left join DispatchManagerAreas on DispatchAreas.ManagerAreaID = DispatchManagerAreas.ManagerAreaID "
             End If

@@ -261,7 +261,7 @@ Partial Public Class frmDispatchOverviewScreen
                     ' first gets LocateStatusID 30 here. The per-row update below can set
                     ' LocateStatusID again through sAdditionalSQL.
                     If UnassignedUserID = PopupUserSelection.SelectedUserID Then
-                        If PopupUserSelection.SelectedUserCategory = 1 AndAlso Settings.ContainsKey(37) AndAlso Settings(37) = 1 Then
+                        If PopupUserSelection.SelectedUserCategory = 1 AndAlso Settings.ContainsKey(guSetting.AutoDispatchEnabled) AndAlso Settings(guSetting.AutoDispatchEnabled) = 1 Then
                             DispatchToAuto(AssignmentIDList)
                             Return
                         End If
