@@ -56,7 +56,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
         End If
         ' This runs after the form type switch, so setting 80 hides gbLocateType even when form
         ' type 3 has just shown it.
-        If Settings.ContainsKey(80) AndAlso Settings.Item(80) = 1 Then
+        If Settings.ContainsKey(SettingsType.PrivateLocateJobTypeByButton) AndAlso Settings.Item(SettingsType.PrivateLocateJobTypeByButton) = 1 Then
             UtilityGroupBox.Visible = False
             gbServicesRequested.Visible = True
             gbOutputRequested.Visible = True
@@ -74,7 +74,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
             CostCodeNum.Visible = True
         End If
 
-        If Settings.ContainsKey(85) AndAlso Settings.Item(85) = 1 Then
+        If Settings.ContainsKey(SettingsType.PrivateMapReferenceSource) AndAlso Settings.Item(SettingsType.PrivateMapReferenceSource) = 1 Then
             gbTerritory.Visible = True
             ' Only areas that have at least one DispatchNNX row are listed.
             PopulateListBox(cbTerritory, "DispatchAreas", _
@@ -214,7 +214,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
 
         ' Territory is required only while setting 85 is on, the same setting that shows
         ' gbTerritory in Load.
-        If Settings.ContainsKey(85) AndAlso Settings.Item(85) = 1 Then
+        If Settings.ContainsKey(SettingsType.PrivateMapReferenceSource) AndAlso Settings.Item(SettingsType.PrivateMapReferenceSource) = 1 Then
             If IsNothing(cbTerritory.SelectedItem) Then
                 strErr.Append("A Territory must be selected" & vbCrLf)
             End If
