@@ -176,7 +176,7 @@ Partial Public Class frmDispatchOverviewScreen
                 Dim q As String
                 q = " update tbCompletions_DamageReports  " & _
                     " set tbCompletions_DamageReports.LocateStatusID = " & _
-                    20 & " where " & _
+                    DBDamageAgreementStatus.Completed & " where " & _
                     " tbCompletions_DamageReports.AssignmentID = " & Me.dgvDamages.SelectedRows(0).Cells("AssignmentID").Value
 
                 cnnServerConnection.ExecuteNonQuery(q)

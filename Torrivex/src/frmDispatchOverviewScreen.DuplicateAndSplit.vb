@@ -257,7 +257,7 @@ Partial Public Class frmDispatchOverviewScreen
                         ' Statuses 20, 22 and 25 (reported below as completed, in the field and
                         ' cancelled) and archived tickets are not read for utilities. They stay in
                         ' ticketInfo with a count of 0 so the report can list them.
-                        If ticketRow("LocateStatusID") <> 20 And ticketRow("LocateStatusID") <> 22 And ticketRow("LocateStatusID") <> 25 And ticketRow("Archived") = 0 Then
+                        If ticketRow("LocateStatusID") <> LocateStatusType.LocateCompleted And ticketRow("LocateStatusID") <> LocateStatusType.InTheField And ticketRow("LocateStatusID") <> LocateStatusType.OfficeCancelled And ticketRow("Archived") = 0 Then
                             Dim utilityResult As VelviDex.DBResult = cnnServerConnection.SelectTable("SELECT UtilityID,UtilityName FROM tbCompletions_Primary inner join tbCompletions_AuxiliaryDetails using (PrimaryID) inner join tbAdmin_Utilities using (UtilityID) inner join tbCompletions_Assignments using (AssignmentID) WHERE LocateStatusID <> 20 AND LocateStatusID <> 22 AND LocateStatusID <> 25 AND tbCompletions_Primary.Archived=0 AND PrimaryID=" & rowPrimaryID, True, False)
                             Dim utilityTable As DataTable = CType(utilityResult.result, DataTable)
                             If utilityTable IsNot Nothing AndAlso utilityTable.Rows.Count > 0 Then
@@ -331,11 +331,11 @@ Partial Public Class frmDispatchOverviewScreen
                     Dim statusID As Long = info(3)
                     Dim archived As Long = info(4)
                     Dim ticketUtilityCount As Long = info(5)
-                    If statusID = 20 Then
+                    If statusID = LocateStatusType.LocateCompleted Then
                         reasons &= " is completed;"
-                    ElseIf statusID = 22 Then
+                    ElseIf statusID = LocateStatusType.InTheField Then
                         reasons &= " is in the field;"
-                    ElseIf statusID = 25 Then
+                    ElseIf statusID = LocateStatusType.OfficeCancelled Then
                         reasons &= " is cancelled;"
                     End If
                     If archived = 1 Then
@@ -382,11 +382,11 @@ Partial Public Class frmDispatchOverviewScreen
                     Dim statusID As Long = info(3)
                     Dim archived As Long = info(4)
                     Dim ticketUtilityCount As Long = info(5)
-                    If statusID = 20 Then
+                    If statusID = LocateStatusType.LocateCompleted Then
                         reasons &= " is completed;"
-                    ElseIf statusID = 22 Then
+                    ElseIf statusID = LocateStatusType.InTheField Then
                         reasons &= " is in the field;"
-                    ElseIf statusID = 25 Then
+                    ElseIf statusID = LocateStatusType.OfficeCancelled Then
                         reasons &= " is cancelled;"
                     End If
                     If archived = 1 Then

@@ -89,7 +89,7 @@ Partial Public Class frmDispatchOverviewScreen
                     Case 2
                         ' Hazard rows are flagged for priority in the queue without opening a
                         ' dialog.
-                        fq.EditHazardEmailforPriority(CLng(FaxId), 1)
+                        fq.EditHazardEmailforPriority(CLng(FaxId), MainMapHazardEmail.Emergency)
                         response = tempgridType
                         logStatus = AutoLogStatus.EmailCompleted
                         addResponse = " Tried email address:" & email

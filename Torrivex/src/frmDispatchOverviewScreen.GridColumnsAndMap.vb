@@ -285,7 +285,7 @@ Partial Public Class frmDispatchOverviewScreen
         Try
             ' Status 21 is one of the statuses the map query leaves out, so a held ticket drops
             ' off the map. The locator is cleared at the same time.
-            Dim strSQL As String = "Update tbCompletions_Assignments Set CurrentLocatorID = 0, LocateStatusID = " & 21 & " where AssignmentID = " & AssignmentID
+            Dim strSQL As String = "Update tbCompletions_Assignments Set CurrentLocatorID = 0, LocateStatusID = " & LocateStatus.OnHold & " where AssignmentID = " & AssignmentID
             cnn.ExecuteNonQuery(strSQL)
             ' The autolog and the 360 notice are in the same Try as the update, so neither runs if
             ' the update throws.

@@ -78,11 +78,11 @@ Partial Public Class frmDispatchOverviewScreen
       Else
         ' The first match wins, and status is tested before Archived, so a completed ticket that
         ' is also archived reports " Ticket is Completed ".
-        If dsCheckTicket.Rows(0).Item("LocateStatusID") = 20 Then
+        If dsCheckTicket.Rows(0).Item("LocateStatusID") = LocateStatusType.LocateCompleted Then
           _results = " Ticket is Completed "
-        ElseIf dsCheckTicket.Rows(0).Item("LocateStatusID") = 22 Then
+        ElseIf dsCheckTicket.Rows(0).Item("LocateStatusID") = LocateStatusType.InTheField Then
           _results = " Ticket is In the Field "
-        ElseIf dsCheckTicket.Rows(0).Item("LocateStatusID") = 25 Then
+        ElseIf dsCheckTicket.Rows(0).Item("LocateStatusID") = LocateStatusType.OfficeCancelled Then
           _results = " Ticket is Cancelled "
         ElseIf dsCheckTicket.Rows(0).Item("Archived") = 1 Then
           _results = " Ticket is Archived "

@@ -142,7 +142,7 @@ Partial Public Class frmDispatchOverviewScreen
             If Settings(7) = 1 Then
                 strSQL = " SELECT count(tbCompletions_DamageReports.AssignmentID) " &
                          " from tbCompletions_DamageReports " &
-                         " where tbCompletions_DamageReports.LocateStatusID <> " & 20
+                         " where tbCompletions_DamageReports.LocateStatusID <> " & DBDamageAgreementStatus.Completed
 
                 numUnassignedDamages = conDispOverview.SelectScalar(strSQL, True, False)
             End If

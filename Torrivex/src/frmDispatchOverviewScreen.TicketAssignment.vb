@@ -210,7 +210,7 @@ Partial Public Class frmDispatchOverviewScreen
                         For Each dgvLocalRows As DataGridViewRow In tmpgridView.SelectedRows
                             If dgvLocalRows.Cells("SubStatus").Value = "Lookup Required" Then
                                 Dim lAssignmentID As Int64 = dgvLocalRows.Cells("AssignmentID").Value
-                                Dim query As String = "Update tbCompletions_Assignments Set SubStatusID = " & 0 &
+                                Dim query As String = "Update tbCompletions_Assignments Set SubStatusID = " & SubStatusType.NoSubstatus &
                                                   " where AssignmentID = " & lAssignmentID &
                                                   sExcludeListSQL
                                 cnn.ExecuteNonQuery(query)
@@ -228,7 +228,7 @@ Partial Public Class frmDispatchOverviewScreen
                         Case 0 'LSP
                             sAdditionalSQL = ", LocateStatusID = " & 30
                         Case 1 'Locator.. 
-                            sAdditionalSQL = ", LocateStatusID=" & 17
+                            sAdditionalSQL = ", LocateStatusID=" & LocateStatusType.DispatchedToLocator
                             sAdditionalSQL_AddlUpdate = ", DateCompleted=Null "
                             ' SubStatusID is reset to 0 only when it is 4 or 10; any other value
                             ' is kept.
