@@ -225,7 +225,7 @@ Partial Public Class frmDispatchOverviewScreen
                 ' update excavation date if chosen to
                 If frm.ChangeExcavationDate = True Then
                     cnn.ExecuteNonQuery("Update tbCompletions_Assignments Set ExcavationDate = """ & Replace(Replace(cnnServerConnection.ConvertDateAndTime(frm.tbExcavationDate.Text), "\", "\\"), """", """""") & """ Where AssignmentID = " & row.Cells("AssignmentID").Value)
-                    CreateNewAutolog(row.Cells("AssignmentID").Value, UserID, 1, frm.ExcavationDateExplanation, Now, False)
+                    CreateNewAutolog(row.Cells("AssignmentID").Value, UserID, LogTypeActions.StartDateRevisedPerUserRequest, frm.ExcavationDateExplanation, Now, False)
                 End If
 
                 'if sub status changed

@@ -324,7 +324,7 @@ Partial Public Class frmDispatchOverviewScreen
                             End If
                             ' One autolog entry of type 6 is written per assigned row, naming both
                             ' the acting user and the new assignee.
-                            CreateNewAutolog(dgvLocalRows.Cells("AssignmentID").Value, UserID, 6, "Assigned by " & UserName & " to " & PopupUserSelection.SelectedUserName, Now, False)
+                            CreateNewAutolog(dgvLocalRows.Cells("AssignmentID").Value, UserID, LogDescription.AssignedBy, "Assigned by " & UserName & " to " & PopupUserSelection.SelectedUserName, Now, False)
                             'And next, fix our form collection
                             For Each frm As frmCompletions In frmCompletionCollection
                                 If Not frm.Assignment Is Nothing And Not frm.Primary Is Nothing Then
