@@ -295,7 +295,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
             End If
 
 
-            Call CreateNewAutolog(NewID, UserID, AutoLogTypes.Security, "Private Created", Now(), False)
+            Call CreateNewAutolog(NewID, UserID, AutoLogTypes.PrivateCreated, "Private Created", Now(), False)
             Return True
         Catch ex As Exception
             ' Errors are shown only in debug mode. Otherwise the caller gets False with no
