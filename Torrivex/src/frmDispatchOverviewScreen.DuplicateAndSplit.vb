@@ -196,7 +196,7 @@ Partial Public Class frmDispatchOverviewScreen
     ''' <summary>
     ''' The screen opens modally, and the forms refresh after it closes whatever the dialog result.
     ''' </summary>
-    Private Sub Button14_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnGoMetro.Click
+    Private Sub btnGoMetro_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnGoMetro.Click
         Try
             Using privateEntryForm As New frmPrivateEntryDordeZo
                 privateEntryForm.ShowDialog()

@@ -501,7 +501,7 @@ Partial Public Class frmDispatchOverviewScreen
                     ShowMap()
                     ' The click handler is attached after ShowMap, since it needs the map's
                     ' Document.
-                    AddHandler wbMap.DocumentCompleted, Sub() wbMap.Document.AttachEventHandler("onclick", AddressOf t)
+                    AddHandler wbMap.DocumentCompleted, Sub() wbMap.Document.AttachEventHandler("onclick", AddressOf MapDocument_Click)
                     EraseDefaultLabels()
                 End If
             End If

@@ -161,7 +161,7 @@ Partial Public Class frmDispatchOverviewScreen
     End Sub
 
     ''' <summary>The map page's onclick handler: shows the clicked ticket or region.</summary>
-    Private Sub t(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub MapDocument_Click(ByVal sender As Object, ByVal e As EventArgs)
         RefreshLabels()
     End Sub
 
