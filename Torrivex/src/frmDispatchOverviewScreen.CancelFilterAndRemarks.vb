@@ -88,10 +88,10 @@ Partial Public Class frmDispatchOverviewScreen
             If ActiveFilterType = 1 Then
                 ActiveWhereClauses.Add(" and InternalMapRef='" & Replace(Replace(CStr(cbMapReference.SelectedItem), "\", "\\"), "'", "''") & "'", "mapref")
             ElseIf ActiveFilterType = 2 Then
-                Dim t As DataTable = cnn.SelectTable("Select AreaID From DispatchAreas Join DispatchManagerAreas Using (ManagerAreaID) Where ManagerAreaName ='" & Replace(Replace(CStr(cbMapReference.SelectedItem), "\", "\\"), "'", "''") & "'", True, False)
+                Dim areaRows As DataTable = cnn.SelectTable("Select AreaID From DispatchAreas Join DispatchManagerAreas Using (ManagerAreaID) Where ManagerAreaName ='" & Replace(Replace(CStr(cbMapReference.SelectedItem), "\", "\\"), "'", "''") & "'", True, False)
                 Dim Append As String = " and DispatchAreas.AreaID in ("
                 If cbMapReference.SelectedItem = "No Manager Assigned" Then Append &= "0,"
-                For Each d As DataRow In t.Rows
+                For Each d As DataRow In areaRows.Rows
                     Append += d(0) & ","
                 Next
                 Append = Append.Remove(Append.Length - 1, 1)
@@ -128,10 +128,10 @@ Partial Public Class frmDispatchOverviewScreen
             If ActiveFilterType = 1 Then
                 ActiveWhereClauses.Add(" and InternalMapRef='" & Replace(Replace(CStr(cbMapReference.SelectedItem), "\", "\\"), "'", "''") & "'", "mapref")
             ElseIf ActiveFilterType = 2 Then
-                Dim t As DataTable = cnn.SelectTable("Select AreaID From DispatchAreas Join DispatchManagerAreas Using (ManagerAreaID) Where ManagerAreaName ='" & Replace(Replace(CStr(cbMapReference.SelectedItem), "\", "\\"), "'", "''") & "'", True, False)
+                Dim areaRows As DataTable = cnn.SelectTable("Select AreaID From DispatchAreas Join DispatchManagerAreas Using (ManagerAreaID) Where ManagerAreaName ='" & Replace(Replace(CStr(cbMapReference.SelectedItem), "\", "\\"), "'", "''") & "'", True, False)
                 Dim Append As String = " and DispatchAreas.AreaID in ("
                 If cbMapReference.SelectedItem = "No Manager Assigned" Then Append &= "0,"
-                For Each d As DataRow In t.Rows
+                For Each d As DataRow In areaRows.Rows
                     Append += d(0) & ","
                 Next
                 Append = Append.Remove(Append.Length - 1, 1)

@@ -60,14 +60,14 @@ Partial Public Class frmDispatchOverviewScreen
                 tempgridType = row.Cells("FaxGridType").Value
                 Select Case tempgridType
                     Case 0
-                        Dim emailPointer As String = cnn.SelectScalar("Select FaxNumber from FaxQueue where FaxID=" & FaxId, True, False)
-                        Dim dataPointer As String = cnn.SelectScalar("Select FaxNumber from tbCompletions_Assignments where AssignmentID=" & AssignmentID, True, False)
+                        Dim queuedFaxNumber As String = cnn.SelectScalar("Select FaxNumber from FaxQueue where FaxID=" & FaxId, True, False)
+                        Dim assignmentFaxNumber As String = cnn.SelectScalar("Select FaxNumber from tbCompletions_Assignments where AssignmentID=" & AssignmentID, True, False)
 
                         ' CLng throws if the queued fax number is null or not numeric, which ends
                         ' the whole loop.
-                        response = CLng(emailPointer)
+                        response = CLng(queuedFaxNumber)
 
-                        Dim PriFax As New PriorityFax(RequestNum, CLng(FaxId), CLng(SubNum), response, CLng(dataPointer))
+                        Dim PriFax As New PriorityFax(RequestNum, CLng(FaxId), CLng(SubNum), response, CLng(assignmentFaxNumber))
                         ' The dialog result replaces the fax number in response, so the log below
                         ' is written only when the dialog returns a nonzero result.
                         response = PriFax.ShowDialog
@@ -78,8 +78,8 @@ Partial Public Class frmDispatchOverviewScreen
                     Case 1
 
                         email = cnn.SelectScalar("Select EmailAddress from EmailQueue where EmailID=" & FaxId, True, False)
-                        Dim dataPointer As String = cnn.SelectScalar("Select email from tbCompletions_Assignments where AssignmentID=" & AssignmentID, True, False)
-                        Dim PriEmail As New PriorityEmail(RequestNum, CLng(FaxId), CLng(SubNum), email, "ExcavatorEmail", dataPointer)
+                        Dim assignmentEmail As String = cnn.SelectScalar("Select email from tbCompletions_Assignments where AssignmentID=" & AssignmentID, True, False)
+                        Dim PriEmail As New PriorityEmail(RequestNum, CLng(FaxId), CLng(SubNum), email, "ExcavatorEmail", assignmentEmail)
 
                         ' The dialog result is kept as text and written into the log entry.
                         email = PriEmail.ShowDialog
@@ -95,8 +95,8 @@ Partial Public Class frmDispatchOverviewScreen
                         addResponse = " Tried email address:" & email
                     Case 3
                         email = cnn.SelectScalar("Select EmailAddress from EmailQueue where EmailID=" & FaxId, True, False)
-                        Dim dataPointer As String = cnn.SelectScalar("Select email from tbCompletions_Assignments where AssignmentID=" & AssignmentID, True, False)
-                        Dim PriEmail As New PriorityEmail(RequestNum, CLng(FaxId), CLng(SubNum), email, "OOC", dataPointer)
+                        Dim assignmentEmail As String = cnn.SelectScalar("Select email from tbCompletions_Assignments where AssignmentID=" & AssignmentID, True, False)
+                        Dim PriEmail As New PriorityEmail(RequestNum, CLng(FaxId), CLng(SubNum), email, "OOC", assignmentEmail)
 
                         email = PriEmail.ShowDialog
                         logStatus = AutoLogStatus.EmailCompleted

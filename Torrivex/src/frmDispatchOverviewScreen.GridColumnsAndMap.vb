@@ -27,20 +27,20 @@ Partial Public Class frmDispatchOverviewScreen
         ' Each area's points are all sent before AddRegions runs for it, so one area's points
         ' never mix with another's. Lat is always sent before Lng for each point.
         For Each R As DataRow In Polygons.Rows
-            Dim PolyCount As Integer = 0
-            Dim UserID As Integer = 0
+            Dim areaID As Integer = 0
+            Dim managerID As Integer = 0
             For Each gpsRow As DataRow In DispatchRegions.Rows
                 If gpsRow("AreaID") = R(0) Then
                     wbMap.Document.InvokeScript("AddLat", New Object() {gpsRow("Lat")})
                     wbMap.Document.InvokeScript("AddLng", New Object() {gpsRow("Lng")})
-                    ' After the loop, PolyCount holds the area's ID and UserID holds the manager
+                    ' After the loop, areaID holds the area's ID and managerID holds the manager
                     ' from the last matching row.
-                    PolyCount = CInt(gpsRow("AreaID"))
-                    UserID = CInt(gpsRow("UserID"))
+                    areaID = CInt(gpsRow("AreaID"))
+                    managerID = CInt(gpsRow("UserID"))
                 End If
             Next
 
-            wbMap.Document.InvokeScript("AddRegions", New Object() {PolyCount, UserID})
+            wbMap.Document.InvokeScript("AddRegions", New Object() {areaID, managerID})
         Next
     End Sub
 

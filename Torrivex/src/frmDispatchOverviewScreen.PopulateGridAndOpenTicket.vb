@@ -239,8 +239,8 @@ Partial Public Class frmDispatchOverviewScreen
     Private Sub dgvMyActivityLog_DoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvMyActivityLog.CellDoubleClick
         If e.ColumnIndex = 5 Then ' Opens The full Autolog in a messageBox showing the entire message
             Dim MyText As String = cnn.SelectScalar("Select Explaination From tbCompletions_Autolog Where AutologID = " & dgvMyActivityLog.SelectedRows(0).Cells.Item(0).Value, True, False)
-            Dim MsgBox As New CustomMessageBox(2, MyText, "Full Autolog Message", Nothing)
-            MsgBox.ShowDialog()
+            Dim autologMessageBox As New CustomMessageBox(2, MyText, "Full Autolog Message", Nothing)
+            autologMessageBox.ShowDialog()
         ElseIf e.ColumnIndex = 2 Then
             ' Opens the ticket pointed to by the Autolog Entry
             ' IF ticket already is open bring it to the front

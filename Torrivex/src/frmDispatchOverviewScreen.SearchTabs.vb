@@ -75,16 +75,16 @@ Partial Public Class frmDispatchOverviewScreen
 
     Private Sub tcSearchControl_DrawItem(ByVal sender As Object, ByVal e As DrawItemEventArgs)
         Dim cross As Image
-        Dim tabBounds As Rectangle, x As Font, tabtext As String, sb As Brush
+        Dim tabBounds As Rectangle, tabFont As Font, tabtext As String, sb As Brush
         Try
             cross = New Bitmap(My.Resources.close4)
             tabBounds = e.Bounds
             tabBounds = tcSearchControl.GetTabRect(e.Index)
-            x = Me.Font
+            tabFont = Me.Font
             tabBounds.Offset(2, 2)
             sb = New SolidBrush(Color.Black)
             tabtext = (tcSearchControl.TabPages(e.Index).Text)
-            e.Graphics.DrawString(tabtext, x, sb, New PointF(tabBounds.X, tabBounds.Y))
+            e.Graphics.DrawString(tabtext, tabFont, sb, New PointF(tabBounds.X, tabBounds.Y))
             If tabtext.Contains("       ") Then
                 e.Graphics.DrawImage(cross, New Point(tabBounds.X + (tcSearchControl.GetTabRect(e.Index).Width - _imageLocation.X), _imageLocation.Y))
             End If
@@ -307,7 +307,7 @@ SkipBottom:
 
             Dim downloadDocs As New Dictionary(Of Integer, String)
             For Each row As DataRow In completionsDocumentsDT.Rows
-                Dim rfr As String = String.Empty
+                Dim exportFileName As String = String.Empty
                 If Settings.ContainsKey(79) AndAlso Settings(79) = 1 Then
                     Dim sql1 As String = "Select RequestNumber From tbCompletions_Assignments Where AssignmentID = " & CLng(row("AssignmentID"))
                     Dim requestNumber As String = CType(cnnServerConnection.SelectScalar(sql1, True, False), String)
@@ -322,22 +322,22 @@ SkipBottom:
                     ' "(Invalid) 12345_b.pdf". A name without "_" is kept as it is.
                     Dim splitArr() As String = row("FileName").split("_")
                     If splitArr.Length > 1 Then
-                        rfr = requestNumber
+                        exportFileName = requestNumber
                         If splitArr(0).Contains("(Invalid)") Then
-                            rfr = "(Invalid) " & rfr
+                            exportFileName = "(Invalid) " & exportFileName
                         End If
                         For i As Integer = 1 To splitArr.Length - 1
-                            rfr &= "_" & splitArr(i)
+                            exportFileName &= "_" & splitArr(i)
                         Next
                     Else
-                        rfr = row("FileName")
+                        exportFileName = row("FileName")
                     End If
                 Else
-                    rfr = row("FileName")
+                    exportFileName = row("FileName")
                 End If
                 ' Adding a DocumentID that is already a key throws, and the error message below is
                 ' shown.
-                downloadDocs.Add(row("DocumentID"), rfr)
+                downloadDocs.Add(row("DocumentID"), exportFileName)
             Next
             If modUpload_DownloadSpecificDocuments(downloadDocs, fbd.SelectedPath) = True Then
                 ' The count shown is the number of documents requested for download.

@@ -64,12 +64,12 @@ Partial Public Class frmDispatchOverviewScreen
                     ' the ticket's primary ID; for example "x_123_y" yields 123, so only documents
                     ' belonging to this sub number are marked invalid.
                     Dim DocSplit() As String = dro("FileName").ToString.Split("_"c)
-                    Dim exp As Integer = 3
+                    Dim expectedPartCount As Integer = 3
                     ' When setting 57 equals 1, names have two parts and the second carries an
                     ' extension, as in "x_123.pdf", so the extension is split off before
                     ' comparing.
-                    If Settings.ContainsKey(57) AndAlso Settings(57) = 1 Then exp = 2
-                    If DocSplit.Length = exp Then
+                    If Settings.ContainsKey(57) AndAlso Settings(57) = 1 Then expectedPartCount = 2
+                    If DocSplit.Length = expectedPartCount Then
                         Try
                             Dim primaryID As String = DocSplit(1)
                             If Settings.ContainsKey(57) AndAlso Settings(57) = 1 Then
@@ -415,8 +415,8 @@ Partial Public Class frmDispatchOverviewScreen
         Dim connx As New MySqlConnection(MySQLDriver)
         Try
             connx.Open()
-            Dim strGetFaxID As String = "select EmailID from EmailQueue where PrimaryID = " & PrimaryID
-            Dim dataAdapt As New MySqlDataAdapter(strGetFaxID, connx)
+            Dim strGetEmailID As String = "select EmailID from EmailQueue where PrimaryID = " & PrimaryID
+            Dim dataAdapt As New MySqlDataAdapter(strGetEmailID, connx)
 
             Return CLng(dataAdapt.SelectCommand.ExecuteScalar())
 
@@ -437,8 +437,8 @@ Partial Public Class frmDispatchOverviewScreen
         Dim connx As New MySqlConnection(MySQLDriver)
         Try
             connx.Open()
-            Dim strGetFaxID As String = "select EmailID from HazardQueue where PrimaryID = " & PrimaryID
-            Dim dataAdapt As New MySqlDataAdapter(strGetFaxID, connx)
+            Dim strGetEmailID As String = "select EmailID from HazardQueue where PrimaryID = " & PrimaryID
+            Dim dataAdapt As New MySqlDataAdapter(strGetEmailID, connx)
 
             Return CLng(dataAdapt.SelectCommand.ExecuteScalar())
 
