@@ -44,8 +44,8 @@ Partial Friend Class frmPrivateEntryEVBENOR
             ' Selects the customer entry whose ID matches the chosen excavator, so both lists
             ' point at the same record.
             Dim idx As Long = 0   'added this loop to increment the customer selection list based on selected contractor
-            For Each CMD As ComboItem In cbCustomerID.Items
-                If ExcavatorChoice.ID = CMD.ID Then
+            For Each customerItem As ComboItem In cbCustomerID.Items
+                If ExcavatorChoice.ID = customerItem.ID Then
                     cbCustomerID.SelectedIndex = idx
                     idx += 1
                 End If

@@ -55,7 +55,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
 
             Dim InsertSQL As String
 
-            Dim LocatorID As String = String.Empty
+            Dim MapReference As String = String.Empty
 
             Dim TypeToCall As modGV.CallType
             Dim PrimaryReportTypeID As Integer
@@ -144,9 +144,9 @@ Partial Friend Class frmPrivateEntryEVBENOR
                     Dim areaCode As ComboItem
                     areaCode = CType(cbTerritory.SelectedItem, ComboItem)
 
-                    LocatorID = CType(cnn.SelectScalar("select NNX From DispatchNNX Where AreaID = " & areaCode.ID & " Limit 1", True, False), String)
+                    MapReference = CType(cnn.SelectScalar("select NNX From DispatchNNX Where AreaID = " & areaCode.ID & " Limit 1", True, False), String)
                 Catch ex As Exception
-                    LocatorID = String.Empty
+                    MapReference = String.Empty
                 End Try
             End If
 
@@ -234,7 +234,7 @@ Partial Friend Class frmPrivateEntryEVBENOR
             Values.Add("@AppointmentDate", IIf(String.IsNullOrEmpty(AppointmentDateString), Nothing, AppointmentDateString))
             Values.Add("@PrimaryReportTypeID", CStr(PrimaryReportTypeID))
             Values.Add("@AuxiliaryReportTypeID", CStr(AuxiliaryReportTypeID))
-            Values.Add("@MapReference", LocatorID)
+            Values.Add("@MapReference", MapReference)
             Values.Add("@UpdateOf", UpdateOf)
 
 
