@@ -202,7 +202,7 @@ Partial Public Class frmDispatchOverviewScreen
     End Function
 
 
-    Private Sub frmCompletions_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmDispatchOverviewScreen_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         ExitDispatcherOverview()
 

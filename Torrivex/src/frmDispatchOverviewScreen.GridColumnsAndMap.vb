@@ -384,7 +384,7 @@ Partial Public Class frmDispatchOverviewScreen
         End Try
     End Sub
 
-    Private Sub dgvLookupRequired_ColumnWidthChanged(sender As Object, e As DataGridViewColumnEventArgs) Handles dgvYourTickets_Unprocessed.ColumnWidthChanged, dgvYourTickets_Processed.ColumnWidthChanged, dgvActiveTickets.ColumnWidthChanged, dgvTicketsSpecial.ColumnWidthChanged, dgvSearch1.ColumnWidthChanged, dgvOverviewScreen.ColumnWidthChanged, dgvFax.ColumnWidthChanged, dgvLookupRequired.ColumnWidthChanged, dgvFaxed.ColumnWidthChanged, dgvFaxCheck.ColumnWidthChanged
+    Private Sub Grid_ColumnWidthChanged(sender As Object, e As DataGridViewColumnEventArgs) Handles dgvYourTickets_Unprocessed.ColumnWidthChanged, dgvYourTickets_Processed.ColumnWidthChanged, dgvActiveTickets.ColumnWidthChanged, dgvTicketsSpecial.ColumnWidthChanged, dgvSearch1.ColumnWidthChanged, dgvOverviewScreen.ColumnWidthChanged, dgvFax.ColumnWidthChanged, dgvLookupRequired.ColumnWidthChanged, dgvFaxed.ColumnWidthChanged, dgvFaxCheck.ColumnWidthChanged
         ' Widths are keyed by column name only, shared by every grid this handler covers. Resizing
         ' a column in one grid sets the width used for a column of the same name in the others at
         ' their next binding.

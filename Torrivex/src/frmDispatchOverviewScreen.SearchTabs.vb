@@ -54,7 +54,7 @@ Partial Public Class frmDispatchOverviewScreen
             AddHandler newDataGrid.DataBindingComplete, AddressOf SetupGrid
             AddHandler newDataGrid.ColumnDisplayIndexChanged, AddressOf ColumnDisplayIndexChanged
             AddHandler newDataGrid.CellDoubleClick, AddressOf CellDoubleClick
-            AddHandler newDataGrid.ColumnWidthChanged, AddressOf dgvLookupRequired_ColumnWidthChanged
+            AddHandler newDataGrid.ColumnWidthChanged, AddressOf Grid_ColumnWidthChanged
             AddHandler newDataGrid.CellMouseDown, AddressOf SaveRowsBeforeSorting
             AddHandler newDataGrid.Sorted, AddressOf RestoreRowsAfterSorting
             AddHandler newDataGrid.CellMouseDown, AddressOf Grid_CellMouseDown
@@ -109,7 +109,7 @@ Partial Public Class frmDispatchOverviewScreen
                         RemoveHandler grid.DataBindingComplete, AddressOf SetupGrid
                         RemoveHandler grid.ColumnDisplayIndexChanged, AddressOf ColumnDisplayIndexChanged
                         RemoveHandler grid.CellDoubleClick, AddressOf CellDoubleClick
-                        RemoveHandler grid.ColumnWidthChanged, AddressOf dgvLookupRequired_ColumnWidthChanged
+                        RemoveHandler grid.ColumnWidthChanged, AddressOf Grid_ColumnWidthChanged
                         RemoveHandler grid.CellMouseDown, AddressOf SaveRowsBeforeSorting
                         RemoveHandler grid.Sorted, AddressOf RestoreRowsAfterSorting
                         RemoveHandler grid.CellMouseDown, AddressOf Grid_CellMouseDown
