@@ -630,7 +630,7 @@ Public Class frmAlroniaEVBENORReports
 
     End Sub
 
-    Private Sub frmAlroniaReports_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmAlroniaEVBENORReports_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         ' Both calendars start at today, so the default range is today alone.
         calStartDate.SelectedDate = Now
         calEndDate.SelectedDate = Now

@@ -221,7 +221,7 @@ Public Class frmAlroniaReports
         Me.threadRunLacDetails.RunWorkerAsync(arguments)
     End Sub
 
-    Private Sub DataGridView1_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gridInvoices.CellDoubleClick
+    Private Sub gridInvoices_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gridInvoices.CellDoubleClick
         ' A header double-click gives RowIndex -1.
         If e.RowIndex < 0 Then
             Exit Sub
@@ -259,7 +259,7 @@ Public Class frmAlroniaReports
         End If
     End Sub
 
-    Private Sub Button2_Click_1(sender As System.Object, e As System.EventArgs) Handles btnLacReceived.Click
+    Private Sub btnLacReceived_Click(sender As System.Object, e As System.EventArgs) Handles btnLacReceived.Click
         Panel1.Enabled = False
         Panel2.Enabled = False
         Me.ProgressBarLacDetails.MarqueeAnimationSpeed = 20

@@ -341,7 +341,7 @@ Friend Class frmAuxiliaryDrawing
         End If
     End Sub
 
-    Private Sub frmCompletions_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub frmAuxiliaryDrawing_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         'Purpose:       Determines what happens when the form is closed. This stops the system from terminating. 
         '               It is not necessary to save this form so we launch the exit method.
         If (e.CloseReason = CloseReason.UserClosing) Then

@@ -8,7 +8,7 @@ Public Class frmBillingRatesHourly
         frmMain.DefInstance.Show()
     End Sub
 
-    Private Sub frmBillingRates_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmBillingRatesHourly_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
 
         Call PopulateListBox(cbUtility, "tbAdmin_Utilities", "utilityID", "UtilityName", "", "", True)

@@ -24,7 +24,7 @@ Public Class frmDamageComplianceReport
     Dim StartDate As Date
     Dim EndDate As Date
     Dim Utilities As modGV.Utilities()
-    Private Sub frmAuxiliaryDrawing_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmDamageComplianceReport_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         'Set Calendar Date to Current Date
         calStartDate.SelectedDate = Now

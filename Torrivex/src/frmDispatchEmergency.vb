@@ -245,7 +245,7 @@ Public Class frmDispatchEmergency
     ''' Records every width change by column name. Only names in ColumnOrderDict are written out on
     ''' save.
     ''' </summary>
-    Private Sub dgvLookupRequired_ColumnWidthChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewColumnEventArgs) Handles dgvTicketOverviewScreen.ColumnWidthChanged
+    Private Sub dgvTicketOverviewScreen_ColumnWidthChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewColumnEventArgs) Handles dgvTicketOverviewScreen.ColumnWidthChanged
         If ColumnWidth.ContainsKey(e.Column.Name) Then
             ColumnWidth(e.Column.Name) = e.Column.Width
         Else

@@ -8,7 +8,7 @@ Public Class frmIncentiveRates
 
     End Sub
 
-    Private Sub frmBillingRates_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmIncentiveRates_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         PopulateIncentiveRates()
     End Sub
 
