@@ -417,12 +417,12 @@ Public Class frmAlroniaReports
     ''' </summary>
     Friend Shared Function CreateWeeklyLACReceived(ByVal StartDate As Date, ByVal EndDate As Date) As DataTable
 
-        Dim mysql As String = " TransmitDate >= '" & StartDate.Year & "-" & StartDate.Month & "-" _
+        Dim whereclause As String = " TransmitDate >= '" & StartDate.Year & "-" & StartDate.Month & "-" _
             & StartDate.Day & " 00:00:00' and TransmitDate < '" & EndDate.Year & "-" & EndDate.Month & "-" & EndDate.Day _
             & " 23:59:59'"
 
-        Dim mainDT As DataTable = cnn.SelectTable("SELECT distinct RequestNumber as 'TICKET NO',DATE_FORMAT(tbCompletions_Assignments.CallDate,'%d-%b-%y') as 'CALL DATE',CallTypeDesc as `PRIORITY`,SubRegionDesc as 'CITY' FROM `tbCompletions_Assignments` JOIN tbCompletions_Primary using (AssignmentID)JOIN tbAdmin_LocateStatus using (LocateStatusID) join tbCompletions_AuxiliaryDetails using (PrimaryID) join tbAdmin_CallType using(CallTypeID) join tbAdmin_SubRegionsList using(SubRegionID) WHERE " & mysql, True, False)
-        Dim spamDT As DataTable = cnn.SelectTable("SELECT RequestNumber ,UtilityID FROM `tbCompletions_Assignments` JOIN tbCompletions_Primary using (AssignmentID)JOIN tbAdmin_LocateStatus using (LocateStatusID) join tbCompletions_AuxiliaryDetails using (PrimaryID) join tbAdmin_CallType using(CallTypeID) join tbAdmin_SubRegionsList using(SubRegionID) WHERE " & mysql, True, False)
+        Dim mainDT As DataTable = cnn.SelectTable("SELECT distinct RequestNumber as 'TICKET NO',DATE_FORMAT(tbCompletions_Assignments.CallDate,'%d-%b-%y') as 'CALL DATE',CallTypeDesc as `PRIORITY`,SubRegionDesc as 'CITY' FROM `tbCompletions_Assignments` JOIN tbCompletions_Primary using (AssignmentID)JOIN tbAdmin_LocateStatus using (LocateStatusID) join tbCompletions_AuxiliaryDetails using (PrimaryID) join tbAdmin_CallType using(CallTypeID) join tbAdmin_SubRegionsList using(SubRegionID) WHERE " & whereclause, True, False)
+        Dim ticketUtilitiesDT As DataTable = cnn.SelectTable("SELECT RequestNumber ,UtilityID FROM `tbCompletions_Assignments` JOIN tbCompletions_Primary using (AssignmentID)JOIN tbAdmin_LocateStatus using (LocateStatusID) join tbCompletions_AuxiliaryDetails using (PrimaryID) join tbAdmin_CallType using(CallTypeID) join tbAdmin_SubRegionsList using(SubRegionID) WHERE " & whereclause, True, False)
         For Each lac In LACAreas
             ' Columns are Int32, so the "1" written below is stored as 1. Areas with no match stay
             ' DBNull and appear as "" in the CSV.
@@ -435,11 +435,11 @@ Public Class frmAlroniaReports
 
         For Each row As DataRow In mainDT.Rows
             ' The ticket number is unquoted, so it is compared as a number.
-            Dim rows As DataRow() = spamDT.Select("RequestNumber=" & row("TICKET NO"))
+            Dim rows As DataRow() = ticketUtilitiesDT.Select("RequestNumber=" & row("TICKET NO"))
             Dim count As Integer = 0
-            For Each spamRow In rows
+            For Each ticketUtilityRow In rows
                 For Each lac In LACAreas
-                    If lac.Utilities.Contains(CStr(spamRow("UtilityID"))) Then
+                    If lac.Utilities.Contains(CStr(ticketUtilityRow("UtilityID"))) Then
                         row(lac.ColName) = "1"
                         count += 1
                     End If
@@ -919,14 +919,14 @@ Public Class frmAlroniaReports
     Private Sub SaveReport(ByVal Utilities As String, ByVal EndDate As Date, ByVal File As String, ByVal FileName As String)
         Try
             Dim Cmd As MySqlCommand
-            Dim Connection As FileStream = New FileStream(File, FileMode.Open, FileAccess.Read)
+            Dim reportStream As FileStream = New FileStream(File, FileMode.Open, FileAccess.Read)
             Dim tempFile As Byte() = Nothing
             Try
-                Dim Filesize As Long = Connection.Length
+                Dim Filesize As Long = reportStream.Length
                 tempFile = New Byte(CInt(Filesize) - 1) {}
-                Connection.Read(tempFile, 0, Filesize)
+                reportStream.Read(tempFile, 0, Filesize)
             Finally
-                Connection.Close()
+                reportStream.Close()
             End Try
             cnnServerConnection.ManualOpen(False)
             Try

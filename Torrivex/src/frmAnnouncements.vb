@@ -28,7 +28,7 @@ Public Class frmAnnouncements
         Finally
         End Try
     End Function
-    Private Function SaveAppointment(ByVal frm As frmAnnouncementEntry, Optional ByVal ID As Int64 = 0) As Boolean
+    Private Function SaveAnnouncement(ByVal frm As frmAnnouncementEntry, Optional ByVal ID As Int64 = 0) As Boolean
         Try
 
 
@@ -68,7 +68,7 @@ Public Class frmAnnouncements
         frm.SetStartDate = Now
         frm.ShowDialog()
         If frm.GetCancelledStatus = False Then
-            SaveAppointment(frm, 0)
+            SaveAnnouncement(frm, 0)
         End If
         frm.Close()
         frm.Dispose()
@@ -130,7 +130,7 @@ Public Class frmAnnouncements
                 frm.setRecipient = dt.Rows(0).Item("UserCategoryID")
                 frm.ShowDialog()
                 If frm.GetCancelledStatus = False Then
-                    SaveAppointment(frm, ID)
+                    SaveAnnouncement(frm, ID)
                     dgvAnnouncements.DataSource = Populate(dgvAnnouncements)
                 End If
                 frm.Close()

@@ -49,21 +49,21 @@ Public Class frmBillingRates
     End Sub
     Private Function PopulateBillingRates(ByVal utilityID As Integer) As Boolean
         Try
-            Dim rDBResultCoordinates As DBResult
+            Dim billingRatesResult As DBResult
             Dim sSQL As String  'master working SQL 
             Dim dtBillingRates As DataTable
             sSQL =
                 "Select UtilityID, Type as 'RateType', OneRate, TwoRate, ThreeRate, FourRate, FiveRate,SixRate, OneOtherRate,CurbStopORBox,ProjectOneRate,ProjectTwoRate,ProjectThreeRate,ProjectFourRate,ProjectFiveRate,ProjectSixRate from tbBilling_Rates where utilityID =" & utilityID
-            rDBResultCoordinates = cnnServerConnection.SelectTable(sSQL, True, False)
-            If rDBResultCoordinates.success = False Then
-                If rDBResultCoordinates.errorCode = 1 Then
+            billingRatesResult = cnnServerConnection.SelectTable(sSQL, True, False)
+            If billingRatesResult.success = False Then
+                If billingRatesResult.errorCode = 1 Then
                     ' Error code 1 leaves the grid untouched and returns False.
                     Exit Try
                 Else
-                    Throw New Exception(rDBResultCoordinates.errorMessage)
+                    Throw New Exception(billingRatesResult.errorMessage)
                 End If
             End If
-            dtBillingRates = rDBResultCoordinates.result
+            dtBillingRates = billingRatesResult.result
             ' Clears the previous utility's rates before the new ones are loaded.
             dgvBillingRateGrid.Rows.Clear()
             ' There are always four rows, even when the database has fewer types, so rows without

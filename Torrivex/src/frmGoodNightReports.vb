@@ -117,15 +117,15 @@ Public Class frmGoodNightReports
         dgvGoodNightFile.Columns.Item("Filename").AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
     End Sub
 
-    Dim temporarySelectedTickets As New List(Of Long)
+    Dim temporarySelectedFileIDs As New List(Of Long)
     Private Sub dgvGoodNightFile_CellMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles dgvGoodNightFile.CellMouseClick
         ' A row index of -1 is a header click. The selected FileIDs are saved so the Sorted
         ' handler can select them again.
         If e.RowIndex = -1 Then
             Dim dgv = sender
-            temporarySelectedTickets = New List(Of Long)
+            temporarySelectedFileIDs = New List(Of Long)
             For Each ssr As DataGridViewRow In dgv.SelectedRows
-                temporarySelectedTickets.Add(ssr.Cells("FileID").Value)
+                temporarySelectedFileIDs.Add(ssr.Cells("FileID").Value)
             Next
             dontRebind = True
         End If
@@ -165,15 +165,15 @@ Public Class frmGoodNightReports
     End Sub
 
     Private Sub RestoreRowsAfterSorting(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgvGoodNightFile.Sorted
-        If temporarySelectedTickets.Count > 0 Then
+        If temporarySelectedFileIDs.Count > 0 Then
             Dim dgv = sender
             dgv.ClearSelection()
             For Each ssr As DataGridViewRow In dgv.Rows
-                If temporarySelectedTickets.Contains(ssr.Cells("FileID").Value) Then
+                If temporarySelectedFileIDs.Contains(ssr.Cells("FileID").Value) Then
                     ssr.Selected = True
                 End If
             Next
-            temporarySelectedTickets = Nothing
+            temporarySelectedFileIDs = Nothing
         End If
     End Sub
 
