@@ -271,7 +271,7 @@ L0:
     Public Overrides Function Update() As Boolean
         On Error GoTo L0
         If GetFieldValue("UPDATED") Then
-            Dim status As Boolean = UpdateFieldColectionFromTable("tbCompletions_AssignmentDetailDrawings", "DrawingID", Fields)
+            UpdateFieldColectionFromTable("tbCompletions_AssignmentDetailDrawings", "DrawingID", Fields)
         End If
 
         '//there are no sub des to update

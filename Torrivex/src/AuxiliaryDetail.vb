@@ -105,11 +105,9 @@ Friend Class AuxiliaryDetail
         Dim utilid = GetFieldValue("UtilityID")
 
         ' Both messages come from the Message column of this utility's rule 4 and rule 5 rows.
-        Dim list1 = cnn.SelectScalar("Select Message from tbAdmin_BillingRules where BillingRuleID=" & CInt(BillingRules.NonEmergencyMarkedOrCleared) & " and UtilityID=" & utilid, True, False)
-        nonEmergencyMoveOrClear = list1
+        nonEmergencyMoveOrClear = cnn.SelectScalar("Select Message from tbAdmin_BillingRules where BillingRuleID=" & CInt(BillingRules.NonEmergencyMarkedOrCleared) & " and UtilityID=" & utilid, True, False)
 
-        Dim list2 = cnn.SelectScalar("Select Message from tbAdmin_BillingRules where BillingRuleID=" & CInt(BillingRules.EmergencyHoursInMarkedOrCleared) & " and UtilityID=" & utilid, True, False)
-        emergencyMoveOrClear = list2
+        emergencyMoveOrClear = cnn.SelectScalar("Select Message from tbAdmin_BillingRules where BillingRuleID=" & CInt(BillingRules.EmergencyHoursInMarkedOrCleared) & " and UtilityID=" & utilid, True, False)
         Dim Error_ As String = vbCrLf & "Billing Information;" & vbCrLf & "This ticket requires you to have: " & vbCrLf
 
         ' With checkEmergency, the rule 5 list is the one that needs a single selection and the

@@ -9,7 +9,6 @@ Public Class EditTaskTimes
             _Task = task
             Me.Text = "Set Times for:" + _Task.ExcavatorName + "-" + _Task.SubDivision
 
-            Dim cd As New ComboDictionary
 
             'Populate Combo Boxes
 

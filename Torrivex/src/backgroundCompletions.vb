@@ -114,7 +114,7 @@ Public Class backgroundCompletions
                 QueueExcavatorDocumentSending()
                 CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, 40, "Office Cleared with Manual Lookup by " & UserID & " " & UserName, Now)
             Else
-                Dim choice As MsgBoxResult = MsgBox("The change you requested can not be completed, since " & vbCrLf &
+                MsgBox("The change you requested can not be completed, since " & vbCrLf &
                                                     "the ticket in not in state that allows a status change. " & vbCrLf &
                                                     "Pleaes contact your support contact for assistance.")
                 Exit Sub

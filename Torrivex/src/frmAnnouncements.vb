@@ -17,11 +17,7 @@ Public Class frmAnnouncements
                 " FROM tbAdmin_Announcements left outer JOIN tbLogin_UserCategories AS tbLogin_UserCategories ON tbAdmin_Announcements.UserCategoryID = tbLogin_UserCategories.UserCategoyID Order By ID DESC"
 
             Dim result As VelviDex.DBResult = cnnServerConnection.SelectTable(strSQL, True, False)
-            Dim dtMain As DataTable = Nothing
-
-            dtMain = result.result
-
-            Return dtMain
+            Return result.result
         Catch ex As Exception
             If GetDebugMode() = DebugModeTypes.reportError Then Call ReportError(ex, "Populate: System was unable to complete the operation", "ERROR IN Populate")
             Return Nothing

@@ -148,7 +148,7 @@ Public Class frmCustomers
 
             Dim errString As String = ValidateCustomerForm()
             If Not String.IsNullOrEmpty(errString) Then
-                Dim myResult = MsgBox("Please correct the following error(s) " & vbCrLf & vbCrLf & errString, MsgBoxStyle.Critical)
+                MsgBox("Please correct the following error(s) " & vbCrLf & vbCrLf & errString, MsgBoxStyle.Critical)
                 isSaveOK = False
             End If
 
