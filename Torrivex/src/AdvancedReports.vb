@@ -15,7 +15,7 @@ Public Class AdvancedReports
         sSql = "SELECT ExcavationDate as 'Legal Date', CallTypeDesc as 'Priority', '' as 'Utilities Missing', RequestNumber as 'Ticket Number' from tbCompletions_Assignments Join tbAdmin_CallType using (CallTypeID) Where LocateStatusID Not In (18,19,20,25,27) and ExcavationDate = '" & cnn.ConvertDateOnly(StartDate) & "' order by RequestNumber"
 
         Try
-            Dim dt As New DataTable
+            Dim dt As DataTable
             dt = cnn.SelectTable(sSql)
             Return dt
         Catch ex As Exception
@@ -36,7 +36,7 @@ Public Class AdvancedReports
                "FROM tbCompletions_Assignments JOIN tbCompletions_Primary USING (AssignmentID) JOIN HazardQueue USING (PrimaryID) JOIN tbAdmin_CallType USING (CallTypeID) " & _
                "WHERE utilityID = 0 and MONTH(FaxCreation) = " & Month & " and YEAR(FaxCreation) = " & Year
         Try
-            Dim dt As New DataTable
+            Dim dt As DataTable
             dt = cnn.SelectTable(sSql)
             Return dt
         Catch ex As Exception
@@ -70,7 +70,7 @@ Public Class AdvancedReports
                " and YEAR(DateCompleted)=" & Year & " and DateCompleted is not null) as t1"
 
         Try
-            Dim dt As New DataTable
+            Dim dt As DataTable
             dt = cnn.SelectTable(sSql)
             Return dt
         Catch ex As Exception
@@ -106,8 +106,8 @@ Public Class AdvancedReports
                 "on tbLogin_Users.UserID = Clears.CompletingLocatorID where UserID <> 0 And Clear Is Not null"
 
         Try
-            Dim dt2 As New DataTable
-            Dim dt3 As New DataTable
+            Dim dt2 As DataTable
+            Dim dt3 As DataTable
             ' Locates and clears are split on whether the assignment has a DescID 40 autolog
             ' entry, so no assignment is counted in both tables.
             dt2 = cnn.SelectTable(sSql2)
@@ -242,7 +242,7 @@ Public Class AdvancedReports
         dt1.Columns.Add("EmergencyNSLHours", Type.GetType("System.Double"))
 
         Try
-            Dim dt2 As New DataTable
+            Dim dt2 As DataTable
 
             ' The row set is seeded here, one row per locator name from the first two range
             ' queries, which cover every call type. The fill loops below only update rows that
@@ -254,7 +254,6 @@ Public Class AdvancedReports
                 dt1.Rows.Add(newRow)
             Next
 
-            dt2 = New DataTable
             dt2 = cnn.SelectTable(sSql2, True)
             ' This second seed pass adds only names not yet present, so each locator has exactly
             ' one row and the fill loops can match on name alone.
@@ -299,7 +298,6 @@ Public Class AdvancedReports
                     " CompletingLocatorID = tbLogin_Users.UserID where `UtilityBillingCatID` = 1 and fieldvalue <=.5 and DateCompleted >'" & cnn.ConvertDateOnly(StartDate) & "' and DateCompleted <" & _
                     " '" & cnn.ConvertDateOnly(EndDate.AddDays(1)) & "'" & TicketType & " group by Name"
 
-            dt2 = New DataTable
             dt2 = cnn.SelectTable(sSql1, True)
             For Each dr2 As DataRow In dt2.Rows
                 For Each dr1 As DataRow In dt1.Rows
@@ -311,7 +309,6 @@ Public Class AdvancedReports
                 Next
             Next
 
-            dt2 = New DataTable
             dt2 = cnn.SelectTable(sSql2, True)
             For Each dr2 As DataRow In dt2.Rows
                 For Each dr1 As DataRow In dt1.Rows
@@ -321,7 +318,6 @@ Public Class AdvancedReports
                 Next
             Next
 
-            dt2 = New DataTable
             dt2 = cnn.SelectTable(sSql3, True)
             For Each dr2 As DataRow In dt2.Rows
                 For Each dr1 As DataRow In dt1.Rows
@@ -350,7 +346,6 @@ Public Class AdvancedReports
                     " CompletingLocatorID = tbLogin_Users.UserID where `UtilityBillingCatID` = 1 and fieldvalue <=.5 and DateCompleted >'" & cnn.ConvertDateOnly(StartDate) & "' and DateCompleted <" & _
                     " '" & cnn.ConvertDateOnly(EndDate.AddDays(1)) & "'" & TicketType & " group by Name"
 
-            dt2 = New DataTable
             dt2 = cnn.SelectTable(sSql1, True)
             For Each dr2 As DataRow In dt2.Rows
                 For Each dr1 As DataRow In dt1.Rows
@@ -360,7 +355,6 @@ Public Class AdvancedReports
                 Next
             Next
 
-            dt2 = New DataTable
             dt2 = cnn.SelectTable(sSql2, True)
             For Each dr2 As DataRow In dt2.Rows
                 For Each dr1 As DataRow In dt1.Rows
@@ -370,7 +364,6 @@ Public Class AdvancedReports
                 Next
             Next
 
-            dt2 = New DataTable
             dt2 = cnn.SelectTable(sSql3, True)
             For Each dr2 As DataRow In dt2.Rows
                 For Each dr1 As DataRow In dt1.Rows
@@ -399,7 +392,6 @@ Public Class AdvancedReports
                     " CompletingLocatorID = tbLogin_Users.UserID where `UtilityBillingCatID` = 1 and fieldvalue <=.5 and DateCompleted >'" & cnn.ConvertDateOnly(StartDate) & "' and DateCompleted <" & _
                     " '" & cnn.ConvertDateOnly(EndDate.AddDays(1)) & "'" & TicketType & " group by Name"
 
-            dt2 = New DataTable
             dt2 = cnn.SelectTable(sSql1, True)
             For Each dr2 As DataRow In dt2.Rows
                 For Each dr1 As DataRow In dt1.Rows
@@ -409,7 +401,6 @@ Public Class AdvancedReports
                 Next
             Next
 
-            dt2 = New DataTable
             dt2 = cnn.SelectTable(sSql2, True)
             For Each dr2 As DataRow In dt2.Rows
                 For Each dr1 As DataRow In dt1.Rows
@@ -419,7 +410,6 @@ Public Class AdvancedReports
                 Next
             Next
 
-            dt2 = New DataTable
             dt2 = cnn.SelectTable(sSql3, True)
             For Each dr2 As DataRow In dt2.Rows
                 For Each dr1 As DataRow In dt1.Rows
@@ -447,7 +437,6 @@ Public Class AdvancedReports
                     " CompletingLocatorID = tbLogin_Users.UserID where `UtilityBillingCatID` = 1 and fieldvalue <=.5 and DateCompleted >'" & cnn.ConvertDateOnly(StartDate) & "' and DateCompleted <" & _
                     " '" & cnn.ConvertDateOnly(EndDate.AddDays(1)) & "'" & TicketType & " group by Name"
 
-            dt2 = New DataTable
             dt2 = cnn.SelectTable(sSql1, True)
             For Each dr2 As DataRow In dt2.Rows
                 For Each dr1 As DataRow In dt1.Rows
@@ -457,7 +446,6 @@ Public Class AdvancedReports
                 Next
             Next
 
-            dt2 = New DataTable
             dt2 = cnn.SelectTable(sSql2, True)
             For Each dr2 As DataRow In dt2.Rows
                 For Each dr1 As DataRow In dt1.Rows
@@ -467,7 +455,6 @@ Public Class AdvancedReports
                 Next
             Next
 
-            dt2 = New DataTable
             dt2 = cnn.SelectTable(sSql3, True)
             For Each dr2 As DataRow In dt2.Rows
                 For Each dr1 As DataRow In dt1.Rows
@@ -515,7 +502,7 @@ Public Class AdvancedReports
                "Where UtilityBillingCatID = 1 and MONTH(DateCompleted) = " & Month & " and YEAR(DateCompleted) = " & Year & " group by RequestNumber"
 
         Try
-            Dim dt As New DataTable
+            Dim dt As DataTable
             dt = cnn.SelectTable(sSql)
             Return dt
         Catch ex As Exception
@@ -560,7 +547,7 @@ Public Class AdvancedReports
                " group by PrimaryID order by DateCompleted"
 
         Try
-            Dim dt As New DataTable
+            Dim dt As DataTable
             dt = cnn.SelectTable(sSql)
             ' Emergencies are marked on time after the query, overriding the date comparison. The
             ' match is on the CallTypeDesc text "Emergency", not on CallTypeID, so renaming that
@@ -597,7 +584,7 @@ Public Class AdvancedReports
                " group by RequestNumber order by DateCompleted"
 
         Try
-            Dim dt As New DataTable
+            Dim dt As DataTable
             dt = cnn.SelectTable(sSql)
             For Each row As DataRow In dt.Rows
                 If row.Item("CallTypeDesc") = "Emergency" Then
@@ -635,7 +622,7 @@ Public Class AdvancedReports
                "(SELECT " & Year & ") As 'Year'"
 
         Try
-            Dim dt As New DataTable
+            Dim dt As DataTable
             dt = cnn.SelectTable(sSql)
             Return dt
         Catch ex As Exception

@@ -71,7 +71,7 @@ Public Class Day
 #Region "GetTasks"
     Public Sub GetTasks()
         Try
-            Dim tempDt As New Data.DataTable
+            Dim tempDt As Data.DataTable
             ' StartDate is matched as a text prefix of the day's date, giving that calendar day's
             ' tasks in start order.
             tempDt = LocalTimeDB.SelectTable("Tasks", " UserID=" & UserID & " and StartDate like '" & LocalTimeDB.ConvertDateOnly(Me._MyDate) & "%' order by StartDate")

@@ -47,10 +47,10 @@ Public Class DotMatrixPrint
 
                 adapter.Fill(ds)
 
-                Dim DtSqlData As New DataTable
+                Dim DtSqlData As DataTable
                 DtSqlData = ds.Tables(0)
 
-                Dim DtRowData = New DataTable
+                Dim DtRowData As DataTable
                 DtRowData = DtSqlData.Copy()
 
                 ' The join gives one row per utility with the assignment columns repeated, so only

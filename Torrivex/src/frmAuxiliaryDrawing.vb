@@ -579,7 +579,7 @@ Friend Class frmAuxiliaryDrawing
             ' The setting is appended directly to StartupPath, which has no trailing separator, so
             ' it must begin with a backslash.
             crReportDocument.Load(Application.StartupPath & VelviDex.Settings.AuxiliaryReportFile)
-            Dim crReportData As New DataTable
+            Dim crReportData As DataTable
             crReportData = PrepareAuxilaryDrawingsForViewing(crReportDocument)
             crReportDocument.SetDataSource(crReportData)
             CrystalReportViewer1.ReportSource = crReportDocument
@@ -597,7 +597,7 @@ Friend Class frmAuxiliaryDrawing
         '           The data has three main sections. First: General information within a top region, 
         'Exceptions: N/A. 
         'Returns:   A boolean value indicating that the function was successfully executed. 
-        Dim crReportDataTable As New DataTable
+        Dim crReportDataTable As DataTable
         'Create a new report object to store all of the data in memory
         Dim crReportDocument As New CrystalDecisions.CrystalReports.Engine.ReportDocument
         Dim oldReportDocument As ReportDocument = TryCast(CrystalReportViewer1.ReportSource, ReportDocument)

@@ -29,7 +29,7 @@ Public Class frmBillingRates
     End Sub
 
     Private Sub cbUtility_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbUtility.SelectedIndexChanged
-        Dim temp As New ComboItem
+        Dim temp As ComboItem
         Dim myutilityID As Integer = -1
         ' SelectedItem is Nothing when no list entry is chosen.
         temp = DirectCast(Me.cbUtility.SelectedItem, ComboItem)
@@ -128,7 +128,7 @@ Public Class frmBillingRates
 
     Private Sub cmdAccept_Click(sender As Object, e As EventArgs) Handles cmdAccept.Click
         Dim newresult As Boolean
-        Dim temp As New ComboItem
+        Dim temp As ComboItem
         Dim myutilityID As Integer = -1
         temp = DirectCast(Me.cbUtility.SelectedItem, ComboItem)
 

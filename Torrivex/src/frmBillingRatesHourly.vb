@@ -25,7 +25,7 @@ Public Class frmBillingRatesHourly
     End Sub
 
     Private Sub cbUtility_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbUtility.SelectedIndexChanged
-        Dim i As ComboItem = New ComboItem
+        Dim i As ComboItem
         Dim utilityID As Integer = -1
 
         i = cbUtility.SelectedItem
@@ -117,7 +117,7 @@ Public Class frmBillingRatesHourly
 
     Private Sub cmdAccept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAccept.Click
         Dim success As Boolean
-        Dim i As ComboItem = New ComboItem
+        Dim i As ComboItem
         Dim utilityID As Integer = -1
 
         i = cbUtility.SelectedItem

@@ -254,7 +254,6 @@ Public Class frmFullSearchCriteria
 
             ' A selected item with ID -1 is the "Any" entry added in SetupSearchForm, and it adds
             ' no criterion.
-            objItem = New ComboItem
             If Not cbLocators.SelectedItem Is Nothing Then
                 objItem = CType(cbLocators.SelectedItem, ComboItem)
                 If objItem.ID <> -1 Then
