@@ -531,7 +531,7 @@ Friend Class AuxiliaryDetail
 
     ErrorHandler:
         ' Any failure while loading lands here and is shown to the user with the detail ID.
-        MsgBox("Error Looking up record for given Auxilary Detail ID number " & CStr(id) & vbCrLf & Err.Description, MsgBoxStyle.Critical, "ERROR LOADING DATA")
+        MsgBox("Error Looking up record for given Auxilary Detail ID number " & id & vbCrLf & Err.Description, MsgBoxStyle.Critical, "ERROR LOADING DATA")
     End Function
 
     Public Overrides Function Update() As Boolean
@@ -539,7 +539,7 @@ Friend Class AuxiliaryDetail
         Dim rVal As Boolean = True
         ' The detail row is written only when it is flagged UPDATED, but the billing items are
         ' always passed on for saving.
-        If CType(GetFieldValue("UPDATED"), Boolean) Then
+        If GetFieldValue("UPDATED") Then
             rVal = LocateObjectsFactory.UpdateFieldColectionFromTable("tbCompletions_AuxiliaryDetails", "AuxiliaryDetailID", Fields)
         End If
 

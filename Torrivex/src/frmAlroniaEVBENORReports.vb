@@ -36,7 +36,7 @@ Public Class frmAlroniaEVBENORReports
         ' The range runs from StartDate 00:00:00 up to, but not including, EndDate 23:59:59. Month
         ' and day are not zero-padded: 3 to 7 March gives '...-3-3 00:00:00' to '...-3-7
         ' 23:59:59'.
-        Dim whereclause As String = " EntryDate >= '" & CStr(StartDate.Year) & "-" & StartDate.Month & "-" & StartDate.Day & " 00:00:00' and EntryDate < '" & CStr(EndDate.Year) & "-" & EndDate.Month & "-" & EndDate.Day & " 23:59:59'"
+        Dim whereclause As String = " EntryDate >= '" & StartDate.Year & "-" & StartDate.Month & "-" & StartDate.Day & " 00:00:00' and EntryDate < '" & EndDate.Year & "-" & EndDate.Month & "-" & EndDate.Day & " 23:59:59'"
 
         ' DISTINCT folds together rows repeated by the joined detail rows, and 'Col' is always
         ' empty. The inner joins drop tickets missing any joined record. DispatchAreas is
@@ -49,7 +49,7 @@ Public Class frmAlroniaEVBENORReports
     Private Function CreateWeeklyLACReceived(ByVal StartDate As Date, ByVal EndDate As Date) As DataTable
 
         Dim dt As DataTable
-        Dim whereclause As String = " TransmitDate >= '" & CStr(StartDate.Year) & "-" & StartDate.Month & "-" & StartDate.Day & " 00:00:00' and TransmitDate < '" & CStr(EndDate.Year) & "-" & EndDate.Month & "-" & EndDate.Day & " 23:59:59'"
+        Dim whereclause As String = " TransmitDate >= '" & StartDate.Year & "-" & StartDate.Month & "-" & StartDate.Day & " 00:00:00' and TransmitDate < '" & EndDate.Year & "-" & EndDate.Month & "-" & EndDate.Day & " 23:59:59'"
 
         ' Filters on TransmitDate, so this lists tickets received in the range whether or not they
         ' are completed. CALL DATE is printed as day, month abbreviation and two-digit year.
@@ -71,7 +71,7 @@ Public Class frmAlroniaEVBENORReports
         Try
             Dim strSQL As String = String.Empty
             ' Same range rule as CreateExportListReport, applied to DateCompleted.
-            Dim whereclause As String = " DateCompleted >= '" & CStr(StartDate.Year) & "-" & StartDate.Month & "-" & StartDate.Day & " 00:00:00' and DateCompleted < '" & CStr(EndDate.Year) & "-" & EndDate.Month & "-" & EndDate.Day & " 23:59:59'"
+            Dim whereclause As String = " DateCompleted >= '" & StartDate.Year & "-" & StartDate.Month & "-" & StartDate.Day & " 00:00:00' and DateCompleted < '" & EndDate.Year & "-" & EndDate.Month & "-" & EndDate.Day & " 23:59:59'"
             Dim dt As DataTable
             Dim utilitycount, requestcount, ticketcount, auxcount, primecount As Integer
             utilitycount = 0
@@ -129,7 +129,7 @@ Public Class frmAlroniaEVBENORReports
     Private Function CreateSuperReportInvoice(ByVal Utilities As Collection, ByVal StartDate As Date, ByVal EndDate As Date, ByVal Save As Boolean, Optional ByVal LatesOnly As Boolean = False, Optional ByVal Completed As Boolean = True) As DataTable
         Try
             Dim strSQL As String = String.Empty
-            Dim whereclause As String = " DateCompleted >= '" & CStr(StartDate.Year) & "-" & StartDate.Month & "-" & StartDate.Day & " 00:00:00' and DateCompleted < '" & CStr(EndDate.Year) & "-" & EndDate.Month & "-" & EndDate.Day & " 23:59:59'"
+            Dim whereclause As String = " DateCompleted >= '" & StartDate.Year & "-" & StartDate.Month & "-" & StartDate.Day & " 00:00:00' and DateCompleted < '" & EndDate.Year & "-" & EndDate.Month & "-" & EndDate.Day & " 23:59:59'"
             Dim dt As DataTable
             Dim utilitycount, requestcount, ticketcount, auxcount, primecount As Integer
             utilitycount = 0
@@ -254,7 +254,7 @@ Public Class frmAlroniaEVBENORReports
 
         Try
             Dim strSQL As String = String.Empty
-            Dim whereclause As String = " DateCompleted >= '" & CStr(StartDate.Year) & "-" & StartDate.Month & "-" & StartDate.Day & " 00:00:00' and DateCompleted < '" & CStr(EndDate.Year) & "-" & EndDate.Month & "-" & EndDate.Day & " 23:59:59'"
+            Dim whereclause As String = " DateCompleted >= '" & StartDate.Year & "-" & StartDate.Month & "-" & StartDate.Day & " 00:00:00' and DateCompleted < '" & EndDate.Year & "-" & EndDate.Month & "-" & EndDate.Day & " 23:59:59'"
             Dim dt As DataTable
 
             ' The inner query sums FieldValue per PrimaryID and utility. The outer filter keeps
@@ -278,7 +278,7 @@ Public Class frmAlroniaEVBENORReports
 
         Try
             Dim strSQL As String = String.Empty
-            Dim whereclause As String = " DateCompleted >= '" & CStr(StartDate.Year) & "-" & StartDate.Month & "-" & StartDate.Day & " 00:00:00' and DateCompleted < '" & CStr(EndDate.Year) & "-" & EndDate.Month & "-" & EndDate.Day & " 23:59:59'"
+            Dim whereclause As String = " DateCompleted >= '" & StartDate.Year & "-" & StartDate.Month & "-" & StartDate.Day & " 00:00:00' and DateCompleted < '" & EndDate.Year & "-" & EndDate.Month & "-" & EndDate.Day & " 23:59:59'"
             Dim dt As DataTable
 
             ' One row per distinct request, autolog explanation and logging user, for autolog
@@ -337,7 +337,7 @@ Public Class frmAlroniaEVBENORReports
             End If
 
             Dim dt As DataTable
-            Dim strSQL As String = " HolidayDate = '" & CStr(transDate.Year) & "-" & transDate.Month & "-" & transDate.Day & "  00:00:00'"
+            Dim strSQL As String = " HolidayDate = '" & transDate.Year & "-" & transDate.Month & "-" & transDate.Day & "  00:00:00'"
 
             Dim complexSQL As String = "select * from tbAdmin_Holidays where " & strSQL
 

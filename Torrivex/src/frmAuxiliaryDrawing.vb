@@ -539,8 +539,8 @@ Friend Class frmAuxiliaryDrawing
                     ' The path is built from the same ID as the drawing file, e.g. "-1" gives
                     ' ...\Drawings\-1.jpg.
                     myRow("FileName") = Application.StartupPath & "\Drawings\" & curImage.GetFieldValue("DrawingID") & ".jpg"
-                    myRow("PageNumber") = CInt(myImageNum)
-                    myRow("TotalPages") = CInt(drawings.Count + 1)
+                    myRow("PageNumber") = myImageNum
+                    myRow("TotalPages") = drawings.Count + 1
                     myRow("DigAreaAlteredCheckbox") = False
                     myRow("To1") = curImage.GetFieldValue("To1")
                     myRow("To2") = curImage.GetFieldValue("To2")

@@ -25,7 +25,7 @@ Public Class frmCrystalReportView
     ''' </summary>
     Private Sub frmCrystalReportView_Shown(sender As Object, e As EventArgs) Handles Me.Shown
 
-        _crReport.SetDataSource(CType(_data, DataTable))
+        _crReport.SetDataSource(_data)
 
         Me.CrystalReportViewer1.DisplayToolbar = True
         Me.CrystalReportViewer1.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None

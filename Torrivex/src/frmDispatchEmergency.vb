@@ -658,7 +658,7 @@ Public Class frmDispatchEmergency
             CompletedDateValue1 = ", LocateStatusID=" & CInt(17)
 
 
-            CompletedDateValue2 = ", SubStatusID = (IF(SubStatusID = " & CInt(4) & " OR SubStatusID = " & CInt(10) & _
+            CompletedDateValue2 = ", SubStatusID = (IF(SubStatusID = " & 4 & " OR SubStatusID = " & 10 & _
                                         ", 0, SubStatusID)) "
 
 
@@ -717,7 +717,7 @@ Public Class frmDispatchEmergency
             'set defaults
             rowSelectedBoxPen = New Pen(Color.Black)
             thickness = 2       ' 2 pixels
-            rowSelectedBoxPen.Width = CSng(thickness)
+            rowSelectedBoxPen.Width = thickness
 
             ' A 2-pixel black outline is drawn around each block of consecutive selected rows. A
             ' top line is drawn only when the row above is not selected, and a bottom line only
