@@ -5,7 +5,7 @@ Public Class FaxQueue
     ''' <summary>
     ''' The connection string is read once, when the instance is created.
     ''' </summary>
-    Public MySQLDriver As String = GetConnectionString(2)
+    Public MySQLDriver As String = GetConnectionString(ConnectionType.Server)
     ''' <summary>
     ''' Every fax and e-mail row is stamped with this region. Hazard rows do not carry it.
     ''' </summary>
@@ -319,7 +319,7 @@ Public Class FaxQueue
     Private Function CreateNewAutolog(ByVal FaxID As Integer, ByVal logUserID As Integer, ByVal logDescID As AutologDesc, _
                           Optional ByVal logExplaination As String = "", Optional ByRef logDate As Date = Nothing) As Boolean
         'Declarations
-        Dim Conn As New MySql.Data.MySqlClient.MySqlConnection(GetConnectionString(2))
+        Dim Conn As New MySql.Data.MySqlClient.MySqlConnection(GetConnectionString(ConnectionType.Server))
         Dim logAssignmentID As Long
         Dim strDate As String
         Dim Command As MySql.Data.MySqlClient.MySqlCommand
@@ -381,7 +381,7 @@ Public Class FaxQueue
     Private Function CreateEmailAutolog(ByVal EmailID As Integer, ByVal logUserID As Integer, ByVal logDescID As AutologDesc, _
                           Optional ByVal logExplaination As String = "", Optional ByRef logDate As Date = Nothing) As Boolean
         'Declarations
-        Dim Conn As New MySql.Data.MySqlClient.MySqlConnection(GetConnectionString(2))
+        Dim Conn As New MySql.Data.MySqlClient.MySqlConnection(GetConnectionString(ConnectionType.Server))
         Dim logAssignmentID As Long
         Dim strDate As String
         Dim Command As MySql.Data.MySqlClient.MySqlCommand

@@ -650,7 +650,7 @@ Public Class frmAlroniaEVBENORReports
             Dim result As VelviDex.DBResult = cnnServerConnection.SelectTable(SQL, True, False)
             Dim dt As DataTable = CType(result.result, DataTable)
             If result.success = False Then
-                If result.errorCode = 1 Then
+                If result.errorCode = DBErrorCode.UserAbort Then
                     Exit Sub
                 Else
                     Throw New System.Exception(result.errorMessage)

@@ -155,7 +155,7 @@ Public Class frmAlroniaReports
             If Not dbr.success Then
                 ' An errorCode of 1 returns silently. Any other failure, including a missing row,
                 ' is shown only in debug mode 1.
-                If dbr.errorCode = 1 Then
+                If dbr.errorCode = DBErrorCode.UserAbort Then
                     Exit Sub
                 Else
                     Throw New Exception(dbr.errorMessage)
@@ -332,7 +332,7 @@ Public Class frmAlroniaReports
         Dim sql As String = "Select * from LACAreas"
         Dim dbr As DBResult = cnnServerConnection.SelectTable(sql, True, False)
         If Not dbr.success Then
-            If dbr.errorCode = 1 Then
+            If dbr.errorCode = DBErrorCode.UserAbort Then
                 Exit Sub
             Else
                 Throw New Exception(dbr.errorMessage)
@@ -757,7 +757,7 @@ Public Class frmAlroniaReports
                 If Not auxDBR.success Then
                     ' An errorCode of 1 returns here after the CSV is written but before anything
                     ' is marked or stored.
-                    If auxDBR.errorCode = 1 Then
+                    If auxDBR.errorCode = DBErrorCode.UserAbort Then
                         Return tempTemp
                     Else
                         Throw New Exception(auxDBR.errorMessage)
@@ -828,7 +828,7 @@ Public Class frmAlroniaReports
             Dim ulasql As String = "Select AuxiliaryDetailID,PrimaryID from tbCompletions_AuxiliaryDetails inner join tbCompletions_Primary using(PrimaryID) inner join tbCompletions_Billing using(AuxiliaryDetailID) where DateCompleted is not null and isInvoiced=0 and UtilityID not in(2,3,5,17,71,82,175) and UtilityBillingCatiD in (1,3,13,15,16,17,18,23) and FieldValue>0 group by AuxiliaryDetailID"
             Dim lastlacDBR As DBResult = cnnServerConnection.SelectTable(ulasql, True, False)
             If Not lastlacDBR.success Then
-                If lastlacDBR.errorCode = 1 Then
+                If lastlacDBR.errorCode = DBErrorCode.UserAbort Then
                     Return temp
                 Else
                     Throw New Exception(lastlacDBR.errorMessage)
@@ -879,7 +879,7 @@ Public Class frmAlroniaReports
                 lastlacDBR = cnnServerConnection.SelectTable(Auxsql, lastlacDBR.success, False)
 
                 If Not lastlacDBR.success Then
-                    If lastlacDBR.errorCode = 1 Then
+                    If lastlacDBR.errorCode = DBErrorCode.UserAbort Then
                         Return temp
                     Else
                         Throw New Exception(lastlacDBR.errorMessage)

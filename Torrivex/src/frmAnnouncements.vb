@@ -112,7 +112,7 @@ Public Class frmAnnouncements
                 If result.success = True Then
                     dt = result.result
                 Else
-                    If result.errorCode = 1 Then
+                    If result.errorCode = DBErrorCode.UserAbort Then
                         Exit Sub
                     Else
                         Throw New Exception(result.errorMessage)

@@ -73,7 +73,7 @@ Public Class frmAutoDispatch
     End Sub
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        Dim conn As New MySql.Data.MySqlClient.MySqlConnection(GetConnectionString(2))
+        Dim conn As New MySql.Data.MySqlClient.MySqlConnection(GetConnectionString(ConnectionType.Server))
         Try
             conn.Open()
             For Each combo As ComboBox In ChangedCombos

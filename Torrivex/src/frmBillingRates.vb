@@ -56,7 +56,7 @@ Public Class frmBillingRates
                 "Select UtilityID, Type as 'RateType', OneRate, TwoRate, ThreeRate, FourRate, FiveRate,SixRate, OneOtherRate,CurbStopORBox,ProjectOneRate,ProjectTwoRate,ProjectThreeRate,ProjectFourRate,ProjectFiveRate,ProjectSixRate from tbBilling_Rates where utilityID =" & utilityID
             billingRatesResult = cnnServerConnection.SelectTable(sSQL, True, False)
             If billingRatesResult.success = False Then
-                If billingRatesResult.errorCode = 1 Then
+                If billingRatesResult.errorCode = DBErrorCode.UserAbort Then
                     ' Error code 1 leaves the grid untouched and returns False.
                     Exit Try
                 Else

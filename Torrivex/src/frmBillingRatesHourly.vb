@@ -58,7 +58,7 @@ Public Class frmBillingRatesHourly
 
             If Not res.success Then
                 ' Error code 1 returns False quietly, while any other failure goes to the Catch.
-                If res.errorCode = 1 Then
+                If res.errorCode = DBErrorCode.UserAbort Then
                     Return False
                 Else
                     Throw New Exception(res.errorMessage)
