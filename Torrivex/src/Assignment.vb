@@ -95,7 +95,7 @@ Friend Class Assignment
 
         '// Subclasses
 
-        If UserCategoryID = 1 Then
+        If UserCategoryID = UserCategoryType.Locator Then
             LoadSubCollection(AssignmentID, "tbCompletions_Documents", "AssignmentID", "DocumentID", "SupplementalDocument", docCollection, Nothing, Nothing)
             If UpdateOf <> "" And UpdateOfID <> 0 Then
                 LoadSubCollection(UpdateOfID, "tbCompletions_Documents", "AssignmentID", "DocumentID", "SupplementalDocument", docCollection, Nothing, Nothing)

@@ -35,12 +35,12 @@ Public Class backgroundCompletions
 
     Public Function LoadAssignment(ByVal assignmentID As Int64, ByVal primaryID As Int64) As Boolean
         Try
-            If UserCategoryID <> 1 AndAlso Not ProtectedTicketsCheck(assignmentID) Then Return False
+            If UserCategoryID <> UserCategoryType.Locator AndAlso Not ProtectedTicketsCheck(assignmentID) Then Return False
             Assignment = New Assignment
             Primary = Nothing
 
             Dim success As Boolean = False
-            If UserCategoryID = 1 Then
+            If UserCategoryID = UserCategoryType.Locator Then
                 success = Assignment.LoadRecord(assignmentID, primaryID)
             Else
                 success = Assignment.LoadRecordProcedure(assignmentID, primaryID)
@@ -128,7 +128,7 @@ Public Class backgroundCompletions
     End Sub
     Private Function ProtectedTicketsCheck(Optional ByVal AssignmentID As Long = 0) As Boolean
         Try
-            If UserCategoryID <> 1 Then
+            If UserCategoryID <> UserCategoryType.Locator Then
                 If AssignmentID = 0 Then AssignmentID = Assignment.GetFieldValue("AssignmentID")
                 Dim ownerID As Long = CheckTicketOwnership(AssignmentID)
                 If ownerID = 0 Then
@@ -207,7 +207,7 @@ Public Class backgroundCompletions
                 MsgBox("Due to an report generation error the system is unable to complete " & vbCrLf & "this ticket. Please contact your support personnel for " & vbCrLf & "assistance.  The ticket will not be marked as completed.", MsgBoxStyle.Critical, "ERROR: UNABLE TO UPDATE TICKET")
                 Throw New ApplicationException
             End If
-            If UserCategoryID = 1 Then
+            If UserCategoryID = UserCategoryType.Locator Then
                 AddSupplementalDocumentToLocalTable(Assignment.GetFieldValue("AssignmentID"), pdfFileName, "Completed Locate Document", True, 3)
             Else
                 AddSupplementalDocumentToSever(pdfFileName, Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & pdfFileName, True, "Completed Document", 3)
@@ -575,7 +575,7 @@ Public Class backgroundCompletions
                 Else
                     utilCount = 0
                 End If
-                Dim userIsNotOperator As Boolean = (UserCategoryID <> 1)
+                Dim userIsNotOperator As Boolean = (UserCategoryID <> UserCategoryType.Locator)
                 Dim noAutoClear As Integer
                 If Settings.ContainsKey(81) AndAlso Settings(81) <> 0 Then
                     noAutoClear = 0

@@ -274,7 +274,7 @@ Partial Class frmCompletions
     End Sub
 
     Private Sub bSiteMeetRequired_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles bSiteMeetRequired.Click
-        If UserCategoryID <> 1 Then
+        If UserCategoryID <> UserCategoryType.Locator Then
             Dim explanation As String
             Dim sResult As String = String.Empty
             Dim frm As New frmInput("Please provide an explanation for why you are altering the site meet required", "INPUT Explanation")
@@ -379,7 +379,7 @@ Partial Class frmCompletions
 
     Private Function ProtectedTicketsCheck(Optional ByVal AssignmentID As Long = 0) As Boolean
         Try
-            If UserCategoryID <> 1 Then
+            If UserCategoryID <> UserCategoryType.Locator Then
                 If AssignmentID = 0 Then
                     AssignmentID = Assignment.GetFieldValue("AssignmentID")
                 End If

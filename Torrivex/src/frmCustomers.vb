@@ -219,7 +219,7 @@ Public Class frmCustomers
             Dim newUpdateID As Long = cnn.SelectScalar("Select Max(UpdateNum) from tbAdmin_Excavators", True, False) + 1
 
             'USER Category must be able to edit (if TRUE it changes to non-editable)
-            If UserCategoryID = 1 Then '0:ADMIN, 1:USER, 2:REPORT ONLY
+            If UserCategoryID = UserCategoryType.Locator Then
                 sSQL &= "NotificationMethod=" & notifyChoice & ",LastChanged='" & cnn.ConvertDateAndTime(Now) & "', bfieldEdited = 1"
             Else
                 sSQL &= "NotificationMethod=" & notifyChoice & ", UpdateNum = " & newUpdateID
@@ -255,7 +255,7 @@ Public Class frmCustomers
             End If
 
             Dim bfieldEditedValue As Integer = 0
-            If UserCategoryID = 1 Then '0:ADMIN, 1:USER, 2:REPORT ONLY
+            If UserCategoryID = UserCategoryType.Locator Then
                 bfieldEditedValue = 1
             End If
 
@@ -270,7 +270,7 @@ Public Class frmCustomers
             Next
 
             'USER Category must be able to edit (if TRUE it changes to non-editable)
-            If UserCategoryID = 1 Then '0:ADMIN, 1:USER, 2:REPORT ONLY
+            If UserCategoryID = UserCategoryType.Locator Then
                 Dim newMaxExcavatorID As Long = cnn.SelectScalar("Select Max(ExcavatorID) from tbAdmin_Excavators", True, False)
                 sSQL = "INSERT INTO tbAdmin_Excavators (ExcavatorID," & txtFieldNames & "NotificationMethod,bFieldAdded,LastChanged,UpdateNum,isManuallyEntered) VALUES(" & (newMaxExcavatorID + 1) & "," & txtFieldValues & " " & notifyChoice & ",1,'" & cnn.ConvertDateAndTime(Now) & "'," & (newUpdateID + 1) & ",1);"
             Else
