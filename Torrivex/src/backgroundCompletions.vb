@@ -84,13 +84,13 @@ Public Class backgroundCompletions
                 cnn.ExecuteNonQuery("Update tbCompletions_Primary Set DateCompleted = '" & cnn.ConvertDateAndTime(Now) & "', UserID=0, CompletingLocatorID=" & UserID & " where PrimaryID = " & primaryID)
                 Assignment.SetFieldValue("CurrentLocatorID", 0)
                 cnn.ExecuteNonQuery("Update tbCompletions_Assignments Set CurrentLocatorID = 0 where AssignmentID = " & Assignment.GetFieldValue("AssignmentID"))
-                If (Settings.ContainsKey(15) AndAlso Settings(15) <> 0) = False Then
+                If (Settings.ContainsKey(SettingType.DontArchiveTickets) AndAlso Settings(SettingType.DontArchiveTickets) <> 0) = False Then
                     Primary.SetFieldValue("Archived", 1)
                     cnn.ExecuteNonQuery("Update tbCompletions_Primary Set Archived = 1 where PrimaryID = " & primaryID)
                 End If
 
                 Dim clearMessage As String = ""
-                If Settings.ContainsKey(78) AndAlso Settings(78) = 1 Then
+                If Settings.ContainsKey(SettingType.AddAuxClearMessageToTickets) AndAlso Settings(SettingType.AddAuxClearMessageToTickets) = 1 Then
                     Try
                         Dim auxilCollection As Collection = Primary.auxiliaryDetailsCollection
                         Dim clearItems As String = ""
@@ -570,7 +570,7 @@ Public Class backgroundCompletions
                     End If
                 Next
                 Dim utilCount As Integer
-                If Settings.ContainsKey(78) AndAlso Settings(78) = 1 Then
+                If Settings.ContainsKey(SettingType.AddAuxClearMessageToTickets) AndAlso Settings(SettingType.AddAuxClearMessageToTickets) = 1 Then
                     utilCount = 1
                 Else
                     utilCount = 0

@@ -364,7 +364,7 @@ Friend Class frmAuxiliaryDrawing
         If (Settings.ContainsKey(13) AndAlso Settings.Item(13) = 1) Then
             myDrawing.Colour = True
         End If
-        If (Settings.ContainsKey(28) AndAlso Settings.Item(28) = 1) Then
+        If (Settings.ContainsKey(SettingListType.RequireLocatingFor) AndAlso Settings.Item(SettingListType.RequireLocatingFor) = 1) Then
             myDrawing.LocatingFor = True
         End If
         If myDrawing.Visible Then myDrawing.btnCancel.PerformClick()
@@ -409,7 +409,7 @@ Friend Class frmAuxiliaryDrawing
             If (Settings.ContainsKey(13) AndAlso Settings.Item(13) = 1) Then                     'Check to see if the colour switch is true
                 myDrawing.Colour = True
             End If
-            If (Settings.ContainsKey(28) AndAlso Settings.Item(28) = 1) Then                     'Indicates whether or not we would like to switch Locating FOR message on and off.
+            If (Settings.ContainsKey(SettingListType.RequireLocatingFor) AndAlso Settings.Item(SettingListType.RequireLocatingFor) = 1) Then                     'Indicates whether or not we would like to switch Locating FOR message on and off.
                 myDrawing.LocatingFor = False
             End If
             If (Settings.ContainsKey(31) AndAlso Settings.Item(31) = 1) Then

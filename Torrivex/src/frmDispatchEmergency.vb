@@ -361,16 +361,16 @@ Public Class frmDispatchEmergency
 		Try
 			' Each optional fragment ends in ", " so it fits before the EntryDate column.
 			Dim InternalMapRef1 = ""
-			If modGV.Settings.ContainsKey(19) AndAlso modGV.Settings(19) = 1 Then
+			If modGV.Settings.ContainsKey(Setting.ShowMapRefInApps) AndAlso modGV.Settings(Setting.ShowMapRefInApps) = 1 Then
 				InternalMapRef1 = " tbCompletions_Assignments.InternalMapRef, "
 			End If
-			If modGV.Settings.ContainsKey(83) AndAlso modGV.Settings(83) = 1 Then
+			If modGV.Settings.ContainsKey(Setting.ShowTownshipInAppsPages) AndAlso modGV.Settings(Setting.ShowTownshipInAppsPages) = 1 Then
 				InternalMapRef1 += "tbCompletions_Assignments.Township, "
 			End If
 
 			Dim NNXSelect As String = ""
 			Dim NNXJoin As String = ""
-			If modGV.Settings.ContainsKey(37) AndAlso modGV.Settings(37) = 1 Then
+			If modGV.Settings.ContainsKey(EnumSettings.e_AreaVisibility) AndAlso modGV.Settings(EnumSettings.e_AreaVisibility) = 1 Then
 				NNXSelect = " DispatchNNX.AreaID, "
 				NNXJoin = " JOIN DispatchNNX on NNX = MapReference "
 			End If
@@ -472,7 +472,7 @@ Public Class frmDispatchEmergency
     Private Sub frmDispatchEmergencyScreen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             LoadColumnInformation()
-            If Not modGV.Settings.ContainsKey(37) OrElse modGV.Settings(37) = 0 Then
+            If Not modGV.Settings.ContainsKey(EnumSettings.e_AreaVisibility) OrElse modGV.Settings(EnumSettings.e_AreaVisibility) = 0 Then
                 AlwaysHiddenColumns.Add("Area")
                 AlwaysHiddenColumns.Add("ManagerArea")
             End If
@@ -490,11 +490,11 @@ Public Class frmDispatchEmergency
 
             ' These columns are selected only when their setting is 1, so adding them here after
             ' the first bind affects the menu and later binds.
-            If Not modGV.Settings.ContainsKey(19) OrElse modGV.Settings(19) = 0 Then
+            If Not modGV.Settings.ContainsKey(Setting.ShowMapRefInApps) OrElse modGV.Settings(Setting.ShowMapRefInApps) = 0 Then
                 AlwaysHiddenColumns.Add("InternalMapRef")
                 HiddenColumns.Add("InternalMapRef")
             End If
-            If Not modGV.Settings.ContainsKey(83) OrElse modGV.Settings(83) = 0 Then
+            If Not modGV.Settings.ContainsKey(Setting.ShowTownshipInAppsPages) OrElse modGV.Settings(Setting.ShowTownshipInAppsPages) = 0 Then
                 AlwaysHiddenColumns.Add("Township")
                 HiddenColumns.Add("Township")
             End If

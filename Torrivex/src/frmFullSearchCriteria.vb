@@ -85,7 +85,7 @@ Public Class frmFullSearchCriteria
 
             ' The customer list is only shown and filled when setting 72 is 1. Otherwise it stays
             ' empty and invisible.
-            If (Settings.ContainsKey(72) AndAlso Settings.Item(72) = 1) Then
+            If (Settings.ContainsKey(EnumSettings.e_CustomerName) AndAlso Settings.Item(EnumSettings.e_CustomerName) = 1) Then
                 Me.cbCustomers.Items.Add(objNew)
                 Me.cbCustomers.SelectedItem = objNew
                 Me.lblCustomers.Visible = True
@@ -105,7 +105,7 @@ Public Class frmFullSearchCriteria
             cbManagerArea.Items.Add(objNew)
             cbManagerArea.SelectedItem = objNew
 
-            If Settings.ContainsKey(37) AndAlso Settings.Item(37) = 1 Then
+            If Settings.ContainsKey(EnumSettings.e_AreaVisibility) AndAlso Settings.Item(EnumSettings.e_AreaVisibility) = 1 Then
                 cbArea.Visible = True
                 cbAreaExclude.Visible = True
                 lblArea.Visible = True
@@ -396,7 +396,7 @@ Public Class frmFullSearchCriteria
                 End If
             End If
 
-            If (Settings.ContainsKey(72) AndAlso Settings.Item(72) = 1) Then
+            If (Settings.ContainsKey(EnumSettings.e_CustomerName) AndAlso Settings.Item(EnumSettings.e_CustomerName) = 1) Then
                 If Not Me.cbCustomers.SelectedItem Is Nothing Then
                     objItem = CType(Me.cbCustomers.SelectedItem, ComboItem)
                     If objItem.ID <> -1 Then
