@@ -51,7 +51,7 @@ Public Class backgroundCompletions
                     Primary = Assignment.primaryCollection.Item(1)
                     If IsNothing(Primary) Then Throw New ArgumentException
                 End If
-                CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, 19, " ", Now)
+                CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, AutologType.Loaded_Ticket, " ", Now)
             Else
                 Assignment = Nothing
             End If
@@ -66,16 +66,16 @@ Public Class backgroundCompletions
         Try
             If Assignment IsNot Nothing AndAlso Primary IsNot Nothing Then
                 Dim tempLocateStatus As Integer = Assignment.GetFieldValue("LocateStatusID")
-                If Assignment.GetFieldValue("LocateTypeID") = 8 Then
-                    Assignment.SetFieldValue("LocateStatusID", 19)
+                If Assignment.GetFieldValue("LocateTypeID") = LocateCompletionModeTypes.Project Then
+                    Assignment.SetFieldValue("LocateStatusID", LocateStatusType.ProjectFinished)
                     Assignment.SetFieldValue("LocateStatusDesc", "PROJECT FINISHED")
                     cnn.ExecuteNonQuery("Update tbCompletions_Assignments Set LocateStatusID = 19 where AssignmentID = " & Assignment.GetFieldValue("AssignmentID"))
                 Else
-                    Assignment.SetFieldValue("LocateStatusID", 20)
+                    Assignment.SetFieldValue("LocateStatusID", LocateStatusType.LocateCompleted)
                     Assignment.SetFieldValue("LocateStatusDesc", "LOCATE COMPLETED")
                     cnn.ExecuteNonQuery("Update tbCompletions_Assignments Set LocateStatusID = 20 where AssignmentID = " & Assignment.GetFieldValue("AssignmentID"))
                 End If
-                CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, 9, Assignment.GetFieldValue("LocateStatusDesc") & " to Completed (Office Cleared) ", Now)
+                CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, AutologType.ChangeStatus, Assignment.GetFieldValue("LocateStatusDesc") & " to Completed (Office Cleared) ", Now)
                 Primary.SetFieldValue("DateCompleted", Now)
                 Primary.SetFieldValue("CompletingLocatorID", UserID)
                 Dim assignmentID As String = Assignment.GetFieldValue("AssignmentID")
@@ -208,9 +208,9 @@ Public Class backgroundCompletions
                 Throw New ApplicationException
             End If
             If UserCategoryID = UserCategoryType.Locator Then
-                AddSupplementalDocumentToLocalTable(Assignment.GetFieldValue("AssignmentID"), pdfFileName, "Completed Locate Document", True, 3)
+                AddSupplementalDocumentToLocalTable(Assignment.GetFieldValue("AssignmentID"), pdfFileName, "Completed Locate Document", True, SupplementalDocumentTypes.CompletionLocateDocument)
             Else
-                AddSupplementalDocumentToSever(pdfFileName, Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & pdfFileName, True, "Completed Document", 3)
+                AddSupplementalDocumentToSever(pdfFileName, Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & pdfFileName, True, "Completed Document", SupplementalDocumentTypes.CompletionLocateDocument)
             End If
         Else
             Throw New ApplicationException
@@ -266,7 +266,7 @@ Public Class backgroundCompletions
                     drw = dt.Rows(j)
                     newrow("FileName") = Application.StartupPath & "\Drawings\" & drw("DrawingID") & ".jpg"
                 End If
-                If Settings.ContainsKey(17) AndAlso Settings(17) = 1 AndAlso Assignment.GetFieldValue("CallTypeID") = 12 Then
+                If Settings.ContainsKey(17) AndAlso Settings(17) = 1 AndAlso Assignment.GetFieldValue("CallTypeID") = CallType.SewerLateral Then
                     newrow("LocatedAreaText") = "SEWER CLEARING WORK MUST NOT EXTEND OUTSIDE THE LOCATED AREA WITHOUT OBTAINING A FURTHER LOCATE"
                     newrow("CautionAreaText") = "Caution: Any changes to location or nature of work requires a new locate. Sewer clearing work must not extend outside the Located Area without a new locate. Privately owned services, including sewer service lines, within the located area have not been located - check with the service/property owner. For all Locate requests, including remarks contact, Ontario One Call at 1-800-400-2255 or www.on1call.com"
                     newrow("InfoAreaText") = "NOT VALID FOR EXCAVATION*" & vbCr & "TO BE USED FOR SEWER LINE CLEARING ONLY"
@@ -821,7 +821,7 @@ Public Class backgroundCompletions
             Else
                 desc = "Supplemental Document"
             End If
-            CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, 4, "", Now)
+            CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, AutologType.AddedDocument, "", Now)
             Dim newDocument As New DBFile
             Dim InsertNewDocumentStatement As String = "Insert into tbCompletions_Documents (DocumentID,AssignmentID,`CreationDate`,Description, FileName,DocumentTypeID,RequestNumber,bFieldAdded,isSendable,`File`) Values(?ID," & Assignment.GetFieldValue("ID") & ", NULL, """ & desc & """,""" & docFileName & """," & DocType & ", " & Assignment.GetFieldValue("RequestNumber") & " ,False," & isSendable & ",?File)"
             If Not newDocument.StoreFile(docFullPath, InsertNewDocumentStatement, "tbCompletions_Documents") Then Throw New Exception("The document could not be stored on the central server.")

@@ -19,21 +19,21 @@ Public Class frmChangeLocateStatus
                 ' default.
                 Case -1
                     Exit Sub
-                Case 12
+                Case LocateStatusType.NoShow
                     rbSelectNoShow.Checked = True
-                Case 15
+                Case LocateStatusType.ReadyForDispatching
                     rbSelectReadyForDispatching.Checked = True
-                Case 14
+                Case LocateStatusType.NotStarted
                     rbSelectNotStarted.Checked = True
-                Case 18
+                Case LocateStatusType.DigCompleted
                     rbSelectDigCompleted.Checked = True
-                Case 19
+                Case LocateStatusType.ProjectFinished
                     rbSelectProjectFinished.Checked = True
-                Case 20
+                Case LocateStatusType.LocateCompleted
                     rbSelectLocateCompleted.Checked = True
-                Case 21
+                Case LocateStatus.OnHold
                     rbSelectOnHold.Checked = True
-                Case 25 'office cancelled
+                Case LocateStatusType.OfficeCancelled 'office cancelled
                     rbOfficeCancelled.Checked = True
 
             End Select
@@ -51,28 +51,28 @@ Public Class frmChangeLocateStatus
             ' With no option checked, the status and description keep their earlier values,
             ' -1 and empty on first use.
             If rbSelectNoShow.Checked Then
-                selectedLocateStatus = 12
+                selectedLocateStatus = LocateStatusType.NoShow
                 selectedStatusDesc = "No Show"
             ElseIf rbSelectNotStarted.Checked Then
-                selectedLocateStatus = 14
+                selectedLocateStatus = LocateStatusType.NotStarted
                 selectedStatusDesc = "Not Started"
             ElseIf rbSelectReadyForDispatching.Checked Then
-                selectedLocateStatus = 15
+                selectedLocateStatus = LocateStatusType.ReadyForDispatching
                 selectedStatusDesc = "Ready for Dispatching"
             ElseIf rbSelectDigCompleted.Checked Then
-                selectedLocateStatus = 18
+                selectedLocateStatus = LocateStatusType.DigCompleted
                 selectedStatusDesc = "Dig Completed"
             ElseIf rbSelectProjectFinished.Checked Then
-                selectedLocateStatus = 19
+                selectedLocateStatus = LocateStatusType.ProjectFinished
                 selectedStatusDesc = "Project Finshed"
             ElseIf rbSelectLocateCompleted.Checked Then
-                selectedLocateStatus = 20
+                selectedLocateStatus = LocateStatusType.LocateCompleted
                 selectedStatusDesc = "Locate Completed"
             ElseIf rbSelectOnHold.Checked Then
-                selectedLocateStatus = 21
+                selectedLocateStatus = LocateStatus.OnHold
                 selectedStatusDesc = "On Hold"
             ElseIf rbOfficeCancelled.Checked Then
-                selectedLocateStatus = 25
+                selectedLocateStatus = LocateStatusType.OfficeCancelled
                 selectedStatusDesc = "OFFICE CANCELLED"
             End If
 

@@ -572,9 +572,9 @@ Public Class frmDispatchEmergency
             strSQLWhere = " WHERE CurrentLocatorID = 0 and (tbCompletions_Primary.Archived =" & False & _
                             " or tbCompletions_Primary.Archived is Null)  and tbCompletions_Assignments.LocateStatusID <> " & _
                             CInt(LocateStatus.OnHold) & _
-                            " and tbCompletions_Assignments.LocateStatusID <> " & CInt(26) & _
-                            " and tbCompletions_Assignments.LocateStatusID <> " & CInt(25) & _
-                            " and tbCompletions_Assignments.LocateStatusID <> " & CInt(15) & _
+                            " and tbCompletions_Assignments.LocateStatusID <> " & CInt(LocateStatusType.AssistanceNeeded) & _
+                            " and tbCompletions_Assignments.LocateStatusID <> " & CInt(LocateStatusType.OfficeCancelled) & _
+                            " and tbCompletions_Assignments.LocateStatusID <> " & CInt(LocateStatus.ReadyForDispatch) & _
                             " and tbCompletions_Primary.DateCompleted is null "
 
             dgvTicketOverviewScreen.DataSource = PopulateGrid(dgvTicketOverviewScreen, strSQLWhere)
@@ -655,7 +655,7 @@ Public Class frmDispatchEmergency
 
             CompletedDateValue3 = ", DateCompleted=Null "
 
-            CompletedDateValue1 = ", LocateStatusID=" & CInt(17)
+            CompletedDateValue1 = ", LocateStatusID=" & CInt(LocateStatus.DispatchedToLocator)
 
 
             CompletedDateValue2 = ", SubStatusID = (IF(SubStatusID = " & 4 & " OR SubStatusID = " & 10 & _
@@ -670,7 +670,7 @@ Public Class frmDispatchEmergency
                             " where " & vbNewLine & _
                             "tbCompletions_Assignments.AssignmentID = " & CLng(row.Cells("AssignmentID").Value)
                 cnnServerConnection.ExecuteNonQuery(strSQLCmd)
-                CreateNewAutolog(CInt(row.Cells("AssignmentID").Value), UserID, "6", "Assigned by " & UserName & " to " & UserName, Now, True)
+                CreateNewAutolog(CInt(row.Cells("AssignmentID").Value), UserID, LogDescription.AssignedBy, "Assigned by " & UserName & " to " & UserName, Now, True)
 
                 ' The primary record is updated only when the row has a SubNum value.
                 If tempPrimaryID <> String.Empty Then
