@@ -79,9 +79,8 @@ Public Class frmChangeLocateStatus
             ' Picking the current status again hides the form without asking.
             If selectedLocateStatus <> currLocateStatus Then
                 Dim retval As Integer = MsgBox("You have chosen to change the locate status " & vbCrLf & "to " & selectedStatusDesc & " Is this correct?", MsgBoxStyle.YesNo, "PLEASE VERIFY YOUR SELECTION")
-                ' 7 is the value MsgBox returns for No, so the dialog stays open for another
-                ' choice and bCancelled is cleared.
-                If retval = 7 Then
+                ' No keeps the dialog open for another choice and clears bCancelled.
+                If retval = MsgBoxResult.No Then
                     bCancelled = False
                     Exit Sub
                 End If
