@@ -44,7 +44,7 @@ Public Class frmChangeCallType
         Try
             ' Case -1 and any unlisted value leave the radio buttons as the designer set them.
             Select Case currCallType
-                Case -1
+                Case callType.nonAssigned
                 Case callType.Emergency
                     Me.rbSelectEmergency.Checked = True
                 Case callType.Priority0
