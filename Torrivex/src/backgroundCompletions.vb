@@ -163,7 +163,7 @@ Public Class backgroundCompletions
             Return 0
         End Try
     End Function
-    Private Sub MarkUtilitiesClear(ByVal PrimaryID As Long, Optional ByVal BillingCatID As Integer = 5)
+    Private Sub MarkUtilitiesClear(ByVal PrimaryID As Long, Optional ByVal BillingCatID As Integer = BillingCategories.CLEARED)
         For Each auxil As AuxiliaryDetail In Primary.auxiliaryDetailsCollection
             Dim billingCOl As Collection = auxil.billingCollection
             For Each billing As Billing In billingCOl
@@ -813,7 +813,7 @@ Public Class backgroundCompletions
         Finally
         End Try
     End Function
-    Private Function AddSupplementalDocumentToSever(ByRef docFileName As String, ByRef docFullPath As String, ByVal isSendable As Boolean, Optional ByVal Description As String = "", Optional ByVal DocType As Integer = 2) As Boolean
+    Private Function AddSupplementalDocumentToSever(ByRef docFileName As String, ByRef docFullPath As String, ByVal isSendable As Boolean, Optional ByVal Description As String = "", Optional ByVal DocType As Integer = SupplementalDocType.Supplemental) As Boolean
         Try
             Dim desc As String = String.Empty
             If isSendable Then
