@@ -41,7 +41,7 @@ Partial Module modUpload
         If layout.Rows.Count = 0 Then Return False
         Dim columns As New List(Of String)
         For Each col As DataRow In layout.Rows
-            ' A document's local row is the download's nine listed columns and File (modUpload.4): the server's Date stays there.
+            ' A document's local row is the download's nine listed columns and File (modUpload_CopyServerTableToLocalTable): the server's Date stays there.
             If tableName = "tbCompletions_Documents" AndAlso col("COLUMN_NAME") = "Date" Then Continue For
             Dim type As String
             Select Case CStr(col("DATA_TYPE")).ToLower
