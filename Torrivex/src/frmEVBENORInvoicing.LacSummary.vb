@@ -190,7 +190,7 @@ Partial Public Class frmEVBENORInvoicing
                             timeResult = timeOut.Subtract(timeIn)
                             ' Converts the time on site to decimal hours, for example 2 h 45 min
                             ' gives 2.75. Seconds are dropped.
-                            previousTicket("OnPremise") = CDbl(timeResult.Hours + (timeResult.Minutes / 60))
+                            previousTicket("OnPremise") = timeResult.Hours + (timeResult.Minutes / 60)
                         Else
                             previousTicket("OnPremise") = String.Empty
                         End If
@@ -234,7 +234,7 @@ Partial Public Class frmEVBENORInvoicing
                         Select Case callTypeID
                             Case 1
                                 numEmerged += 1
-                                If CBool(IsAfterHours(previousTicket("TransmitDate"))) = True Then
+                                If IsAfterHours(previousTicket("TransmitDate")) = True Then
                                     numAfterEmerg += 1
                                 Else
                                     numStandardEmerg += 1
@@ -541,7 +541,7 @@ Partial Public Class frmEVBENORInvoicing
                         timeOut = previousTicket("TimeOut")
                         timeResult = timeOut.Subtract(timeIn)
 
-                        previousTicket("OnPremise") = CDbl(timeResult.Hours + (timeResult.Minutes / 60))
+                        previousTicket("OnPremise") = timeResult.Hours + (timeResult.Minutes / 60)
                     Else
                         previousTicket("OnPremise") = String.Empty
 
@@ -586,7 +586,7 @@ Partial Public Class frmEVBENORInvoicing
                     Select Case callTypeID
                         Case 1
                             numEmerged += 1
-                            If CBool(IsAfterHours(previousTicket("TransmitDate"))) = True Then
+                            If IsAfterHours(previousTicket("TransmitDate")) = True Then
                                 numAfterEmerg += 1
                             Else
                                 numStandardEmerg += 1

@@ -174,7 +174,7 @@ Partial Public Class frmEVBENORInvoicing
 
         ' The grouping loop below only merges adjacent rows, so this ordering is what brings a
         ' job's rows together.
-        dtTable = CType(modGV.cnn.SelectTableOrdered(command, "DateCompleted,RequestNumber"), DataTable)
+        dtTable = modGV.cnn.SelectTableOrdered(command, "DateCompleted,RequestNumber")
 
         row = Nothing
         currentRequest = "-1"
