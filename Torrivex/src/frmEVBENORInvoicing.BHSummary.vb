@@ -53,7 +53,7 @@ Partial Public Class frmEVBENORInvoicing 'REALLY DISGUSTING CODE I WILL MANY TIM
                  " tbAdmin_Excavators ON tbCompletions_Assignments.ExcavatorID = tbAdmin_Excavators.ExcavatorID " & _
         " WHERE DateCompleted is not null and isInvoiced=0 and" & bhDate & whereClause & " and tbCompletions_AuxiliaryDetails.UtilityID = " & utilityID
 
-        Dim dtTickets As DataTable = CType(cnnServerConnection.SelectTable(strSQL, True, False), DataTable)
+        Dim dtTickets As DataTable = cnnServerConnection.SelectTable(strSQL, True, False)
 
         ' Returning early also keeps the IN list below from being "()". The result returned is the
         ' first query's empty table, not the summary table.

@@ -94,7 +94,7 @@ Partial Public Class frmEVBENORInvoicing
         ' The utility name is read once and copied into the single summary row for the report
         ' header.
         SQL = "Select UtilityName from tbAdmin_Utilities where UtilityID = " & UtilityID
-        utName = CType(cnn.SelectScalar(SQL, True, False), String)
+        utName = cnn.SelectScalar(SQL, True, False)
         row("UtilityName") = utName
 
         Try
@@ -518,7 +518,7 @@ Partial Public Class frmEVBENORInvoicing
                 " WHERE tbAdmin_UtilityPolygons.UtilityID = " & utilityID & " And tbCompletions_AssignmentPolygons.AssignmentID = " & assignmentID
                 ' Only the first value returned by the join is used if the assignment touches
                 ' several of the utility's polygons.
-                LocAreaCode = CType(cnn.SelectScalar(SQL, True, False), String)
+                LocAreaCode = cnn.SelectScalar(SQL, True, False)
             End If
 
             Return LocAreaCode

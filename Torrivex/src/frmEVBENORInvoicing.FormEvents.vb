@@ -183,7 +183,7 @@ Partial Public Class frmEVBENORInvoicing
     ''' a highest ID of 17 gives 18.
     ''' </summary>
     Private Sub frmAlroniaReports_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        _EVBENORTotalUtilities = CInt(Torrivex.cnnServerConnection.SelectScalar("Select max(UtilityID) +1 from tbAdmin_Utilities"))
+        _EVBENORTotalUtilities = Torrivex.cnnServerConnection.SelectScalar("Select max(UtilityID) +1 from tbAdmin_Utilities")
 
         ' Both dates start as today, so the default range is a single day.
         calStartDate.SelectedDate = Date.Now

@@ -92,7 +92,7 @@ Partial Public Class frmEVBENORInvoicing
             " WHERE DateCompleted is not null and isInvoiced=0 and" & strSQLnotDateCompleted & whereClause _
             & " and tbCompletions_AuxiliaryDetails.UtilityID = " & utilityID 'skip records with no completion date
 
-        dtRequests = CType(cnnServerConnection.SelectTable(strSQL, True, False), DataTable)
+        dtRequests = cnnServerConnection.SelectTable(strSQL, True, False)
         ' Returns the query result unchanged when nothing matches. This also keeps the IN list
         ' built below from being empty.
         If dtRequests.Rows.Count = 0 Then

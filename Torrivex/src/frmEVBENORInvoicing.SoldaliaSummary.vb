@@ -69,7 +69,7 @@ Partial Public Class frmEVBENORInvoicing
                 where & whereClause & _
                 " and tbCompletions_AuxiliaryDetails.UtilityID = " & utilityID
 
-        tbl = CType(cnnServerConnection.SelectTable(cmbstr, True, False), DataTable)
+        tbl = cnnServerConnection.SelectTable(cmbstr, True, False)
 
         ' With no matches, return the empty schema table; the ID list below would otherwise be
         ' "()".

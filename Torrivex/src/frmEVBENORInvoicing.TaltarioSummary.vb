@@ -124,7 +124,7 @@ Partial Public Class frmEVBENORInvoicing
 
 
         'EXECUTE QUERY
-        taskSelect = CType(modGV.cnnServerConnection.SelectTable(command, True, False), DataTable)
+        taskSelect = modGV.cnnServerConnection.SelectTable(command, True, False)
 
         ' With no matches the query table itself is returned, so the caller gets zero rows but the
         ' query's columns, not the report columns.

@@ -22,7 +22,7 @@ Partial Module modUpload
             Dim sql As String = "PRAGMA table_info(tbAdmin_Excavators);"
             dt = cnn.SelectTable(sql, True, False)
             If dt.Rows.Count >= 21 Then
-                dt = CType(cnn.SelectTable("Select * From tbAdmin_Excavators Where bFieldEdited = 1 And bFieldAdded = 0", True, False), DataTable)
+                dt = cnn.SelectTable("Select * From tbAdmin_Excavators Where bFieldEdited = 1 And bFieldAdded = 0", True, False)
                 If dt.Rows.Count > 0 Then
                     ' One UpdateNum serves every row in this pass: if the server maximum is 41,
                     ' every edited row gets 42.
