@@ -132,9 +132,7 @@ Partial Public Class frmEVBENORInvoicing
             ' Only buckets 1 to maxUtilities are written. With the default of 6 every UtilityN
             ' column is filled; with a smaller value the higher columns keep their 0.
             For i = 1 To maxUtilities
-                Dim strColumn As String = "Utility" & i
-
-                row(strColumn) = UtilityNames(i)
+                row("Utility" & i) = UtilityNames(i)
             Next
 
             ' The row is only added after the whole loop succeeds. On any exception the message

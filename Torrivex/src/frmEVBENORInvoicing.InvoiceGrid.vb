@@ -23,8 +23,7 @@ Partial Public Class frmEVBENORInvoicing
             Else
                 Dim qr As String
                 qr = "Select FieldValue from tbCompletions_PrimaryDetails inner join tbAdmin_PrimaryDetailFields using(PrimaryDetailsFieldID) where PrimaryID=" & PrimaryID & " and XSDFieldName='Incentive_Project' limit 0,1"
-                Dim val = cnnServerConnection.SelectScalar(qr, True, False)
-                Return val
+                Return cnnServerConnection.SelectScalar(qr, True, False)
             End If
 
         Catch ex As Exception

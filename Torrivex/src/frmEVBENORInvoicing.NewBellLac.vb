@@ -40,8 +40,6 @@ Partial Public Class frmEVBENORInvoicing
             Dim PsatsIncompCounter As Integer
             Dim counter As Integer
 
-            Dim s_dateComplete As Date
-
             Dim loadRow As DataRow
 
             Dim reader As DataTable
@@ -221,8 +219,7 @@ Partial Public Class frmEVBENORInvoicing
 
 
                     If Not IsDBNull(record("DateCompleted")) Then
-                        s_dateComplete = dtCompletion_1
-                        record("TimeCompleted") = (FormatDateTime(s_dateComplete, DateFormat.ShortTime))
+                        record("TimeCompleted") = (FormatDateTime(dtCompletion_1, DateFormat.ShortTime))
                     Else
                         record("TimeCompleted") = String.Empty
                     End If
@@ -600,8 +597,7 @@ Partial Public Class frmEVBENORInvoicing
                 record("NumOfUtilities") = Additionalcharges
 
                 If Not IsDBNull(record("DateCompleted")) Then
-                    s_dateComplete = dtCompletion_1
-                    record("TimeCompleted") = (FormatDateTime(s_dateComplete, DateFormat.ShortTime))
+                    record("TimeCompleted") = (FormatDateTime(dtCompletion_1, DateFormat.ShortTime))
                 Else
                     record("TimeCompleted") = String.Empty
                 End If

@@ -182,8 +182,7 @@ Partial Public Class frmEVBENORInvoicing
                     r1("NumOfUtilities") = EffectiveNumUtils
 
                     If IsDBNull(r1("DateCompleted")) = False Then
-                        Dim completeddate As Date = currentDateCompleted
-                        r1("TimeCompleted") = FormatDateTime(completeddate, DateFormat.ShortTime)
+                        r1("TimeCompleted") = FormatDateTime(currentDateCompleted, DateFormat.ShortTime)
                     Else
                         r1("TimeCompleted") = String.Empty
                     End If
@@ -491,8 +490,7 @@ Partial Public Class frmEVBENORInvoicing
                 r1("NumOfUtilities") = EffectiveNumUtils
 
                 If IsDBNull(r1("DateCompleted")) = False Then
-                    Dim completeddate As Date = currentDateCompleted
-                    r1("TimeCompleted") = FormatDateTime(completeddate, DateFormat.ShortTime)
+                    r1("TimeCompleted") = FormatDateTime(currentDateCompleted, DateFormat.ShortTime)
                 Else
                     r1("TimeCompleted") = String.Empty
                 End If

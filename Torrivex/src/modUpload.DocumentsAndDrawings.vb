@@ -353,8 +353,7 @@ Partial Module modUpload
         Try
             ' SelectScalar takes the AssignmentID from the first matching row.
             Dim sql As String = "Select AssignmentID from tbCompletions_AssignmentDetailDrawings inner join tbCompletions_Primary on tbCompletions_AssignmentDetailDrawings.PrimaryID =tbCompletions_Primary.PrimaryID where tbCompletions_Primary.PrimaryID=" & PrimaryId
-            Dim AssignmentID As Long = cnn.SelectScalar(sql, True, False)
-            Return AssignmentID
+            Return cnn.SelectScalar(sql, True, False)
         Catch ex As Exception
             ' Nothing becomes 0 for a Long, which the caller reads as not found.
             Return Nothing

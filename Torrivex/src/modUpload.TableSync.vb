@@ -47,9 +47,8 @@ Partial Module modUpload
                 If IsDBNull(row.Item("FieldValue")) Then
                     strSQL = "Update " & tableName & " set FieldValue = NULL where " & primaryKey & "=" & row.Item(primaryKey)
                 Else
-                    Dim strFieldValue As Object = row.Item("FieldValue")
                     strSQL = "Update " & tableName & " set FieldValue = @FieldValue where " & primaryKey & "=" & row.Item(primaryKey)
-                    lstParameters.Add("@FieldValue", strFieldValue.ToString())
+                    lstParameters.Add("@FieldValue", row.Item("FieldValue").ToString())
                 End If
                 If cnnServerConnection.ExecuteParameterizedNonQuery(strSQL, lstParameters, False) = -1 Then Throw New Exception(strSQL)
             Next
@@ -155,8 +154,7 @@ Partial Module modUpload
                             strSQL &= fieldName & "=" & "@" & fieldName & ","
                             lstUpdates.Add("@" & fieldName, cnnServerConnection.ConvertDateAndTime(CDate(row.Item(fieldName))))
                             Dim strExcavationUpdatedSQL As String = "Select Explaination from tbCompletions_Autolog where AssignmentID=" & row.Item("AssignmentID") & " and DescID=1 order by logDate desc limit 0,1"
-                            Dim explanation As String = cnn.SelectScalar(strExcavationUpdatedSQL, True, False)
-                            strDateChangedExplanation = explanation
+                            strDateChangedExplanation = cnn.SelectScalar(strExcavationUpdatedSQL, True, False)
                             bQueueDateChanged = True
                         End If
                     Else
