@@ -232,43 +232,43 @@ Partial Public Class frmEVBENORInvoicing
                             dataLac.Tables(0).Rows.Add(previousTicket)
                         End If
                         Select Case callTypeID
-                            Case 1
+                            Case CallTypes.Emergency
                                 numEmerged += 1
                                 If IsAfterHours(previousTicket("TransmitDate")) = True Then
                                     numAfterEmerg += 1
                                 Else
                                     numStandardEmerg += 1
                                 End If
-                            Case 2, 3, 4, 5, 6
+                            Case CallTypes.Highpriority To CallTypes.EmergencyEvening
                                 ' A standard, project or priority ticket counts as revised when
                                 ' its original excavation date differs from the renegotiated one.
                                 If dateArriveString <> requestedBeforeString Then
                                     numRevisedPriority += 1
                                 End If
                                 numPriority = numPriority + 1
-                            Case 8
+                            Case CallTypes.Project
                                 If dateArriveString <> requestedBeforeString Then
                                     numRevisedProjects += 1
                                 End If
                                 numProjects += 1
-                            Case 7
+                            Case CallTypes.Standard
                                 If dateArriveString <> requestedBeforeString Then
                                     numRevisedStandard += 1
                                 End If
                                 numStandard = numStandard + 1
-                            Case 12
+                            Case CallTypes.SewerLateral
                                 numsewer = numsewer + 1
                         End Select
                         total += 1
 
                         ' Work-date lates for call types 7 to 10. Type 9 is always marked Y above,
                         ' so in practice only Standard, Project and Planning tickets land here.
-                        If previousTicket("LocatedBeforeWorkBeginDate") = "N" And (callTypeID >= 7) And (callTypeID < 11) Then
+                        If previousTicket("LocatedBeforeWorkBeginDate") = "N" And (callTypeID >= CallTypes.Standard) And (callTypeID < CallTypes.EveningShift) Then
                             regularLates = regularLates + 1
                             lateMessage = lateMessage & vbNewLine & requestNumber
                         End If
 
-                        If previousTicket("LocatedBeforeWorkBeginDate") = "N" And (callTypeID >= 2) And (callTypeID <= 6) Then
+                        If previousTicket("LocatedBeforeWorkBeginDate") = "N" And (callTypeID >= CallTypes.Highpriority) And (callTypeID <= CallTypes.EmergencyEvening) Then
                             PriorityLates += 1
                         End If
 
@@ -340,16 +340,16 @@ Partial Public Class frmEVBENORInvoicing
                 ' Sets the ticket type and, for types that have a work-begin deadline, whether it
                 ' was located in time. Emergency, Private and SewerLateral are always Y.
                 Select Case CInt(currentTicket("CallTypeID"))
-                    Case 1
+                    Case CallTypes.Emergency
                         previousTicket("TicketType") = "Emergency"
                         previousTicket("LocatedBeforeWorkBeginDate") = "Y"
-                    Case 9
+                    Case CallTypes.Private
                         previousTicket("TicketType") = "Private"
                         previousTicket("LocatedBeforeWorkBeginDate") = "Y"
-                    Case 12
+                    Case CallTypes.SewerLateral
                         previousTicket("TicketType") = "SewerLateral"
                         previousTicket("LocatedBeforeWorkBeginDate") = "Y"
-                    Case 8
+                    Case CallTypes.Project
                         previousTicket("TicketType") = "Project"
                         ' Both dates were stored as short dates, so their times are gone and the
                         ' difference is whole days in minutes. Completed on 3 May with a
@@ -360,14 +360,14 @@ Partial Public Class frmEVBENORInvoicing
                         Else
                             previousTicket("LocatedBeforeWorkBeginDate") = "N"
                         End If
-                    Case 7
+                    Case CallTypes.Standard
                         previousTicket("TicketType") = "Standard"
                         If DateDiff(DateInterval.Minute, CDate(previousTicket("DateCompleted")), CDate(previousTicket("RenegotiatedDate"))) > 0 Then
                             previousTicket("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             previousTicket("LocatedBeforeWorkBeginDate") = "N"
                         End If
-                    Case 2, 3, 4, 5, 6
+                    Case CallTypes.Highpriority To CallTypes.EmergencyEvening
                         previousTicket("TicketType") = "Priority"
                         Dim completedDate As Date = CDate(previousTicket("DateCompleted"))
                         Dim renegotiatedDate As Date = CDate(previousTicket("RenegotiatedDate"))
@@ -378,7 +378,7 @@ Partial Public Class frmEVBENORInvoicing
                         Else
                             previousTicket("LocatedBeforeWorkBeginDate") = "N"
                         End If
-                    Case 10
+                    Case CallTypes.Planning
                         previousTicket("TicketType") = "Planning"
                         If DateDiff(DateInterval.Minute, CDate(previousTicket("DateCompleted")), CDate(previousTicket("RenegotiatedDate"))) > 0 Then
                             previousTicket("LocatedBeforeWorkBeginDate") = "Y"
@@ -584,33 +584,33 @@ Partial Public Class frmEVBENORInvoicing
 
 
                     Select Case callTypeID
-                        Case 1
+                        Case CallTypes.Emergency
                             numEmerged += 1
                             If IsAfterHours(previousTicket("TransmitDate")) = True Then
                                 numAfterEmerg += 1
                             Else
                                 numStandardEmerg += 1
                             End If
-                        Case 2, 3, 4, 5, 6
+                        Case CallTypes.Highpriority To CallTypes.EmergencyEvening
 
                             If dateArriveString <> requestedBeforeString Then
                                 numRevisedPriority += 1
                             End If
                             numPriority = numPriority + 1
-                        Case 8
+                        Case CallTypes.Project
 
                             If dateArriveString <> requestedBeforeString Then
                                 numRevisedProjects += 1
                             End If
                             numProjects += 1
-                        Case 7
+                        Case CallTypes.Standard
 
                             If dateArriveString <> requestedBeforeString Then
                                 numRevisedStandard += 1
                             End If
                             numStandard = numStandard + 1
 
-                        Case 12
+                        Case CallTypes.SewerLateral
 
                             numsewer = numsewer + 1
 
@@ -620,11 +620,11 @@ Partial Public Class frmEVBENORInvoicing
 
                     total += 1
 
-                    If previousTicket("LocatedBeforeWorkBeginDate") = "N" And (callTypeID >= 7) And (callTypeID < 11) Then
+                    If previousTicket("LocatedBeforeWorkBeginDate") = "N" And (callTypeID >= CallTypes.Standard) And (callTypeID < CallTypes.EveningShift) Then
                         regularLates = regularLates + 1
                         lateMessage = lateMessage & vbNewLine & requestNumber
                     End If
-                    If previousTicket("LocatedBeforeWorkBeginDate") = "N" And (callTypeID >= 2) And (callTypeID <= 6) Then
+                    If previousTicket("LocatedBeforeWorkBeginDate") = "N" And (callTypeID >= CallTypes.Highpriority) And (callTypeID <= CallTypes.EmergencyEvening) Then
                         PriorityLates += 1
                     End If
 

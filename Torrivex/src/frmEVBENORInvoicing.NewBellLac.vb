@@ -300,7 +300,7 @@ Partial Public Class frmEVBENORInvoicing
                     End If
 
                     Select Case CallType
-                        Case 1
+                        Case CallTypes.Emergency
                             totalEmerg += 1
                             Dim After5OrSat As Boolean = IsAfterHours(dtCompletion_2)
 
@@ -314,7 +314,7 @@ Partial Public Class frmEVBENORInvoicing
 
                             End If
 
-                        Case 2, 3, 4, 5, 6
+                        Case CallTypes.Highpriority To CallTypes.EmergencyEvening
                             ' By now these hold the "yyyy-MM-dd" work begin and renegotiated
                             ' dates, so a ticket counts as renegotiated when the two days differ.
                             If dtStartDate <> dtEndDate Then
@@ -322,19 +322,19 @@ Partial Public Class frmEVBENORInvoicing
                             End If
                             totalPriority += 1
 
-                        Case 8
+                        Case CallTypes.Project
                             If dtStartDate <> dtEndDate Then
                                 totalProjectRenegotiated += 1
                             End If
                             totalProject += 1
 
-                        Case 7
+                        Case CallTypes.Standard
                             If dtStartDate <> dtEndDate Then
                                 totalStandardRenegotiated += 1
                             End If
                             totalstandard += 1
 
-                        Case 12
+                        Case CallTypes.SewerLateral
                             totalsewerlat += 1
 
                     End Select
@@ -343,13 +343,13 @@ Partial Public Class frmEVBENORInvoicing
 
                     ' Call types 7 to 10 count as exempt lates. Types 2 to 6 count as priority
                     ' lates.
-                    If record("LocatedBeforeWorkBeginDate") = "N" And CallType >= 7 And CallType < 11 Then
+                    If record("LocatedBeforeWorkBeginDate") = "N" And CallType >= CallTypes.Standard And CallType < CallTypes.EveningShift Then
                         ticketexemptcounter += 1
                         ' LastRequestNum still holds the number of the ticket being finalised,
                         ' because it is reassigned only after this block.
                         narr += vbNewLine & LastRequestNum
                     End If
-                    If record("LocatedBeforeWorkBeginDate") = "N" And CallType >= 2 And CallType <= 6 Then
+                    If record("LocatedBeforeWorkBeginDate") = "N" And CallType >= CallTypes.Highpriority And CallType <= CallTypes.EmergencyEvening Then
                         LatesCounter += 1
                     End If
                     If Not IsDBNull(record("EmergArrivedWithinTwoHrs")) Then
@@ -421,18 +421,18 @@ Partial Public Class frmEVBENORInvoicing
                 record("Address") = ct("LocateAddress")
 
                 Select Case CInt(ct("CallTypeID"))
-                    Case 1
+                    Case CallTypes.Emergency
                         record("TicketType") = "Emergency"
                         ' Emergency, private and sewer lateral tickets are always "Y", so they
                         ' never count as late.
                         record("LocatedBeforeWorkBeginDate") = "Y"
-                    Case 9
+                    Case CallTypes.Private
                         record("TicketType") = "Private"
                         record("LocatedBeforeWorkBeginDate") = "Y"
-                    Case 12
+                    Case CallTypes.SewerLateral
                         record("TicketType") = "SewerLateral"
                         record("LocatedBeforeWorkBeginDate") = "Y"
-                    Case 8
+                    Case CallTypes.Project
                         record("TicketType") = "Project"
                         ' Both values are date-only strings, so this is a day-level test. Example:
                         ' completed the day before renegotiation gives 1440 > 0, so Y. Completed
@@ -443,7 +443,7 @@ Partial Public Class frmEVBENORInvoicing
                             record("LocatedBeforeWorkBeginDate") = "N"
                         End If
 
-                    Case 7
+                    Case CallTypes.Standard
                         record("TicketType") = "Standard"
                         If DateDiff(DateInterval.Minute, record("DateCompleted"), record("RenegotiatedDate")) > 0 Then
                             record("LocatedBeforeWorkBeginDate") = "Y"
@@ -451,7 +451,7 @@ Partial Public Class frmEVBENORInvoicing
                             record("LocatedBeforeWorkBeginDate") = "N"
                         End If
 
-                    Case 2, 3, 4, 5, 6
+                    Case CallTypes.Highpriority To CallTypes.EmergencyEvening
                         record("TicketType") = "Priority"
                         Dim dtCompleted As Date
                         Dim dtRenegotiated As Date
@@ -464,7 +464,7 @@ Partial Public Class frmEVBENORInvoicing
                         Else
                             record("LocatedBeforeWorkBeginDate") = "N"
                         End If
-                    Case 10
+                    Case CallTypes.Planning
                         record("TicketType") = "Planning"
                         If DateDiff(DateInterval.Minute, record("DateCompleted"), record("RenegotiatedDate")) > 0 Then
                             record("LocatedBeforeWorkBeginDate") = "Y"
@@ -664,7 +664,7 @@ Partial Public Class frmEVBENORInvoicing
                 End If
 
                 Select Case CallType
-                    Case 1
+                    Case CallTypes.Emergency
                         totalEmerg += 1
                         Dim After5OrSat As Boolean = IsAfterHours(dtCompletion_2)
 
@@ -678,25 +678,25 @@ Partial Public Class frmEVBENORInvoicing
 
                         End If
 
-                    Case 2, 3, 4, 5, 6
+                    Case CallTypes.Highpriority To CallTypes.EmergencyEvening
                         If dtStartDate <> dtEndDate Then
                             totalPriorityRenegotiated += 1
                         End If
                         totalPriority += 1
 
-                    Case 8
+                    Case CallTypes.Project
                         If dtStartDate <> dtEndDate Then
                             totalProjectRenegotiated += 1
                         End If
                         totalProject += 1
 
-                    Case 7
+                    Case CallTypes.Standard
                         If dtStartDate <> dtEndDate Then
                             totalStandardRenegotiated += 1
                         End If
                         totalstandard += 1
 
-                    Case 12
+                    Case CallTypes.SewerLateral
                         totalsewerlat += 1
 
                 End Select
@@ -704,11 +704,11 @@ Partial Public Class frmEVBENORInvoicing
                 ticketscounter += 1
 
                 If Not IsDBNull(record("LocatedBeforeWorkBeginDate")) Then
-                    If record("LocatedBeforeWorkBeginDate") = "N" And CallType >= 7 And CallType < 11 Then
+                    If record("LocatedBeforeWorkBeginDate") = "N" And CallType >= CallTypes.Standard And CallType < CallTypes.EveningShift Then
                         ticketexemptcounter += 1
                         narr += vbNewLine & LastRequestNum
                     End If
-                    If record("LocatedBeforeWorkBeginDate") = "N" And CallType >= 2 And CallType <= 6 Then
+                    If record("LocatedBeforeWorkBeginDate") = "N" And CallType >= CallTypes.Highpriority And CallType <= CallTypes.EmergencyEvening Then
                         LatesCounter += 1
                     End If
                 End If

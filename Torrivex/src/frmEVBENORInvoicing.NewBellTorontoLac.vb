@@ -273,12 +273,12 @@ Partial Public Class frmEVBENORInvoicing
 
                     ' Call type IDs 7 through 10 are counted here, and each ticket number is
                     ' appended on its own line.
-                    If (r1("LocatedBeforeWorkBeginDate") = "N") And currentCallTypeID >= 7 And currentCallTypeID < 11 Then
+                    If (r1("LocatedBeforeWorkBeginDate") = "N") And currentCallTypeID >= modGV.CallTypes.Standard And currentCallTypeID < modGV.CallTypes.EveningShift Then
                         NA_MA_CH_Count = NA_MA_CH_Count + 1
                         sBuilder = sBuilder & vbNewLine & currentTicketNumber
                     End If
                     ' Call type IDs 2 through 6 inclusive.
-                    If (r1("LocatedBeforeWorkBeginDate") = "N") And currentCallTypeID >= 2 And currentCallTypeID <= 6 Then
+                    If (r1("LocatedBeforeWorkBeginDate") = "N") And currentCallTypeID >= modGV.CallTypes.Highpriority And currentCallTypeID <= modGV.CallTypes.EmergencyEvening Then
                         BTsub = BTsub + 1
                     End If
                     If Not IsDBNull(r1("EmergArrivedWithinTwoHrs")) Then
@@ -564,11 +564,11 @@ Partial Public Class frmEVBENORInvoicing
                 totalUTs += 1
 
                 If Not IsDBNull(r1("LocatedBeforeWorkBeginDate")) Then
-                    If (r1("LocatedBeforeWorkBeginDate") = "N") And currentCallTypeID >= 7 And currentCallTypeID < 11 Then
+                    If (r1("LocatedBeforeWorkBeginDate") = "N") And currentCallTypeID >= modGV.CallTypes.Standard And currentCallTypeID < modGV.CallTypes.EveningShift Then
                         NA_MA_CH_Count = NA_MA_CH_Count + 1
                         sBuilder = sBuilder & vbNewLine & currentTicketNumber
                     End If
-                    If (r1("LocatedBeforeWorkBeginDate") = "N") And currentCallTypeID >= 2 And currentCallTypeID <= 6 Then
+                    If (r1("LocatedBeforeWorkBeginDate") = "N") And currentCallTypeID >= modGV.CallTypes.Highpriority And currentCallTypeID <= modGV.CallTypes.EmergencyEvening Then
                         BTsub = BTsub + 1
                     End If
                 End If

@@ -222,7 +222,7 @@ Partial Public Class frmEVBENORInvoicing
                         ' CallTypeID here is the previous ticket's type. Type 1 is emergency,
                         ' split by IsAfterHours on its transmit time.
                         Select Case CallTypeID
-                            Case 1
+                            Case CallTypes.Emergency
                                 numEmerg = numEmerg + 1
                                 Dim emergIsAfterHour As Boolean = IsAfterHours(InvoicingRows.Item("TransmitDate"))
                                 If emergIsAfterHour = True Then
@@ -231,7 +231,7 @@ Partial Public Class frmEVBENORInvoicing
                                     numStandardEmerg = numStandardEmerg + 1
                                 End If
 
-                            Case 2, 3, 4, 5, 6 'priority 5
+                            Case CallTypes.Highpriority To CallTypes.EmergencyEvening 'priority 5
                                 ' Both values are short-date strings, so a revision counts only
                                 ' when the date differs, not just the time.
                                 If WorkBeginDate <> RevisedWorkBeginDate Then
@@ -239,19 +239,19 @@ Partial Public Class frmEVBENORInvoicing
                                 End If
                                 numPriority = numPriority + 1
 
-                            Case 8 'project
+                            Case CallTypes.Project 'project
                                 If WorkBeginDate <> RevisedWorkBeginDate Then
                                     numProjectsRevised = numProjectsRevised + 1
                                 End If
                                 numProjects = numProjects + 1
 
-                            Case 7 'standard
+                            Case CallTypes.Standard 'standard
                                 If WorkBeginDate <> RevisedWorkBeginDate Then
                                     numStandardRevised = numStandardRevised + 1
                                 End If
                                 numStandard = numStandard + 1
 
-                            Case 12 'sewer lateral
+                            Case CallTypes.SewerLateral 'sewer lateral
                                 numSever = numSever + 1
                         End Select
                         TotalNumTickets = TotalNumTickets + 1
@@ -259,11 +259,11 @@ Partial Public Class frmEVBENORInvoicing
                         ' Types 7 to 10 count as lates, and their request number is added to
                         ' cstring. Priority types 2 to 6 are counted separately below. Private
                         ' tickets are always "Y", so they never count here.
-                        If InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N" And CallTypeID >= 7 And CallTypeID < 11 Then
+                        If InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N" And CallTypeID >= CallTypes.Standard And CallTypeID < CallTypes.EveningShift Then
                             lates = lates + 1
                             cstring = cstring + vbCrLf + CStr(locNewRequestNum)
                         End If
-                        If InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N" And CallTypeID >= 2 And CallTypeID <= 6 Then
+                        If InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N" And CallTypeID >= CallTypes.Highpriority And CallTypeID <= CallTypes.EmergencyEvening Then
                             numPriorityLates = numPriorityLates + 1
                         End If
                         If Not IsDBNull(InvoicingRows.Item("EmergArrivedWithinTwoHrs")) Then
@@ -333,30 +333,30 @@ Partial Public Class frmEVBENORInvoicing
                 End If
 
                 Select Case CInt(locFirstRow.Item("CallTypeID"))
-                    Case 1
+                    Case CallTypes.Emergency
                         InvoicingRows.Item("TicketType") = "Emergency"
                         InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "Y"
-                    Case 9 'private locate
+                    Case CallTypes.Private 'private locate
                         InvoicingRows.Item("TicketType") = "Private"
                         InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "Y"
-                    Case 12
+                    Case CallTypes.SewerLateral
                         InvoicingRows.Item("TicketType") = "SewerLateral"
                         InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "Y"
-                    Case 8
+                    Case CallTypes.Project
                         InvoicingRows.Item("TicketType") = "Project"
                         If DateDiff(DateInterval.Minute, InvoicingRows.Item("DateCompleted"), InvoicingRows.Item("RenegotiatedDate")) > 0 Then
                             InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N"
                         End If
-                    Case 7
+                    Case CallTypes.Standard
                         InvoicingRows.Item("TicketType") = "Standard"
                         If DateDiff(DateInterval.Minute, InvoicingRows.Item("DateCompleted"), InvoicingRows.Item("RenegotiatedDate")) > 0 Then
                             InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N"
                         End If
-                    Case 2 To 6
+                    Case CallTypes.Highpriority To CallTypes.EmergencyEvening
                         InvoicingRows.Item("TicketType") = "Priority"
                         Dim CompletedTime As Date = InvoicingRows.Item("DateCompleted")
                         Dim RevisedTime As Date = InvoicingRows.Item("RenegotiatedDate")
@@ -369,7 +369,7 @@ Partial Public Class frmEVBENORInvoicing
                         Else
                             InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N"
                         End If
-                    Case 10 'planning
+                    Case CallTypes.Planning 'planning
                         InvoicingRows.Item("TicketType") = "Planning"
                         If DateDiff(DateInterval.Minute, InvoicingRows.Item("DateCompleted"), InvoicingRows.Item("RenegotiatedDate")) > 0 Then
                             InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "Y"
@@ -569,7 +569,7 @@ Partial Public Class frmEVBENORInvoicing
                 End If
 
                 Select Case CallTypeID
-                    Case 1
+                    Case CallTypes.Emergency
                         numEmerg = numEmerg + 1
                         Dim emergIsAfterHour As Boolean = IsAfterHours(InvoicingRows.Item("TransmitDate"))
                         If emergIsAfterHour = True Then
@@ -578,34 +578,34 @@ Partial Public Class frmEVBENORInvoicing
                             numStandardEmerg = numStandardEmerg + 1
                         End If
 
-                    Case 2, 3, 4, 5, 6 'priority 5
+                    Case CallTypes.Highpriority To CallTypes.EmergencyEvening 'priority 5
                         If WorkBeginDate <> RevisedWorkBeginDate Then
                             numPriorityRevised = numPriorityRevised + 1
                         End If
                         numPriority = numPriority + 1
 
-                    Case 8 'project
+                    Case CallTypes.Project 'project
                         If WorkBeginDate <> RevisedWorkBeginDate Then
                             numProjectsRevised = numProjectsRevised + 1
                         End If
                         numProjects = numProjects + 1
 
-                    Case 7 'standard
+                    Case CallTypes.Standard 'standard
                         If WorkBeginDate <> RevisedWorkBeginDate Then
                             numStandardRevised = numStandardRevised + 1
                         End If
                         numStandard = numStandard + 1
 
-                    Case 12 'sewer lateral
+                    Case CallTypes.SewerLateral 'sewer lateral
                         numSever = numSever + 1
                 End Select
                 TotalNumTickets = TotalNumTickets + 1
 
-                If InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N" And CallTypeID >= 7 And CallTypeID < 11 Then
+                If InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N" And CallTypeID >= CallTypes.Standard And CallTypeID < CallTypes.EveningShift Then
                     lates = lates + 1
                     cstring = cstring + vbCrLf + CStr(locNewRequestNum)
                 End If
-                If InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N" And CallTypeID >= 2 And CallTypeID <= 6 Then
+                If InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N" And CallTypeID >= CallTypes.Highpriority And CallTypeID <= CallTypes.EmergencyEvening Then
                     numPriorityLates = numPriorityLates + 1
                 End If
                 If Not IsDBNull(InvoicingRows.Item("EmergArrivedWithinTwoHrs")) Then
