@@ -158,7 +158,7 @@ Partial Module modUpload
                             bQueueDateChanged = True
                         End If
                     Else
-                        If (row.Item("CallTypeID") <> 9 AndAlso FieldNamesNotAllowedToUploadIfUpdatedOnServer.Contains(fieldName)) Then
+                        If (row.Item("CallTypeID") <> CallType.PrivateCall AndAlso FieldNamesNotAllowedToUploadIfUpdatedOnServer.Contains(fieldName)) Then
                             'if it is not of calltype 9, then we do not upload
 
                         ElseIf IsDBNull(row.Item(fieldName)) Then

@@ -302,19 +302,19 @@ Partial Module modUpload
                         CallStatusUpdate = False
 
                         CreatedByID = UnassignedUserID
-                        StatusIDUpdate = 26
+                        StatusIDUpdate = LocateStatusType.AssistanceNeeded
 
                     ElseIf TicketRow("LocateStatusID") = LocateStatusType.InTheField Then
                         CallStatusUpdate = False
                         CreatedByID = UserID
-                        StatusIDUpdate = 17
+                        StatusIDUpdate = LocateStatusType.DispatchedToLocator
 
                     ElseIf TicketRow("LocateStatusID") = LocateStatusType.LocateOnGoing Then
                         ' An ongoing locate gets a new primary with copied details on the server,
                         ' so the project continues on a fresh record.
                         CallStatusUpdate = shouldArchive(TicketRow("AssignmentID"))
                         CreatedByID = UserID
-                        StatusIDUpdate = 24
+                        StatusIDUpdate = LocateStatusType.LocateOnGoing
 
                         'I need to duplicate the the ongoing project.....
                         'First the Primary
@@ -562,7 +562,7 @@ Partial Module modUpload
     ''' </summary>
     Private Function shouldArchive(ByVal AssignmentID As Long) As Boolean
         Try
-            If Settings.ContainsKey(15) AndAlso Settings(15) = 1 Then Return False
+            If Settings.ContainsKey(SettingType.DontArchiveTickets) AndAlso Settings(SettingType.DontArchiveTickets) = 1 Then Return False
 
 
             Dim TicketNotificationMethodExcavator As Integer = CType(MySql.Data.MySqlClient.MySqlHelper.ExecuteScalar(ServerConnectionString, "Select NotificationMethod from tbAdmin_Excavators inner join tbCompletions_Assignments on  tbCompletions_Assignments.ExcavatorID = tbAdmin_Excavators.ExcavatorID where AssignmentID=" & AssignmentID), Integer)
