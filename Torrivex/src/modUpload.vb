@@ -107,21 +107,21 @@ Partial Module modUpload
             Dim uploadSuccess As Boolean
             Dim UnassignedTickets As DataTable
             Dim CallStatusUpdate As Boolean
-            Dim TicketNumbers As String
+            Dim TicketUpdateSQL As String
             Dim StatusIDUpdate As String
             Dim res As DBResult
             Dim sql As String
             Dim CreatedByID As Integer
-            Dim lowBattery As Boolean
+            Dim ownsTickets As Boolean
 
             Try
-                ' lowBattery holds the ownership check result here. False aborts before anything
+                ' ownsTickets holds the ownership check result here. False aborts before anything
                 ' is written to the server.
-                lowBattery = True
+                ownsTickets = True
                 cnnServerConnection.ManualOpen(False)
-                lowBattery = VerifyTicketOwnership()
+                ownsTickets = VerifyTicketOwnership()
                 cnnServerConnection.ManualClose()
-                If lowBattery = False Then
+                If ownsTickets = False Then
                     MsgBox("There has been one or more issue with your upload.  The system is unable " & vbCrLf & "to upload your work at this time.  Please contact office dispatch or " & vbCrLf & "support personnel to rectify the problems.", MsgBoxStyle.Critical, "ERROR: UPLOAD FAILURE")
                     Return False
                 End If
@@ -283,7 +283,7 @@ Partial Module modUpload
                     StatusIDUpdate = UnassignedTickets.Rows(0).Item("LocateStatusID")
                 End If
 
-                TicketNumbers = String.Empty
+                TicketUpdateSQL = String.Empty
                 For Each TicketRow As DataRow In UnassignedTickets.Rows
 
                     ' Completed tickets go back to the unassigned user and queue a
@@ -334,9 +334,9 @@ Partial Module modUpload
                     ' A multi-table UPDATE changes the assignment and its primary row in one
                     ' statement. The Boolean concatenates as True/False, which MySQL accepts as
                     ' 1/0.
-                    TicketNumbers = "Update tbCompletions_Assignments a, tbCompletions_Primary b set a.CurrentLocatorID = " & CreatedByID & ", a.LocateStatusID = " & StatusIDUpdate & ", b.Archived = " & CallStatusUpdate & " where a.AssignmentID = " & TicketRow("AssignmentID") & " And b.PrimaryID = " & TicketRow("PrimaryID")
-                    If cnnServerConnection.ExecuteNonQuery(TicketNumbers) = False Then
-                        Throw New Exception(TicketNumbers)
+                    TicketUpdateSQL = "Update tbCompletions_Assignments a, tbCompletions_Primary b set a.CurrentLocatorID = " & CreatedByID & ", a.LocateStatusID = " & StatusIDUpdate & ", b.Archived = " & CallStatusUpdate & " where a.AssignmentID = " & TicketRow("AssignmentID") & " And b.PrimaryID = " & TicketRow("PrimaryID")
+                    If cnnServerConnection.ExecuteNonQuery(TicketUpdateSQL) = False Then
+                        Throw New Exception(TicketUpdateSQL)
                     End If
                     ' An autolog entry is written only for tickets that have an excavator.
                     If TicketRow("ExcavatorID") <> 0 Then
@@ -450,12 +450,12 @@ Partial Module modUpload
     ''' </summary>
     Public Sub CleanDocumentsFolder(ByVal FolderName As String, ByVal days As Integer)
         Dim FolderPath As String = Application.StartupPath & "\" & FolderName
-        Dim DoreturnInfo As New IO.DirectoryInfo(FolderPath)
+        Dim FolderInfo As New IO.DirectoryInfo(FolderPath)
 
         Dim oSWFile As IO.FileInfo
         Dim oSWDir As IO.DirectoryInfo
 
-        For Each oSWFile In DoreturnInfo.GetFiles
+        For Each oSWFile In FolderInfo.GetFiles
             If (Now() - oSWFile.LastWriteTime).Days > days Then
                 Try
                     oSWFile.Delete()
@@ -465,7 +465,7 @@ Partial Module modUpload
             End If
         Next
 
-        For Each oSWDir In DoreturnInfo.GetDirectories
+        For Each oSWDir In FolderInfo.GetDirectories
             If (Now() - oSWDir.LastWriteTime).Days > days Then
                 Try
                     CleanDocumentsFolder(FolderName & "\" & oSWDir.Name, days)
@@ -486,13 +486,13 @@ Partial Module modUpload
     ''' </summary>
     Public Sub CleanDrawingsFolder(ByVal FolderName As String, ByVal days As Integer)
         Dim FolderPath As String = Application.StartupPath & "\" & FolderName
-        Dim DoreturnInfo As New IO.DirectoryInfo(FolderPath)
+        Dim FolderInfo As New IO.DirectoryInfo(FolderPath)
 
         Dim oSWFile As IO.FileInfo
 
         cnn.ManualOpen(True)
 
-        For Each oSWFile In DoreturnInfo.GetFiles
+        For Each oSWFile In FolderInfo.GetFiles
             If (Now() - oSWFile.LastWriteTime).Days > days Then
                 If IsNumeric(oSWFile.Name) Then
                     cnn.ExecuteNonQuery("Delete from tbCompletions_AssignmentDetailDrawings Where DrawingID = " & oSWFile.Name)
