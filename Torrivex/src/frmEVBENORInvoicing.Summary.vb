@@ -311,7 +311,7 @@ Partial Public Class frmEVBENORInvoicing
                         drNext("Type") = "EMERGENCY"
                     End If
                 Case modGV.CallType.SewerLateral
-                    'A706 We now have to check to see if this is a sewer lat and if it is after hours
+                    'We now have to check to see if this is a sewer lat and if it is after hours
                     Dim afterHours As Boolean = IsAfterHours(transmitDate)
                     If afterHours Then
                         drNext("Type") = "AFTER HOURS EMERGENCY"
@@ -369,17 +369,17 @@ Partial Public Class frmEVBENORInvoicing
                         Or dr("UtilityBillingCatID") = modGV.BillingCategories.OC _
                         Or dr("UtilityBillingCatID") = modGV.BillingCategories.FieldClear _
                         Or dr("UtilityBillingCatID") = modGV.BillingCategories.V Then
-                        'A213 Adds V to Other 
+                        'Adds V to Other 
                         'add to other
                         clear += dr("FieldValue")
                     ElseIf dr("UtilityBillingCatID") = modGV.BillingCategories.CB Then
                         'add to CB
                         curb += dr("FieldValue")
                     ElseIf dr("UtilityBillingCatID") = modGV.BillingCategories.Reassign Then
-                        'A749 Billable Rescheduled Location
+                        'Billable Rescheduled Location
                         reassign += dr("FieldValue")
                     ElseIf dr("UtilityBillingCatID") = modGV.BillingCategories.UnassumedFC Then
-                        'A831 UnassumedFCs
+                        'UnassumedFCs
                         UnassumedFC += dr("FieldValue")
                     Else
                         ' Unmarked clears are counted twice: once in UnmarkedNum and again in the
