@@ -182,7 +182,7 @@ Partial Public Class frmEVBENORInvoicing
     ''' The highest UtilityID plus one, so IDs from 0 up to the highest fit as indexes. For example,
     ''' a highest ID of 17 gives 18.
     ''' </summary>
-    Private Sub frmAlroniaReports_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmEVBENORInvoicing_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         _EVBENORTotalUtilities = Torrivex.cnnServerConnection.SelectScalar("Select max(UtilityID) +1 from tbAdmin_Utilities")
 
         ' Both dates start as today, so the default range is a single day.

@@ -58,7 +58,7 @@ Partial Public Class frmEVBENORInvoicing
         End Try
     End Function
 
-    Private Sub gridInvoices_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gridInvoices.CellDoubleClick
+    Private Sub gridInvoices_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gridInvoices.CellDoubleClick
         Try
             Select Case e.ColumnIndex
                 Case 1
