@@ -146,7 +146,7 @@ Partial Public Class frmEVBENORInvoicing
         Dim ti As Integer = 0         'temp integer
 
         Dim curNumUtil As Integer = 0
-        Dim birful As Boolean = True
+        Dim billable As Boolean = True
         Dim newBillingCat As Boolean = False
         Dim nextRowNdx As Integer = 0
         If (table.Rows.Count() > 0) Then
@@ -169,7 +169,7 @@ Partial Public Class frmEVBENORInvoicing
 
                 'if there was no "work" don't add record
                 If ((curUtility <> 0 Or clear <> 0 Or curb <> 0 Or reassign <> 0 Or Unmarked <> 0 _
-                    Or UnassumedFC <> 0) And birful = True) Then
+                    Or UnassumedFC <> 0) And billable = True) Then
                     'set utility and bill(cu) to 0
                     'we do this to clear out data from previous iterations
                     drNext("OneUtility") = 0
@@ -255,7 +255,7 @@ Partial Public Class frmEVBENORInvoicing
                             drNext("SixUtility") = curUtility
                             drNext("SixBill") = curUtility * billingRate
                         Case Else
-                            MsgBox("Error, invalid number of utilities:" & totalUt & " units:" & curUtility & " other:" & clear & " bill:" & birful)
+                            MsgBox("Error, invalid number of utilities:" & totalUt & " units:" & curUtility & " other:" & clear & " bill:" & billable)
                     End Select
 
                     ' drNext came from NewRow on this same table and is added once per group.
@@ -268,14 +268,14 @@ Partial Public Class frmEVBENORInvoicing
 
             'reset variables
             curUtility = 0
-            ' Counters start over for every group, and birful returns to True so an excluded group
+            ' Counters start over for every group, and billable returns to True so an excluded group
             ' does not drop the next one.
             clear = 0
             curb = 0
             reassign = 0
             Unmarked = 0
             UnassumedFC = 0
-            birful = True
+            billable = True
             newBillingCat = False
 
             For ii = 0 To utilities.Length - 1
@@ -360,7 +360,7 @@ Partial Public Class frmEVBENORInvoicing
                         Or dr("UtilityBillingCatID") = modGV.BillingCategories.LookupCleared) _
                         And (Not IsDBNull(dr("FieldValue")) AndAlso dr("FieldValue") = 1) Then
                         'do not bill this
-                        birful = False
+                        billable = False
 
                     ElseIf dr("UtilityBillingCatID") = modGV.BillingCategories.MARKED _
                     Or dr("UtilityBillingCatID") = modGV.BillingCategories.CLEARED Then 'MARKED = CLEARED in this instance
@@ -415,7 +415,7 @@ Partial Public Class frmEVBENORInvoicing
             End If
             'if there was no "work" don't add record
             If ((curUtility <> 0 Or clear <> 0 Or curb <> 0 Or reassign <> 0 Or Unmarked <> 0 _
-                Or UnassumedFC <> 0) And birful = True) Then
+                Or UnassumedFC <> 0) And billable = True) Then
                 'set utility and bill(cu) to 0
                 'we do this to clear out data from previous iterations
                 drNext("OneUtility") = 0
