@@ -116,7 +116,7 @@ Partial Public Class frmEVBENORInvoicing 'REALLY DISGUSTING CODE I WILL MANY TIM
         Dim unmarkedClear As Integer = 0
         Dim otherCount As Integer = 0
         Dim utilCount As Integer = 0
-        Dim affirmative As Boolean = True
+        Dim billable As Boolean = True
         Dim i2 As Integer = 0
         For i2 = 0 To utilitiesAdded.Length - 1
             utilitiesAdded(i2) = 0
@@ -141,24 +141,24 @@ Partial Public Class frmEVBENORInvoicing 'REALLY DISGUSTING CODE I WILL MANY TIM
 
                 '**********************if current record has more than 6 utilities, reduce it to 6 utilities******************
                 'get current number of locates processed
-                Dim i3 As Integer = 0
+                Dim utilityCount As Integer = 0
                 ' Only the flags at the listed utility IDs are summed; flags at other indices
                 ' never change the count. Each flag is 0 or 1, so the sum is at most 8 before the
                 ' cap. Flags at 42, 46 and 57 give 3, which bills in the Three columns.
                 For i2 = 56 To 59
-                    i3 += utilitiesAdded(i2) 'increment number of locates that should be in circle of time
+                    utilityCount += utilitiesAdded(i2) 'increment number of locates that should be in circle of time
                 Next
-                i3 += utilitiesAdded(42)
-                i3 += utilitiesAdded(46)
-                i3 += utilitiesAdded(50)
-                i3 += utilitiesAdded(54)
+                utilityCount += utilitiesAdded(42)
+                utilityCount += utilitiesAdded(46)
+                utilityCount += utilitiesAdded(50)
+                utilityCount += utilitiesAdded(54)
                 ' After the cap, the 6 To 9 case only ever sees 6. A count of 0 falls to Case
                 ' Else, and the row is still added with every utility column at zero.
-                If (i3 > 6) Then
-                    i3 = 6
+                If (utilityCount > 6) Then
+                    utilityCount = 6
                 End If
                 'add current data to datatable    
-                If (((numUtilAdded <> 0) = True Or otherNum <> 0 Or curbNum <> 0 Or reassignNum <> 0 Or unmarkedClear <> 0) And affirmative = True) Then
+                If (((numUtilAdded <> 0) = True Or otherNum <> 0 Or curbNum <> 0 Or reassignNum <> 0 Or unmarkedClear <> 0) And billable = True) Then
                     ' Every count and bill column is set, so columns no branch below writes hold 0
                     ' instead of null.
                     cdCurrent.Item("OneUtility") = 0
@@ -183,11 +183,11 @@ Partial Public Class frmEVBENORInvoicing 'REALLY DISGUSTING CODE I WILL MANY TIM
                     cdCurrent.Item("UnmarkedBill") = 0
                     ' Each rate depends on the utility, the capped utility count and the Type text
                     ' set when the ticket began.
-                    Dim rateUnit As Double = GetBillingRate(utilityID, i3, cdCurrent.Item("Type"), RateType.Units, False)
-                    Dim rateDesc As Double = GetBillingRate(utilityID, i3, cdCurrent.Item("Type"), RateType.Other, False)
-                    Dim rateCurb As Double = GetBillingRate(utilityID, i3, cdCurrent.Item("Type"), RateType.Curb, False)
-                    Dim rateReassign As Double = GetBillingRate(utilityID, i3, cdCurrent.Item("Type"), RateType.Reassign, False)
-                    Dim rateUnmarkedClear As Double = GetBillingRate(utilityID, i3, cdCurrent.Item("Type"), RateType.UnmarkedClear, False)
+                    Dim rateUnit As Double = GetBillingRate(utilityID, utilityCount, cdCurrent.Item("Type"), RateType.Units, False)
+                    Dim rateDesc As Double = GetBillingRate(utilityID, utilityCount, cdCurrent.Item("Type"), RateType.Other, False)
+                    Dim rateCurb As Double = GetBillingRate(utilityID, utilityCount, cdCurrent.Item("Type"), RateType.Curb, False)
+                    Dim rateReassign As Double = GetBillingRate(utilityID, utilityCount, cdCurrent.Item("Type"), RateType.Reassign, False)
+                    Dim rateUnmarkedClear As Double = GetBillingRate(utilityID, utilityCount, cdCurrent.Item("Type"), RateType.UnmarkedClear, False)
                     'check billing errors
                     If rateUnit = -1 Or rateDesc = -1 Then
                         MsgBox("Error in computing rate. Unable to complete request")
@@ -196,7 +196,7 @@ Partial Public Class frmEVBENORInvoicing 'REALLY DISGUSTING CODE I WILL MANY TIM
                     ' / is floating-point division here. With otherNum 3 and otherCount 1, the
                     ' clear count is 1.5 and the bill is 1.5 times rateDesc. Clears are billed
                     ' only when exactly one listed utility was located.
-                    If (i3 = 1) Then
+                    If (utilityCount = 1) Then
                         cdCurrent.Item("ClearNum") = otherNum / (otherCount + 1)
                         cdCurrent.Item("ClearBill") = (otherNum / (otherCount + 1)) * rateDesc
                     Else
@@ -210,7 +210,7 @@ Partial Public Class frmEVBENORInvoicing 'REALLY DISGUSTING CODE I WILL MANY TIM
                     cdCurrent.Item("UnmarkedNum") = unmarkedClear
                     cdCurrent.Item("UnmarkedBill") = unmarkedClear * rateUnmarkedClear
                     ' Units go into the column matching the capped utility count.
-                    Select Case (i3) 'set the values according to number of utilities covered
+                    Select Case (utilityCount) 'set the values according to number of utilities covered
                         Case 1
                             cdCurrent.Item("OneUtility") = numUtilAdded
                             cdCurrent.Item("OneBill") = numUtilAdded * rateUnit
@@ -230,7 +230,7 @@ Partial Public Class frmEVBENORInvoicing 'REALLY DISGUSTING CODE I WILL MANY TIM
                             cdCurrent.Item("SixUtility") = numUtilAdded
                             cdCurrent.Item("SixBill") = numUtilAdded * rateUnit
                         Case Else
-                            MsgBox("Error, invalid number of utilities:" & i3 & " units:" & numUtilAdded & " other:" & otherNum & " bill:" & affirmative)
+                            MsgBox("Error, invalid number of utilities:" & utilityCount & " units:" & numUtilAdded & " other:" & otherNum & " bill:" & billable)
                     End Select
                     SumTable.Rows.Add(cdCurrent)    'add summary information on non-matching utility to datatable
                 End If
@@ -246,7 +246,7 @@ Partial Public Class frmEVBENORInvoicing 'REALLY DISGUSTING CODE I WILL MANY TIM
             curbNum = 0
             reassignNum = 0
             unmarkedClear = 0
-            affirmative = True
+            billable = True
             ' The per-utility flags must be cleared too, or a utility seen on the previous ticket
             ' would raise this ticket's count.
             For i2 = 0 To utilitiesAdded.Length - 1
@@ -326,7 +326,7 @@ Partial Public Class frmEVBENORInvoicing 'REALLY DISGUSTING CODE I WILL MANY TIM
                     ' A NotApplicable or PreviouslyCharged value of 1 suppresses the whole ticket,
                     ' whatever else was counted.
                     If (row.Item("UtilityBillingCatID") = modGV.BillingCategories.NotApplicable Or row.Item("UtilityBillingCatID") = modGV.BillingCategories.PreviouslyCharged) And (Not IsDBNull(row.Item("FieldValue")) AndAlso row.Item("FieldValue") = 1) Then
-                        affirmative = False
+                        billable = False
                     ElseIf (row.Item("UtilityBillingCatID") = modGV.BillingCategories.MARKED Or row.Item("UtilityBillingCatID") = modGV.BillingCategories.CLEARED) Then
                         'Do Not Count
                     ElseIf (row.Item("UtilityBillingCatID") = modGV.BillingCategories.FC Or row.Item("UtilityBillingCatID") = modGV.BillingCategories.OC Or row.Item("UtilityBillingCatID") = modGV.BillingCategories.FieldClear Or row.Item("UtilityBillingCatID") = modGV.BillingCategories.V) Then
@@ -356,19 +356,19 @@ Partial Public Class frmEVBENORInvoicing 'REALLY DISGUSTING CODE I WILL MANY TIM
         If (Not (cdCurrent Is Nothing)) Then
             '**********************if current record has more than 6 utilities, reduce it to 6 utilities******************
             'get current number of locates processed
-            Dim i3 As Integer = 0
+            Dim utilityCount As Integer = 0
             For i2 = 56 To 59
-                i3 += utilitiesAdded(i2) 'increment number of locates that should be in circle of time
+                utilityCount += utilitiesAdded(i2) 'increment number of locates that should be in circle of time
             Next
-            i3 += utilitiesAdded(42)
-            i3 += utilitiesAdded(46)
-            i3 += utilitiesAdded(50)
-            i3 += utilitiesAdded(54)
-            If (i3 > 6) Then
-                i3 = 6
+            utilityCount += utilitiesAdded(42)
+            utilityCount += utilitiesAdded(46)
+            utilityCount += utilitiesAdded(50)
+            utilityCount += utilitiesAdded(54)
+            If (utilityCount > 6) Then
+                utilityCount = 6
             End If
             'add current data to datatable    
-            If (((numUtilAdded <> 0) = True Or otherNum <> 0 Or curbNum <> 0 Or reassignNum <> 0 Or unmarkedClear <> 0) And affirmative = True) Then
+            If (((numUtilAdded <> 0) = True Or otherNum <> 0 Or curbNum <> 0 Or reassignNum <> 0 Or unmarkedClear <> 0) And billable = True) Then
                 cdCurrent.Item("OneUtility") = 0
                 cdCurrent.Item("TwoUtility") = 0
                 cdCurrent.Item("ThreeUtility") = 0
@@ -389,17 +389,17 @@ Partial Public Class frmEVBENORInvoicing 'REALLY DISGUSTING CODE I WILL MANY TIM
                 cdCurrent.Item("ReassignBill") = 0
                 cdCurrent.Item("UnmarkedNum") = 0
                 cdCurrent.Item("UnmarkedBill") = 0
-                Dim rateUnit As Double = GetBillingRate(utilityID, i3, cdCurrent.Item("Type"), RateType.Units, False)
-                Dim rateDesc As Double = GetBillingRate(utilityID, i3, cdCurrent.Item("Type"), RateType.Other, False)
-                Dim rateCurb As Double = GetBillingRate(utilityID, i3, cdCurrent.Item("Type"), RateType.Curb, False)
-                Dim rateReassign As Double = GetBillingRate(utilityID, i3, cdCurrent.Item("Type"), RateType.Reassign, False)
-                Dim rateUnmarkedClear As Double = GetBillingRate(utilityID, i3, cdCurrent.Item("Type"), RateType.UnmarkedClear, False)
+                Dim rateUnit As Double = GetBillingRate(utilityID, utilityCount, cdCurrent.Item("Type"), RateType.Units, False)
+                Dim rateDesc As Double = GetBillingRate(utilityID, utilityCount, cdCurrent.Item("Type"), RateType.Other, False)
+                Dim rateCurb As Double = GetBillingRate(utilityID, utilityCount, cdCurrent.Item("Type"), RateType.Curb, False)
+                Dim rateReassign As Double = GetBillingRate(utilityID, utilityCount, cdCurrent.Item("Type"), RateType.Reassign, False)
+                Dim rateUnmarkedClear As Double = GetBillingRate(utilityID, utilityCount, cdCurrent.Item("Type"), RateType.UnmarkedClear, False)
                 'check billing errors
                 If rateUnit = -1 Or rateDesc = -1 Then
                     MsgBox("Error in computing rate. Unable to complete request")
                     Return Nothing
                 End If
-                If (i3 = 1) Then
+                If (utilityCount = 1) Then
                     cdCurrent.Item("ClearNum") = otherNum / (otherCount + 1)
                     cdCurrent.Item("ClearBill") = (otherNum / (otherCount + 1)) * rateDesc
                 Else
@@ -412,7 +412,7 @@ Partial Public Class frmEVBENORInvoicing 'REALLY DISGUSTING CODE I WILL MANY TIM
                 cdCurrent.Item("ReassignBill") = reassignNum * rateReassign
                 cdCurrent.Item("UnmarkedNum") = unmarkedClear
                 cdCurrent.Item("UnmarkedBill") = unmarkedClear * rateUnmarkedClear
-                Select Case (i3) 'set the values according to number of utilities covered
+                Select Case (utilityCount) 'set the values according to number of utilities covered
                     Case 1
                         cdCurrent.Item("OneUtility") = numUtilAdded
                         cdCurrent.Item("OneBill") = numUtilAdded * rateUnit
