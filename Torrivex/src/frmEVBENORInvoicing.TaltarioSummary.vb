@@ -18,7 +18,7 @@ Partial Public Class frmEVBENORInvoicing
 
 
         'DECLARE LOCAL VARIABLES
-        Dim objLocString As String = " DateCompleted < '" & enddate.Year & "-" & enddate.Month & "-" & enddate.Day & "  00:00:00'"
+        Dim dateCondition As String = " DateCompleted < '" & enddate.Year & "-" & enddate.Month & "-" & enddate.Day & "  00:00:00'"
 
         Dim dtTable As DataTable
 
@@ -56,13 +56,13 @@ Partial Public Class frmEVBENORInvoicing
 
         Dim counter As Integer
         Dim tempRow As DataRow
-        Dim auxIdList As StringBuilder
+        Dim primaryIdList As StringBuilder
         Dim idcount As Integer
         Dim temp As String
         Dim tempTable As DataTable
 
-        Dim solohydro As Boolean
-        Dim soloother As Boolean
+        Dim emergencyAfterHours As Boolean
+        Dim sewerAfterHours As Boolean
         Dim soloequal As Boolean
 
         Dim NumUtilities As Integer
@@ -75,14 +75,14 @@ Partial Public Class frmEVBENORInvoicing
         Dim ClearedQuantity As Integer
 
 
-        Dim NumUtilitiesMinusOne As Integer
+        Dim lastNumUtilities As Integer
         Dim scenarioA As Boolean
         Dim scenarioB As Boolean
         Dim scenarioC As Boolean
         Dim idx As Integer
 
         Dim IsMUNI As Integer
-        Dim CallDateMUNI As Date
+        Dim transmitDate As Date
 
         'DECODE DELIMITER
         temp = ""
@@ -120,7 +120,7 @@ Partial Public Class frmEVBENORInvoicing
         " tbCompletions_AuxiliaryDetails.UtilityID = tbAdmin_Utilities.UtilityID) ON " & _
         " tbLogin_Users.UserID = tbCompletions_Primary.CompletingLocatorID) INNER JOIN " & _
         " tbAdmin_Excavators ON tbCompletions_Assignments.ExcavatorID = tbAdmin_Excavators.ExcavatorID " & _
-        " WHERE DateCompleted is not null and isInvoiced=0 and " & objLocString & whereClause & " and tbCompletions_AuxiliaryDetails.UtilityID = " & utilityID
+        " WHERE DateCompleted is not null and isInvoiced=0 and " & dateCondition & whereClause & " and tbCompletions_AuxiliaryDetails.UtilityID = " & utilityID
 
 
         'EXECUTE QUERY
@@ -133,16 +133,16 @@ Partial Public Class frmEVBENORInvoicing
         End If
 
         'CLEANSE QUERY OF DUPLICATE PRIMARIES
-        auxIdList = New StringBuilder
+        primaryIdList = New StringBuilder
         ' Builds "(id1,id2,...)" for the IN clause. The empty-result return above guarantees at
         ' least one id, so the Remove only drops the trailing comma. Repeated ids are harmless
         ' inside IN.
-        auxIdList.Append("(")
+        primaryIdList.Append("(")
         For Each selectedRow As DataRow In taskSelect.Rows
-            auxIdList.Append(selectedRow("PrimaryID") & ",")
+            primaryIdList.Append(selectedRow("PrimaryID") & ",")
         Next
-        auxIdList.Remove(auxIdList.Length - 1, 1)
-        auxIdList.Append(")")
+        primaryIdList.Remove(primaryIdList.Length - 1, 1)
+        primaryIdList.Append(")")
         ' Same joins, but without the isInvoiced and UtilityID filters. This fetches every
         ' utility's details on the selected primaries, which is what lets each job's utility count
         ' be taken.
@@ -170,7 +170,7 @@ Partial Public Class frmEVBENORInvoicing
        " tbCompletions_AuxiliaryDetails.UtilityID = tbAdmin_Utilities.UtilityID) ON " & _
        " tbLogin_Users.UserID = tbCompletions_Primary.CompletingLocatorID) INNER JOIN " & _
        " tbAdmin_Excavators ON tbCompletions_Assignments.ExcavatorID = tbAdmin_Excavators.ExcavatorID " & _
-       " WHERE DateCompleted is not null and " & objLocString & whereClause & " and tbCompletions_Primary.PrimaryID in " & auxIdList.ToString()
+       " WHERE DateCompleted is not null and " & dateCondition & whereClause & " and tbCompletions_Primary.PrimaryID in " & primaryIdList.ToString()
 
         ' The grouping loop below only merges adjacent rows, so this ordering is what brings a
         ' job's rows together.
@@ -323,7 +323,7 @@ Partial Public Class frmEVBENORInvoicing
             currentCompletionDate = CType(dtTable.Rows(count)("DateCompleted"), Date)
             currentRequest = dtTable.Rows(count)("RequestNumber")
             ' TransmitDate, not CallDate, decides after-hours. A DBNull there throws on this cast.
-            CallDateMUNI = CType(dtTable.Rows(count)("TransmitDate"), Date)
+            transmitDate = CType(dtTable.Rows(count)("TransmitDate"), Date)
             currentDateCompleted = CType(dtTable.Rows(count)("DateCompleted"), Date)
             ' The Type text set below is the call-type argument passed to GetBillingRate, so
             ' changing these strings changes which rate is requested.
@@ -334,15 +334,15 @@ Partial Public Class frmEVBENORInvoicing
             row("Type") = "ERROR"
             ' Emergency and SewerLateral calls share the same two emergency types.
             If eCallType = CallType.Emergency Then
-                solohydro = IsAfterHours(CallDateMUNI)
-                If solohydro = True Then
+                emergencyAfterHours = IsAfterHours(transmitDate)
+                If emergencyAfterHours = True Then
                     row("Type") = "AFTER HOURS EMERGENCY"
                 Else
                     row("Type") = "EMERGENCY"
                 End If
             ElseIf eCallType = CallType.SewerLateral Then
-                soloother = IsAfterHours(CallDateMUNI)
-                If soloother = True Then
+                sewerAfterHours = IsAfterHours(transmitDate)
+                If sewerAfterHours = True Then
                     row("Type") = "AFTER HOURS EMERGENCY"
                 Else
                     row("Type") = "EMERGENCY"
@@ -417,12 +417,12 @@ Partial Public Class frmEVBENORInvoicing
         ' The final job is never written by the flush at the top of the loop, so it is written
         ' here. This copy also fills the per-bucket clear columns.
         If (Not row Is Nothing) Then
-            NumUtilitiesMinusOne = 0
+            lastNumUtilities = 0
             For idx = 0 To UtilityTracker.Length - 1
-                NumUtilitiesMinusOne = NumUtilitiesMinusOne + UtilityTracker(idx)
+                lastNumUtilities = lastNumUtilities + UtilityTracker(idx)
             Next idx
             ' Same five-utility cap as inside the loop.
-            If NumUtilitiesMinusOne > 5 Then NumUtilitiesMinusOne = 5
+            If lastNumUtilities > 5 Then lastNumUtilities = 5
 
 
             If (((OtherQuantity <> 0) Or (ClearedQuantity <> 0)) And MustBill) Then
@@ -442,8 +442,8 @@ Partial Public Class frmEVBENORInvoicing
                 row("ClearNum") = 0
                 row("ClearBill") = 0
 
-                UnitToBill = GetBillingRate(utilityID, NumUtilitiesMinusOne, row("Type"), RateType.Units, False)
-                OtherToBill = GetBillingRate(utilityID, NumUtilitiesMinusOne, row("Type"), RateType.Other, False)
+                UnitToBill = GetBillingRate(utilityID, lastNumUtilities, row("Type"), RateType.Units, False)
+                OtherToBill = GetBillingRate(utilityID, lastNumUtilities, row("Type"), RateType.Other, False)
                 If ((UnitToBill = -1) Or (OtherToBill = -1)) Then
                     MsgBox("Error in computing rate. Unable to complete request")
                     Return Nothing
@@ -453,7 +453,7 @@ Partial Public Class frmEVBENORInvoicing
                 row("ClearBill") = ClearedQuantity * OtherToBill
 
 
-                Select Case NumUtilitiesMinusOne
+                Select Case lastNumUtilities
 
                     Case 1
                         row("OneUtility") = OtherQuantity
