@@ -35,7 +35,7 @@ Partial Public Class frmEVBENORInvoicing
         Dim clearUtility As Integer = 0
 
         Dim unitprice1 As Double
-        Dim billlatecall As Boolean
+        Dim afterHours As Boolean
 
         Dim clearRate As Double, clearnumber As Integer = 0
 
@@ -122,24 +122,24 @@ Partial Public Class frmEVBENORInvoicing
         ' ordering provides.
         dt = cnn.SelectTableOrdered(cmbstr, "DateCompleted,RequestNumber")
 
-        Dim datarowsds As DataRow = Nothing
+        Dim summaryRow As DataRow = Nothing
         Dim curentrequestnumber As String = "-1"
         Dim curerntlocatorid As Integer = -1
         Dim curentdatecompleted As Date = Nothing
 
         ' Holds _EVBENORTotalUtilities + 1 elements. A UtilityID above _EVBENORTotalUtilities raises an
         ' index error.
-        Dim UtilitiesToClear(_EVBENORTotalUtilities) As Integer
+        Dim countedUtilities(_EVBENORTotalUtilities) As Integer
 
-        For I As Integer = 0 To UtilitiesToClear.Length - 1
-            UtilitiesToClear(I) = 0
+        For I As Integer = 0 To countedUtilities.Length - 1
+            countedUtilities(I) = 0
         Next
 
         clearUtility = 0
         clearnumber = 0
         ' Set to False when the ticket is marked not applicable or previously charged; that
         ' suppresses the ticket's row.
-        Dim BillableCallAlreadyFound As Boolean = True
+        Dim billable As Boolean = True
 
         Dim i2 As Integer = 0
 
@@ -152,11 +152,11 @@ Partial Public Class frmEVBENORInvoicing
         While i2 < dt.Rows.Count
 
             ' On the first pass there is no finished ticket to write out yet.
-            If Not datarowsds Is Nothing Then
+            If Not summaryRow Is Nothing Then
                 Dim NumberOfUtilities As Integer = 0
 
-                For J As Integer = 0 To UtilitiesToClear.Length - 1
-                    NumberOfUtilities += UtilitiesToClear(J)
+                For J As Integer = 0 To countedUtilities.Length - 1
+                    NumberOfUtilities += countedUtilities(J)
                 Next
 
                 ' Pricing tops out at five utilities. For example, seven flagged utilities are
@@ -167,95 +167,95 @@ Partial Public Class frmEVBENORInvoicing
                 End If
 
                 ' A ticket is written only if it has units or clears and was not suppressed.
-                If (clearUtility <> 0 Or clearnumber <> 0) And BillableCallAlreadyFound = True Then
+                If (clearUtility <> 0 Or clearnumber <> 0) And billable = True Then
 
                     ' Zeroing every tier first means the tiers not chosen below hold 0.
-                    datarowsds("OneUtility") = 0
-                    datarowsds("TwoUtility") = 0
-                    datarowsds("ThreeUtility") = 0
-                    datarowsds("FourUtility") = 0
-                    datarowsds("FiveUtility") = 0
+                    summaryRow("OneUtility") = 0
+                    summaryRow("TwoUtility") = 0
+                    summaryRow("ThreeUtility") = 0
+                    summaryRow("FourUtility") = 0
+                    summaryRow("FiveUtility") = 0
 
-                    datarowsds("OneBill") = 0
-                    datarowsds("TwoBill") = 0
-                    datarowsds("ThreeBill") = 0
-                    datarowsds("FourBill") = 0
-                    datarowsds("FiveBill") = 0
+                    summaryRow("OneBill") = 0
+                    summaryRow("TwoBill") = 0
+                    summaryRow("ThreeBill") = 0
+                    summaryRow("FourBill") = 0
+                    summaryRow("FiveBill") = 0
 
-                    datarowsds("ClearNum") = 0
-                    datarowsds("ClearBill") = 0
+                    summaryRow("ClearNum") = 0
+                    summaryRow("ClearBill") = 0
 
                     ' The rate depends on the tier and the Type text set when the ticket was
                     ' started. A -1 from either lookup abandons the whole summary, not just this
                     ' ticket.
-                    unitprice1 = GetBillingRate(utilityID, NumberOfUtilities, datarowsds("Type"), RateType.Units, False)
-                    clearRate = GetBillingRate(utilityID, NumberOfUtilities, datarowsds("Type"), RateType.Other, False)
+                    unitprice1 = GetBillingRate(utilityID, NumberOfUtilities, summaryRow("Type"), RateType.Units, False)
+                    clearRate = GetBillingRate(utilityID, NumberOfUtilities, summaryRow("Type"), RateType.Other, False)
 
                     If unitprice1 = -1 Or clearRate = -1 Then
                         MsgBox("Error in computing rate. Unable to complete request")
                         Return Nothing
                     End If
 
-                    datarowsds("ClearNum") = clearnumber
+                    summaryRow("ClearNum") = clearnumber
                     ' For example, 3 clears at a rate of 12.5 gives 37.5.
-                    datarowsds("ClearBill") = (clearnumber * clearRate)
+                    summaryRow("ClearBill") = (clearnumber * clearRate)
 
                     Select Case NumberOfUtilities
 
                         Case 1
-                            datarowsds("OneUtility") = clearUtility
-                            datarowsds("OneClearNum") = clearnumber
+                            summaryRow("OneUtility") = clearUtility
+                            summaryRow("OneClearNum") = clearnumber
                             ' For example, 4 units at a unit price of 10 gives 40 in the
                             ' one-utility tier.
-                            datarowsds("OneBill") = (clearUtility * unitprice1)
-                            datarowsds("OneClearBill") = (clearnumber * clearRate)
+                            summaryRow("OneBill") = (clearUtility * unitprice1)
+                            summaryRow("OneClearBill") = (clearnumber * clearRate)
                         Case 2
-                            datarowsds("TwoUtility") = clearUtility
-                            datarowsds("TwoClearNum") = clearnumber
-                            datarowsds("TwoBill") = (clearUtility * unitprice1)
-                            datarowsds("TwoClearBill") = (clearnumber * clearRate)
+                            summaryRow("TwoUtility") = clearUtility
+                            summaryRow("TwoClearNum") = clearnumber
+                            summaryRow("TwoBill") = (clearUtility * unitprice1)
+                            summaryRow("TwoClearBill") = (clearnumber * clearRate)
                         Case 3
-                            datarowsds("ThreeUtility") = clearUtility
-                            datarowsds("ThreeClearNum") = clearnumber
-                            datarowsds("ThreeBill") = (clearUtility * unitprice1)
-                            datarowsds("ThreeClearBill") = (clearnumber * clearRate)
+                            summaryRow("ThreeUtility") = clearUtility
+                            summaryRow("ThreeClearNum") = clearnumber
+                            summaryRow("ThreeBill") = (clearUtility * unitprice1)
+                            summaryRow("ThreeClearBill") = (clearnumber * clearRate)
                         Case 4
-                            datarowsds("FourUtility") = clearUtility
-                            datarowsds("FourClearNum") = clearnumber
-                            datarowsds("FourBill") = (clearUtility * unitprice1)
-                            datarowsds("FourClearBill") = (clearnumber * clearRate)
+                            summaryRow("FourUtility") = clearUtility
+                            summaryRow("FourClearNum") = clearnumber
+                            summaryRow("FourBill") = (clearUtility * unitprice1)
+                            summaryRow("FourClearBill") = (clearnumber * clearRate)
                         Case 5, 6, 7, 8, 9
-                            datarowsds("FiveUtility") = clearUtility
-                            datarowsds("FiveClearNum") = clearnumber
-                            datarowsds("FiveBill") = (clearUtility * unitprice1)
-                            datarowsds("FiveClearBill") = (clearnumber * clearRate)
+                            summaryRow("FiveUtility") = clearUtility
+                            summaryRow("FiveClearNum") = clearnumber
+                            summaryRow("FiveBill") = (clearUtility * unitprice1)
+                            summaryRow("FiveClearBill") = (clearnumber * clearRate)
                         Case Else
-                            MsgBox("Error, invalid number of utilities:" & NumberOfUtilities & " units:" & clearUtility & " other:" & clearnumber & " bill:" & BillableCallAlreadyFound)
+                            MsgBox("Error, invalid number of utilities:" & NumberOfUtilities & " units:" & clearUtility & " other:" & clearnumber & " bill:" & billable)
                     End Select
 
-                    ds.Tables(0).Rows.Add(datarowsds)
+                    ds.Tables(0).Rows.Add(summaryRow)
 
                 End If
             End If
 
             ' The new row is not in the table until Rows.Add, so a skipped ticket leaves nothing
             ' behind.
-            datarowsds = ds.Tables(0).NewRow
+            summaryRow = ds.Tables(0).NewRow
             clearUtility = 0
             clearnumber = 0
-            BillableCallAlreadyFound = True
+            billable = True
 
-            For I As Integer = 0 To UtilitiesToClear.Length - 1
-                UtilitiesToClear(I) = 0
+            For I As Integer = 0 To countedUtilities.Length - 1
+                countedUtilities(I) = 0
             Next
 
             ' Header fields come from the ticket's first row.
-            datarowsds("Address") = dr("LocateAddress")
-            datarowsds("CompletionDate") = dr("DateCompleted")
-            datarowsds("Name") = dr("FirstName") & " " & dr("LastName")
-            datarowsds("RequestNumber") = dr("RequestNumber")
-            datarowsds("AuxiliaryDetailID") = dr("AuxiliaryDetailID")
-            datarowsds("Dash") = dr("PrimaryID")
+            summaryRow("Address") = dr("LocateAddress")
+            summaryRow("CompletionDate") = dr("DateCompleted")
+            summaryRow("Name") = dr("FirstName") & " " & dr("LastName")
+            summaryRow("RequestNumber") = dr("RequestNumber")
+            summaryRow("AuxiliaryDetailID") = dr("AuxiliaryDetailID")
+            summaryRow("Dash") = dr("PrimaryID")
 
             ' These three values define a ticket; the inner loop runs while all three still match.
             curerntlocatorid = dr("CompletingLocatorID")
@@ -268,26 +268,26 @@ Partial Public Class frmEVBENORInvoicing
             ' IDs that are neither Emergency nor SewerLateral are priced as NORMAL.
             Dim callKind As CallType = CType(CInt(dr("CallTypeID")), CallType)
 
-            datarowsds("Type") = "ERROR"
+            summaryRow("Type") = "ERROR"
 
             ' After-hours is judged by TransmitDate, not by completion time. SewerLateral is
             ' priced the same way as Emergency.
             If callKind = CallType.Emergency Then
-                billlatecall = IsAfterHours(transmitDate)
-                If billlatecall = True Then
-                    datarowsds("Type") = "AFTER HOURS EMERGENCY"
+                afterHours = IsAfterHours(transmitDate)
+                If afterHours = True Then
+                    summaryRow("Type") = "AFTER HOURS EMERGENCY"
                 Else
-                    datarowsds("Type") = "EMERGENCY"
+                    summaryRow("Type") = "EMERGENCY"
                 End If
             ElseIf callKind = CallType.SewerLateral Then
-                billlatecall = IsAfterHours(transmitDate)
-                If billlatecall = True Then
-                    datarowsds("Type") = "AFTER HOURS EMERGENCY"
+                afterHours = IsAfterHours(transmitDate)
+                If afterHours = True Then
+                    summaryRow("Type") = "AFTER HOURS EMERGENCY"
                 Else
-                    datarowsds("Type") = "EMERGENCY"
+                    summaryRow("Type") = "EMERGENCY"
                 End If
             Else
-                datarowsds("Type") = "NORMAL"
+                summaryRow("Type") = "NORMAL"
             End If
 
             'Add all the billings at the address that match
@@ -314,19 +314,19 @@ Partial Public Class frmEVBENORInvoicing
                     ' Reached for every row of the billed utility. Another utility is flagged only
                     ' when its category raises the tier and its value is nonzero. The flag is 0 or
                     ' 1, so a utility with many rows counts once.
-                    UtilitiesToClear(dr("UtilityID")) = 1
+                    countedUtilities(dr("UtilityID")) = 1
                 End If
 
                 ' Only non-null values of the billed utility add to the counts.
                 If dr("UtilityID") = utilityID And Not IsDBNull(dr("FieldValue")) Then
-                    datarowsds("Utility") = dr("UtilityName")
+                    summaryRow("Utility") = dr("UtilityName")
 
                     ' A value of 1 in either category suppresses the whole ticket, even if other
                     ' rows had units.
                     If (dr("UtilityBillingCatID") = BillingCategories.NotApplicable _
                         Or dr("UtilityBillingCatID") = BillingCategories.PreviouslyCharged) _
                         And (Not IsDBNull(dr("FieldValue")) AndAlso dr("FieldValue") = 1) Then
-                        BillableCallAlreadyFound = False
+                        billable = False
                     Else
                         ' These categories add to neither count.
                         If dr("UtilityBillingCatID") = BillingCategories.MARKED _
@@ -364,83 +364,83 @@ Partial Public Class frmEVBENORInvoicing
 
         ' Writes out the final ticket, which the loop never reaches. Any change to the pricing
         ' above must be repeated here.
-        If Not datarowsds Is Nothing Then
+        If Not summaryRow Is Nothing Then
             Dim NumberOfUtilities As Integer = 0
 
-            For J As Integer = 0 To UtilitiesToClear.Length - 1
-                NumberOfUtilities += UtilitiesToClear(J)
+            For J As Integer = 0 To countedUtilities.Length - 1
+                NumberOfUtilities += countedUtilities(J)
             Next
 
             If NumberOfUtilities > 5 Then
                 NumberOfUtilities = 5
             End If
 
-            If (clearUtility <> 0 Or clearnumber <> 0) And BillableCallAlreadyFound = True Then
+            If (clearUtility <> 0 Or clearnumber <> 0) And billable = True Then
 
-                datarowsds("OneUtility") = 0
-                datarowsds("TwoUtility") = 0
-                datarowsds("ThreeUtility") = 0
-                datarowsds("FourUtility") = 0
-                datarowsds("FiveUtility") = 0
+                summaryRow("OneUtility") = 0
+                summaryRow("TwoUtility") = 0
+                summaryRow("ThreeUtility") = 0
+                summaryRow("FourUtility") = 0
+                summaryRow("FiveUtility") = 0
 
-                datarowsds("OneBill") = 0
-                datarowsds("TwoBill") = 0
-                datarowsds("ThreeBill") = 0
-                datarowsds("FourBill") = 0
-                datarowsds("FiveBill") = 0
+                summaryRow("OneBill") = 0
+                summaryRow("TwoBill") = 0
+                summaryRow("ThreeBill") = 0
+                summaryRow("FourBill") = 0
+                summaryRow("FiveBill") = 0
 
-                datarowsds("ClearNum") = 0
-                datarowsds("ClearBill") = 0
+                summaryRow("ClearNum") = 0
+                summaryRow("ClearBill") = 0
 
-                unitprice1 = GetBillingRate(utilityID, NumberOfUtilities, datarowsds("Type"), RateType.Units, False)
-                clearRate = GetBillingRate(utilityID, NumberOfUtilities, datarowsds("Type"), RateType.Other, False)
+                unitprice1 = GetBillingRate(utilityID, NumberOfUtilities, summaryRow("Type"), RateType.Units, False)
+                clearRate = GetBillingRate(utilityID, NumberOfUtilities, summaryRow("Type"), RateType.Other, False)
 
                 If unitprice1 = -1 Or clearRate = -1 Then
                     MsgBox("Error in computing rate. Unable to complete request")
                     Return Nothing
                 End If
 
-                datarowsds("ClearNum") = clearnumber
-                datarowsds("ClearBill") = (clearnumber * clearRate)
+                summaryRow("ClearNum") = clearnumber
+                summaryRow("ClearBill") = (clearnumber * clearRate)
 
                 Select Case NumberOfUtilities
 
                     Case 1
-                        datarowsds("OneUtility") = clearUtility
-                        datarowsds("OneClearNum") = clearnumber
-                        datarowsds("OneBill") = (clearUtility * unitprice1)
-                        datarowsds("OneClearBill") = (clearnumber * clearRate)
+                        summaryRow("OneUtility") = clearUtility
+                        summaryRow("OneClearNum") = clearnumber
+                        summaryRow("OneBill") = (clearUtility * unitprice1)
+                        summaryRow("OneClearBill") = (clearnumber * clearRate)
 
                     Case 2
-                        datarowsds("TwoUtility") = clearUtility
-                        datarowsds("TwoClearNum") = clearnumber
-                        datarowsds("TwoBill") = (clearUtility * unitprice1)
-                        datarowsds("TwoClearBill") = (clearnumber * clearRate)
+                        summaryRow("TwoUtility") = clearUtility
+                        summaryRow("TwoClearNum") = clearnumber
+                        summaryRow("TwoBill") = (clearUtility * unitprice1)
+                        summaryRow("TwoClearBill") = (clearnumber * clearRate)
 
                     Case 3
 
-                        datarowsds("ThreeUtility") = clearUtility
-                        datarowsds("ThreeClearNum") = clearnumber
-                        datarowsds("ThreeBill") = (clearUtility * unitprice1)
-                        datarowsds("ThreeClearBill") = (clearnumber * clearRate)
+                        summaryRow("ThreeUtility") = clearUtility
+                        summaryRow("ThreeClearNum") = clearnumber
+                        summaryRow("ThreeBill") = (clearUtility * unitprice1)
+                        summaryRow("ThreeClearBill") = (clearnumber * clearRate)
 
                     Case 4
-                        datarowsds("FourUtility") = clearUtility
-                        datarowsds("FourClearNum") = clearnumber
-                        datarowsds("FourBill") = (clearUtility * unitprice1)
-                        datarowsds("FourClearBill") = (clearnumber * clearRate)
+                        summaryRow("FourUtility") = clearUtility
+                        summaryRow("FourClearNum") = clearnumber
+                        summaryRow("FourBill") = (clearUtility * unitprice1)
+                        summaryRow("FourClearBill") = (clearnumber * clearRate)
 
                     Case 5, 6, 7, 8, 9
-                        datarowsds("FiveUtility") = clearUtility
-                        datarowsds("FiveClearNum") = clearnumber
-                        datarowsds("FiveBill") = (clearUtility * unitprice1)
-                        datarowsds("FiveClearBill") = (clearnumber * clearRate)
+                        summaryRow("FiveUtility") = clearUtility
+                        summaryRow("FiveClearNum") = clearnumber
+                        summaryRow("FiveBill") = (clearUtility * unitprice1)
+                        summaryRow("FiveClearBill") = (clearnumber * clearRate)
 
                     Case Else
                         MsgBox("Error, invalid number of utilities")
                 End Select
 
-                ds.Tables(0).Rows.Add(datarowsds)
+                ds.Tables(0).Rows.Add(summaryRow)
 
             End If
         End If
