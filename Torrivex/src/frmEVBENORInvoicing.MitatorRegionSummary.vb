@@ -15,8 +15,8 @@ Partial Public Class frmEVBENORInvoicing
 
         Dim lngTotalRequests As Integer '# of AFHE/EMER/SEWERLAT requests for that day
         Dim lngTotalUtilities As Integer '# of utilities for each requests
-        Dim rowWhole As System.Text.StringBuilder
-        Dim lngUtilityID As CallType
+        Dim primaryIdList As System.Text.StringBuilder
+        Dim lngCallTypeID As CallType
         Dim strLastAddress As String
 
         'array for a call
@@ -100,15 +100,15 @@ Partial Public Class frmEVBENORInvoicing
         End If
 
 
-        rowWhole = New Text.StringBuilder
-        rowWhole.Append("(")
+        primaryIdList = New Text.StringBuilder
+        primaryIdList.Append("(")
         For Each dr As DataRow In dtRequests.Rows
-            rowWhole.Append(dr.Item("PrimaryID") & ",")
+            primaryIdList.Append(dr.Item("PrimaryID") & ",")
         Next dr
         ' Removes the trailing comma. PrimaryIDs repeat once per billing line; repeats in an IN
         ' list do not change the result.
-        rowWhole.Remove(rowWhole.Length - 1, 1)
-        rowWhole.Append(")")
+        primaryIdList.Remove(primaryIdList.Length - 1, 1)
+        primaryIdList.Append(")")
 
         ' Drops the utility and isInvoiced filters but limits the rows to the PrimaryIDs found
         ' above, so every utility's billing lines on those requests come back. The other utilities
@@ -136,7 +136,7 @@ Partial Public Class frmEVBENORInvoicing
             " tbLogin_Users.UserID = tbCompletions_Primary.CompletingLocatorID) INNER JOIN " & _
             " tbAdmin_Excavators ON tbCompletions_Assignments.ExcavatorID = tbAdmin_Excavators.ExcavatorID " & _
             " WHERE DateCompleted is not null and" & strSQLnotDateCompleted & whereClause _
-            & " and tbCompletions_Primary.PrimaryID in " & rowWhole.ToString 'skip records with no completion date
+            & " and tbCompletions_Primary.PrimaryID in " & primaryIdList.ToString 'skip records with no completion date
 
         ' Ordered by DateCompleted then RequestNumber so that all lines of one request sit next to
         ' each other. The inner loop groups only runs of adjacent rows with the same key.
@@ -181,8 +181,8 @@ Partial Public Class frmEVBENORInvoicing
         lngTotalUnmarkedClear = 0
 
         'works only if there is at least 1 rows
-        Dim retValue As Boolean
-        retValue = True
+        Dim billable As Boolean
+        billable = True
 
         'instead of i
         Dim currentRow As Integer
@@ -219,7 +219,7 @@ Partial Public Class frmEVBENORInvoicing
 
                 ' A row is written only when the billed utility has units or extra items. Requests
                 ' with only zero values produce no row.
-                If ((lngTotalUnits <> 0) Or (lngTotalClear <> 0) Or (lngTotalCurb <> 0) Or (lngTotalReassign <> 0) Or (lngTotalUnmarkedClear <> 0)) And retValue Then
+                If ((lngTotalUnits <> 0) Or (lngTotalClear <> 0) Or (lngTotalCurb <> 0) Or (lngTotalReassign <> 0) Or (lngTotalUnmarkedClear <> 0)) And billable Then
                     rowFirst("OneUtility") = 0
                     rowFirst("TwoUtility") = 0
                     rowFirst("ThreeUtility") = 0
@@ -244,14 +244,14 @@ Partial Public Class frmEVBENORInvoicing
                     rowFirst("UnmarkedBill") = 0
 
                     dblUnitBillingRate = GetBillingRate(utilityID, TotalRange, rowFirst("Type"), RateType.Units, False)
-                    dblUnmarkedClearBillingRate = GetBillingRate(utilityID, TotalRange, rowFirst("Type"), RateType.Other, False)
+                    dblClearBillingRate = GetBillingRate(utilityID, TotalRange, rowFirst("Type"), RateType.Other, False)
                     dblCurbBillingRingRate = GetBillingRate(utilityID, TotalRange, rowFirst("Type"), RateType.Curb, False)
                     dblReassignBillingRate = GetBillingRate(utilityID, TotalRange, rowFirst("Type"), RateType.Reassign, False)
-                    dblClearBillingRate = GetBillingRate(utilityID, TotalRange, rowFirst("Type"), RateType.UnmarkedClear, False)
+                    dblUnmarkedClearBillingRate = GetBillingRate(utilityID, TotalRange, rowFirst("Type"), RateType.UnmarkedClear, False)
 
                     ' GetBillingRate returns -1 when it has no rate. The whole report is then
                     ' abandoned and rows added so far are not returned.
-                    If (dblUnitBillingRate = -1) Or (dblUnmarkedClearBillingRate = -1) Then
+                    If (dblUnitBillingRate = -1) Or (dblClearBillingRate = -1) Then
                         MsgBox("Error in computing rate. Unable to complete request")
                         Return Nothing
                     End If
@@ -263,7 +263,7 @@ Partial Public Class frmEVBENORInvoicing
                         ' ClearNum 1 / 3 ≈ 0.333, and ClearBill is 0.333 times the rate. The
                         ' division is floating point.
                         rowFirst("ClearNum") = lngTotalClear / (counter + 1)
-                        rowFirst("ClearBill") = (lngTotalClear / (counter + 1)) * dblUnmarkedClearBillingRate
+                        rowFirst("ClearBill") = (lngTotalClear / (counter + 1)) * dblClearBillingRate
                     Else
                         rowFirst("ClearNum") = 0
                         rowFirst("ClearBill") = 0
@@ -274,7 +274,7 @@ Partial Public Class frmEVBENORInvoicing
                     rowFirst("ReassignNum") = lngTotalReassign
                     rowFirst("ReassignBill") = lngTotalReassign * dblReassignBillingRate
                     rowFirst("UnmarkedNum") = lngTotalUnmarkedClear
-                    rowFirst("UnmarkedBill") = lngTotalUnmarkedClear * dblClearBillingRate
+                    rowFirst("UnmarkedBill") = lngTotalUnmarkedClear * dblUnmarkedClearBillingRate
 
                     Select Case TotalRange
                         Case 1
@@ -300,7 +300,7 @@ Partial Public Class frmEVBENORInvoicing
                         ' curb, reassign and unmarked amounts are still written.
                         Case 0
                         Case Else ' Error
-                            MsgBox("Error, invalid number of utilities:" & TotalRange & " units:" & lngTotalUnits & " other:" & lngTotalClear & " bill:" & retValue)
+                            MsgBox("Error, invalid number of utilities:" & TotalRange & " units:" & lngTotalUnits & " other:" & lngTotalClear & " bill:" & billable)
                     End Select
 
                     ds.Tables(0).Rows.Add(rowFirst)
@@ -316,7 +316,7 @@ Partial Public Class frmEVBENORInvoicing
             lngTotalCurb = 0
             lngTotalReassign = 0
             lngTotalUnmarkedClear = 0
-            retValue = True
+            billable = True
             For count = 0 To utils.Length - 1
                 utils(count) = 0
             Next
@@ -333,16 +333,16 @@ Partial Public Class frmEVBENORInvoicing
             strCompareReqNmbr = rowLast("RequestNumber")
             datDateTransmitted = rowLast("TransmitDate")
             datDateHistoric = rowLast("DateCompleted")
-            lngUtilityID = rowLast("CallTypeID")
+            lngCallTypeID = rowLast("CallTypeID")
             rowFirst("Type") = "ERROR"
-            If lngUtilityID = CallType.Emergency Then 'EMER
+            If lngCallTypeID = CallType.Emergency Then 'EMER
 
                 If IsAfterHours(datDateTransmitted) Then
                     rowFirst("Type") = "AFTER HOURS EMERGENCY"
                 Else
                     rowFirst("Type") = "EMERGENCY"
                 End If
-            ElseIf lngUtilityID = CallType.SewerLateral Then
+            ElseIf lngCallTypeID = CallType.SewerLateral Then
                 If IsAfterHours(datDateTransmitted) Then
                     rowFirst("Type") = "AFTER HOURS EMERGENCY"
                 Else
@@ -432,7 +432,7 @@ Partial Public Class frmEVBENORInvoicing
 
             If TotalRange > 5 Then TotalRange = 5
 
-            If ((lngTotalUnits <> 0) Or (lngTotalClear <> 0) Or (lngTotalCurb <> 0) Or (lngTotalReassign <> 0) Or (lngTotalUnmarkedClear <> 0)) And retValue Then
+            If ((lngTotalUnits <> 0) Or (lngTotalClear <> 0) Or (lngTotalCurb <> 0) Or (lngTotalReassign <> 0) Or (lngTotalUnmarkedClear <> 0)) And billable Then
                 rowFirst("OneUtility") = 0
                 rowFirst("TwoUtility") = 0
                 rowFirst("ThreeUtility") = 0
@@ -456,12 +456,12 @@ Partial Public Class frmEVBENORInvoicing
 
 
                 dblUnitBillingRate = GetBillingRate(utilityID, TotalRange, rowFirst("Type"), RateType.Units, False)
-                dblUnmarkedClearBillingRate = GetBillingRate(utilityID, TotalRange, rowFirst("Type"), RateType.Other, False)
+                dblClearBillingRate = GetBillingRate(utilityID, TotalRange, rowFirst("Type"), RateType.Other, False)
                 dblCurbBillingRingRate = GetBillingRate(utilityID, TotalRange, rowFirst("Type"), RateType.Curb, False)
                 dblReassignBillingRate = GetBillingRate(utilityID, TotalRange, rowFirst("Type"), RateType.Reassign, False)
-                dblClearBillingRate = GetBillingRate(utilityID, TotalRange, rowFirst("Type"), RateType.UnmarkedClear, False)
+                dblUnmarkedClearBillingRate = GetBillingRate(utilityID, TotalRange, rowFirst("Type"), RateType.UnmarkedClear, False)
 
-                If (dblUnitBillingRate = -1) Or (dblUnmarkedClearBillingRate = -1) Then
+                If (dblUnitBillingRate = -1) Or (dblClearBillingRate = -1) Then
                     MsgBox("Error in computing rate. Unable to complete request")
                     Return Nothing
                 End If
@@ -469,7 +469,7 @@ Partial Public Class frmEVBENORInvoicing
                 'clearExcavationRate = rate for clear exsposure
                 If TotalRange = 1 Then
                     rowFirst("ClearNum") = lngTotalClear / (counter + 1)
-                    rowFirst("ClearBill") = (lngTotalClear / (counter + 1)) * dblUnmarkedClearBillingRate
+                    rowFirst("ClearBill") = (lngTotalClear / (counter + 1)) * dblClearBillingRate
                 Else
                     rowFirst("ClearNum") = 0
                     rowFirst("ClearBill") = 0
@@ -481,7 +481,7 @@ Partial Public Class frmEVBENORInvoicing
                 rowFirst("ReassignNum") = lngTotalReassign
                 rowFirst("ReassignBill") = lngTotalReassign * dblReassignBillingRate
                 rowFirst("UnmarkedNum") = lngTotalUnmarkedClear
-                rowFirst("UnmarkedBill") = lngTotalUnmarkedClear * dblClearBillingRate
+                rowFirst("UnmarkedBill") = lngTotalUnmarkedClear * dblUnmarkedClearBillingRate
 
                 Select Case TotalRange
                     Case 1
