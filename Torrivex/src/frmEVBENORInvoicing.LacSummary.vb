@@ -41,8 +41,8 @@ Partial Public Class frmEVBENORInvoicing
             dataLac.Tables(0).Clear()
             Dim sqlTix As String = String.Empty
             Dim regularLates As Integer = 0
-            Dim PCLates As Integer = 0
             Dim EmergLates As Integer = 0
+            Dim AfterHoursLates As Integer = 0
             Dim PriorityLates As Integer = 0
             Dim numPC As Integer = 0
             Dim lateMessage As String = String.Empty
@@ -50,8 +50,8 @@ Partial Public Class frmEVBENORInvoicing
             Dim dataTix As DataTable
             Dim currentTicket As DataRow
             Dim callTypeID As Integer
-            Dim dateArriveString As String
-            Dim requestedBeforeString As String
+            Dim workBeginDateString As String
+            Dim renegotiatedDateString As String
 
             sqlTix = " SELECT tbCompletions_Assignments.OriginalExcavationDate, tbCompletions_Assignments.CallDate, " & _
                      "tbCompletions_Assignments.LocateSubDivision, " & _
@@ -88,9 +88,9 @@ Partial Public Class frmEVBENORInvoicing
             Dim currentIndex As Integer = 0
             ' VB bounds are inclusive, so there is one slot for each UtilityID from 0 through
             ' _EVBENORTotalUtilities.
-            Dim transmits(_EVBENORTotalUtilities) As Integer
-            For j As Integer = 0 To transmits.Length - 1
-                transmits(j) = 0
+            Dim utilityFlags(_EVBENORTotalUtilities) As Integer
+            For j As Integer = 0 To utilityFlags.Length - 1
+                utilityFlags(j) = 0
             Next
 
             Dim numPlanning As Integer = 0
@@ -127,7 +127,7 @@ Partial Public Class frmEVBENORInvoicing
             Dim timeOut As Date
             Dim timeIn As Date
             Dim timeResult As TimeSpan
-            Dim incModCharge As Integer
+            Dim numUtilities As Integer
             ' With no matching rows the loop never runs and an empty report table is returned.
             If dataTix.Rows.Count > 0 Then
                 currentTicket = dataTix.Rows(0)
@@ -136,7 +136,7 @@ Partial Public Class frmEVBENORInvoicing
             Do Until rowIndex >= dataTix.Rows.Count
 
                 ' The previous visit is finished here, before the fields below are overwritten:
-                ' callTypeID, requestNumber, dateArriveString and requestedBeforeString still
+                ' callTypeID, requestNumber, workBeginDateString and renegotiatedDateString still
                 ' describe that visit at this point, so this block must stay ahead of the code
                 ' that starts the next row.
                 If previousTicket IsNot Nothing Then
@@ -145,29 +145,29 @@ Partial Public Class frmEVBENORInvoicing
                     ' nothing billable are dropped silently.
                     If (numCharged <> 0) Or isCharged Then
 
-                        incModCharge = 0
-                        For k As Integer = 0 To transmits.Length - 1
-                            incModCharge = incModCharge + transmits(k)
+                        numUtilities = 0
+                        For k As Integer = 0 To utilityFlags.Length - 1
+                            numUtilities = numUtilities + utilityFlags(k)
                         Next
                         ' The sixth bucket counts visits covering six or more utilities.
-                        If (incModCharge > 6) Then
-                            incModCharge = 6
+                        If (numUtilities > 6) Then
+                            numUtilities = 6
                         End If
-                        If incModCharge = 1 Then
+                        If numUtilities = 1 Then
                             num1util += 1
-                        ElseIf incModCharge = 2 Then
+                        ElseIf numUtilities = 2 Then
                             num2util += 1
-                        ElseIf incModCharge = 3 Then
+                        ElseIf numUtilities = 3 Then
                             num3util += 1
-                        ElseIf incModCharge = 4 Then
+                        ElseIf numUtilities = 4 Then
                             num4util += 1
-                        ElseIf incModCharge = 5 Then
+                        ElseIf numUtilities = 5 Then
                             num5util += 1
-                        ElseIf incModCharge > 5 Then
+                        ElseIf numUtilities > 5 Then
                             num6util += 1
                         End If
                         If utilityID = Utilities.AlreTia Or utilityID = Utilities.SyreRex Then
-                            previousTicket("ProductCode") = GetBellProductCode(previousTicket("TicketType"), incModCharge, previousTicket("TransmitDate"))
+                            previousTicket("ProductCode") = GetBellProductCode(previousTicket("TicketType"), numUtilities, previousTicket("TransmitDate"))
                         ElseIf utilityID = Utilities.MeltaLio Or utilityID = Utilities.MeltaLioHaldimand Then
                             ' For these utilities the code is whichever category-based product
                             ' code was set last within the visit.
@@ -175,7 +175,7 @@ Partial Public Class frmEVBENORInvoicing
                         Else
                             previousTicket("ProductCode") = "N/A"
                         End If
-                        previousTicket("NumOfUtilities") = incModCharge
+                        previousTicket("NumOfUtilities") = numUtilities
 
                         If Not IsDBNull(previousTicket("DateCompleted")) Then
                             previousTicket("TimeCompleted") = FormatDateTime(dateCompleted, DateFormat.ShortTime)
@@ -242,17 +242,17 @@ Partial Public Class frmEVBENORInvoicing
                             Case CallTypes.Highpriority To CallTypes.EmergencyEvening
                                 ' A standard, project or priority ticket counts as revised when
                                 ' its original excavation date differs from the renegotiated one.
-                                If dateArriveString <> requestedBeforeString Then
+                                If workBeginDateString <> renegotiatedDateString Then
                                     numRevisedPriority += 1
                                 End If
                                 numPriority = numPriority + 1
                             Case CallTypes.Project
-                                If dateArriveString <> requestedBeforeString Then
+                                If workBeginDateString <> renegotiatedDateString Then
                                     numRevisedProjects += 1
                                 End If
                                 numProjects += 1
                             Case CallTypes.Standard
-                                If dateArriveString <> requestedBeforeString Then
+                                If workBeginDateString <> renegotiatedDateString Then
                                     numRevisedStandard += 1
                                 End If
                                 numStandard = numStandard + 1
@@ -276,9 +276,9 @@ Partial Public Class frmEVBENORInvoicing
                             ' Late emergencies are split by whether they were transmitted after
                             ' hours.
                             If previousTicket("EmergArrivedWithinTwoHrs") = "N" And IsAfterHours(previousTicket("TransmitDate")) Then
-                                EmergLates += 1
+                                AfterHoursLates += 1
                             ElseIf previousTicket("EmergArrivedWithinTwoHrs") = "N" Then
-                                PCLates += 1
+                                EmergLates += 1
                             End If
                         End If
 
@@ -292,8 +292,8 @@ Partial Public Class frmEVBENORInvoicing
                 productCode = String.Empty
 
                 isCharged = False
-                For j As Integer = 0 To transmits.Length - 1
-                    transmits(j) = 0
+                For j As Integer = 0 To utilityFlags.Length - 1
+                    utilityFlags(j) = 0
                 Next
                 isEmergMarkedOnly = False
                 isClearedOnly = False
@@ -326,8 +326,8 @@ Partial Public Class frmEVBENORInvoicing
                 Else
                     previousTicket("ArriveTime") = DBNull.Value
                 End If
-                dateArriveString = previousTicket("WorkBeginDate")
-                requestedBeforeString = previousTicket("RenegotiatedDate")
+                workBeginDateString = previousTicket("WorkBeginDate")
+                renegotiatedDateString = previousTicket("RenegotiatedDate")
                 callTypeID = currentTicket("CallTypeID")
                 If IsDBNull(previousTicket("RenegotiatedDate")) Then
                     MsgBox("Nulldate " & currentTicket("RequestNumber"))
@@ -481,10 +481,10 @@ Partial Public Class frmEVBENORInvoicing
 
                         ' Slots are set to 1, never incremented, so the sum counts distinct
                         ' utilities rather than rows. For example, rows for utilities 2, 2 and 5
-                        ' give transmits(2)=1 and transmits(5)=1, so the visit counts as 2
+                        ' give utilityFlags(2)=1 and utilityFlags(5)=1, so the visit counts as 2
                         ' utilities. UtilityID must lie between 0 and _EVBENORTotalUtilities or
                         ' this index fails.
-                        transmits(currentTicket("UtilityID")) = 1
+                        utilityFlags(currentTicket("UtilityID")) = 1
 
                     End If
 
@@ -502,32 +502,32 @@ Partial Public Class frmEVBENORInvoicing
             ' here.
             If previousTicket IsNot Nothing Then
                 If (numCharged <> 0) Or isCharged Then
-                    incModCharge = 0
-                    For k As Integer = 0 To transmits.Length - 1
-                        incModCharge = incModCharge + transmits(k)
+                    numUtilities = 0
+                    For k As Integer = 0 To utilityFlags.Length - 1
+                        numUtilities = numUtilities + utilityFlags(k)
                     Next
-                    If (incModCharge > 6) Then
-                        incModCharge = 6
+                    If (numUtilities > 6) Then
+                        numUtilities = 6
                     End If
-                    If incModCharge = 1 Then
+                    If numUtilities = 1 Then
                         num1util += 1
-                    ElseIf incModCharge = 2 Then
+                    ElseIf numUtilities = 2 Then
                         num2util += 1
-                    ElseIf incModCharge = 3 Then
+                    ElseIf numUtilities = 3 Then
                         num3util += 1
-                    ElseIf incModCharge = 4 Then
+                    ElseIf numUtilities = 4 Then
                         num4util += 1
-                    ElseIf incModCharge = 5 Then
+                    ElseIf numUtilities = 5 Then
                         num5util += 1
-                    ElseIf incModCharge > 5 Then
+                    ElseIf numUtilities > 5 Then
                         num6util += 1
                     End If
                     If utilityID = Utilities.AlreTia Or utilityID = Utilities.SyreRex Then
-                        previousTicket("ProductCode") = GetBellProductCode(previousTicket("TicketType"), incModCharge, previousTicket("TransmitDate"))
+                        previousTicket("ProductCode") = GetBellProductCode(previousTicket("TicketType"), numUtilities, previousTicket("TransmitDate"))
                     Else
                         previousTicket("ProductCode") = "N/A"
                     End If
-                    previousTicket("NumOfUtilities") = incModCharge
+                    previousTicket("NumOfUtilities") = numUtilities
                     If Not IsDBNull(previousTicket("DateCompleted")) Then
                         previousTicket("TimeCompleted") = FormatDateTime(dateCompleted, DateFormat.ShortTime)
                     Else
@@ -593,19 +593,19 @@ Partial Public Class frmEVBENORInvoicing
                             End If
                         Case CallTypes.Highpriority To CallTypes.EmergencyEvening
 
-                            If dateArriveString <> requestedBeforeString Then
+                            If workBeginDateString <> renegotiatedDateString Then
                                 numRevisedPriority += 1
                             End If
                             numPriority = numPriority + 1
                         Case CallTypes.Project
 
-                            If dateArriveString <> requestedBeforeString Then
+                            If workBeginDateString <> renegotiatedDateString Then
                                 numRevisedProjects += 1
                             End If
                             numProjects += 1
                         Case CallTypes.Standard
 
-                            If dateArriveString <> requestedBeforeString Then
+                            If workBeginDateString <> renegotiatedDateString Then
                                 numRevisedStandard += 1
                             End If
                             numStandard = numStandard + 1
@@ -630,9 +630,9 @@ Partial Public Class frmEVBENORInvoicing
 
                     If Not IsDBNull(previousTicket("EmergArrivedWithinTwoHrs")) Then
                         If previousTicket("EmergArrivedWithinTwoHrs") = "N" And IsAfterHours(previousTicket("TransmitDate")) Then
-                            EmergLates += 1
+                            AfterHoursLates += 1
                         ElseIf previousTicket("EmergArrivedWithinTwoHrs") = "N" Then
-                            PCLates += 1
+                            EmergLates += 1
                         End If
 
                     End If
@@ -642,8 +642,8 @@ Partial Public Class frmEVBENORInvoicing
             ' Only the first element is filled, so the written file ends with an empty line.
             Dim output(0 To 1) As String
 
-            output(0) = "lates: " & regularLates & vbNewLine & "EmergLates:" & PCLates _
-            & vbNewLine & "AterHoursLates:" & EmergLates _
+            output(0) = "lates: " & regularLates & vbNewLine & "EmergLates:" & EmergLates _
+            & vbNewLine & "AterHoursLates:" & AfterHoursLates _
             & vbNewLine & "PriorityLates:" & PriorityLates _
             & vbNewLine & " numPC " & numPC & vbNewLine & " numStandard " & numStandard _
             & "Revised " & numRevisedStandard _
