@@ -53,8 +53,8 @@ Partial Public Class frmEVBENORInvoicing
             Dim numEmergRevised As Integer = 0
             Dim TotalNumTickets As Integer = 0
             Dim prevCharged As Boolean = False
-            Dim MarkCleared As Boolean = False
-            Dim hasField As Boolean = False
+            Dim isMarked As Boolean = False
+            Dim isCleared As Boolean = False
             Dim numStandardEmerg As Integer = 0
             Dim numMarked As Integer = 0
             Dim numCleared As Integer = 0
@@ -63,9 +63,9 @@ Partial Public Class frmEVBENORInvoicing
             Dim WorkBeginDate As String
             Dim RevisedWorkBeginDate As String
 
-            Dim utlarray(_EVBENORTotalUtilities) As Integer
-            For i = 0 To utlarray.Length - 1
-                utlarray(i) = 1
+            Dim utilityFlags(_EVBENORTotalUtilities) As Integer
+            For i = 0 To utilityFlags.Length - 1
+                utilityFlags(i) = 1
             Next
 
             Dim locNewCompletedDate As Date = Nothing
@@ -132,8 +132,8 @@ Partial Public Class frmEVBENORInvoicing
                     ' every total in this block.
                     If Not utilitiesCounter = 0 Or Not prevCharged = False Then
                         Dim utilitiesCount As Integer = 0
-                        For utlcheck = 0 To utlarray.Length - 1
-                            utilitiesCount = utilitiesCount + utlarray(utlcheck)
+                        For utlcheck = 0 To utilityFlags.Length - 1
+                            utilitiesCount = utilitiesCount + utilityFlags(utlcheck)
                         Next
                         ' The count is capped at six, so a ticket touching eight utilities is
                         ' counted under six utilities and gets NumOfUtilities = 6.
@@ -194,11 +194,11 @@ Partial Public Class frmEVBENORInvoicing
                         InvoicingRows.Item("Marked") = 0
                         InvoicingRows.Item("Cleared") = 0
 
-                        If MarkCleared = True Then
+                        If isMarked = True Then
                             InvoicingRows.Item("Marked") = 1
                             numMarked = numMarked + 1
                         End If
-                        If hasField = True Then
+                        If isCleared = True Then
                             InvoicingRows.Item("Cleared") = 1
                             numCleared = numCleared + 1
                         End If
@@ -281,14 +281,14 @@ Partial Public Class frmEVBENORInvoicing
                 utilitiesCounter = 0
                 prevCharged = False
 
-                ' utlarray starts each ticket at all zeros. The ones set before the loop are
+                ' utilityFlags starts each ticket at all zeros. The ones set before the loop are
                 ' always cleared here before first use.
-                For utlcheck = 0 To utlarray.Length - 1
-                    utlarray(utlcheck) = 0
+                For utlcheck = 0 To utilityFlags.Length - 1
+                    utilityFlags(utlcheck) = 0
                 Next
 
-                MarkCleared = False
-                hasField = False
+                isMarked = False
+                isCleared = False
 
                 ' NewRow only builds the row. It joins the table when it is added in the finishing
                 ' block.
@@ -415,10 +415,10 @@ Partial Public Class frmEVBENORInvoicing
                         Or locFirstRow.Item("UtilityBillingCatID") = ModGV.BillingCategories.HaltonStreet Then
                         ElseIf locFirstRow.Item("UtilityBillingCatID") = ModGV.BillingCategories.MARKED _
                         And locFirstRow.Item("FieldValue") = 1 Then
-                            MarkCleared = True
+                            isMarked = True
                         ElseIf locFirstRow.Item("UtilityBillingCatID") = ModGV.BillingCategories.CLEARED _
                         And locFirstRow.Item("FieldValue") = 1 Then
-                            hasField = True
+                            isCleared = True
                         Else
                             utilitiesCounter = utilitiesCounter + locFirstRow.Item("FieldValue")
                             If locFirstRow.Item("UtilityBillingCatID") = ModGV.BillingCategories.M _
@@ -460,7 +460,7 @@ Partial Public Class frmEVBENORInvoicing
                     'work condition
                     Dim counter As Integer
                     ' counter is 0 only for a category that raises the billing rate and has a
-                    ' value. The invoiced utility is always marked in utlarray. Another utility is
+                    ' value. The invoiced utility is always marked in utilityFlags. Another utility is
                     ' marked only for such a category with a nonzero value.
                     If DoesCountToIncreaseBillingRate(locFirstRow.Item("UtilityBillingCatID")) AndAlso Not IsDBNull(locFirstRow.Item("FieldValue")) Then
                         counter = 0
@@ -472,7 +472,7 @@ Partial Public Class frmEVBENORInvoicing
                         ' UtilityID is used as the index, so it must lie in 0 to
                         ' _EVBENORTotalUtilities. Otherwise the exception ends the whole run in
                         ' the Catch below.
-                        utlarray(locFirstRow.Item("UtilityID")) = 1
+                        utilityFlags(locFirstRow.Item("UtilityID")) = 1
                     End If
 
                     locLastRowSelector = locLastRowSelector + 1
@@ -486,8 +486,8 @@ Partial Public Class frmEVBENORInvoicing
             If InvoicingRows Is Nothing Then
             ElseIf Not utilitiesCounter = 0 Or Not prevCharged = False Then
                 Dim utilitiesCount As Integer = 0
-                For utlcheck = 0 To utlarray.Length - 1
-                    utilitiesCount = utilitiesCount + utlarray(utlcheck)
+                For utlcheck = 0 To utilityFlags.Length - 1
+                    utilitiesCount = utilitiesCount + utilityFlags(utlcheck)
                 Next
                 If utilitiesCount > 6 Then
                     utilitiesCount = 6
@@ -546,11 +546,11 @@ Partial Public Class frmEVBENORInvoicing
                 InvoicingRows.Item("Marked") = 0
                 InvoicingRows.Item("Cleared") = 0
 
-                If MarkCleared = True Then
+                If isMarked = True Then
                     InvoicingRows.Item("Marked") = 1
                     numMarked = numMarked + 1
                 End If
-                If hasField = True Then
+                If isCleared = True Then
                     InvoicingRows.Item("Cleared") = 1
                     numCleared = numCleared + 1
                 End If
