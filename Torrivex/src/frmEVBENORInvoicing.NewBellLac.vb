@@ -24,8 +24,8 @@ Partial Public Class frmEVBENORInvoicing
             Dim narr As String
             Dim iRowCount As Integer
 
-            Dim dtCompletion_1 As Date
-            Dim dtCompletion_2 As Date
+            Dim completedDateTime As Date
+            Dim transmitDateTime As Date
 
             Dim ct As DataRow
 
@@ -150,7 +150,7 @@ Partial Public Class frmEVBENORInvoicing
             ' The array is indexed directly by UtilityID and has indices 0 to
             ' _EVBENORTotalUtilities. A larger UtilityID throws, and the whole call then returns
             ' Nothing.
-            Dim ListofUtils_(_EVBENORTotalUtilities) As Integer
+            Dim utilityFlags(_EVBENORTotalUtilities) As Integer
             Dim iPlanningProductCount As Integer = 0
             Dim totalLocator As Integer = 0
             Dim totalstandard As Integer = 0
@@ -189,37 +189,37 @@ Partial Public Class frmEVBENORInvoicing
                 ' On the first pass record is Nothing, so nothing is finalised. Tickets with no
                 ' billed units that were not previously charged are dropped here.
                 If (Not record Is Nothing AndAlso (actualbilledunits > 0 Or PreviouslyInvoiced)) Then
-                    Dim Additionalcharges As Integer = 0
-                    For i As Integer = 0 To ListofUtils_.Length - 1
-                        Additionalcharges += ListofUtils_(i)
+                    Dim numUtilities As Integer = 0
+                    For i As Integer = 0 To utilityFlags.Length - 1
+                        numUtilities += utilityFlags(i)
                     Next
 
                     ' Example: flags at five utilities give 5. Flags at seven utilities are also
                     ' capped to 5.
-                    If Additionalcharges > 5 Then Additionalcharges = 5
+                    If numUtilities > 5 Then numUtilities = 5
 
-                    If Additionalcharges = 1 Then
+                    If numUtilities = 1 Then
                         Promodirectpices += 1
-                    ElseIf Additionalcharges = 2 Then
+                    ElseIf numUtilities = 2 Then
                         fourpromo += 1
-                    ElseIf Additionalcharges = 3 Then
+                    ElseIf numUtilities = 3 Then
                         threepromo += 1
-                    ElseIf Additionalcharges = 4 Then
+                    ElseIf numUtilities = 4 Then
                         twopromo += 1
-                    ElseIf Additionalcharges = 5 Then
+                    ElseIf numUtilities = 5 Then
                         onepromo += 1
                     End If
 
-                    ' dtCompletion_2 holds the full transmit date and time. The TransmitDate
+                    ' transmitDateTime holds the full transmit date and time. The TransmitDate
                     ' column keeps only the day.
-                    record("ProductCode") = GetBellProductCode(record("TicketType"), Additionalcharges, dtCompletion_2)
+                    record("ProductCode") = GetBellProductCode(record("TicketType"), numUtilities, transmitDateTime)
 
                     'Now finish the ticket after adjustments
-                    record("NumOfUtilities") = Additionalcharges
+                    record("NumOfUtilities") = numUtilities
 
 
                     If Not IsDBNull(record("DateCompleted")) Then
-                        record("TimeCompleted") = (FormatDateTime(dtCompletion_1, DateFormat.ShortTime))
+                        record("TimeCompleted") = (FormatDateTime(completedDateTime, DateFormat.ShortTime))
                     Else
                         record("TimeCompleted") = String.Empty
                     End If
@@ -252,7 +252,7 @@ Partial Public Class frmEVBENORInvoicing
                     If record("TicketType") = ("Emergency") Then
                         ' An emergency with no arrive time or no transmit date is counted as
                         ' arriving in time.
-                        record("EmergArrivedWithinTwoHrs") = EmergArrivedWithinTwoHrs(record, dtCompletion_2)
+                        record("EmergArrivedWithinTwoHrs") = EmergArrivedWithinTwoHrs(record, transmitDateTime)
 
                     Else
                         record("EmergArrivedWithinTwoHrs") = String.Empty
@@ -263,13 +263,13 @@ Partial Public Class frmEVBENORInvoicing
 
                     ' The first match wins, so a ticket flagged at index 20 and at any of the
                     ' other indices is labelled aliant.
-                    If ListofUtils_(20) = 1 Then
+                    If utilityFlags(20) = 1 Then
                         record("CompanyLocateFor") = ("aliant")
-                    ElseIf ListofUtils_(4) = 1 Then
+                    ElseIf utilityFlags(4) = 1 Then
                         record("CompanyLocateFor") = ("bell")
-                    ElseIf ListofUtils_(79) = 1 Then
+                    ElseIf utilityFlags(79) = 1 Then
                         record("CompanyLocateFor") = ("bell")
-                    ElseIf ListofUtils_(98) = 1 Then
+                    ElseIf utilityFlags(98) = 1 Then
                         record("CompanyLocateFor") = ("bell")
                     Else
                         MsgBox("Error No such company")
@@ -302,9 +302,9 @@ Partial Public Class frmEVBENORInvoicing
                     Select Case CallType
                         Case CallTypes.Emergency
                             totalEmerg += 1
-                            Dim After5OrSat As Boolean = IsAfterHours(dtCompletion_2)
+                            Dim afterHours As Boolean = IsAfterHours(transmitDateTime)
 
-                            If After5OrSat Then
+                            If afterHours Then
                                 '//TICKET COMPLETED ON A SAT OR AFTER 5PM
                                 totalEmergAfterHours += 1
 
@@ -355,7 +355,7 @@ Partial Public Class frmEVBENORInvoicing
                     If Not IsDBNull(record("EmergArrivedWithinTwoHrs")) Then
                         ' An emergency flagged N that was transmitted after hours goes to one
                         ' counter. Any other emergency flagged N goes to the other.
-                        If record("EmergArrivedWithinTwoHrs") = "N" And (IsAfterHours(dtCompletion_2)) Then
+                        If record("EmergArrivedWithinTwoHrs") = "N" And (IsAfterHours(transmitDateTime)) Then
                             EmergArrivedWithin2HrsOfTransmitCounter += 1
                         ElseIf record("EmergArrivedWithinTwoHrs") = "N" Then
                             PsatsIncompCounter += 1
@@ -370,8 +370,8 @@ Partial Public Class frmEVBENORInvoicing
                 'POST CURRENT COMPLETED TICKET RECORD
                 '//ClEARS OUT EVERYTHING FOR TICKET
                 Dim h As Integer
-                For h = 0 To ListofUtils_.Length - 1
-                    ListofUtils_(h) = 0
+                For h = 0 To utilityFlags.Length - 1
+                    utilityFlags(h) = 0
                 Next
 
                 ' The row stays detached until one of the filters above adds it. Rows that are
@@ -383,15 +383,15 @@ Partial Public Class frmEVBENORInvoicing
 
                 ' The full completion time is kept here for InvoiceYear, InvoiceMonth and
                 ' TimeCompleted. The column below keeps only the short date.
-                dtCompletion_1 = ct("DateCompleted")
+                completedDateTime = ct("DateCompleted")
                 record("DateCompleted") = FormatDateTime(ct("DateCompleted"), DateFormat.ShortDate)
                 record("LocArea") = "HN01"
 
                 If Not IsDBNull(ct("TransmitDate")) Then
                     record("TransmitDate") = CDate(ct("TransmitDate")).ToString("yyyy-MM-dd")
-                    dtCompletion_2 = ct("TransmitDate")
+                    transmitDateTime = ct("TransmitDate")
                 Else
-                    dtCompletion_2 = Nothing
+                    transmitDateTime = Nothing
                 End If
 
                 record("WorkBeginDate") = CDate(ct("OriginalExcavationDate")).ToString("yyyy-MM-dd")
@@ -481,8 +481,8 @@ Partial Public Class frmEVBENORInvoicing
                 If Not IsDBNull(record("LocatedBeforeWorkBeginDate")) AndAlso record("LocatedBeforeWorkBeginDate") = "N" Then
                 End If
 
-                record("InvoiceYear") = dtCompletion_1.Date.Year
-                record("InvoiceMonth") = dtCompletion_1.Date.Month
+                record("InvoiceYear") = completedDateTime.Date.Year
+                record("InvoiceMonth") = completedDateTime.Date.Month
                 record("RequestNum") = ct("RequestNumber")
                 record("Dash") = ct("PrimaryID")
                 record("LocateCo") = "EVBENOR"
@@ -554,7 +554,7 @@ Partial Public Class frmEVBENORInvoicing
                     Else
                         ' The flag is set to 1, not incremented, so a utility with several rows
                         ' still counts once.
-                        ListofUtils_(ct("UtilityID")) = 1
+                        utilityFlags(ct("UtilityID")) = 1
                     End If
 
                     iRowCount += 1
@@ -571,33 +571,33 @@ Partial Public Class frmEVBENORInvoicing
 
                 ' Finalises the last ticket, which the loop leaves pending because finalisation
                 ' only happens at the start of the next pass.
-                Dim Additionalcharges As Integer = 0
-                For i As Integer = 0 To ListofUtils_.Length - 1
-                    Additionalcharges += ListofUtils_(i)
+                Dim numUtilities As Integer = 0
+                For i As Integer = 0 To utilityFlags.Length - 1
+                    numUtilities += utilityFlags(i)
                 Next
 
-                If Additionalcharges > 5 Then Additionalcharges = 5
+                If numUtilities > 5 Then numUtilities = 5
 
 
-                If Additionalcharges = 1 Then
+                If numUtilities = 1 Then
                     Promodirectpices += 1
-                ElseIf Additionalcharges = 2 Then
+                ElseIf numUtilities = 2 Then
                     fourpromo += 1
-                ElseIf Additionalcharges = 3 Then
+                ElseIf numUtilities = 3 Then
                     threepromo += 1
-                ElseIf Additionalcharges = 4 Then
+                ElseIf numUtilities = 4 Then
                     twopromo += 1
-                ElseIf Additionalcharges = 5 Then
+                ElseIf numUtilities = 5 Then
                     onepromo += 1
                 End If
 
-                record("ProductCode") = GetBellProductCode(record("TicketType"), Additionalcharges, dtCompletion_2)
+                record("ProductCode") = GetBellProductCode(record("TicketType"), numUtilities, transmitDateTime)
 
                 'Now finish the ticket after adjustments
-                record("NumOfUtilities") = Additionalcharges
+                record("NumOfUtilities") = numUtilities
 
                 If Not IsDBNull(record("DateCompleted")) Then
-                    record("TimeCompleted") = (FormatDateTime(dtCompletion_1, DateFormat.ShortTime))
+                    record("TimeCompleted") = (FormatDateTime(completedDateTime, DateFormat.ShortTime))
                 Else
                     record("TimeCompleted") = String.Empty
                 End If
@@ -623,7 +623,7 @@ Partial Public Class frmEVBENORInvoicing
                 End If
 
                 If record("TicketType") = ("Emergency") Then
-                    record("EmergArrivedWithinTwoHrs") = EmergArrivedWithinTwoHrs(record, dtCompletion_2)
+                    record("EmergArrivedWithinTwoHrs") = EmergArrivedWithinTwoHrs(record, transmitDateTime)
                 Else
                     record("EmergArrivedWithinTwoHrs") = String.Empty
                 End If
@@ -631,13 +631,13 @@ Partial Public Class frmEVBENORInvoicing
                 record("StreetNum") = String.Empty
 
 
-                If ListofUtils_(20) = 1 Then
+                If utilityFlags(20) = 1 Then
                     record("CompanyLocateFor") = ("aliant")
-                ElseIf ListofUtils_(4) = 1 Then
+                ElseIf utilityFlags(4) = 1 Then
                     record("CompanyLocateFor") = ("bell")
-                ElseIf ListofUtils_(79) = 1 Then
+                ElseIf utilityFlags(79) = 1 Then
                     record("CompanyLocateFor") = ("bell")
-                ElseIf ListofUtils_(98) = 1 Then
+                ElseIf utilityFlags(98) = 1 Then
                     record("CompanyLocateFor") = ("bell")
                 Else
                     MsgBox("Error No such company")
@@ -666,9 +666,9 @@ Partial Public Class frmEVBENORInvoicing
                 Select Case CallType
                     Case CallTypes.Emergency
                         totalEmerg += 1
-                        Dim After5OrSat As Boolean = IsAfterHours(dtCompletion_2)
+                        Dim afterHours As Boolean = IsAfterHours(transmitDateTime)
 
-                        If After5OrSat Then
+                        If afterHours Then
                             '//TICKET COMPLETED ON A SAT OR AFTER 5PM
                             totalEmergAfterHours += 1
 
@@ -715,7 +715,7 @@ Partial Public Class frmEVBENORInvoicing
 
                 If Not IsDBNull(record("EmergArrivedWithinTwoHrs")) Then
                     If Not IsDBNull(record("EmergArrivedWithinTwoHrs")) Then
-                        If record("EmergArrivedWithinTwoHrs") = "N" And (IsAfterHours(dtCompletion_2)) Then
+                        If record("EmergArrivedWithinTwoHrs") = "N" And (IsAfterHours(transmitDateTime)) Then
                             EmergArrivedWithin2HrsOfTransmitCounter += 1
                         ElseIf record("EmergArrivedWithinTwoHrs") = "N" Then
                             PsatsIncompCounter += 1
