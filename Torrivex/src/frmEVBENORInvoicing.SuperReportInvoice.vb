@@ -26,7 +26,7 @@ Partial Public Class frmEVBENORInvoicing
             ' The cutoff covers all of EndDate up to 23:59:59, and it is the only date bound on
             ' the tickets. Month and day are not zero-padded. The same text is reused when marking
             ' rows invoiced, so both queries select the same period.
-            Dim AandCconditions = " DateCompleted < '" & EndDate.Year & "-" & EndDate.Month & "-" & EndDate.Day & " 23:59:59'"
+            Dim dateCondition = " DateCompleted < '" & EndDate.Year & "-" & EndDate.Month & "-" & EndDate.Day & " 23:59:59'"
             Dim DBTable As DataTable
             ' Both queries are identical except that this branch adds the excavator address
             ' columns. "On Premise" and "Number of Utilities" start as placeholders and are filled
@@ -40,7 +40,7 @@ Partial Public Class frmEVBENORInvoicing
                                             " inner join tbAdmin_CallType on tbCompletions_Assignments.CallTypeID = tbAdmin_CallType.CallTypeID" &
                                     " inner join DispatchNNX on tbCompletions_Assignments.MapReference = DispatchNNX.NNX " &
                                     " left join DispatchAreas on DispatchNNX.AreaID = DispatchAreas.AreaID" &
-                                            " WHERE" & AandCconditions & " and tbCompletions_Billing.UtilityBillingCatID<>20 And FieldValue <> 0 and isInvoiced=0 and DateCompleted is not null and tbCompletions_AuxiliaryDetails.UtilityID in " & UtilitiesStringBuilder.ToString
+                                            " WHERE" & dateCondition & " and tbCompletions_Billing.UtilityBillingCatID<>20 And FieldValue <> 0 and isInvoiced=0 and DateCompleted is not null and tbCompletions_AuxiliaryDetails.UtilityID in " & UtilitiesStringBuilder.ToString
             Else
                 SQLSummary = "SELECT  tbCompletions_Assignments.RequestNumber as `Request #`,tbAdmin_Utilities.UtilityName as `Locate Co`,DATE_FORMAT(tbCompletions_Assignments.CallDate,'%m/%d/%Y') as `Call in date`,DATE_FORMAT(tbCompletions_Assignments.TransmitDate,'%m/%d/%Y') as `Transmit date`,DATE_FORMAT(tbCompletions_Assignments.TransmitDate,'%T') as `Transmit time`, DATE_FORMAT(tbCompletions_Assignments.OriginalExcavationDate,'%m/%d/%Y') as `Legal Due Date`,DATE_FORMAT(tbCompletions_Assignments.ExcavationDate,'%m/%d/%Y') as `Renegotiated Date`, tbCompletions_Assignments.LocateSubRegionName as `City`,LocateSubDivision as Subdivision, StartHouseNumber as `Street #`,tbCompletions_Assignments.LocateAddress as `Street`,LocateCrossStreet as `Intersection1`,LocateSecondCrossStreet as `Intersection2`,LocateTypeDesc as `Ticket Priority`,CallTypeDesc as `Ticket Type`,DATE_FORMAT(DateCompleted,'%m/%d/%Y') as `Complete Date`,DATE_FORMAT(DateCompleted,'%m/%d/%Y') as `First Complete Date`,DATE_FORMAT(TimeIn,'%T') as `Arrive Time`, DATE_FORMAT(TimeOut,'%T') as `Complete Time`, EmployeeID as LocatorID,0.0 as `On Premise`,0 as `Number of Utilities`,if(tbCompletions_Assignments.CallTYpeID<>1,if(DATEDIFF(DateCompleted,ExcavationDate)>1,'NO','YES'),'N/A') as `Work Completed before Work Planned for Date`, if(tbCompletions_Assignments.CallTypeID=1,if(DATE_ADD(TimeIn,Interval -2 Hour )<TransmitDate,'YES','NO'),'N/A') as `Emergency Completed Within 2 Hours`,tbCompletions_Billing.FieldValue as `Billed Units`,CONCAT(LastName,', ',FirstName) as `Locator Name`, AreaNameShort as Territory,FieldTypeCat as `Status`, BillingID as `BB Id`,ExcavatorName as `Contractor`, 'ALRONIA' as `Station Code`,CommentsToDispatch as `Locate Notes`, tbCompletions_Primary.PrimaryID,ExcavatorAddress,ExcavatorCity,ExcavatorPostalCode,Province " &
                                             "FROM    tbCompletions_Assignments" & " INNER JOIN tbCompletions_Primary " & " ON tbCompletions_Assignments.AssignmentID = tbCompletions_Primary.AssignmentID " & " INNER JOIN tbCompletions_AuxiliaryDetails" & " ON tbCompletions_Primary.PrimaryID = " & " tbCompletions_AuxiliaryDetails.PrimaryID" & " INNER JOIN tbCompletions_Billing" & " ON " & " tbCompletions_AuxiliaryDetails.AuxiliaryDetailID = tbCompletions_Billing.AuxiliaryDetailID " & " INNER JOIN tbAdmin_UtilityBillingCategories" & " ON tbCompletions_Billing.UtilityBillingCatID = " & " tbAdmin_UtilityBillingCategories.UtilityBillingCatID" & " INNER JOIN tbAdmin_Utilities" & " ON " & " tbCompletions_AuxiliaryDetails.UtilityID = tbAdmin_Utilities.UtilityID" &
@@ -50,7 +50,7 @@ Partial Public Class frmEVBENORInvoicing
                                             " inner join tbAdmin_CallType on tbCompletions_Assignments.CallTypeID = tbAdmin_CallType.CallTypeID" &
                                     " inner join DispatchNNX on tbCompletions_Assignments.MapReference = DispatchNNX.NNX " &
                                     " left join DispatchAreas on DispatchNNX.AreaID = DispatchAreas.AreaID" &
-                                            " WHERE" & AandCconditions & " and tbCompletions_Billing.UtilityBillingCatID<>20 And FieldValue <> 0 and isInvoiced=0 and DateCompleted is not null and tbCompletions_AuxiliaryDetails.UtilityID in " & UtilitiesStringBuilder.ToString
+                                            " WHERE" & dateCondition & " and tbCompletions_Billing.UtilityBillingCatID<>20 And FieldValue <> 0 and isInvoiced=0 and DateCompleted is not null and tbCompletions_AuxiliaryDetails.UtilityID in " & UtilitiesStringBuilder.ToString
             End If
             modStartup_ConnectToServerDatabase()
             DBTable = cnn.SelectTable(SQLSummary, True, False)
@@ -61,10 +61,10 @@ Partial Public Class frmEVBENORInvoicing
             End If
             ' The two filters are exact complements, so each row lands in exactly one set. The
             ' seven codes must stay the same in both filters and in the If chain below.
-            Dim Companies = DBTable.Select("`Locate Co` not like '%A006%' and `Locate Co` not like '%CHKA01%' and `Locate Co` not like '%ETP01%' and `Locate Co` not like '%KU02%' and `Locate Co` not like '%KU01%' and `Locate Co` not like '%LMBTN01%' and `Locate Co` not like '%STHSL01%'")
+            Dim ungroupedTickets = DBTable.Select("`Locate Co` not like '%A006%' and `Locate Co` not like '%CHKA01%' and `Locate Co` not like '%ETP01%' and `Locate Co` not like '%KU02%' and `Locate Co` not like '%KU01%' and `Locate Co` not like '%LMBTN01%' and `Locate Co` not like '%STHSL01%'")
             Dim CombinedDB As DataTable = DBTable.Clone
-            Dim Sections = DBTable.Select("`Locate Co` like '%A006%' or `Locate Co` like '%CHKA01%' or `Locate Co` like '%ETP01%' or `Locate Co` like '%KU02%'  or `Locate Co` like '%KU01%' or `Locate Co` like '%LMBTN01%' or `Locate Co` like '%STHSL01%'")
-            For Each ticket As DataRow In Sections
+            Dim groupedTickets = DBTable.Select("`Locate Co` like '%A006%' or `Locate Co` like '%CHKA01%' or `Locate Co` like '%ETP01%' or `Locate Co` like '%KU02%'  or `Locate Co` like '%KU01%' or `Locate Co` like '%LMBTN01%' or `Locate Co` like '%STHSL01%'")
+            For Each ticket As DataRow In groupedTickets
                 Dim LocateCo As String = ticket("Locate Co")
                 Dim ParentLocateCo As String
                 ' The first matching code wins, so a name holding two codes goes to the earlier
@@ -103,7 +103,7 @@ Partial Public Class frmEVBENORInvoicing
                 End If
             Next
             ' The pass-through rows are appended after the merged ones.
-            If Companies.Length > 0 Then CombinedDB.Merge(Companies.CopyToDataTable)
+            If ungroupedTickets.Length > 0 Then CombinedDB.Merge(ungroupedTickets.CopyToDataTable)
             Dim printSB As New System.Text.StringBuilder()
             For Each row As DataRow In CombinedDB.Rows
                 printSB.Append(row.Item("PrimaryID") & ",")
@@ -114,18 +114,18 @@ Partial Public Class frmEVBENORInvoicing
             ' row is either imported or folded into a kept row.
             printSB.Remove(printSB.Length - 1, 1) 'Remove the trailing comma.
 
-            Dim temp As String = "(" & printSB.ToString() & ")"
+            Dim primaryIDs As String = "(" & printSB.ToString() & ")"
             ' Returns one row per auxiliary detail for the reported tickets. These rows are used
             ' only to count utilities; they are not exported. Its utility and billing-category
             ' lists differ from the report query's filters.
-            Dim SQLAuxiliaryDetailsCodes = "Select AuxiliaryDetailID,PrimaryID,UtilityID, UtilityName from tbCompletions_AuxiliaryDetails inner join tbCompletions_Primary using(PrimaryID) inner join tbCompletions_Billing using(AuxiliaryDetailID) inner join tbAdmin_Utilities using(UtilityID) where UtilityID not in (17,95,173,198,199,200,201,202,203,207,213,214) and DateCompleted is not null and UtilityBillingCatiD in (1,3,6,13,15,16,17,18,23,24,25,26,27,29,38) and FieldValue>0 and PrimaryID in " & temp & " group by AuxiliaryDetailID"
+            Dim SQLAuxiliaryDetailsCodes = "Select AuxiliaryDetailID,PrimaryID,UtilityID, UtilityName from tbCompletions_AuxiliaryDetails inner join tbCompletions_Primary using(PrimaryID) inner join tbCompletions_Billing using(AuxiliaryDetailID) inner join tbAdmin_Utilities using(UtilityID) where UtilityID not in (17,95,173,198,199,200,201,202,203,207,213,214) and DateCompleted is not null and UtilityBillingCatiD in (1,3,6,13,15,16,17,18,23,24,25,26,27,29,38) and FieldValue>0 and PrimaryID in " & primaryIDs & " group by AuxiliaryDetailID"
             Dim DBCodes As DataTable = cnnServerConnection.SelectTable(SQLAuxiliaryDetailsCodes, True, False)
             ' This split uses UtilityID, while the grouping below uses UtilityName, so the ID list
             ' and the names must agree.
-            Dim DBTable2 = DBCodes.Select("UtilityID not in (1,2,3,5,71,80,82,108,109,110,111,112,113,137,138,139,140,144,145,146,147,150,151,152,171,172,174,175,211,212,217,218)")
+            Dim ungroupedCodes = DBCodes.Select("UtilityID not in (1,2,3,5,71,80,82,108,109,110,111,112,113,137,138,139,140,144,145,146,147,150,151,152,171,172,174,175,211,212,217,218)")
             Dim DBCodesCombined As DataTable = DBCodes.Clone
-            Dim Sections2 = DBCodes.Select("UtilityID in (1,2,3,5,71,80,82,108,109,110,111,112,113,137,138,139,140,144,145,146,147,150,151,152,171,172,174,175,211,212,217,218)")
-            For Each ticket As DataRow In Sections2
+            Dim groupedCodes = DBCodes.Select("UtilityID in (1,2,3,5,71,80,82,108,109,110,111,112,113,137,138,139,140,144,145,146,147,150,151,152,171,172,174,175,211,212,217,218)")
+            For Each ticket As DataRow In groupedCodes
                 Dim Name As String = ticket("UtilityName")
                 Dim ParentLocateCo As String
                 If Name.Contains("A006") Then
@@ -186,7 +186,7 @@ Partial Public Class frmEVBENORInvoicing
                     End If
                 End If
             Next
-            If DBTable2.Length > 0 Then DBCodesCombined.Merge(DBTable2.CopyToDataTable)
+            If ungroupedCodes.Length > 0 Then DBCodesCombined.Merge(ungroupedCodes.CopyToDataTable)
             'Calculate Number Utilities
             'Number Utilities with parents
             Dim NumUtilities As New Dictionary(Of Long, Integer)
@@ -283,7 +283,7 @@ Partial Public Class frmEVBENORInvoicing
                 ' The details to mark come from this query, not from the exported rows. Only the
                 ' cutoff, the utilities and isInvoiced select them; the report's billing filters
                 ' are not applied.
-                Dim SQL = "Select distinct AuxiliaryDetailID from tbCompletions_AuxiliaryDetails inner join tbCompletions_Primary using(PrimaryID)  where isInvoiced=0 and DateCompleted is not null and " & AandCconditions & " and UtilityID in " & UtilitiesStringBuilder.ToString
+                Dim SQL = "Select distinct AuxiliaryDetailID from tbCompletions_AuxiliaryDetails inner join tbCompletions_Primary using(PrimaryID)  where isInvoiced=0 and DateCompleted is not null and " & dateCondition & " and UtilityID in " & UtilitiesStringBuilder.ToString
                 Dim result As DBResult = cnnServerConnection.SelectTable(SQL, True, False)
                 If Not result.success Then
                     ' With error code 1 this returns the raw query table, which still holds
