@@ -60,7 +60,7 @@ Partial Public Class frmEVBENORInvoicing
         Dim SQL As String
         ' Seven slots, 0 to 6. Index 0 collects tickets with no utilities, and 1 to 6 feed the
         ' Utility1 to Utility6 columns.
-        Dim UtilityNames(6) As Integer
+        Dim unitsByUtilityCount(6) As Integer
 
         data.Columns.Add("Emergencies", GetType(Integer))
         data.Columns.Add("OnTimeEmergencies", GetType(Integer))
@@ -106,7 +106,7 @@ Partial Public Class frmEVBENORInvoicing
                 ' which is never copied out. A ticket with a null NumOfUtilities or BilledUnits
                 ' adds to no bucket.
                 If Not IsDBNull(ticketRow("NumOfUtilities")) AndAlso Not IsDBNull(ticketRow("BilledUnits")) Then
-                    UtilityNames(Math.Min(Convert.ToInt32(ticketRow("NumOfUtilities")), maxUtilities)) += Convert.ToInt32(ticketRow("BilledUnits"))
+                    unitsByUtilityCount(Math.Min(Convert.ToInt32(ticketRow("NumOfUtilities")), maxUtilities)) += Convert.ToInt32(ticketRow("BilledUnits"))
                 End If
 
                 ' An on-time emergency flag or an "Emergency" TicketType takes precedence, so such a
@@ -132,7 +132,7 @@ Partial Public Class frmEVBENORInvoicing
             ' Only buckets 1 to maxUtilities are written. With the default of 6 every UtilityN
             ' column is filled; with a smaller value the higher columns keep their 0.
             For i = 1 To maxUtilities
-                row("Utility" & i) = UtilityNames(i)
+                row("Utility" & i) = unitsByUtilityCount(i)
             Next
 
             ' The row is only added after the whole loop succeeds. On any exception the message
