@@ -28,10 +28,10 @@ Partial Public Class frmEVBENORInvoicing
             Dim strDateRange As String = " DateCompleted > '" & _
             StartDate.Year & "-" & StartDate.Month & "-" & StartDate.Day & " 00:00:00' and DateCompleted < '" & enddate.Year & "-" & enddate.Month & "-" & enddate.Day & " 00:00:00'"
 
-            Dim NA_MA_CH_Count As Integer = 0
-            Dim TicketNumbersAfterHrs As Integer = 0
-            Dim TicketNumbersAfterHrsAfter2hrs As Integer = 0
-            Dim BTsub As Integer = 0
+            Dim regularLates As Integer = 0
+            Dim EmergLates As Integer = 0
+            Dim AfterHoursLates As Integer = 0
+            Dim PriorityLates As Integer = 0
             Dim totalUniqueTicketNumbers As Integer = 0
             Dim sBuilder As String = String.Empty
             Dim totalUTs As Integer = 0
@@ -131,12 +131,12 @@ Partial Public Class frmEVBENORInvoicing
             Dim TotalProject As Integer = 0
             Dim TotalPriority As Integer = 0
             Dim TotalEmergency As Integer = 0
-            Dim TotalTickets2Hrs As Integer = 0
+            Dim EmergencyAfterHrs As Integer = 0
             Dim EmergencyNotAfterHrs As Integer = 0
             Dim TotalSewerLat As Integer = 0
             Dim StandardRenegotiated As Integer = 0
             Dim ProjectRenegotiated As Integer = 0
-            Dim TicketNumbersWithinWorkBegin As Integer = 0
+            Dim PriorityRenegotiated As Integer = 0
             Dim OneUtilityTickets As Integer = 0
             Dim TwoUtilityTickets As Integer = 0
             Dim ThreeUtilityTickets As Integer = 0
@@ -249,7 +249,7 @@ Partial Public Class frmEVBENORInvoicing
                             Dim isAfterHoursBool As Boolean = IsAfterHours(TransmitDate)
 
                             If isAfterHoursBool = True Then
-                                TotalTickets2Hrs += 1
+                                EmergencyAfterHrs += 1
                             Else
                                 EmergencyNotAfterHrs += 1
                             End If
@@ -257,7 +257,7 @@ Partial Public Class frmEVBENORInvoicing
                         Case modGV.CallTypes.Priority2Hr, modGV.CallTypes.Priority3Hr, modGV.CallTypes.Priority4Hr, modGV.CallTypes.Priority5Hr, modGV.CallTypes.Priority1Hr
                             ' The dates are yyyy-MM-dd strings, so this counts tickets whose
                             ' renegotiated day differs from the original work-begin day.
-                            If previousWorkBeginDate1 <> previousRenegotiatedDate1 Then TicketNumbersWithinWorkBegin += 1
+                            If previousWorkBeginDate1 <> previousRenegotiatedDate1 Then PriorityRenegotiated += 1
                             TotalPriority += 1
                         Case modGV.CallTypes.Project
                             If previousWorkBeginDate1 <> previousRenegotiatedDate1 Then ProjectRenegotiated += 1
@@ -274,19 +274,19 @@ Partial Public Class frmEVBENORInvoicing
                     ' Call type IDs 7 through 10 are counted here, and each ticket number is
                     ' appended on its own line.
                     If (r1("LocatedBeforeWorkBeginDate") = "N") And currentCallTypeID >= modGV.CallTypes.Standard And currentCallTypeID < modGV.CallTypes.EveningShift Then
-                        NA_MA_CH_Count = NA_MA_CH_Count + 1
+                        regularLates = regularLates + 1
                         sBuilder = sBuilder & vbNewLine & currentTicketNumber
                     End If
                     ' Call type IDs 2 through 6 inclusive.
                     If (r1("LocatedBeforeWorkBeginDate") = "N") And currentCallTypeID >= modGV.CallTypes.Highpriority And currentCallTypeID <= modGV.CallTypes.EmergencyEvening Then
-                        BTsub = BTsub + 1
+                        PriorityLates = PriorityLates + 1
                     End If
                     If Not IsDBNull(r1("EmergArrivedWithinTwoHrs")) Then
 
                         If r1("EmergArrivedWithinTwoHrs") = "N" AndAlso IsAfterHours(TransmitDate) = True Then
-                            TicketNumbersAfterHrsAfter2hrs += 1
+                            AfterHoursLates += 1
                         ElseIf r1("EmergArrivedWithinTwoHrs") = "N" Then
-                            TicketNumbersAfterHrs += 1
+                            EmergLates += 1
                         End If
                     End If
 
@@ -544,13 +544,13 @@ Partial Public Class frmEVBENORInvoicing
                         Dim isAfterHoursBool As Boolean = IsAfterHours(TransmitDate)
 
                         If isAfterHoursBool = True Then
-                            TotalTickets2Hrs += 1
+                            EmergencyAfterHrs += 1
                         Else
                             EmergencyNotAfterHrs += 1
                         End If
 
                     Case modGV.CallTypes.Priority2Hr, modGV.CallTypes.Priority3Hr, modGV.CallTypes.Priority4Hr, modGV.CallTypes.Priority5Hr, modGV.CallTypes.Priority1Hr
-                        If previousWorkBeginDate1 <> previousRenegotiatedDate1 Then TicketNumbersWithinWorkBegin += 1
+                        If previousWorkBeginDate1 <> previousRenegotiatedDate1 Then PriorityRenegotiated += 1
                         TotalPriority += 1
                     Case modGV.CallTypes.Project
                         If previousWorkBeginDate1 <> previousRenegotiatedDate1 Then ProjectRenegotiated += 1
@@ -565,19 +565,19 @@ Partial Public Class frmEVBENORInvoicing
 
                 If Not IsDBNull(r1("LocatedBeforeWorkBeginDate")) Then
                     If (r1("LocatedBeforeWorkBeginDate") = "N") And currentCallTypeID >= modGV.CallTypes.Standard And currentCallTypeID < modGV.CallTypes.EveningShift Then
-                        NA_MA_CH_Count = NA_MA_CH_Count + 1
+                        regularLates = regularLates + 1
                         sBuilder = sBuilder & vbNewLine & currentTicketNumber
                     End If
                     If (r1("LocatedBeforeWorkBeginDate") = "N") And currentCallTypeID >= modGV.CallTypes.Highpriority And currentCallTypeID <= modGV.CallTypes.EmergencyEvening Then
-                        BTsub = BTsub + 1
+                        PriorityLates = PriorityLates + 1
                     End If
                 End If
                 If Not IsDBNull(r1("EmergArrivedWithinTwoHrs")) AndAlso Not IsDBNull(r1("EmergArrivedWithinTwoHrs")) Then
 
                     If r1("EmergArrivedWithinTwoHrs") = "N" AndAlso IsAfterHours(TransmitDate) = True Then
-                        TicketNumbersAfterHrsAfter2hrs += 1
+                        AfterHoursLates += 1
                     ElseIf r1("EmergArrivedWithinTwoHrs") = "N" Then
-                        TicketNumbersAfterHrs += 1
+                        EmergLates += 1
                     End If
                 End If
 
