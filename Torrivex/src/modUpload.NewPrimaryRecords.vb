@@ -191,7 +191,7 @@ Partial Module modUpload
 
     Public Function ProcessNewAssignments(ByVal AssignmentId As Long) As Boolean
         Try
-            Dim ExcavatorData As DataTable
+            Dim AssignmentData As DataTable
             Dim strSQL As String = String.Empty
             Dim bResult As DBResult
 
@@ -208,14 +208,14 @@ Partial Module modUpload
                 If bResult.errorCode = 1 Then Return False
                 Throw New Exception(bResult.errorMessage)
             End If
-            ExcavatorData = CType(bResult.result, DataTable)
+            AssignmentData = CType(bResult.result, DataTable)
 
             Dim bNewPrimary As Boolean = True
             Dim primaryID As Long
             Dim Ipri As Integer
 
-            For Each exRow As DataRow In ExcavatorData.Rows
-                AssignmentId = CLng(exRow("AssignmentID"))
+            For Each assignmentRow As DataRow In AssignmentData.Rows
+                AssignmentId = CLng(assignmentRow("AssignmentID"))
                 'check server first
                 primaryID = cnnServerConnection.SelectScalar(" SELECT tbCompletions_Primary.PrimaryID FROM tbCompletions_Primary " & _
                     " WHERE AssignmentID= " & AssignmentId, True, False)

@@ -161,7 +161,7 @@ Partial Module modUpload
 		Try
 			Dim dtPrimary As DataTable
 			Dim dtAssignment As DataTable
-			Dim ReturnValue As New Dictionary(Of Int64, Int64)
+			Dim LocalAssignmentOf As New Dictionary(Of Int64, Int64)
 			Dim ListOfAssignments As String = "Where AssignmentID in ("
 			dtPrimary = cnn.SelectTable("Select AssignmentID, UpdateOf, UtilityID From tbCompletions_Assignments " & _
 										"Join tbCompletions_Primary Using (AssignmentID) Join tbCompletions_AuxiliaryDetails using (PrimaryID) Where UpdateOf <> '' AND " & Assignments & ")")
@@ -180,20 +180,20 @@ Partial Module modUpload
 				For Each dr As DataRow In dtAssignment.Rows
 					' Keyed by the earlier assignment, valued by the local one; if two local
 					' assignments point to one earlier ticket, the first keeps the documents.
-					If Not ReturnValue.ContainsKey(dr("AssignmentID")) Then
-						ReturnValue.Add(dr("AssignmentID"), drPrimary("AssignmentID"))
+					If Not LocalAssignmentOf.ContainsKey(dr("AssignmentID")) Then
+						LocalAssignmentOf.Add(dr("AssignmentID"), drPrimary("AssignmentID"))
 						ListOfAssignments = ListOfAssignments & dr("AssignmentID") & ","
 					End If
 				Next
 			Next
-			If ReturnValue.Count > 0 Then
+			If LocalAssignmentOf.Count > 0 Then
 				ListOfAssignments = ListOfAssignments.Substring(0, ListOfAssignments.Length - 1) & ")"
 				Dim sql As String = "select DocumentId, AssignmentID, CreationDate, Description, FileName, DocumentTypeID, RequestNumber, bFieldAdded,isSendable from tbCompletions_Documents " & ListOfAssignments
 				Dim dtDocuments As DataTable = cnnDocConnection.SelectTable(sql)
 				If Not IsNothing(dtDocuments) Then
 					For Each dr As DataRow In dtDocuments.Rows
 						dr("Description") = "Document From Previous Ticket"
-						dr("AssignmentID") = ReturnValue(dr("AssignmentID"))
+						dr("AssignmentID") = LocalAssignmentOf(dr("AssignmentID"))
 						dr("DocumentTypeID") = SupplementalDocType.OldDocument
 						cnn.InsertRow(dr, "tbCompletions_Documents")
 					Next
