@@ -3,7 +3,7 @@ Imports VelviDex
 Partial Public Class frmEVBENORInvoicing
     Inherits System.Windows.Forms.Form
 
-#Region " Inventory Adjustments "
+#Region " After Hours Check "
     Private Function IsAfterHours(ByVal transDate As Date) As Boolean
         Dim rtrnValue As Boolean = False
         Try

@@ -8,7 +8,7 @@ Imports CrystalDecisions.Shared
 Partial Public Class frmEVBENORInvoicing
     Inherits Form
 
-#Region "COSMETICS PERFECTION"
+#Region "Create LAC Summary"
 
 
     ''' <summary>

@@ -1,7 +1,7 @@
 Imports VelviDex
 Partial Module modUpload
 
-#Region "COMMENT"
+#Region "New Primary Records"
     ''' <summary>
     ''' Copies the server rows that match ServerWhereClause into the local table. It first re-keys
     ''' clashing field-added rows and returns a key condition for the rows it copied.
