@@ -313,15 +313,15 @@ Partial Friend Class frmCompletions
                                         Try
 
                                             If value = "1" Then
-                                                value = CBool(True)
+                                                value = True
                                                 GoTo KeepBool
                                             ElseIf value = "0" Or value = "" Then
                                                 If Not newRow(commonRow.getValueXSD) = True Then
-                                                    value = CBool(False)
+                                                    value = False
 
                                                     GoTo KeepBool
                                                 Else
-                                                    value = CBool(True)
+                                                    value = True
                                                 End If
 
                                             End If
@@ -370,13 +370,13 @@ nextRow:
                                         Try
 
                                             If value = "1" Then
-                                                value = CBool(True)
+                                                value = True
                                                 GoTo KeepBoolP
                                             ElseIf value = "0" Or value = "" Then
                                                 If Not newRow(primaryRow.getValueXSD) = True Then
-                                                    value = CBool(False)
+                                                    value = False
                                                 Else
-                                                    value = CBool(True)
+                                                    value = True
                                                 End If
                                             End If
 KeepBoolP:

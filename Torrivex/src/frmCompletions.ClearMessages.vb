@@ -320,7 +320,7 @@ Partial Friend Class frmCompletions
 			' shows it.
 			dt(0)("ClearMessage") = clearMessage
 			cryRpt.SetDataSource(CType(dt, Data.DataTable))
-			cryRpt.ExportToDisk(CType(ExportFormatType.PortableDocFormat, CrystalDecisions.[Shared].ExportFormatType), Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & newFileName)
+			cryRpt.ExportToDisk(ExportFormatType.PortableDocFormat, Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & newFileName)
 			cryRpt.Close()
 			' The document is attached only if the export actually produced a file on disk.
 			If File.Exists(Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & newFileName) Then
@@ -367,8 +367,8 @@ Partial Friend Class frmCompletions
 			' "123_45_pri.pdf".
 			newFileName = Assignment.GetFieldValue("AssignmentID") & "_" & Primary.GetFieldValue("PrimaryID") & "_pri.pdf"
 			Assignment.SetFieldValue("PrimaryReportTypeID", 5)
-			cryRpt.SetDataSource(CType(dt, Data.DataTable))
-			cryRpt.ExportToDisk(CType(ExportFormatType.PortableDocFormat, CrystalDecisions.[Shared].ExportFormatType), Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & newFileName)
+			cryRpt.SetDataSource(dt)
+			cryRpt.ExportToDisk(ExportFormatType.PortableDocFormat, Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & newFileName)
 			cryRpt.Close()
 			If File.Exists(Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & newFileName) Then
 			Else

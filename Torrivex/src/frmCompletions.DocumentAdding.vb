@@ -60,7 +60,7 @@ Partial Class frmCompletions
 
                     ExcavationDate.Text = calExcavationDate.SelectedDate
                     Assignment.SetFieldValue("ExcavationDate", ExcavationDate.Text)
-                    If Settings.ContainsKey(59) AndAlso CInt(Settings.Item(59)) = 1 Then
+                    If Settings.ContainsKey(59) AndAlso Settings.Item(59) = 1 Then
                         CommentsToExcavator.Text += "Start date revised as per " & InputResult
                     End If
                     'Add to the 360 Queue once the server has the new date

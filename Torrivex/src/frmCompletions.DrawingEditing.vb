@@ -379,7 +379,7 @@ Partial Class frmCompletions
                         intPrimaryDrawingCount += 1
                 End Select
             Next
-            Select Case CInt(locateType) 'Also check to see if being asked to add another primary-type drawing
+            Select Case locateType 'Also check to see if being asked to add another primary-type drawing
                 Case LocateTypeIDs.Locate, _
                     LocateTypeIDs.GPSMapping, _
                     LocateTypeIDs.HouseholdSewer

@@ -286,7 +286,7 @@ Partial Friend Class frmCompletions
             If Not IsNothing(dtPrimaryDrawings) Then
                 PrimaryReportViewer.Visible = True
                 If crReportDocumentPrimary.IsLoaded Then
-                    crReportDocumentPrimary.SetDataSource(CType(dtPrimaryDrawings, DataTable))
+                    crReportDocumentPrimary.SetDataSource(dtPrimaryDrawings)
                     PrimaryReportViewer.DisplayToolbar = True
                     PrimaryReportViewer.ShowPrintButton = False
                     PrimaryReportViewer.ReportSource = crReportDocumentPrimary
@@ -362,7 +362,7 @@ Partial Friend Class frmCompletions
             If Not IsNothing(dtAuxilaryDrawings) Then
                 CrystalReportViewer1.Visible = True
                 If crReportDocument.IsLoaded Then
-                    crReportDocument.SetDataSource(CType(dtAuxilaryDrawings, DataTable))
+                    crReportDocument.SetDataSource(dtAuxilaryDrawings)
                     CrystalReportViewer1.ShowPageNavigateButtons = True
                     CrystalReportViewer1.DisplayToolbar = True
                     CrystalReportViewer1.ShowPrintButton = False

@@ -212,8 +212,8 @@ Partial Class frmCompletions
                 'This is slightly risky as if a report is not created, the ticket will still be complete
                 'However others issues will be implemented as soon as the user tries to print the drawings
 
-                AssignmentID = CType(Me.Assignment.GetFieldValue("AssignmentID"), String)
-                PrimaryID = CType(Me.Primary.GetFieldValue("PrimaryID"), String)
+                AssignmentID = Me.Assignment.GetFieldValue("AssignmentID")
+                PrimaryID = Me.Primary.GetFieldValue("PrimaryID")
 
                 ' Drawings in these categories count as auxiliary drawings. Whether any exist
                 ' picks the primary template and decides whether an auxiliary PDF must be
@@ -275,7 +275,7 @@ Partial Class frmCompletions
                 ' 1500_42_pri.pdf and 1500_42_aux.pdf.
                 Dim TypeFixName As String = "_aux.pdf"
                 Dim ExportAuxiliary As Boolean = False
-                If Settings.ContainsKey(57) = True AndAlso CType(Settings(57), Integer) = 1 Then
+                If Settings.ContainsKey(57) = True AndAlso Settings(57) = 1 Then
                     TypeFixName = ".pdf"
                     ExportAuxiliary = True
                 End If
@@ -468,7 +468,7 @@ Partial Class frmCompletions
                                     "locate without such assistence please do so the usual way.", MsgBoxStyle.OkCancel, "CONFIRM LOCATE STATUS CHANGE")
 
                 ' Closing the box also returns Cancel and exits.
-                If MyResponse = CType(MsgBoxResult.Cancel, Microsoft.VisualBasic.MsgBoxResult) Then
+                If MyResponse = MsgBoxResult.Cancel Then
                     Exit Sub
                 End If
                 Dim AssistanceReason As String = String.Empty
@@ -507,8 +507,8 @@ Partial Class frmCompletions
                 CreateNewAutolog(Me.Assignment.GetFieldValue("AssignmentID"), UserID, 12, AssistanceLog, Now, False)
 
                 'Grab assignment id
-                AssignmentID = CStr(Me.Assignment.GetFieldValue("AssignmentID"))
-                PrimaryID = CStr(Me.Primary.GetFieldValue("PrimaryID"))
+                AssignmentID = Me.Assignment.GetFieldValue("AssignmentID")
+                PrimaryID = Me.Primary.GetFieldValue("PrimaryID")
 
                 'Load assignment back in (fixes change reference ID bug)
                 LoadAssignment(AssignmentID, PrimaryID)

@@ -50,7 +50,7 @@ Partial Class frmCompletions
             If dt.Rows.Count = 0 Then Exit Sub
             dgvNavigationSideBar.Rows.Add(dt.Rows.Count)
 
-            For I = 0 To CInt(dt.Rows.Count) - 1
+            For I = 0 To dt.Rows.Count - 1
                 dgvNavigationSideBar.Rows(I).ReadOnly = True
                 dr = dt.Rows(I)
                 dgvNavigationSideBar.Rows(I).Cells(0).Value = dr("AssignmentID")

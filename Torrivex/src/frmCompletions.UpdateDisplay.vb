@@ -13,7 +13,7 @@ Partial Friend Class frmCompletions
             If Settings.ContainsKey(25) Then
                 ' A missing key 25 behaves like a value other than 1, so the email panels are left
                 ' as they were.
-                If Settings(25) = 1 AndAlso CDbl(UserCategoryID) <> 1 Then
+                If Settings(25) = 1 AndAlso UserCategoryID <> 1 Then
                     Panel2.Visible = False
                     Panel1.Visible = True
                     rbOldEmail.Checked = True
@@ -219,7 +219,7 @@ Partial Friend Class frmCompletions
                 PopulateDetailDataGrid(dgvCommonDetails, Primary.commonDetailsCollection)
                 isDgvCommonDetailsPopulating = False
 
-                If CDbl(UserCategoryID) = 1 Then 'Drawings
+                If UserCategoryID = 1 Then 'Drawings
                     SetupDetailDataGrid(dgvDrawingDetails, AssignmentDrawings.getCatList, AssignmentDrawings.getSubCatList)
                     PopulateDetailDataGrid(dgvDrawingDetails, Primary.assignmentDrawingCollection)
                 End If
@@ -235,7 +235,7 @@ Partial Friend Class frmCompletions
                 Next
                 isfgAuxilaryDetailDataPopulating = False
 
-                If CDbl(UserCategoryID) = 1 Then RefreshDrawingFormColors()
+                If UserCategoryID = 1 Then RefreshDrawingFormColors()
 
                 If Not UserCategoryID = 1 Then
                     UpdateAssignedUserInformation()
@@ -243,13 +243,13 @@ Partial Friend Class frmCompletions
 
                 ' Single quotes in the map reference are doubled so the text stays a valid SQL
                 ' string literal.
-                If Settings.ContainsKey(37) AndAlso Settings(37) = 1 AndAlso CDbl(UserCategoryID) <> 1 Then
+                If Settings.ContainsKey(37) AndAlso Settings(37) = 1 AndAlso UserCategoryID <> 1 Then
                     Dim tempsql = "SELECT AreaNameShort from DispatchAreas JOIN DispatchNNX USING(AreaID) WHERE NNX='" & MapReference.Text.Replace("'", "''") & "'"
                     txtAssignedArea.Text = cnn.SelectScalar(tempsql, True, False)
                 End If
 
                 'QC-0015 Populate Assigned Area Field with the value from DispatchAreas, that is indicated by AreaID from the the que ticket record 
-                If Settings.ContainsKey(95) AndAlso Settings(95) = 1 AndAlso CDbl(UserCategoryID) <> 1 Then
+                If Settings.ContainsKey(95) AndAlso Settings(95) = 1 AndAlso UserCategoryID <> 1 Then
 
                     Dim tempAreaIDfromtheQuetable As Integer = Assignment.GetFieldValue("AreaID")
                     ' An AreaID of 0 means the ticket has no area, so both fields are cleared. If

@@ -67,7 +67,7 @@ Partial Public Class frmLeadHand
             Dim LastLocatorID As String
             ' Minus one marks "no worker seen yet". The variable is a String, so it is compared
             ' through CDbl below.
-            LastLocatorID = CInt(-1)
+            LastLocatorID = -1
 
             Dim newRow As DataRow = NewTable.NewRow
             newRow.BeginEdit()
