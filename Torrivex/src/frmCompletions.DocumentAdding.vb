@@ -118,8 +118,7 @@ Partial Class frmCompletions
 
     Private Function GetReportFile(ByVal DrawingType As DrawingType) As String
         Try
-            Dim result As String = CType(cnn.SelectScalar("Select Filename from tbAdmin_AssignmentDrawingCategories where AssignmentDrawingCategoryID=" & DrawingType, True, False), String)
-            Return result
+            Return CType(cnn.SelectScalar("Select Filename from tbAdmin_AssignmentDrawingCategories where AssignmentDrawingCategoryID=" & DrawingType, True, False), String)
         Catch ex As Exception
             If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.GetReportName: System was unable to complete the operation", "ERROR IN frmCompletions.GetReportName")
             Return Nothing

@@ -87,7 +87,6 @@ Partial Friend Class frmCompletions
 
 	Private Function PopulateAutologGrid(ByRef grid As DataGridView, ByVal AssignmentID As Integer) As DataTable
 		Try
-			Dim dt As DataTable
 			Dim i As Integer = 1
 			Dim where As String = ""
 
@@ -125,8 +124,7 @@ Partial Friend Class frmCompletions
 			  "tbCompletions_Autolog.DescID INNER JOIN tbLogin_Users ON tbCompletions_Autolog.UserID = tbLogin_Users.UserID " +
 			  " INNER JOIN tbCompletions_Assignments on tbCompletions_Assignments.AssignmentID = tbCompletions_Autolog.AssignmentID " +
 			  " WHERE tbCompletions_Autolog.AssignmentID= " & AssignmentID & where & " order by logDate DESC"
-			dt = cnn.SelectTable(strSQL, True, False)
-			Return dt
+			Return cnn.SelectTable(strSQL, True, False)
 		Catch Ex As Exception
 			Throw Ex
 		Finally

@@ -161,9 +161,7 @@ Partial Friend Class frmCompletions
                     End If
                 End If
             End If
-            Dim LocateVerified As Boolean
-            LocateVerified = VerifyLocateIsCompleted(True)
-            If LocateVerified = False Then Exit Sub
+            If VerifyLocateIsCompleted(True) = False Then Exit Sub
             If Not VerifyDrawingsAreCompleted() Then Exit Sub
             If Settings.ContainsKey(2) AndAlso Settings(2) = 1 Then ExpirationPrompt()
             If Settings.ContainsKey(3) AndAlso Settings(3) = 1 Then HydroPrompt()

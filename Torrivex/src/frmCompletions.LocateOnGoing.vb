@@ -193,17 +193,13 @@ Partial Class frmCompletions
 
             ' An accepted override inside the check returns True here even though some checks
             ' failed.
-            Dim verifyLocate As Boolean = VerifyLocateIsCompleted(True)
-
             'Exit sub if it's not complete
-            If verifyLocate = False Then
+            If VerifyLocateIsCompleted(True) = False Then
                 Return
             End If
 
-            Dim verifyDrawingsAreComplete = VerifyDrawingsAreCompleted()
-
             'any errors or non complete selected this method will return false, exit sub
-            If verifyDrawingsAreComplete = False Then Return
+            If VerifyDrawingsAreCompleted() = False Then Return
 
 
             If Not Me.Assignment Is Nothing AndAlso Not Me.Primary Is Nothing Then

@@ -45,8 +45,7 @@ Partial Class frmCompletions
             ' The assignment is saved before verification, so VerifyLocateIsCompleted runs against
             ' what was just entered.
             UpdateAssignment()
-            Dim complete As Boolean = VerifyLocateIsCompleted(False)
-            If complete = False Then
+            If VerifyLocateIsCompleted(False) = False Then
 
                 Exit Sub
             End If
@@ -350,8 +349,7 @@ Partial Class frmCompletions
     Private Sub cmdVerify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdVerify.Click
         ' The order is the same as in the completion path: save first, then verify.
         UpdateAssignment()
-        Dim complete As Boolean = VerifyLocateIsCompleted(True)
-        If complete = False Then
+        If VerifyLocateIsCompleted(True) = False Then
             MsgBox("Completion Info NOT Valid", MsgBoxStyle.Exclamation)
             Exit Sub
         End If
@@ -425,9 +423,7 @@ Partial Class frmCompletions
         Try
             ' On an error this always reports, whatever the debug mode, and returns String.Empty.
             Dim SQL As String = " select Filename from tbAdmin_AssignmentDrawingCategories where AssignmentDrawingCategoryID=" & DrawingCategoryID
-            Dim drawingFileName As String = cnn.SelectScalar(SQL, True, False)
-
-            Return drawingFileName
+            Return cnn.SelectScalar(SQL, True, False)
         Catch ex As Exception
             ReportError(ex, "GetDrawingFileName: Unable to update the assignment user information on the form.System was unable to complete the operation", "ERROR IN GetDrawingFileName")
             Return String.Empty
@@ -444,9 +440,7 @@ Partial Class frmCompletions
                 DrawingCategoryID = Assignment.GetFieldValue("AuxiliaryReportTypeID")
             End If
             Dim SQL As String = " select DrawingWidth from tbAdmin_AssignmentDrawingCategories where AssignmentDrawingCategoryID=" & DrawingCategoryID
-            Dim ResultString As Integer = cnn.SelectScalar(SQL, True, False)
-
-            Return ResultString
+            Return cnn.SelectScalar(SQL, True, False)
         Catch ex As Exception
             ReportError(ex, "GetDrawingWidth: Unable to update the assignment user information on the form.System was unable to complete the operation", "ERROR IN GetDrawingWidth")
             ' Returning Nothing from an Integer function gives 0.

@@ -167,8 +167,7 @@ Partial Class frmCompletions
                 If UserName.Trim().IndexOf(" ") < 0 Then
                     dr("LocatedBy") = UserName.Trim()
                 ElseIf Settings.ContainsKey(60) AndAlso Settings(60) = 1 Then
-                    Dim strName As String = UserName.Substring(0, UserName.IndexOf(" ")) & " " & (Trim(Mid(UserName, InStr(UserName, " "))).Substring(0, 1)) & "."
-                    dr("LocatedBy") = strName
+                    dr("LocatedBy") = UserName.Substring(0, UserName.IndexOf(" ")) & " " & (Trim(Mid(UserName, InStr(UserName, " "))).Substring(0, 1)) & "."
                 Else
                     dr("LocatedBy") = UserName.Substring(0, 1) & ". " & Trim(Mid(UserName, InStr(UserName, " ")))
                 End If

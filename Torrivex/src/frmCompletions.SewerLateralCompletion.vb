@@ -271,15 +271,10 @@ Partial Friend Class frmCompletions
             ' inserting a new one. It is marked bFieldAdded = 1 and isSendable = 1 whatever
             ' isSendable was passed.
             If dt.Rows.Count = 1 Then
-                Dim sSQLUpdateSendable As String
-                sSQLUpdateSendable = "Update tbCompletions_Documents Set bFieldAdded = 1, isSendable = 1 where DocumentID = " & dt.Rows(0)("DocumentID")
-
-                cnn.ExecuteNonQuery(sSQLUpdateSendable)
+                cnn.ExecuteNonQuery("Update tbCompletions_Documents Set bFieldAdded = 1, isSendable = 1 where DocumentID = " & dt.Rows(0)("DocumentID"))
                 Return True
             ElseIf dt.Rows.Count > 1 Then
-                Dim sSqlUpdateImaginary As String
-                sSqlUpdateImaginary = "Update tbCompletions_Documents Set bFieldAdded = 1, isSendable = 1 where DocumentID = " & dt.Rows(0)("DocumentID")
-                cnn.ExecuteNonQuery(sSqlUpdateImaginary)
+                cnn.ExecuteNonQuery("Update tbCompletions_Documents Set bFieldAdded = 1, isSendable = 1 where DocumentID = " & dt.Rows(0)("DocumentID"))
                 Return True
             End If
             'Need INSERT with a new ID into the appropriate table (LocalAssignmentDocuments or LocalCompletedDcouments, ...

@@ -117,8 +117,7 @@ Partial Friend Class frmCompletions
     Private Sub SubStatus_MouseWheel(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles SubStatus.MouseWheel
         ' The MouseWheel event passes HandledMouseEventArgs, and marking it handled stops
         ' scrolling from changing the selection.
-        Dim eventArgs As HandledMouseEventArgs = CType(e, HandledMouseEventArgs)
-        eventArgs.Handled = True
+        CType(e, HandledMouseEventArgs).Handled = True
     End Sub
     ''' <summary>
     ''' SelectionChangeCommitted fires only on a user change, so setting SelectedItem in the resets

@@ -8,7 +8,6 @@ Partial Friend Class frmCompletions
     Private Sub ClearTicket(Optional ByVal BillingCatID = 5)
         Dim OriginalLocateStatusID As Integer
         Dim PriID As String
-        Dim hack As String
 #Region "Checking for any utilities that Cannot be office cleared - exit sub"
         If modGV.UserCategoryID <> 1 Then
             ' A configured billing ID replaces the default category 5 for all later steps.
@@ -65,8 +64,7 @@ Partial Friend Class frmCompletions
                 End If
 
                 'Mark the ticket as archived
-                hack = "Update tbCompletions_Primary Set Archived = 1 where AssignmentID = " & CLng(Assignment.GetFieldValue("AssignmentID"))
-                cnn.ExecuteNonQuery(hack)
+                cnn.ExecuteNonQuery("Update tbCompletions_Primary Set Archived = 1 where AssignmentID = " & CLng(Assignment.GetFieldValue("AssignmentID")))
                 ' Categories 4 and 6 are logged as office cleared; every other category, including
                 ' ones checked as office users above, is logged as field cleared.
                 If UserCategoryID = 6 Or UserCategoryID = 4 Then

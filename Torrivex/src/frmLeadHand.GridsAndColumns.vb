@@ -251,8 +251,6 @@ Partial Public Class frmLeadHand
                 colsLocate &= "tbCompletions_Assignments.Township, "
             End If
 
-            Dim dt As DataTable
-
             Dim selectcol = ""
             Dim joincol = ""
             ' AreaID and the DispatchNNX join are added together, so the select list and the join
@@ -319,8 +317,7 @@ Partial Public Class frmLeadHand
                joincol & _
                 WhereClause & groupbyClause & OrderByClause
 
-            dt = cnn.SelectTable(strLeadsSQL, True, False)
-            Return dt
+            Return cnn.SelectTable(strLeadsSQL, True, False)
         Catch
             Return Nothing
         Finally
