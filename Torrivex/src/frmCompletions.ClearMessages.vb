@@ -330,7 +330,7 @@ Partial Friend Class frmCompletions
 			End If
 			' Category 1 users store the document in the local table. All others upload it to
 			' the server.
-			If UserCategoryID = 1 Then
+			If UserCategoryID = EnumUserCategoryID.Locator Then
 				AddSupplementalDocumentToLocalTable(CInt(Assignment.GetFieldValue("AssignmentID")), newFileName, "Completed Locate Document", True, 3)
 			Else
 				AddSupplementalDocumentToSever(newFileName, Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & newFileName, True, "Completed Document", 3)
@@ -375,7 +375,7 @@ Partial Friend Class frmCompletions
 				MsgBox("Due to an report generation error the system is unable to complete " & vbNewLine & "this ticket. Please contact your support personnel for " & vbNewLine & "assistance.  The ticket will not be marked as completed.", MsgBoxStyle.Critical, "ERROR: UNABLE TO UPDATE TICKET")
 				Exit Sub
 			End If
-			If UserCategoryID = 1 Then
+			If UserCategoryID = EnumUserCategoryID.Locator Then
 				AddSupplementalDocumentToLocalTable(CInt(Assignment.GetFieldValue("AssignmentID")), newFileName, "Completed Locate Document", True, 3)
 			Else
 				AddSupplementalDocumentToSever(newFileName, Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & newFileName, True, "Completed Document", 3)

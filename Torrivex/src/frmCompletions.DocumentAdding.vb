@@ -64,7 +64,7 @@ Partial Class frmCompletions
                         CommentsToExcavator.Text += "Start date revised as per " & InputResult
                     End If
                     'Add to the 360 Queue once the server has the new date
-                    If Assignment.Update() AndAlso (UserCategoryID = 4 Or UserCategoryID = 6 Or UserCategoryID = 2) Then
+                    If Assignment.Update() AndAlso (UserCategoryID = EnumUserCategoryID.GARTEVO Or UserCategoryID = EnumUserCategoryID.GarteVoLite Or UserCategoryID = EnumUserCategoryID.Lead) Then
                         Queue360(Assignment.GetFieldValue("AssignmentID"), ThreeSixty.ThreeSixtyResponseType.DateChanged, InputResult)
                     End If
                 Else
@@ -77,9 +77,9 @@ Partial Class frmCompletions
                 ' *** NOTIFY IF LEADHAND
                 ' *** IS VIEWING FORM
                 ' *** *** *** *** *** *** 
-                If UserCategoryID = 1 Then
+                If UserCategoryID = EnumUserCategoryID.Locator Then
                     frmLocatorOverview.RefreshFormData()
-                ElseIf UserCategoryID = 2 Then
+                ElseIf UserCategoryID = EnumUserCategoryID.Lead Then
                     frmLeadHand.RefreshFormData(False)
                 Else
                     frmDispatchOverview.RefreshVisableGrid()
@@ -102,7 +102,7 @@ Partial Class frmCompletions
         ' *** CREATED:  8/10/2008
         ' *** MODIFIED: 8/10/2008
         ' *** *** *** *** *** *** *** *** *** *** *** *** *** *** *** *** *** *** *
-        If UserCategoryID = 1 Then
+        If UserCategoryID = EnumUserCategoryID.Locator Then
             Dim frmNewPrivate As New frmPrivateField
             frmNewPrivate.LocatorOverviewForm = frmLocatorOverview
             frmNewPrivate.Assignment = Assignment
@@ -238,7 +238,7 @@ Partial Class frmCompletions
             Dialog.Multiselect = True
             If Dialog.ShowDialog = DialogResult.OK Then
                 Cursor = Cursors.WaitCursor
-                If UserCategoryID <> 1 Then
+                If UserCategoryID <> EnumUserCategoryID.Locator Then
                     Dim FilePath As String
                     For Each FilePath In Dialog.FileNames
                         Dim FileStruct() As String = Split(FilePath, IO.Path.DirectorySeparatorChar)
@@ -344,7 +344,7 @@ Partial Class frmCompletions
     ''' Clear the Ticket
     ''' </summary>
     Private Sub btnClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClear.Click
-        If UserCategoryID = 1 Then
+        If UserCategoryID = EnumUserCategoryID.Locator Then
             ClearTicket(5)
         Else
             ClearTicketAsync(5)
@@ -393,7 +393,7 @@ Partial Class frmCompletions
             Dim y As Long = Primary.GetFieldValue("PrimaryID")
 
             UpdateAssignment()
-            If UserCategoryID <> 1 Then
+            If UserCategoryID <> EnumUserCategoryID.Locator Then
 
                 If OfficeClearBillingID <> 0 Then BillingCatID = OfficeClearBillingID
 

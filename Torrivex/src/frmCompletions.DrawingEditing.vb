@@ -17,7 +17,7 @@ Partial Class frmCompletions
 
     Public Function UpdateAssignment() As Boolean
         Try
-            If UserCategoryID <> 1 And TicketOwnership = False Then
+            If UserCategoryID <> EnumUserCategoryID.Locator And TicketOwnership = False Then
                 If Not IsNothing(Assignment) Then CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, 56, "Exiting Update Assignment (Ticket Ownership)", Now, False)
                 Exit Function
             End If
@@ -28,7 +28,7 @@ Partial Class frmCompletions
 
 
                 'allows users of the dptcompleted role to add comments to tickets they don't own and need to follow up on.
-                If Me.Assignment.GetFieldValue("CurrentLocatorID") = UserID Or UserCategoryID = 6 Or UserCategoryID = 3 Or UserCategoryID = 4 Then 'if the primary locator has ticket ownership
+                If Me.Assignment.GetFieldValue("CurrentLocatorID") = UserID Or UserCategoryID = EnumUserCategoryID.GarteVoLite Or UserCategoryID = EnumUserCategoryID.Dispatcher Or UserCategoryID = EnumUserCategoryID.GARTEVO Then 'if the primary locator has ticket ownership
 
                     If Settings.ContainsKey(36) _
                     AndAlso Settings(36) = 1 _
@@ -58,7 +58,7 @@ Partial Class frmCompletions
                     'transfers all private tab fields to assignment table/object
                     Assignment.TransferContentsFromGroupBox(tpPrivate)
 
-                    If UserCategoryID = 1 Then
+                    If UserCategoryID = EnumUserCategoryID.Locator Then
                         Primary.TransferContentsFromGridToSubCollection(dgvDrawingDetails, 7, 6, Primary.assignmentDrawingCollection)
                     End If
 
@@ -106,7 +106,7 @@ Partial Class frmCompletions
 
                 'Following code is used for completing supervisors and also to allow users of the dptcompleted role to add comments to tickets
                 'they don't own and need to follow up on.
-                If UserCategoryID = 6 Or UserCategoryID = 3 Or UserCategoryID = 4 Then
+                If UserCategoryID = EnumUserCategoryID.GarteVoLite Or UserCategoryID = EnumUserCategoryID.Dispatcher Or UserCategoryID = EnumUserCategoryID.GARTEVO Then
 
                     Dim SQL As String = Nothing
 
@@ -232,10 +232,10 @@ Partial Class frmCompletions
 
         'freeze dataview so drawings can be opened while in autorefresh
         Select Case UserCategoryID
-            Case 6, 4
+            Case EnumUserCategoryID.GarteVoLite, EnumUserCategoryID.GARTEVO
                 frmDispatchOverview.timerRefreshOverview.Stop()
                 'standby
-            Case 3
+            Case EnumUserCategoryID.Dispatcher
                 frmDispatchOverview.timerRefreshOverview.Stop()
             Case Else
                 'do nothing
@@ -259,10 +259,10 @@ Partial Class frmCompletions
             If GetDebugMode() = DebugModeTypes.reportError Then ReportError(e, "frmCompletions.LaunchDrawingForm: System was unable to complete the operation", "ERROR IN frmCompletions.LaunchDrawingForm")
         Finally
             Select Case UserCategoryID
-                Case 6, 4
+                Case EnumUserCategoryID.GarteVoLite, EnumUserCategoryID.GARTEVO
                     frmDispatchOverview.timerRefreshOverview.Start()
                     'standby
-                Case 3
+                Case EnumUserCategoryID.Dispatcher
                     frmDispatchOverview.timerRefreshOverview.Start()
                 Case Else
                     'do nothing
@@ -401,7 +401,7 @@ Partial Class frmCompletions
             'The error is caused when we try to add a diagram to a locate that already has a diagram. For stability reason, such action is 
             'not allowed in uDispatcher. The following commands are used: 
 
-            If UserCategoryID = 1 Then
+            If UserCategoryID = EnumUserCategoryID.Locator Then
                 Me.SetupDetailDataGrid(Me.dgvDrawingDetails, AssignmentDrawings.getCatList, AssignmentDrawings.getSubCatList)
                 Me.PopulateDetailDataGrid(Me.dgvDrawingDetails, Me.Primary.assignmentDrawingCollection, False)
                 Me.RefreshDrawingFormColors()

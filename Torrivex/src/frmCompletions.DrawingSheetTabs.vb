@@ -18,10 +18,10 @@ Partial Friend Class frmCompletions
             ' including SelectedCells(0), reads the current cell rather than the event arguments.
             dgvAuxiliaryDetails.CurrentCell = dgvAuxiliaryDetails.Rows(e.RowIndex).Cells(e.ColumnIndex)
             ' Users in category 3 can never change the grid.
-            If UserCategoryID = 3 Then Exit Sub
+            If UserCategoryID = EnumUserCategoryID.Dispatcher Then Exit Sub
             ' Category 1 users, and category 4 users when intLocatorControlsLocateStatus is set to
             ' 1, are locked out once the ticket has reached one of the finished statuses below.
-            If UserCategoryID = 1 OrElse (UserCategoryID = 4 AndAlso Settings.ContainsKey(Settings_Keys.intLocatorControlsLocateStatus) AndAlso Settings(Settings_Keys.intLocatorControlsLocateStatus) = 1) Then
+            If UserCategoryID = EnumUserCategoryID.Locator OrElse (UserCategoryID = EnumUserCategoryID.GARTEVO AndAlso Settings.ContainsKey(Settings_Keys.intLocatorControlsLocateStatus) AndAlso Settings(Settings_Keys.intLocatorControlsLocateStatus) = 1) Then
                 If Assignment.GetFieldValue("LocateStatusID") = LocateStatuses.Completed_Without_Pickup_Confirmation_Call Then Exit Sub
                 If Assignment.GetFieldValue("LocateStatusID") = LocateStatuses.Locate_Completed Then Exit Sub
                 If Assignment.GetFieldValue("LocateStatusID") = LocateStatuses.Ticket_Archived Then Exit Sub
@@ -37,7 +37,7 @@ Partial Friend Class frmCompletions
             ' the click.
             If dgvAuxiliaryDetails.IsCurrentCellInEditMode Then Exit Sub
             ' Anyone other than category 1 must hold ticket ownership to change values.
-            If UserCategoryID <> 1 Then
+            If UserCategoryID <> EnumUserCategoryID.Locator Then
                 If TicketOwnership = False Then Exit Sub
             End If
 
@@ -164,7 +164,7 @@ Partial Friend Class frmCompletions
                 CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, 6, "Dispatch Request to " & frmSelectLocate.SelectedUserName, Now, False)
                 ' The auto-send runs only when the setting is 1, the user is not category 1, and
                 ' the ticket was in Locate_Assigned_To_Ralsarix before this reassignment.
-                If Settings.ContainsKey(Settings_Keys.SharpAutoLSPContractorForLocateAssignments) AndAlso Settings(Settings_Keys.SharpAutoLSPContractorForLocateAssignments) = 1 AndAlso UserCategoryID <> 1 AndAlso OldStatus = LocateStatuses.Locate_Assigned_To_Ralsarix Then
+                If Settings.ContainsKey(Settings_Keys.SharpAutoLSPContractorForLocateAssignments) AndAlso Settings(Settings_Keys.SharpAutoLSPContractorForLocateAssignments) = 1 AndAlso UserCategoryID <> EnumUserCategoryID.Locator AndAlso OldStatus = LocateStatuses.Locate_Assigned_To_Ralsarix Then
                     ' With manual station codes enabled, the codes to clear and send are worked
                     ' out. Otherwise empty collections are sent and only the cancellations are
                     ' included.
@@ -179,7 +179,7 @@ Partial Friend Class frmCompletions
 
                 ' Selecting user ID 0 in category 1 hands the ticket to AutoDispatchTicket instead
                 ' of a named person.
-                If frmSelectLocate.SelectedUserID = 0 AndAlso frmSelectLocate.SelectedUserCategory = 1 Then
+                If frmSelectLocate.SelectedUserID = 0 AndAlso frmSelectLocate.SelectedUserCategory = UserCategories.Locator Then
                     Call AutoDispatchTicket(Assignment.GetFieldValue("AssignmentID"), Primary.GetFieldValue("PrimaryID"), Assignment.GetFieldValue("MapReference"))
                 Else
                     sqlText = "Update tbCompletions_Assignments Set tbCompletions_Assignments.CurrentLocatorID =" & frmSelectLocate.SelectedUserID & " where tbCompletions_Assignments.AssignmentID = " & Assignment.GetFieldValue("AssignmentID")
@@ -196,9 +196,9 @@ Partial Friend Class frmCompletions
                 DisplayAssignmentIfPossible(False)
                 ' Only the overview form that matches the user's category is refreshed, so that
                 ' form reference must be set for the user's category.
-                If UserCategoryID = 1 Then
+                If UserCategoryID = EnumUserCategoryID.Locator Then
                     frmLocatorOverview.RefreshFormData()
-                ElseIf UserCategoryID = 2 Then
+                ElseIf UserCategoryID = EnumUserCategoryID.Lead Then
                     frmLeadHand.RefreshFormData(False)
                 Else
                     frmDispatchOverview.RefreshVisableGrid()

@@ -337,7 +337,7 @@ Partial Friend Class frmCompletions
 
             Select Case UserCategoryID
 
-                Case 1  'Locator Accessibility
+                Case EnumUserCategoryID.Locator  'Locator Accessibility
 
                     btnAddDrawingFromDocument.Visible = True
                     btnAddInternal.Visible = True
@@ -355,7 +355,7 @@ Partial Friend Class frmCompletions
                     frmLocatorOverview.SetCompletionsForm = Me
                     frmLocatorOverview.Show()
 
-                Case 2  'Lead-hand Accessibility
+                Case EnumUserCategoryID.Lead  'Lead-hand Accessibility
                     btnAddDrawingFromDocument.Visible = False
                     btnAddInternal.Visible = False
                     DispatcherRemarks.ReadOnly = True
@@ -374,7 +374,7 @@ Partial Friend Class frmCompletions
                     frmLeadHand.SetCompletionsForm = Me
                     frmLeadHand.Show()
 
-                Case 3  'Dispatcher Accessibility
+                Case EnumUserCategoryID.Dispatcher  'Dispatcher Accessibility
                     DispatcherRemarks.ReadOnly = False
                     CommentsToDispatch.ReadOnly = False
 
@@ -405,7 +405,7 @@ Partial Friend Class frmCompletions
                     LockTicket_L1(True)
                     LockTicket_L2_ProtectedTickets(True)
 
-                Case 6, 4   'GarteVo-Lite and GarteVo
+                Case EnumUserCategoryID.GarteVoLite, EnumUserCategoryID.GARTEVO   'GarteVo-Lite and GarteVo
                     DispatcherRemarks.ReadOnly = False
                     CommentsToDispatch.ReadOnly = True
 

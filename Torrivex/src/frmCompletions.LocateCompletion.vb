@@ -42,7 +42,7 @@ Partial Friend Class frmCompletions
                     Dim updateRequired As Boolean = True
                     ' Only category 1 users or the ticket owner save the current ticket before
                     ' moving away.
-                    If UserCategoryID <> 1 AndAlso TicketOwnership = False Then
+                    If UserCategoryID <> EnumUserCategoryID.Locator AndAlso TicketOwnership = False Then
                         updateRequired = False
                     End If
                     If updateRequired Then UpdateAssignment()
@@ -379,7 +379,7 @@ Partial Friend Class frmCompletions
             End If
             ' Only category 1 users refresh the locator overview, so frmLocatorOverview must be
             ' set for them.
-            If UserCategoryID = 1 Then frmLocatorOverview.RefreshFormData()
+            If UserCategoryID = EnumUserCategoryID.Locator Then frmLocatorOverview.RefreshFormData()
         Catch ex As Exception
             If GetDebugMode() = DebugModeTypes.reportError Then
                 ReportError(ex, "frmCompletions.cmdMarkAsLocateCompleted_Click: System was unable to complete the operation", "ERROR IN frmCompletions.cmdMarkAsLocateCompleted_Click")

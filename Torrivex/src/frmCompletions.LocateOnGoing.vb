@@ -388,7 +388,7 @@ Partial Class frmCompletions
                 MsgBox("The change you requested can not be completed, since " & vbCrLf & "the ticket in not in state that allows a status change. " & vbCrLf & "Pleaes contact your support contact for assistance.")
             End If
             ' Runs after success and after the state message, but not after any early return.
-            If UserCategoryID = 1 Then Me.frmLocatorOverview.RefreshFormData()
+            If UserCategoryID = EnumUserCategoryID.Locator Then Me.frmLocatorOverview.RefreshFormData()
 
         Catch ex As Exception
             If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmCompletions.cmdMarkAsLocateOnGoing_Click: System was unable to complete the operation", "ERROR IN frmCompletions.cmdMarkAsLocateOnGoing_Click")
@@ -518,7 +518,7 @@ Partial Class frmCompletions
                 MsgBox("The change you requested can not be completed, since " & vbCrLf & "the ticket in not in state that allows a status change. " & vbCrLf & "Pleaes contact your support contact for assistance.")
             End If
 
-            If UserCategoryID = 1 Then Me.frmLocatorOverview.RefreshFormData()
+            If UserCategoryID = EnumUserCategoryID.Locator Then Me.frmLocatorOverview.RefreshFormData()
 
         Catch ex As Exception
             If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "cmdMarkAssistanceRequired_Click: System was unable to complete the operation", "ERROR IN cmdMarkAssistanceRequired_Click")

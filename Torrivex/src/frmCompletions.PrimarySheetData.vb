@@ -471,7 +471,7 @@ Partial Class frmCompletions
 
                 ' Builds the clear sentence when setting 78 is on and either the user category is
                 ' not 1 or setting 81 is absent or 0.
-                If (showcleartext = 1 And (UserCategoryID <> 1 Or Not (Settings.ContainsKey(81) AndAlso Not Settings(81) = 0))) Then
+                If (showcleartext = 1 And (UserCategoryID <> EnumUserCategoryID.Locator Or Not (Settings.ContainsKey(81) AndAlso Not Settings(81) = 0))) Then
                     Try
                         If strClears > 0 Then
                             Dim strAre As String = " are "

@@ -20,7 +20,7 @@ Partial Friend Class frmCompletions
                 Call Primary.SetFieldValue("CompletingLocatorID", UserID)
 
                 ' Users outside category 1 have the ticket unassigned and archived on completion.
-                If UserCategoryID <> 1 Then
+                If UserCategoryID <> EnumUserCategoryID.Locator Then
                     Call Primary.SetFieldValue("UserID", 0)
                     Call Primary.SetFieldValue("Archived", 1)
                 End If
@@ -344,7 +344,7 @@ Partial Friend Class frmCompletions
     ''' touch Assignment.
     ''' </summary>
     Private Sub LocateStatusDesc_TextChanged(sender As Object, e As EventArgs) Handles LocateStatusDesc.TextChanged
-        If Not (Assignment Is Nothing) And UserCategoryID = 1 Then
+        If Not (Assignment Is Nothing) And UserCategoryID = EnumUserCategoryID.Locator Then
             Select Case CInt(Assignment.GetFieldValue("LocateStatusID"))
                 Case 18, 19, 20, 28
                     LockTicket_L1(True)
@@ -407,7 +407,7 @@ Partial Friend Class frmCompletions
             cmdMarkAssistanceRequired.Enabled = False
             ' AndAlso binds tighter than OrElse. The net effect is that column 6 stays editable
             ' only for category 6 users who own the ticket.
-            If UserCategoryID <> 6 OrElse UserCategoryID = 4 AndAlso Settings.ContainsKey(65) AndAlso Settings(65) = 1 OrElse Not TicketOwnership Then 'Don't lock for subcon
+            If UserCategoryID <> EnumUserCategoryID.GarteVoLite OrElse UserCategoryID = EnumUserCategoryID.GARTEVO AndAlso Settings.ContainsKey(65) AndAlso Settings(65) = 1 OrElse Not TicketOwnership Then 'Don't lock for subcon
                 Try
                     ' The Try keeps a grid with fewer than seven columns from raising an error.
                     dgvCommonDetails.Columns(6).ReadOnly = True
@@ -429,7 +429,7 @@ Partial Friend Class frmCompletions
             MeetLocation.Enabled = True
             calAppointmentDate.Enabled = True
             ' The excavation date stays disabled for category 1 users when setting 50 is nonzero.
-            If UserCategoryID <> 1 Or Not (Settings.ContainsKey(50) AndAlso Settings(50) <> 0) Then
+            If UserCategoryID <> EnumUserCategoryID.Locator Or Not (Settings.ContainsKey(50) AndAlso Settings(50) <> 0) Then
                 calExcavationDate.Enabled = True
             End If
 
@@ -485,7 +485,7 @@ Partial Friend Class frmCompletions
             ' For users outside category 6, statuses 18, 19, 20, 23, 24 and 28 leave column 6
             ' read-only. Exit Sub comes after every control above is already enabled, so only the
             ' grid columns are skipped. Assignment must be set here.
-            If UserCategoryID <> 6 OrElse UserCategoryID = 4 AndAlso Settings.ContainsKey(65) AndAlso Settings(65) = 1 Then 'Don't lock for subcon
+            If UserCategoryID <> EnumUserCategoryID.GarteVoLite OrElse UserCategoryID = EnumUserCategoryID.GARTEVO AndAlso Settings.ContainsKey(65) AndAlso Settings(65) = 1 Then 'Don't lock for subcon
                 If Assignment.GetFieldValue("LocateStatusID") = 18 OrElse Assignment.GetFieldValue("LocateStatusID") = 19 OrElse
                     Assignment.GetFieldValue("LocateStatusID") = 20 OrElse Assignment.GetFieldValue("LocateStatusID") = 23 OrElse
                     Assignment.GetFieldValue("LocateStatusID") = 24 OrElse Assignment.GetFieldValue("LocateStatusID") = 28 Then
@@ -559,7 +559,7 @@ Partial Friend Class frmCompletions
 
             ' Same rule as in LockTicket_L1: category 1 users with setting 50 nonzero never get
             ' the excavation date enabled.
-            If UserCategoryID <> 1 Or Not (Settings.ContainsKey(50) AndAlso Settings(50) <> 0) Then
+            If UserCategoryID <> EnumUserCategoryID.Locator Or Not (Settings.ContainsKey(50) AndAlso Settings(50) <> 0) Then
                 calExcavationDate.Enabled = True
             End If
         End If
@@ -601,7 +601,7 @@ Partial Friend Class frmCompletions
                 MsgBox("An option must be selected to preform this opperation!", MsgBoxStyle.Critical, "ERROR: Cannot Preform Opperation")
                 Exit Sub
 
-            ElseIf UserCategoryID = 1 Then
+            ElseIf UserCategoryID = EnumUserCategoryID.Locator Then
             End If
 
             ' Clearing adds a new drawing, so it stops if a non-internal drawing already exists.
@@ -652,7 +652,7 @@ Partial Friend Class frmCompletions
                 SendToLSP(Assignment, FindStationCodestoClear(ClearOption.BillingCategoryID), New Collection, New Collection)
             End If
             ' Category 1 users clear synchronously. All others go through ClearTicketAsync.
-            If UserCategoryID = 1 Then
+            If UserCategoryID = EnumUserCategoryID.Locator Then
                 Call ClearTicket(ClearOption.BillingCategoryID)
             Else
                 Call ClearTicketAsync(ClearOption.BillingCategoryID)

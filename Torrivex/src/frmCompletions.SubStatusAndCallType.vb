@@ -127,7 +127,7 @@ Partial Friend Class frmCompletions
         Dim c As ComboItem = SubStatus.SelectedItem
 
         'if a locator doesn't have access to the substatus don't let them change it
-        If UserCategoryID = 1 AndAlso Not AllowedLocatorUploadSubStatusIDs.Contains(c.ID) Then
+        If UserCategoryID = EnumUserCategoryID.Locator AndAlso Not AllowedLocatorUploadSubStatusIDs.Contains(c.ID) Then
             MsgBox("Locators are limited to specific substatus options, Please contact your supervisor if you believe you should have access to this substatus", , "SubStatus Change Not Allowed")
             'reset the substatus combo
             Dim SubstatusID As Integer = Assignment.GetFieldValue("SubStatusID")
@@ -167,9 +167,9 @@ Partial Friend Class frmCompletions
 
 
         'refresh other forms
-        If UserCategoryID = 1 Then 'call was made from locator completion update grid
+        If UserCategoryID = EnumUserCategoryID.Locator Then 'call was made from locator completion update grid
             frmLocatorOverview.RefreshFormData() 'just update our dgvs
-        ElseIf UserCategoryID = 2 Then
+        ElseIf UserCategoryID = EnumUserCategoryID.Lead Then
             frmLeadHand.RefreshFormData(False)
         Else
             frmDispatchOverview.RefreshVisableGrid()
@@ -208,9 +208,9 @@ Partial Friend Class frmCompletions
                 Call UpdateDisplay()
             End If
 
-            If UserCategoryID = 1 Then 'call was made from locator completion update grid
+            If UserCategoryID = EnumUserCategoryID.Locator Then 'call was made from locator completion update grid
                 frmLocatorOverview.RefreshFormData() 'just update our dgvs
-            ElseIf UserCategoryID = 2 Then
+            ElseIf UserCategoryID = EnumUserCategoryID.Lead Then
                 frmLeadHand.RefreshFormData(False)
             Else
                 frmDispatchOverview.RefreshFormData(True, True, False, "Unused")
@@ -309,7 +309,7 @@ Partial Friend Class frmCompletions
     End Sub
     Private Sub btnPrintPDFs_Click(sender As System.Object, e As System.EventArgs) Handles btnPrintPDFs.Click
         ' Locators use the locator print path, and every other category uses the dispatcher path.
-        If UserCategoryID = 1 Then
+        If UserCategoryID = EnumUserCategoryID.Locator Then
             PrintPDFsAsLocator()
             Exit Sub
         End If

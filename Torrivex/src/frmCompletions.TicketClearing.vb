@@ -9,7 +9,7 @@ Partial Friend Class frmCompletions
         Dim OriginalLocateStatusID As Integer
         Dim PriID As String
 #Region "Checking for any utilities that Cannot be office cleared - exit sub"
-        If modGV.UserCategoryID <> 1 Then
+        If modGV.UserCategoryID <> EnumUserCategoryID.Locator Then
             ' A configured billing ID replaces the default category 5 for all later steps.
             If modGV.OfficeClearBillingID <> Nothing Then
                 BillingCatID = modGV.OfficeClearBillingID
@@ -67,7 +67,7 @@ Partial Friend Class frmCompletions
                 cnn.ExecuteNonQuery("Update tbCompletions_Primary Set Archived = 1 where AssignmentID = " & CLng(Assignment.GetFieldValue("AssignmentID")))
                 ' Categories 4 and 6 are logged as office cleared; every other category, including
                 ' ones checked as office users above, is logged as field cleared.
-                If UserCategoryID = 6 Or UserCategoryID = 4 Then
+                If UserCategoryID = EnumUserCategoryID.GarteVoLite Or UserCategoryID = EnumUserCategoryID.GARTEVO Then
                     CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, 9, LocateStatusDesc.Text & " to Completed (Office Cleared) ", Now, False)
                 Else
                     CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, 9, LocateStatusDesc.Text & " to Completed (Field Cleared) ", Now, False)
@@ -78,7 +78,7 @@ Partial Friend Class frmCompletions
                 Primary.SetFieldValue("DateCompleted", DateCompleted.Text)
                 Primary.SetFieldValue("CompletingLocatorID", UserID)
 
-                If modGV.UserCategoryID <> 1 Then
+                If modGV.UserCategoryID <> EnumUserCategoryID.Locator Then
                     Assignment.SetFieldValue("CurrentLocatorID", 0)
                     Primary.SetFieldValue("UserID", 0)
                     ' Archives unless DontArchiveTickets exists and is nonzero; a missing key
@@ -134,7 +134,7 @@ Partial Friend Class frmCompletions
                     MsgBox("Due to an update error the system is unable to complete " & vbNewLine & "this ticket. Please contact your support personnel for " & vbNewLine & "assistance.  The ticket will not be marked as completed.", MsgBoxStyle.Critical, "ERROR: UNABLE TO UPDATE TICKET")
                     Exit Sub
                 End If
-                If UserCategoryID = 6 Or UserCategoryID = 4 Then
+                If UserCategoryID = EnumUserCategoryID.GarteVoLite Or UserCategoryID = EnumUserCategoryID.GARTEVO Then
                     QueueExcavatorDocumentSending()
                     CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, 40, "Office Cleared with Manual Lookup by " & UserID & " " & UserName, Now, False)
                 Else
@@ -143,11 +143,11 @@ Partial Friend Class frmCompletions
                 LoadListViewWithRequestNumbers(0)
                 ' Category 1 needs frmLocatorOverview set and categories 4 and 6 need
                 ' frmDispatchOverview; other categories refresh neither.
-                If modGV.UserCategoryID = 1 Then
+                If modGV.UserCategoryID = EnumUserCategoryID.Locator Then
                     frmLocatorOverview.RefreshFormData()
                     LoadAssignment(PriID, OriginalPriID)
                     UpdateDisplay()
-                ElseIf UserCategoryID = 6 Or UserCategoryID = 4 Then
+                ElseIf UserCategoryID = EnumUserCategoryID.GarteVoLite Or UserCategoryID = EnumUserCategoryID.GARTEVO Then
                     Assignment = Nothing
                     DisplayAssignmentIfPossible(False)
                     frmDispatchOverview.RefreshFormData(False, True, False, "Unused")
@@ -327,7 +327,7 @@ Partial Friend Class frmCompletions
                 Primary.commonDetailsCollection.Add(tmpCD, Nothing, Nothing, Nothing)
                 Primary.commonDetailsCollection.Add(tmpCD2, Nothing, Nothing, Nothing)
             End If
-            If UserCategoryID <> 1 Then
+            If UserCategoryID <> EnumUserCategoryID.Locator Then
                 ' For non-category-1 users the hazard e-mail is queued whenever this value is "1",
                 ' whether or not the prompt was shown.
                 If tmpCD.getValue = "1" Then 'If hazard value for this hazard was set, send email
@@ -372,7 +372,7 @@ Partial Friend Class frmCompletions
             Long.TryParse(Convert.ToString(dgvDocuments.Rows(e.RowIndex).Cells("DocumentID").Value), documentID)
 
             ' Category 1 writes through cnn; all others use the document connection.
-            If UserCategoryID = 1 Then
+            If UserCategoryID = EnumUserCategoryID.Locator Then
                 cnn.ExecuteNonQuery("Update tbCompletions_Documents set isSendable=" & sendSet & " where DocumentID=" & documentID)
             Else
                 cnnDocConnection.ExecuteNonQuery("Update tbCompletions_Documents set isSendable=" & sendSet & " where DocumentID=" & documentID)

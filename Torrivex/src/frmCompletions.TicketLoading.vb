@@ -162,7 +162,7 @@ Partial Class frmCompletions
     Public Function LoadAssignment(ByVal assignmentID As Long, ByVal primaryID As Long) As Boolean
         Try
 
-            If UserCategoryID <> 1 Then
+            If UserCategoryID <> EnumUserCategoryID.Locator Then
                 If Not ProtectedTicketsCheck(assignmentID) Then
                     Return False
                 End If
@@ -179,7 +179,7 @@ Partial Class frmCompletions
 
             Dim success As Boolean
 
-            If UserCategoryID = 1 Then
+            If UserCategoryID = EnumUserCategoryID.Locator Then
                 success = Me.Assignment.LoadRecord(assignmentID, primaryID)
             Else
                 success = Me.Assignment.LoadRecordProcedure(assignmentID, primaryID)
@@ -210,7 +210,7 @@ Partial Class frmCompletions
                 If Settings.ContainsKey(MySettings.LocateFormEnabled) Then
                     If Settings(MySettings.LocateFormEnabled) = 1 Then
                         btnClear.Visible = False
-                        If UserCategoryID <> 1 AndAlso UserCategoryID <> 2 Then
+                        If UserCategoryID <> EnumUserCategoryID.Locator AndAlso UserCategoryID <> EnumUserCategoryID.Lead Then
                             cmdMarkAsReadyForDispatch.Visible = True
                         End If
                     End If
@@ -234,7 +234,7 @@ Partial Class frmCompletions
     Public Function UpdateDispatcherFieldsIfChanged() As Boolean
         Dim sqlstring As String = Nothing
         Try
-            If UserCategoryID = 6 Or UserCategoryID = 3 Or UserCategoryID = 4 Then
+            If UserCategoryID = EnumUserCategoryID.GarteVoLite Or UserCategoryID = EnumUserCategoryID.Dispatcher Or UserCategoryID = EnumUserCategoryID.GARTEVO Then
                 Dim dt As Date
                 If AppointmentDate.Text = "" And Assignment.GetFieldValue("AppointmentDate") = "" Then
 

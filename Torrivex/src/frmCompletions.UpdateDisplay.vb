@@ -13,7 +13,7 @@ Partial Friend Class frmCompletions
             If Settings.ContainsKey(25) Then
                 ' A missing key 25 behaves like a value other than 1, so the email panels are left
                 ' as they were.
-                If Settings(25) = 1 AndAlso UserCategoryID <> 1 Then
+                If Settings(25) = 1 AndAlso UserCategoryID <> EnumUserCategoryID.Locator Then
                     Panel2.Visible = False
                     Panel1.Visible = True
                     rbOldEmail.Checked = True
@@ -21,7 +21,7 @@ Partial Friend Class frmCompletions
                 End If
             End If
 
-            If UserCategoryID = 1 Then
+            If UserCategoryID = EnumUserCategoryID.Locator Then
                 Dim tempSubstatusID As Integer = Assignment.GetFieldValue("SubStatusID")
                 If OverrideLocatorUploadSubStatusIDs.Contains(tempSubstatusID) = False Then
                     SubStatus.Enabled = True
@@ -32,10 +32,10 @@ Partial Friend Class frmCompletions
             If Assignment IsNot Nothing Then
                 ' Command functions are enabled only for categories 6, 3 and 4, and only when this
                 ' user is the ticket's current locator; everyone else gets them disabled.
-                If (UserCategoryID = 6 Or UserCategoryID = 3 Or UserCategoryID = 4) And Assignment.GetFieldValue("CurrentLocatorID") = UserID Then EnableCommandFunctions() Else DisableCommandFunctions()
+                If (UserCategoryID = EnumUserCategoryID.GarteVoLite Or UserCategoryID = EnumUserCategoryID.Dispatcher Or UserCategoryID = EnumUserCategoryID.GARTEVO) And Assignment.GetFieldValue("CurrentLocatorID") = UserID Then EnableCommandFunctions() Else DisableCommandFunctions()
             End If
 
-            If UserCategoryID = 1 Then EnablePrintingFunctions() Else DisenablePrintingFunctions()
+            If UserCategoryID = EnumUserCategoryID.Locator Then EnablePrintingFunctions() Else DisenablePrintingFunctions()
 
             'Always update the pending completion
             calDateCompleted.SelectedDate = (Now())
@@ -90,7 +90,7 @@ Partial Friend Class frmCompletions
 
                     ' For category 1 the text and colour change, but Visible is not set here, so
                     ' the label keeps its earlier visibility.
-                    If UserCategoryID = 1 Then
+                    If UserCategoryID = EnumUserCategoryID.Locator Then
                         lbMeetIsRequested.Text = "There is no meet"
                         lbMeetIsRequested.ForeColor = Color.DarkRed
                     Else
@@ -219,7 +219,7 @@ Partial Friend Class frmCompletions
                 PopulateDetailDataGrid(dgvCommonDetails, Primary.commonDetailsCollection)
                 isDgvCommonDetailsPopulating = False
 
-                If UserCategoryID = 1 Then 'Drawings
+                If UserCategoryID = EnumUserCategoryID.Locator Then 'Drawings
                     SetupDetailDataGrid(dgvDrawingDetails, AssignmentDrawings.getCatList, AssignmentDrawings.getSubCatList)
                     PopulateDetailDataGrid(dgvDrawingDetails, Primary.assignmentDrawingCollection)
                 End If
@@ -235,21 +235,21 @@ Partial Friend Class frmCompletions
                 Next
                 isfgAuxilaryDetailDataPopulating = False
 
-                If UserCategoryID = 1 Then RefreshDrawingFormColors()
+                If UserCategoryID = EnumUserCategoryID.Locator Then RefreshDrawingFormColors()
 
-                If Not UserCategoryID = 1 Then
+                If Not UserCategoryID = EnumUserCategoryID.Locator Then
                     UpdateAssignedUserInformation()
                 End If
 
                 ' Single quotes in the map reference are doubled so the text stays a valid SQL
                 ' string literal.
-                If Settings.ContainsKey(37) AndAlso Settings(37) = 1 AndAlso UserCategoryID <> 1 Then
+                If Settings.ContainsKey(37) AndAlso Settings(37) = 1 AndAlso UserCategoryID <> EnumUserCategoryID.Locator Then
                     Dim tempsql = "SELECT AreaNameShort from DispatchAreas JOIN DispatchNNX USING(AreaID) WHERE NNX='" & MapReference.Text.Replace("'", "''") & "'"
                     txtAssignedArea.Text = cnn.SelectScalar(tempsql, True, False)
                 End If
 
                 'QC-0015 Populate Assigned Area Field with the value from DispatchAreas, that is indicated by AreaID from the the que ticket record 
-                If Settings.ContainsKey(95) AndAlso Settings(95) = 1 AndAlso UserCategoryID <> 1 Then
+                If Settings.ContainsKey(95) AndAlso Settings(95) = 1 AndAlso UserCategoryID <> EnumUserCategoryID.Locator Then
 
                     Dim tempAreaIDfromtheQuetable As Integer = Assignment.GetFieldValue("AreaID")
                     ' An AreaID of 0 means the ticket has no area, so both fields are cleared. If
@@ -271,12 +271,12 @@ Partial Friend Class frmCompletions
 
                 ' The hand cursor marks fields that are clickable for non-category-1 users; an
                 ' empty UpdateOf never gets it.
-                If UpdateOf.Text = "" OrElse UserCategoryID = 1 Then
+                If UpdateOf.Text = "" OrElse UserCategoryID = EnumUserCategoryID.Locator Then
                     UpdateOf.Cursor = Cursors.IBeam
                 Else
                     UpdateOf.Cursor = Cursors.Hand
                 End If
-                If PhoneNumber.Text <> String.Empty AndAlso (UserCategoryID <> 1) Then
+                If PhoneNumber.Text <> String.Empty AndAlso (UserCategoryID <> EnumUserCategoryID.Locator) Then
                     PhoneNumber.Cursor = Cursors.Hand
                     SetNumberFont(PhoneNumber, FontStyle.Underline Or FontStyle.Bold)
                     PhoneNumber.ForeColor = SystemColors.HotTrack
@@ -285,7 +285,7 @@ Partial Friend Class frmCompletions
                     SetNumberFont(PhoneNumber, FontStyle.Bold)
                     PhoneNumber.ForeColor = SystemColors.WindowText
                 End If
-                If AlternativeNumber.Text <> String.Empty AndAlso (UserCategoryID <> 1) Then
+                If AlternativeNumber.Text <> String.Empty AndAlso (UserCategoryID <> EnumUserCategoryID.Locator) Then
                     AlternativeNumber.Cursor = Cursors.Hand
                     SetNumberFont(AlternativeNumber, FontStyle.Underline Or FontStyle.Bold)
                     AlternativeNumber.ForeColor = SystemColors.HotTrack
@@ -294,7 +294,7 @@ Partial Friend Class frmCompletions
                     SetNumberFont(AlternativeNumber, FontStyle.Bold)
                     AlternativeNumber.ForeColor = SystemColors.WindowText
                 End If
-                If CellNumber.Text <> String.Empty AndAlso (UserCategoryID <> 1) Then
+                If CellNumber.Text <> String.Empty AndAlso (UserCategoryID <> EnumUserCategoryID.Locator) Then
                     CellNumber.Cursor = Cursors.Hand
                     SetNumberFont(CellNumber, FontStyle.Underline Or FontStyle.Bold)
                     CellNumber.ForeColor = SystemColors.HotTrack
@@ -388,7 +388,7 @@ Partial Friend Class frmCompletions
                 Case Else
                     ' Outside those statuses, category 1 users can edit even tickets they do not
                     ' own.
-                    If TicketOwnership Or UserCategoryID = 1 Then
+                    If TicketOwnership Or UserCategoryID = EnumUserCategoryID.Locator Then
                         LockTicket_L1(False)
                         LockTicket_L2_ProtectedTickets(False)
 
@@ -404,7 +404,7 @@ Partial Friend Class frmCompletions
 
             ' Completion fields are editable only for call type 9, with setting 36 on, for
             ' categories 6 and 4.
-            If Settings.ContainsKey(36) AndAlso Settings(36) = 1 AndAlso (UserCategoryID = 6 Or UserCategoryID = 4) AndAlso Assignment.GetFieldValue("CallTypeID") = 9 Then
+            If Settings.ContainsKey(36) AndAlso Settings(36) = 1 AndAlso (UserCategoryID = EnumUserCategoryID.GarteVoLite Or UserCategoryID = EnumUserCategoryID.GARTEVO) AndAlso Assignment.GetFieldValue("CallTypeID") = 9 Then
                 'enable editing of completion page for Quality Assurance Completions
                 EditableCompletionFields(True)
             Else : EditableCompletionFields(False)
@@ -412,7 +412,7 @@ Partial Friend Class frmCompletions
 
             ' This runs last, so category 3 stays fully locked regardless of ticket status or
             ' ownership.
-            If UserCategoryID = 3 Then
+            If UserCategoryID = EnumUserCategoryID.Dispatcher Then
                 LockTicket_L1(True)
                 LockTicket_L2_ProtectedTickets(True)
             End If

@@ -250,7 +250,7 @@ Partial Class frmCompletions
                 Me.Multiview.Dispose()
             End If
             '5/11/11
-            If UserCategoryID <> 1 Then
+            If UserCategoryID <> EnumUserCategoryID.Locator Then
                 Try
                     cnn.ExecuteNonQuery("Delete From ProtectedTickets Where UserID = " & UserID)
                 Catch
@@ -301,7 +301,7 @@ Partial Class frmCompletions
                 End If
                 ' Category 1 users become the appointment area themselves. Other users keep the
                 ' saved area, or get one from DetermineAutoDispatchUser when none is saved.
-                If UserCategoryID <> 1 Then
+                If UserCategoryID <> EnumUserCategoryID.Locator Then
                     If AppointmentArea.Text <> String.Empty Then
                         .AppointmentArea = CInt(AppointmentArea.Text)
                     Else
@@ -355,9 +355,9 @@ Partial Class frmCompletions
                 ' The refresh target depends on the role: 1 uses the locator overview, 2 the lead
                 ' hand form, and any other value the dispatch overview. Only the form for the
                 ' current role is used.
-                If UserCategoryID = 1 Then
+                If UserCategoryID = EnumUserCategoryID.Locator Then
                     Me.frmLocatorOverview.RefreshFormData()
-                ElseIf UserCategoryID = 2 Then
+                ElseIf UserCategoryID = EnumUserCategoryID.Lead Then
                     Me.frmLeadHand.RefreshFormData(False)
                 Else
                     frmDispatchOverview.RefreshVisableGrid()
@@ -434,7 +434,7 @@ Partial Class frmCompletions
                     lbMeetIsRequested.Text = "It appears a meet has been requested"
                     lbMeetIsRequested.ForeColor = Color.DarkGreen
                     lbMeetIsRequested.Visible = True
-                ElseIf UserCategoryID = 1 Then
+                ElseIf UserCategoryID = EnumUserCategoryID.Locator Then
                     lbMeetIsRequested.Text = "There is no meet"
                     lbMeetIsRequested.ForeColor = Color.DarkRed
                 Else
@@ -446,9 +446,9 @@ Partial Class frmCompletions
                 LoadListViewWithRequestNumbers(0)
                 ' Here only categories 1, 4 and 6 refresh an overview; category 2 gets no refresh
                 ' on cancel.
-                If UserCategoryID = 1 Then
+                If UserCategoryID = EnumUserCategoryID.Locator Then
                     Me.frmLocatorOverview.RefreshFormData()
-                ElseIf UserCategoryID = 6 Or UserCategoryID = 4 Then
+                ElseIf UserCategoryID = EnumUserCategoryID.GarteVoLite Or UserCategoryID = EnumUserCategoryID.GARTEVO Then
                     frmDispatchOverview.RefreshFormData(True, True, False, "Unused")
                 End If
             Else

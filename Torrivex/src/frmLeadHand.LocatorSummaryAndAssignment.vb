@@ -273,7 +273,7 @@ Partial Public Class frmLeadHand
 
                 ' CHECK TO SEE IF THE USER WAS AN ADMIN AND WAS CHOOSING TO
                 ' ALLOW AUTOASSIGNMENT TO HAPPEN
-                If fmSelectUser.SelectedUserCategory = 1 AndAlso fmSelectUser.SelectedUserID = 0 Then
+                If fmSelectUser.SelectedUserCategory = EnumUserCategoryID.Locator AndAlso fmSelectUser.SelectedUserID = 0 Then
                     ' CALL THE AUTO ASSIGN ROUTINE AND THEN END SINCE WE ALREADY  HANDLED THE UPDATE
                     DispatchToAuto()
                     Exit Sub
@@ -292,12 +292,12 @@ Partial Public Class frmLeadHand
                     ' primary record. Category 2 marks it OutSourced. Category 3 returns it to
                     ' dispatch.
                     Select Case fmSelectUser.SelectedUserCategory
-                        Case 1
+                        Case EnumUserCategoryID.Locator
                             StatusUpdate = ", tbCompletions_Assignments.LocateStatusID = " & CStr(modGV.LocateStatus.Available)
                             UpdatePrimary = ", DateCompleted=Null "
-                        Case 2
+                        Case EnumUserCategoryID.Lead
                             StatusUpdate = ", tbCompletions_Assignments.LocateStatusID = " & CStr(modGV.LocateStatus.OutSourced)
-                        Case 3
+                        Case EnumUserCategoryID.Dispatcher
                             StatusUpdate = String.Empty
                             StatusUpdate = ", tbCompletions_Assignments.LocateStatusID = " & CStr(modGV.LocateStatus.ReturnToDispatch)
                             ' CHECK TO MAKE SURE THAT THE DESCRIPTION IS NOT BLANK

@@ -34,7 +34,7 @@ Partial Friend Class frmPrivateField
 
                 ' Only category 1 users get FieldValue 0 and bFieldAdded 1. Other users leave
                 ' FieldValue to the column default and get bFieldAdded 0.
-                If UserCategoryID = 1 Then
+                If UserCategoryID = EnumUserCategoryID.Locator Then
                     ' for utility manager additions default to billable.
                     UPDATE = "insert into tbCompletions_PrimaryDetails (PrimaryID,PrimaryDetailsFieldID,FieldValue,bFieldAdded) values (" & _
                                   PrimaryID & "," & row("PrimaryDetailsFieldID") & ",0,1)" ' PRIVATE LOCATE
@@ -337,7 +337,7 @@ Partial Friend Class frmPrivateField
 
             ' This runs after Dispose and also when the save failed. _LocatorOverviewForm must be
             ' set for category 1 users.
-            If UserCategoryID = 1 Then _LocatorOverviewForm.RefreshAfterNewPrivate()
+            If UserCategoryID = EnumUserCategoryID.Locator Then _LocatorOverviewForm.RefreshAfterNewPrivate()
         Catch ex As Exception
 
         If GetDebugMode() = DebugModeTypes.reportError Then
