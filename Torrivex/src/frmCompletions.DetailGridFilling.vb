@@ -276,11 +276,11 @@ Partial Friend Class frmCompletions
 
                 ' Any of these five LocateStatusID values blocks drawing edits, and the user is
                 ' told to set the locate back to 'In the Field'.
-                If (Me.Assignment.GetFieldValue("LocateStatusID") = 18 _
-           Or Me.Assignment.GetFieldValue("LocateStatusID") = 20 _
-           Or Me.Assignment.GetFieldValue("LocateStatusID") = 24 _
-           Or Me.Assignment.GetFieldValue("LocateStatusID") = 19 _
-           Or Me.Assignment.GetFieldValue("LocateStatusID") = 23) Then
+                If (Me.Assignment.GetFieldValue("LocateStatusID") = LocateStatusType.DigCompleted _
+           Or Me.Assignment.GetFieldValue("LocateStatusID") = LocateStatusType.LocateCompleted _
+           Or Me.Assignment.GetFieldValue("LocateStatusID") = LocateStatusType.LocateOnGoing _
+           Or Me.Assignment.GetFieldValue("LocateStatusID") = LocateStatusType.ProjectFinished _
+           Or Me.Assignment.GetFieldValue("LocateStatusID") = LocateStatusType.ProjectOnGoing) Then
                     MsgBox("You cannot edit a drawing on a completed locate, mark the locate as 'In the Field' to edit the drawings")
                     Exit Sub
                 End If

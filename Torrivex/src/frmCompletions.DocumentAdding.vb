@@ -134,7 +134,7 @@ Partial Class frmCompletions
         ' *** *** *** *** *** *** *** *** *** *** *** *** *** *** *** *** *** *** *
         Try
 
-            If Assignment.GetFieldValue("LocateStatusID") = 20 Or Assignment.GetFieldValue("LocateStatusID") = 24 Or Assignment.GetFieldValue("LocateStatusID") = 18 Then
+            If Assignment.GetFieldValue("LocateStatusID") = LocateStatusType.LocateCompleted Or Assignment.GetFieldValue("LocateStatusID") = LocateStatusType.LocateOnGoing Or Assignment.GetFieldValue("LocateStatusID") = LocateStatusType.DigCompleted Then
             Else
                 MsgBox("Printing is no longer allowed until the ticket is completed. Complete or Mark as ongoing to print this ticket", MsgBoxStyle.Exclamation)
                 Exit Sub

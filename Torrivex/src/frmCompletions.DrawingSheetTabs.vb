@@ -153,7 +153,7 @@ Partial Friend Class frmCompletions
                         If Assignment.GetFieldValue("SubStatusID") = LocateSubStatuses.Telrelia_Ticket OrElse Assignment.GetFieldValue("SubStatusID") = LocateSubStatuses.Telrelia_NNX Then Assignment.SetFieldValue("SubStatusID", LocateSubStatuses.No_Substatus)
                     Case UserCategories.DataEntry, UserCategories.Dispatch
                         'data entry and dispatch should not set the number
-                        If Assignment.GetFieldValue("LocateStatusID") <> 26 Then Assignment.SetFieldValue("LocateStatusID", LocateStatuses.RalsaRix_Sent_To_Data_Entry)
+                        If Assignment.GetFieldValue("LocateStatusID") <> LocateStatusType.AssistanceNeeded Then Assignment.SetFieldValue("LocateStatusID", LocateStatuses.RalsaRix_Sent_To_Data_Entry)
                     Case UserCategories.LSP
                         ' The LSP path is handled entirely by btnSendToLSP_Click. The autolog,
                         ' updates and refresh below are skipped.

@@ -335,9 +335,9 @@ Partial Friend Class frmCompletions
                 ' text therefore reads as "old status to Locate Completed". Project tickets
                 ' (LocateTypeID 8) close as status 19, all others as 20.
                 If Assignment.GetFieldValue("LocateTypeID") = 8 Then
-                    Assignment.SetFieldValue("LocateStatusID", 19)
+                    Assignment.SetFieldValue("LocateStatusID", LocateStatusType.ProjectFinished)
                 Else
-                    Assignment.SetFieldValue("LocateStatusID", 20)
+                    Assignment.SetFieldValue("LocateStatusID", LocateStatusType.LocateCompleted)
                 End If
 
                 'If Lateral, we want to know if the OCSC or the Primary told us to continue, and changed the substatus accordingly

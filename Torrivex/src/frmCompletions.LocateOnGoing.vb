@@ -357,11 +357,11 @@ Partial Class frmCompletions
                 ' On Going and Locate On Going respectively.
                 Dim StatusChangeLog As String
                 If Me.Assignment.GetFieldValue("LocateTypeID") = 8 Then
-                    Me.Assignment.SetFieldValue("LocateStatusID", 23)
+                    Me.Assignment.SetFieldValue("LocateStatusID", LocateStatusType.ProjectOnGoing)
                     StatusChangeLog = LocateStatusDesc.Text & " to Project On Going because user requested change "
                 Else
 
-                    Me.Assignment.SetFieldValue("LocateStatusID", 24)
+                    Me.Assignment.SetFieldValue("LocateStatusID", LocateStatusType.LocateOnGoing)
                     StatusChangeLog = LocateStatusDesc.Text & " to Locate On Going because user requested change "
                 End If
 
@@ -488,7 +488,7 @@ Partial Class frmCompletions
 
                 Dim PreviousStatusID As Integer = Me.Assignment.GetFieldValue("LocateStatusID")
                 '26 is the ID for Assistance Required
-                Me.Assignment.SetFieldValue("LocateStatusID", 26)
+                Me.Assignment.SetFieldValue("LocateStatusID", LocateStatusType.AssistanceNeeded)
 
                 ' A ticket needing assistance is not complete, so any completion time on the form
                 ' is cleared.

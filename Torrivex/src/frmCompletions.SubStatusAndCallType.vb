@@ -21,7 +21,7 @@ Partial Friend Class frmCompletions
 
             ' Only LocateStatusID 20, 24 or 18 may continue. Any other status stops here, and a
             ' non-numeric value throws into the Catch.
-            If Not (CDbl(Assignment.GetFieldValue("LocateStatusID")) = 20 Or CDbl(Assignment.GetFieldValue("LocateStatusID")) = 24 Or CDbl(Assignment.GetFieldValue("LocateStatusID")) = 18) Then
+            If Not (CDbl(Assignment.GetFieldValue("LocateStatusID")) = LocateStatusType.LocateCompleted Or CDbl(Assignment.GetFieldValue("LocateStatusID")) = LocateStatusType.LocateOnGoing Or CDbl(Assignment.GetFieldValue("LocateStatusID")) = LocateStatusType.DigCompleted) Then
                 MsgBox("Printing is no longer allowed until the ticket is completed. Complete or Mark as ongoing to print this ticket", MsgBoxStyle.Exclamation)
                 Exit Sub
             End If

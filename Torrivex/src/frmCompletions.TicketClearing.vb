@@ -56,10 +56,10 @@ Partial Friend Class frmCompletions
                     End If
                 End If
                 If Assignment.GetFieldValue("LocateTypeID") = 8 Then 'Special Case
-                    Assignment.SetFieldValue("LocateStatusID", 19)
+                    Assignment.SetFieldValue("LocateStatusID", LocateStatusType.ProjectFinished)
                     LocateStatusDesc.Text = "PROJECT FINISHED"
                 Else
-                    Assignment.SetFieldValue("LocateStatusID", 20)
+                    Assignment.SetFieldValue("LocateStatusID", LocateStatusType.LocateCompleted)
                     Assignment.SetFieldValue("LocateStatusDesc", "LOCATE COMPLETED")
                 End If
 
