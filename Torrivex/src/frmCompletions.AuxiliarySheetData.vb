@@ -452,12 +452,12 @@ nextPRow:
                             ' used below.
                             entry = "Units" & UnitType
 
-                            ' Utility names are appended to LocatingFor unless setting 28 exists
+                            ' Utility names are appended to LocatingFor unless RequireLocatingFor exists
                             ' with a value other than 0.
-                            If Not Settings.ContainsKey(28) Then
+                            If Not Settings.ContainsKey(SettingListType.RequireLocatingFor) Then
                                 newRow("LocatingFor") = newRow("LocatingFor") & Utility & ", "
                             Else
-                                If Settings(28) = 0 Then
+                                If Settings(SettingListType.RequireLocatingFor) = 0 Then
                                     newRow("LocatingFor") = newRow("LocatingFor") & Utility & ", "
                                 End If
                             End If

@@ -340,8 +340,8 @@ Partial Friend Class frmCompletions
 		End If
 	End Sub
 	Private Sub GeneratePDFSentToLSP(ByVal oldStatus As Integer, ByVal Message As String)
-		' When setting 2 is 1, the expiration prompt is shown before any report work starts.
-		If Settings.ContainsKey(2) AndAlso Settings.Item(2) = 1 Then
+		' When PromptExpiration is 1, the expiration prompt is shown before any report work starts.
+		If Settings.ContainsKey(SettingType.PromptExpiration) AndAlso Settings.Item(SettingType.PromptExpiration) = 1 Then
 			ExpirationPrompt()
 		End If
 

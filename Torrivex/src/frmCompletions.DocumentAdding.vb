@@ -430,11 +430,11 @@ Partial Class frmCompletions
             ' *** 
             ' *** 
             If background.Assignment IsNot Nothing AndAlso background.Primary IsNot Nothing Then
-                If Settings.ContainsKey(2) AndAlso Settings.Item(2) = 1 Then
+                If Settings.ContainsKey(SettingType.PromptExpiration) AndAlso Settings.Item(SettingType.PromptExpiration) = 1 Then
                     ExpirationPrompt()
                 End If
 
-                If Settings.ContainsKey(3) AndAlso Settings.Item(3) = 1 Then
+                If Settings.ContainsKey(SettingType.PromptFortEriteHydro) AndAlso Settings.Item(SettingType.PromptFortEriteHydro) = 1 Then
                     HydroPrompt()
                 End If
 

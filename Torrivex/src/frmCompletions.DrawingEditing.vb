@@ -48,8 +48,8 @@ Partial Class frmCompletions
                     Primary.TransferContentsFromGroupBox(gBoxPrimary)
                     Primary.TransferContentsFromGroupBox(gbStartEndTimes)
 
-                    If Settings.ContainsKey(56) _
-                        AndAlso Settings(56) = 1 Then
+                    If Settings.ContainsKey(EnumSettings.e_TDLocationEntry) _
+                        AndAlso Settings(EnumSettings.e_TDLocationEntry) = 1 Then
                         Assignment.TransferContentsFromGroupBox(lblTDLocateEntry_MiscellaneousDetails)
                         Assignment.TransferContentsFromGroupBox(gbOutputRequested)
                     End If
@@ -76,8 +76,8 @@ Partial Class frmCompletions
                     End If
 
                     'get the private email and fax numbers --- COMP-108
-                    If Settings.ContainsKey(29) _
-                        AndAlso (Settings(29) = 1) Then
+                    If Settings.ContainsKey(EnumSettings.e_RequesterEmailFAX) _
+                        AndAlso (Settings(EnumSettings.e_RequesterEmailFAX) = 1) Then
                         Assignment.SetFieldValue("email", email.Text)
                         Assignment.SetFieldValue("FaxNumber", FaxNumber.Text)
                     End If
@@ -177,8 +177,8 @@ Partial Class frmCompletions
             frmNewDrawing.Colour = True
         End If
 
-        If Settings.ContainsKey(28) _
-            AndAlso Settings(28) = 1 _
+        If Settings.ContainsKey(SettingListType.RequireLocatingFor) _
+            AndAlso Settings(SettingListType.RequireLocatingFor) = 1 _
             Then
             frmNewDrawing.LocatingFor = True
             frmNewDrawing.LocatingForType = LocatingForType
@@ -280,8 +280,8 @@ Partial Class frmCompletions
         aryMissingJpgs = Me.Primary.VerifyAllDrawingsHaveJpgs
         aryOtherDrawing = Nothing
 
-        If modGV.Settings.ContainsKey(28) _
-            AndAlso (modGV.Settings(28) = 1) Then
+        If modGV.Settings.ContainsKey(SettingListType.RequireLocatingFor) _
+            AndAlso (modGV.Settings(SettingListType.RequireLocatingFor) = 1) Then
             aryOtherDrawing = Primary.VerifyAllDrawingsHaveLocatingFor
         End If
 

@@ -134,7 +134,7 @@ Partial Friend Class frmCompletions
                 ' form's current value in place.
                 If Settings.ContainsKey(1) AndAlso Settings(1) = 1 Then drawing.NorthArrowPrompt = True
                 If Settings.ContainsKey(13) AndAlso Settings(13) = 1 Then drawing.Colour = True
-                If Settings.ContainsKey(28) AndAlso Settings(28) = 1 Then drawing.LocatingFor = True
+                If Settings.ContainsKey(SettingListType.RequireLocatingFor) AndAlso Settings(SettingListType.RequireLocatingFor) = 1 Then drawing.LocatingFor = True
                 If drawing.Visible Then
                     MsgBox("Please close your drawing form.  You cannot complete a ticket with an open drawing window.")
                     Exit Sub
@@ -163,8 +163,8 @@ Partial Friend Class frmCompletions
             End If
             If VerifyLocateIsCompleted(True) = False Then Exit Sub
             If Not VerifyDrawingsAreCompleted() Then Exit Sub
-            If Settings.ContainsKey(2) AndAlso Settings(2) = 1 Then ExpirationPrompt()
-            If Settings.ContainsKey(3) AndAlso Settings(3) = 1 Then HydroPrompt()
+            If Settings.ContainsKey(SettingType.PromptExpiration) AndAlso Settings(SettingType.PromptExpiration) = 1 Then ExpirationPrompt()
+            If Settings.ContainsKey(SettingType.PromptFortEriteHydro) AndAlso Settings(SettingType.PromptFortEriteHydro) = 1 Then HydroPrompt()
             ' Every Exit Sub below passes through Finally, which restores the cursor.
             Cursor = Cursors.WaitCursor
             'Build the report and put it in the database

@@ -162,7 +162,7 @@ Partial Class frmCompletions
             ' set even when the method returns there.
             If Settings.ContainsKey(1) AndAlso Settings(1) = 1 Then drawingform.NorthArrowPrompt = True
             If Settings.ContainsKey(13) AndAlso Settings(13) = 1 Then drawingform.Colour = True
-            If Settings.ContainsKey(28) AndAlso Settings(28) = 1 Then drawingform.LocatingFor = True
+            If Settings.ContainsKey(SettingListType.RequireLocatingFor) AndAlso Settings(SettingListType.RequireLocatingFor) = 1 Then drawingform.LocatingFor = True
 
             If drawingform.Visible = True Then
                 MsgBox("Please close your drawing form.  You cannot complete a ticket with an open drawing window.")

@@ -463,13 +463,13 @@ Partial Class frmCompletions
                     End If
                 Next
                 Dim showcleartext As Integer
-                If Settings.ContainsKey(78) AndAlso Settings(78) = 1 Then
+                If Settings.ContainsKey(SettingType.AddAuxClearMessageToTickets) AndAlso Settings(SettingType.AddAuxClearMessageToTickets) = 1 Then
                     showcleartext = 1
                 Else
                     showcleartext = 0
                 End If
 
-                ' Builds the clear sentence when setting 78 is on and either the user category is
+                ' Builds the clear sentence when AddAuxClearMessageToTickets is on and either the user category is
                 ' not 1 or setting 81 is absent or 0.
                 If (showcleartext = 1 And (UserCategoryID <> EnumUserCategoryID.Locator Or Not (Settings.ContainsKey(81) AndAlso Not Settings(81) = 0))) Then
                     Try

@@ -428,8 +428,8 @@ Partial Friend Class frmCompletions
             cmdChangeAppointment.Enabled = True
             MeetLocation.Enabled = True
             calAppointmentDate.Enabled = True
-            ' The excavation date stays disabled for category 1 users when setting 50 is nonzero.
-            If UserCategoryID <> EnumUserCategoryID.Locator Or Not (Settings.ContainsKey(50) AndAlso Settings(50) <> 0) Then
+            ' The excavation date stays disabled for category 1 users when e_ExcavationDate is nonzero.
+            If UserCategoryID <> EnumUserCategoryID.Locator Or Not (Settings.ContainsKey(EnumSettings.e_ExcavationDate) AndAlso Settings(EnumSettings.e_ExcavationDate) <> 0) Then
                 calExcavationDate.Enabled = True
             End If
 
@@ -557,9 +557,9 @@ Partial Friend Class frmCompletions
             'Auxilary details net
             dgvAuxiliaryDetails.ReadOnly = False
 
-            ' Same rule as in LockTicket_L1: category 1 users with setting 50 nonzero never get
+            ' Same rule as in LockTicket_L1: category 1 users with e_ExcavationDate nonzero never get
             ' the excavation date enabled.
-            If UserCategoryID <> EnumUserCategoryID.Locator Or Not (Settings.ContainsKey(50) AndAlso Settings(50) <> 0) Then
+            If UserCategoryID <> EnumUserCategoryID.Locator Or Not (Settings.ContainsKey(EnumSettings.e_ExcavationDate) AndAlso Settings(EnumSettings.e_ExcavationDate) <> 0) Then
                 calExcavationDate.Enabled = True
             End If
         End If

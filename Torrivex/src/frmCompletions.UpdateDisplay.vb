@@ -10,10 +10,10 @@ Partial Friend Class frmCompletions
     Public Function UpdateDisplay() As Boolean
         'PURPOSE:       UPDATES THE GRAPHICAL DISPLAY OF THE FORM WITH DATA FROM THE ASSIGNMENT OBJECT
         Try
-            If Settings.ContainsKey(25) Then
-                ' A missing key 25 behaves like a value other than 1, so the email panels are left
+            If Settings.ContainsKey(EnumSettings.e_LspApiDetails) Then
+                ' A missing e_LspApiDetails key behaves like a value other than 1, so the email panels are left
                 ' as they were.
-                If Settings(25) = 1 AndAlso UserCategoryID <> EnumUserCategoryID.Locator Then
+                If Settings(EnumSettings.e_LspApiDetails) = 1 AndAlso UserCategoryID <> EnumUserCategoryID.Locator Then
                     Panel2.Visible = False
                     Panel1.Visible = True
                     rbOldEmail.Checked = True
@@ -123,9 +123,9 @@ Partial Friend Class frmCompletions
             Assignment.DisplayContentsToGroupBox(gBoxRequestNumberData)
             PopulateSubStatus()
 
-            ' A missing key 56 is handled the same as a value other than 1.
-            If Settings.ContainsKey(56) Then  'Special case
-                If Settings(56) = 1 Then
+            ' A missing e_TDLocationEntry key is handled the same as a value other than 1.
+            If Settings.ContainsKey(EnumSettings.e_TDLocationEntry) Then  'Special case
+                If Settings(EnumSettings.e_TDLocationEntry) = 1 Then
                     Assignment.DisplayContentsToGroupBox(lblTDLocateEntry_MiscellaneousDetails)
                 Else
                     Assignment.DisplayContentsToGroupBox(gBoxPolygons)
@@ -243,13 +243,13 @@ Partial Friend Class frmCompletions
 
                 ' Single quotes in the map reference are doubled so the text stays a valid SQL
                 ' string literal.
-                If Settings.ContainsKey(37) AndAlso Settings(37) = 1 AndAlso UserCategoryID <> EnumUserCategoryID.Locator Then
+                If Settings.ContainsKey(EnumSettings.e_AreaVisibility) AndAlso Settings(EnumSettings.e_AreaVisibility) = 1 AndAlso UserCategoryID <> EnumUserCategoryID.Locator Then
                     Dim tempsql = "SELECT AreaNameShort from DispatchAreas JOIN DispatchNNX USING(AreaID) WHERE NNX='" & MapReference.Text.Replace("'", "''") & "'"
                     txtAssignedArea.Text = cnn.SelectScalar(tempsql, True, False)
                 End If
 
                 'QC-0015 Populate Assigned Area Field with the value from DispatchAreas, that is indicated by AreaID from the the que ticket record 
-                If Settings.ContainsKey(95) AndAlso Settings(95) = 1 AndAlso UserCategoryID <> EnumUserCategoryID.Locator Then
+                If Settings.ContainsKey(EnumSettings.e_ManagerArea) AndAlso Settings(EnumSettings.e_ManagerArea) = 1 AndAlso UserCategoryID <> EnumUserCategoryID.Locator Then
 
                     Dim tempAreaIDfromtheQuetable As Integer = Assignment.GetFieldValue("AreaID")
                     ' An AreaID of 0 means the ticket has no area, so both fields are cleared. If
@@ -314,7 +314,7 @@ Partial Friend Class frmCompletions
                 RefreshPrimarySheetTab(DrawingType.Line)
             End If
 
-            If Settings.ContainsKey(72) AndAlso Settings(72) = 1 Then
+            If Settings.ContainsKey(EnumSettings.e_CustomerName) AndAlso Settings(EnumSettings.e_CustomerName) = 1 Then
 
                 Dim tempCustomeriDOnAssignment As String = Assignment.GetFieldValue("CustomerID")
                 ' CLng throws on an empty or non-numeric CustomerID; the outer handler then makes
@@ -341,7 +341,7 @@ Partial Friend Class frmCompletions
             Else : txtUStatMemo.Text = String.Empty
             End If
 
-            If Settings.ContainsKey(62) AndAlso Settings(62) = 1 Then
+            If Settings.ContainsKey(EnumSettings.e_ShowQTR) AndAlso Settings(EnumSettings.e_ShowQTR) = 1 Then
 
                 tbQTR.Text = ""
                 If Assignment.GetFieldValue("QTR_LSD") <> String.Empty Then
