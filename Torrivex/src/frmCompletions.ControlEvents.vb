@@ -205,7 +205,7 @@ Partial Friend Class frmCompletions
                     tFileDestination = Application.StartupPath() & "\Documents\" & Me.Assignment.GetFieldValue("AssignmentID") & "\" & tFileName
                 Loop While File.Exists(tFileDestination)
                 frm.bitmap.Save(tFileDestination.Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Jpeg)
-                CreateNewAutolog(Me.Assignment.GetFieldValue("AssignmentID"), UserID, 4, "", Now, False)
+                CreateNewAutolog(Me.Assignment.GetFieldValue("AssignmentID"), UserID, AutologType.AddedDocument, "", Now, False)
                 UpdateAssignment()
                 AddSupplementalDocumentToLocalTable(Me.Assignment.GetFieldValue("AssignmentID"), tFileName, description, True, 3)
                 Me.Assignment.LoadDocs(Me.Assignment.GetFieldValue("AssignmentID"), Me.Assignment.GetFieldValue("UpdateOf"))

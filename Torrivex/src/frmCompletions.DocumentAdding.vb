@@ -56,7 +56,7 @@ Partial Class frmCompletions
                     InputResult = InputResult.Replace("'", "")
 
                     'Log autolog
-                    CreateNewAutolog(CInt(Assignment.GetFieldValue("AssignmentID")), UserID, 1, InputResult, Now, False)
+                    CreateNewAutolog(CInt(Assignment.GetFieldValue("AssignmentID")), UserID, LogTypeActions.StartDateRevisedPerUserRequest, InputResult, Now, False)
 
                     ExcavationDate.Text = calExcavationDate.SelectedDate
                     Assignment.SetFieldValue("ExcavationDate", ExcavationDate.Text)
@@ -150,7 +150,7 @@ Partial Class frmCompletions
             ' *** create log
             ' *** 
             ' *** 
-            CreateNewAutolog(CInt(Assignment.GetFieldValue("AssignmentID")), UserID, 23, " locate printed", Now, False)
+            CreateNewAutolog(CInt(Assignment.GetFieldValue("AssignmentID")), UserID, AutologType.Printed, " locate printed", Now, False)
 
         Catch ex As Exception
             If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "cmdPrintReports_Click: System was unable to complete the operation", "ERROR IN cmdPrintReports_Click")
@@ -307,7 +307,7 @@ Partial Class frmCompletions
                             ' *** attached
                             ' *** 
                             ' *** 
-                            CreateNewAutolog(CInt(Assignment.GetFieldValue("AssignmentID")), UserID, 4, "", Now, False)
+                            CreateNewAutolog(CInt(Assignment.GetFieldValue("AssignmentID")), UserID, AutologType.AddedDocument, "", Now, False)
                             UpdateAssignment()
                             AddSupplementalDocumentToLocalTable(CInt(Assignment.GetFieldValue("AssignmentID")), FileName, DescriptionResult, isSendable, DocType)
                         End If

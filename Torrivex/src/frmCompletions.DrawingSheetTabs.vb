@@ -161,7 +161,7 @@ Partial Friend Class frmCompletions
                         Exit Sub
                 End Select
 
-                CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, 6, "Dispatch Request to " & frmSelectLocate.SelectedUserName, Now, False)
+                CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, AutologTypes.Reassignment, "Dispatch Request to " & frmSelectLocate.SelectedUserName, Now, False)
                 ' The auto-send runs only when the setting is 1, the user is not category 1, and
                 ' the ticket was in Locate_Assigned_To_Ralsarix before this reassignment.
                 If Settings.ContainsKey(Settings_Keys.SharpAutoLSPContractorForLocateAssignments) AndAlso Settings(Settings_Keys.SharpAutoLSPContractorForLocateAssignments) = 1 AndAlso UserCategoryID <> EnumUserCategoryID.Locator AndAlso OldStatus = LocateStatuses.Locate_Assigned_To_Ralsarix Then

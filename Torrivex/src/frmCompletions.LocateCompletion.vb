@@ -344,7 +344,7 @@ Partial Friend Class frmCompletions
                 If LateralTicket Then Assignment.SetFieldValue("SubStatusID", substatusID)
                 'Rewrite the autolog for the closing
 
-                CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, 9, LocateStatusDesc.Text & " to Locate Completed because user requested change ", Now, False)
+                CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, AutologType.ChangeStatus, LocateStatusDesc.Text & " to Locate Completed because user requested change ", Now, False)
                 DateCompleted.Text = Now()
                 Primary.SetFieldValue("CompletingLocatorID", UserID)
 

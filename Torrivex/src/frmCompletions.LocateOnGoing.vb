@@ -102,9 +102,9 @@ Partial Class frmCompletions
                                                           completedMsg & vbCrLf & vbCrLf & _
                                                           "Would you like to Override?", MsgBoxStyle.YesNo)
                     If response = MsgBoxResult.Yes Then
-                        ' An override is logged as autolog type 18 and counts as a pass for the
+                        ' An override is logged as AutologType.Override and counts as a pass for the
                         ' caller.
-                        CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, 18, "User overrode verification check", Now, False)
+                        CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, AutologType.Override, "User overrode verification check", Now, False)
                         Return True
                     Else
                         Return False
@@ -374,7 +374,7 @@ Partial Class frmCompletions
                     MsgBox("Due to an update error the system is unable to complete " & vbCrLf & "this ticket. Please contact your support personnel for " & vbCrLf & "assistance.  The ticket will not be marked as completed.", MsgBoxStyle.Critical, "ERROR: UNABLE TO UPDATE TICKET")
                     Exit Sub
                 End If
-                CreateNewAutolog(Me.Assignment.GetFieldValue("AssignmentID"), UserID, 9, StatusChangeLog, Now, False)
+                CreateNewAutolog(Me.Assignment.GetFieldValue("AssignmentID"), UserID, AutologType.ChangeStatus, StatusChangeLog, Now, False)
 
                 'Load assignment back in (fixes change reference ID bug)
                 LoadAssignment(AssignmentID, PrimaryID)
@@ -424,7 +424,7 @@ Partial Class frmCompletions
                     ChangeReason = ChangeReason.Replace("'", "")
                     ' Logged before the field is cleared so the entry keeps the old date, as "<old
                     ' date> to Date Pending because <reason>".
-                    CreateNewAutolog(Me.Assignment.GetFieldValue("AssignmentID"), UserID, 1, ExcavationDate.Text & " to Date Pending" & " because " & ChangeReason, Now, False)
+                    CreateNewAutolog(Me.Assignment.GetFieldValue("AssignmentID"), UserID, LogTypeActions.StartDateRevisedPerUserRequest, ExcavationDate.Text & " to Date Pending" & " because " & ChangeReason, Now, False)
 
                     ' An empty excavation date is what this change sets for Date Pending.
                     ExcavationDate.Text = ""

@@ -114,10 +114,10 @@ Partial Friend Class frmCompletions
                 ' The queued email starts in the Gathered status.
                 FaxQueue.AddStatus("Email", docID, FaxQueue.FaxStatus.Gathered, "")
 
-                ' Autolog type 32 is used for emails and 27 for faxes.
+                ' AutologType.AddedEmailAddress is used for emails and 27 for faxes.
                 CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"),
                                  UserID,
-                                 32,
+                                 AutologType.AddedEmailAddress,
                                  "Email added for " & EmailOrFaxAddress,
                                  Now,
                                  False)
@@ -155,7 +155,7 @@ Partial Friend Class frmCompletions
 
         CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"),
                          UserID,
-                         32,
+                         AutologType.AddedEmailAddress,
                          "OOC email added for " & EmailOrFaxAddress,
                          Now,
                          False)

@@ -68,9 +68,9 @@ Partial Friend Class frmCompletions
                 ' Categories 4 and 6 are logged as office cleared; every other category, including
                 ' ones checked as office users above, is logged as field cleared.
                 If UserCategoryID = EnumUserCategoryID.GarteVoLite Or UserCategoryID = EnumUserCategoryID.GARTEVO Then
-                    CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, 9, LocateStatusDesc.Text & " to Completed (Office Cleared) ", Now, False)
+                    CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, AutologType.ChangeStatus, LocateStatusDesc.Text & " to Completed (Office Cleared) ", Now, False)
                 Else
-                    CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, 9, LocateStatusDesc.Text & " to Completed (Field Cleared) ", Now, False)
+                    CreateNewAutolog(Assignment.GetFieldValue("AssignmentID"), UserID, AutologType.ChangeStatus, LocateStatusDesc.Text & " to Completed (Field Cleared) ", Now, False)
                 End If
 
                 'Set Date Completed and the Completing Locator

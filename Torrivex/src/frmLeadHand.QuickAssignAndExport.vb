@@ -95,7 +95,7 @@ Partial Public Class frmLeadHand
                     " Set tbCompletions_Assignments.CurrentLocatorID =" & _
                     strLocatorID + strAddFields + _
                     " where tbCompletions_Assignments.AssignmentID = " & strAssignmentID
-                CreateNewAutolog(CInt(strAssignmentID), UserID, CStr(6), "Lead Hand Quick Assignment by " & UserName & " to " & strLocator, Now, False)
+                CreateNewAutolog(CInt(strAssignmentID), UserID, CStr(AutoLogStatus.Assignment), "Lead Hand Quick Assignment by " & UserName & " to " & strLocator, Now, False)
                 cnnServerConnection.ExecuteNonQuery(strUpdateSQL)
                 'Modify the tickets in the completions table
                 If Not strSubNum = String.Empty Then
@@ -153,7 +153,7 @@ Partial Public Class frmLeadHand
             locatorID & strAddFields &
             " where tbCompletions_Assignments.AssignmentID = " & intAssignmentID
             cnnServerConnection.ExecuteNonQuery(strUpdateSQL)
-            CreateNewAutolog(intAssignmentID, UserID, CStr(6), "Lead Hand Quick Assignment by " & UserName & " to " & locatorName, Now, False)
+            CreateNewAutolog(intAssignmentID, UserID, CStr(AutoLogStatus.Assignment), "Lead Hand Quick Assignment by " & UserName & " to " & locatorName, Now, False)
             strUpdateSQL = "Update tbCompletions_Primary" &
                     " Set tbCompletions_Primary.UserID =" &
                     locatorID & strWAPField &
