@@ -90,7 +90,7 @@ Partial Friend Class frmCompletions
                         ' AndAlso keeps Settings(17) from being read when the key is absent. For
                         ' call type 12 with setting 17 on, the sewer-clearing wording replaces the
                         ' standard wording.
-                        If Settings.ContainsKey(17) AndAlso Settings(17) = 1 AndAlso Assignment.GetFieldValue("CallTypeID") = 12 Then
+                        If Settings.ContainsKey(17) AndAlso Settings(17) = 1 AndAlso Assignment.GetFieldValue("CallTypeID") = CallTypes.SewerLateral Then
                             newRow.Item("LocatedAreaText") = "SEWER CLEARING WORK MUST NOT EXTEND OUTSIDE THE LOCATED AREA WITHOUT OBTAINING A FURTHER LOCATE"
                             newRow.Item("CautionAreaText") = "Caution: Any changes to location or nature of work requires a new locate. Sewer clearing work must not extend outside the Located Area without a new locate. Privately owned services, including sewer service lines, within the located area have not been located - check with the service/property owner. For all Locate requests, including remarks contact, Ontario One Call at 1-800-400-2255 or www.on1call.com"
                             newRow.Item("InfoAreaText") = "NOT VALID FOR EXCAVATION*" & vbCr & "TO BE USED FOR SEWER LINE CLEARING ONLY"

@@ -260,7 +260,7 @@ Partial Friend Class frmCompletions
                     ' Closing the prompt without a choice returns False and shows no report.
                     If frmSewerLateral.PrimaryFormSelected = 0 Then Exit Function
                     ' Any selection other than 7 is treated as 10.
-                    intPrimaryFormSetting = If(frmSewerLateral.PrimaryFormSelected = 7, 7, 10)
+                    intPrimaryFormSetting = If(frmSewerLateral.PrimaryFormSelected = DrawingType.ProceedPrimarySewer, DrawingType.ProceedPrimarySewer, DrawingType.StopPrimarySewer)
                     frmSewerLateral.Close()
                 Else
                     intPrimaryFormSetting = PrimForm
@@ -319,7 +319,7 @@ Partial Friend Class frmCompletions
 
 
             If Assignment.GetFieldValue("CallTypeID") = CallTypes.Sewer_Lateral Then
-                intAuxilaryDrawingID = 11
+                intAuxilaryDrawingID = DrawingType.AuxSewer
             Else
                 intAuxilaryDrawingID = Assignment.GetFieldValue("AuxiliaryReportTypeID")
             End If
@@ -340,7 +340,7 @@ Partial Friend Class frmCompletions
 
             If Assignment.GetFieldValue("CallTypeID") = CallTypes.Sewer_Lateral Then
                 dtAuxilaryDrawings = PrepareAuxilaryDrawingsForViewing(crReportDocument, DrawingType.AuxSewer)
-                intAuxilaryDrawingID = 11 'A Sewer Lateral needs an auxilary sheet so we set it to the correct default here
+                intAuxilaryDrawingID = DrawingType.AuxSewer 'A Sewer Lateral needs an auxilary sheet so we set it to the correct default here
             Else
                 dtAuxilaryDrawings = PrepareAuxilaryDrawingsForViewing(crReportDocument, , isPreviewing)
 

@@ -104,7 +104,7 @@ Partial Friend Class frmCompletions
         Dim PrimaryDrawingType As DrawingType
         Dim substatusID As Object = modGV.SubStatusType.NoSubstatus
         Dim LateralTicket As Boolean = False
-        If Assignment.GetFieldValue("CallTypeID") = 12 Then
+        If Assignment.GetFieldValue("CallTypeID") = CallTypes.SewerLateral Then
             LateralTicket = True
             Dim sewerLateralForm As New SewerLateral
             sewerLateralForm.ShowDialog()
@@ -112,7 +112,7 @@ Partial Friend Class frmCompletions
             ' changes nothing. 7 means proceed; any other value is a stop and records the SSI
             ' escalation substatus.
             If sewerLateralForm.PrimaryFormSelected = 0 Then Exit Sub
-            If sewerLateralForm.PrimaryFormSelected = 7 Then
+            If sewerLateralForm.PrimaryFormSelected = DrawingType.ProceedPrimarySewer Then
                 PrimaryDrawingType = DrawingType.ProceedPrimarySewer
             Else
                 PrimaryDrawingType = DrawingType.StopPrimarySewer
@@ -223,7 +223,7 @@ Partial Friend Class frmCompletions
                 Dim ev As String = Now()
 
                 Dim locateType As String = "LOCATE COMPLETED"
-                If Assignment.GetFieldValue("LocateTypeID") = 8 Then locateType = "PROJECT FINISHED"
+                If Assignment.GetFieldValue("LocateTypeID") = LocateCompletionModeTypes.Project Then locateType = "PROJECT FINISHED"
                 If Not useNewDrawingSystem Then
 
                     If Not LateralTicket Then
@@ -334,7 +334,7 @@ Partial Friend Class frmCompletions
                 ' LocateStatusDesc still shows the old status until the reload below. The autolog
                 ' text therefore reads as "old status to Locate Completed". Project tickets
                 ' (LocateTypeID 8) close as status 19, all others as 20.
-                If Assignment.GetFieldValue("LocateTypeID") = 8 Then
+                If Assignment.GetFieldValue("LocateTypeID") = LocateCompletionModeTypes.Project Then
                     Assignment.SetFieldValue("LocateStatusID", LocateStatusType.ProjectFinished)
                 Else
                     Assignment.SetFieldValue("LocateStatusID", LocateStatusType.LocateCompleted)

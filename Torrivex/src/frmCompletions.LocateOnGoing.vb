@@ -133,7 +133,7 @@ Partial Class frmCompletions
         End If
 
         'check if the ticket is already a waiting sewer lateral open air ticket
-        If Me.Assignment.GetFieldValue("CallTypeID") = 12 Then
+        If Me.Assignment.GetFieldValue("CallTypeID") = CallTypes.SewerLateral Then
             MsgBox("Invalid Status for Sewer Lateral Locate")
             Return
         End If
@@ -247,7 +247,7 @@ Partial Class frmCompletions
                 'Updating the paths to use the application startup path.
 
                 If auxilaryDrawingsTable.Rows.Count = 0 And Not Assignment.GetFieldValue("PrimaryReportTypeID") = 9 And Not Assignment.GetFieldValue("PrimaryReportTypeID") = 8 Then
-                    DocReport.Load(Application.StartupPath & "\Reports\" & GetDrawingFileName(4))
+                    DocReport.Load(Application.StartupPath & "\Reports\" & GetDrawingFileName(DrawingType.PrimaryWithDisclaimer))
                 Else
                     DocReport.Load(Application.StartupPath & "\Reports\" & GetDrawingFileName(Me.Assignment.GetFieldValue("PrimaryReportTypeID")))
                 End If
@@ -356,7 +356,7 @@ Partial Class frmCompletions
                 ' LocateTypeID 8 moves to status 23 and every other type to 24, logged as Project
                 ' On Going and Locate On Going respectively.
                 Dim StatusChangeLog As String
-                If Me.Assignment.GetFieldValue("LocateTypeID") = 8 Then
+                If Me.Assignment.GetFieldValue("LocateTypeID") = LocateCompletionModeTypes.Project Then
                     Me.Assignment.SetFieldValue("LocateStatusID", LocateStatusType.ProjectOnGoing)
                     StatusChangeLog = LocateStatusDesc.Text & " to Project On Going because user requested change "
                 Else

@@ -41,7 +41,7 @@ Partial Friend Class frmCompletions
                 Else
                     ' Call type 1 with setting 99 on asks who was reached by phone. The answer is
                     ' logged as autolog type 60.
-                    If Assignment.GetFieldValue("CallTypeID") = 1 AndAlso _
+                    If Assignment.GetFieldValue("CallTypeID") = CallTypes.Emergency AndAlso _
                     Settings.ContainsKey(99) AndAlso Settings(99) = 1 Then
                         Dim input As New frmInput("Please input the person you talked to via phone below:", "Emergency TO LSP")
                         input.ShowDialog()

@@ -100,7 +100,7 @@ Partial Friend Class frmCompletions
             Me.Cursor = Cursors.WaitCursor
 
             If Not Assignment Is Nothing AndAlso Not Primary Is Nothing Then
-                If Assignment.GetFieldValue("LocateTypeID") = 8 Then
+                If Assignment.GetFieldValue("LocateTypeID") = LocateCompletionModeTypes.Project Then
 
                     ' Locate type 8 is completed with its own status; every other type gets
                     ' LocateCompleted.

@@ -32,7 +32,7 @@ Partial Friend Class frmCompletions
             If pri.PrimaryFormSelected = 0 Then Exit Sub
             ' Zero means cancelled. Only 7 means proceed, and every other non-zero value is
             ' treated as stop.
-            If pri.PrimaryFormSelected = 7 Then
+            If pri.PrimaryFormSelected = DrawingType.ProceedPrimarySewer Then
                 selectedDrawing = DrawingType.ProceedPrimarySewer
             Else
                 selectedDrawing = DrawingType.StopPrimarySewer
@@ -40,7 +40,7 @@ Partial Friend Class frmCompletions
             pri.Close()
 
             'check if we have a sewer lateral call type
-            If CDbl(Assignment.GetFieldValue("CallTypeID")) = 12 Then
+            If CDbl(Assignment.GetFieldValue("CallTypeID")) = CallTypes.SewerLateral Then
                 Dim Attachments As Collection = New Collection
 
                 ' With StartupPath C:\App, AssignmentID 500 and PrimaryID 7, this gives

@@ -55,7 +55,7 @@ Partial Friend Class frmCompletions
                         HydroPrompt()
                     End If
                 End If
-                If Assignment.GetFieldValue("LocateTypeID") = 8 Then 'Special Case
+                If Assignment.GetFieldValue("LocateTypeID") = LocateCompletionModeTypes.Project Then 'Special Case
                     Assignment.SetFieldValue("LocateStatusID", LocateStatusType.ProjectFinished)
                     LocateStatusDesc.Text = "PROJECT FINISHED"
                 Else
