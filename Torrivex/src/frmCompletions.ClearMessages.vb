@@ -331,9 +331,9 @@ Partial Friend Class frmCompletions
 			' Category 1 users store the document in the local table. All others upload it to
 			' the server.
 			If UserCategoryID = EnumUserCategoryID.Locator Then
-				AddSupplementalDocumentToLocalTable(CInt(Assignment.GetFieldValue("AssignmentID")), newFileName, "Completed Locate Document", True, 3)
+				AddSupplementalDocumentToLocalTable(CInt(Assignment.GetFieldValue("AssignmentID")), newFileName, "Completed Locate Document", True, SupplementalDocumentTypes.CompletionLocateDocument)
 			Else
-				AddSupplementalDocumentToSever(newFileName, Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & newFileName, True, "Completed Document", 3)
+				AddSupplementalDocumentToSever(newFileName, Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & newFileName, True, "Completed Document", SupplementalDocumentTypes.CompletionLocateDocument)
 			End If
 		Else
 			Throw New ApplicationException
@@ -376,9 +376,9 @@ Partial Friend Class frmCompletions
 				Exit Sub
 			End If
 			If UserCategoryID = EnumUserCategoryID.Locator Then
-				AddSupplementalDocumentToLocalTable(CInt(Assignment.GetFieldValue("AssignmentID")), newFileName, "Completed Locate Document", True, 3)
+				AddSupplementalDocumentToLocalTable(CInt(Assignment.GetFieldValue("AssignmentID")), newFileName, "Completed Locate Document", True, SupplementalDocumentTypes.CompletionLocateDocument)
 			Else
-				AddSupplementalDocumentToSever(newFileName, Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & newFileName, True, "Completed Document", 3)
+				AddSupplementalDocumentToSever(newFileName, Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & newFileName, True, "Completed Document", SupplementalDocumentTypes.CompletionLocateDocument)
 			End If
 		Else
 			Throw New ApplicationException

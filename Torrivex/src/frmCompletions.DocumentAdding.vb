@@ -214,7 +214,7 @@ Partial Class frmCompletions
 #End Region
 
     Public Sub AddESRIImagetoDocuments(ByVal isSendable As Boolean, ByVal FileName As String, ByVal FileFullPath As String)
-        AddSupplementalDocumentToSever(FileName, FileFullPath, isSendable, "", 2)
+        AddSupplementalDocumentToSever(FileName, FileFullPath, isSendable, "", SupplementalDocType.Supplemental)
         Assignment.LoadDocs(Assignment.GetFieldValue("AssignmentID"), Assignment.GetFieldValue("UpdateOf"))
         dgvDocuments.DataSource = PopulateSupplementalDocGrid(dgvDocuments)
         Dim count As Integer = CountDocuments(Assignment.GetFieldValue("AssignmentID"))
@@ -225,7 +225,7 @@ Partial Class frmCompletions
         End If
     End Sub
 
-    Private Sub AddAllDocuments(ByVal isSendable As Boolean, Optional ByVal DocType As Integer = 2)
+    Private Sub AddAllDocuments(ByVal isSendable As Boolean, Optional ByVal DocType As Integer = SupplementalDocType.Supplemental)
         ' *** *** *** *** *** *** *** *** *** *** *** *** *** *** *** *** *** *** *
         ' *** ROUTINE:  AddAllDocuments
         ' *** CREATED:  8/10/2008
@@ -337,7 +337,7 @@ Partial Class frmCompletions
     End Sub
 
     Private Sub btnAddNonFaxDocument_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddNonFaxDocument.Click
-        AddAllDocuments(False, 2)
+        AddAllDocuments(False, SupplementalDocType.Supplemental)
     End Sub
 
     ''' <summary>

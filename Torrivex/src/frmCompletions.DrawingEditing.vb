@@ -59,7 +59,7 @@ Partial Class frmCompletions
                     Assignment.TransferContentsFromGroupBox(tpPrivate)
 
                     If UserCategoryID = EnumUserCategoryID.Locator Then
-                        Primary.TransferContentsFromGridToSubCollection(dgvDrawingDetails, 7, 6, Primary.assignmentDrawingCollection)
+                        Primary.TransferContentsFromGridToSubCollection(dgvDrawingDetails, dgvDetailsColumn.ValueDescriptionType, dgvDetailsColumn.ValueDescription, Primary.assignmentDrawingCollection)
                     End If
 
                     'if the email and fax fields are left blank by the locator during excavator contact entry, then
@@ -89,9 +89,9 @@ Partial Class frmCompletions
 
                     'Sets the fields ExcavatorCopyStatusID & prints "left on site"/"mailbox"
                     If rbLeftOnSite.Checked Then
-                        Primary.SetFieldValue("ExcavatorCopyStatusID", 2)
+                        Primary.SetFieldValue("ExcavatorCopyStatusID", ExcavatorStatusCopyStatus.LeftOnSite)
                     ElseIf rbMailbox.Checked Then
-                        Primary.SetFieldValue("ExcavatorCopyStatusID", 4)
+                        Primary.SetFieldValue("ExcavatorCopyStatusID", ExcavatorStatusCopyStatus.InMailbox)
                     End If
 
 

@@ -295,7 +295,7 @@ Partial Class frmCompletions
                             Exit Sub
                         End If
                         'create an entry in the DB to indicate a PDF was exported
-                        AddSupplementalDocumentToLocalTable(Me.Assignment.GetFieldValue("AssignmentID"), PrintFileName, "Completed Locate Document", True, 3)
+                        AddSupplementalDocumentToLocalTable(Me.Assignment.GetFieldValue("AssignmentID"), PrintFileName, "Completed Locate Document", True, SupplementalDocumentTypes.CompletionLocateDocument)
                     Else
                         Me.Primary.SetFieldValue("CompletingLocatorID", String.Empty)
                         Me.Assignment.SetFieldValue("LocateStatusID", LocateStatusID)
@@ -342,7 +342,7 @@ Partial Class frmCompletions
                         Exit Sub
                     End If
                     'create an entry in the DB to indicate a PDF was exported
-                    AddSupplementalDocumentToLocalTable(Me.Assignment.GetFieldValue("AssignmentID"), PrintFileName, "Completed Locate Document", True, 3)
+                    AddSupplementalDocumentToLocalTable(Me.Assignment.GetFieldValue("AssignmentID"), PrintFileName, "Completed Locate Document", True, SupplementalDocumentTypes.CompletionLocateDocument)
                 ElseIf Settings.ContainsKey(57) AndAlso Settings(57) = 1 Then
                     ' With setting 57 = 1 the primary PDF is not exported, so without an auxiliary
                     ' table no document at all would be stored.

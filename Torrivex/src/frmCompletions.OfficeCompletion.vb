@@ -174,7 +174,7 @@ Partial Class frmCompletions
                             ' A failed upload throws into the Catch below, so the database
                             ' updates, excavator queueing and Queue360 call that follow are all
                             ' skipped.
-                            If Not AddSupplementalDocumentToSever(PrimaryDrawingFileName, Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & PrimaryDrawingFileName, True, "Completed Locate Document", 3) Then
+                            If Not AddSupplementalDocumentToSever(PrimaryDrawingFileName, Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & PrimaryDrawingFileName, True, "Completed Locate Document", SupplementalDocumentTypes.CompletionLocateDocument) Then
                                 Throw New Exception
                             End If
 

@@ -279,7 +279,7 @@ Partial Class frmCompletions
     '''     </summary>
     Public Sub dgvDrawingDetails_EditCell()
 
-        Me.Primary.TransferContentsFromGridToSubCollection(dgvDrawingDetails, 7, 6, Me.Primary.assignmentDrawingCollection)
+        Me.Primary.TransferContentsFromGridToSubCollection(dgvDrawingDetails, dgvDetailsColumn.ValueDescriptionType, dgvDetailsColumn.ValueDescription, Me.Primary.assignmentDrawingCollection)
 
     End Sub
 

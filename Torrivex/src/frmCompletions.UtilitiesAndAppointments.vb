@@ -37,7 +37,7 @@ Partial Class frmCompletions
                 ' Grid edits must reach primaryDetailsCollection before the add dialog and
                 ' UpdateAssignment run; otherwise changes to existing utilities would be lost when
                 ' the assignment is reloaded below.
-                Me.Primary.TransferContentsFromGridToSubCollection(dgvPrimaryDetails, 7, 6, Primary.primaryDetailsCollection)
+                Me.Primary.TransferContentsFromGridToSubCollection(dgvPrimaryDetails, dgvDetailsColumn.ValueDescriptionType, dgvDetailsColumn.ValueDescription, Primary.primaryDetailsCollection)
             End If
 
             With frmAddUtilityToLocate.DefInstance
@@ -123,9 +123,9 @@ Partial Class frmCompletions
             'Make sure all the contents from the dgv are transfered into the memory
             UpdateAssignment()
             For Each ad As AuxiliaryDetail In Me.Primary.auxiliaryDetailsCollection
-                ad.TransferContentsFromGridToSubCollection(Me.dgvAuxiliaryDetails, 7, 6, ad.billingCollection)
+                ad.TransferContentsFromGridToSubCollection(Me.dgvAuxiliaryDetails, dgvDetailsColumn.ValueDescriptionType, dgvDetailsColumn.ValueDescription, ad.billingCollection)
             Next
-            Me.Primary.TransferContentsFromGridToSubCollection(Me.dgvAuxiliaryDetails, 7, 6, Me.Primary.primaryDetailsCollection)
+            Me.Primary.TransferContentsFromGridToSubCollection(Me.dgvAuxiliaryDetails, dgvDetailsColumn.ValueDescriptionType, dgvDetailsColumn.ValueDescription, Me.Primary.primaryDetailsCollection)
             'Determine is the record that needs to be updated is the utility record or the unutility (billing) record
             'The first test (left argument - row in the data table representing utility, cell 4) checks to see if the user clicked
             If (dgvAuxiliaryDetails.SelectedCells.Count = 0) OrElse ((dgvAuxiliaryDetails.Rows(dgvAuxiliaryDetails.SelectedCells(0).RowIndex).Cells(4).Value = "") And (dgvAuxiliaryDetails.Rows(dgvAuxiliaryDetails.SelectedCells(0).RowIndex).Cells(5).Value = "")) Then

@@ -355,7 +355,7 @@ end if
                 AddAuxilaryDetail(PrimaryID, CInt(opt.ID))
             End If
 'Billing
-            If PrivatesFormType = 3 Then
+            If PrivatesFormType = PrivateForms.BillingLog Then
                 SaveBilling(NewAssignment)
             End If
             CreateNewAutolog(CInt(NewAssignment), UserID, AutologTypes.PrivateCreated, "Private Created", Now, False)
