@@ -174,12 +174,12 @@ Partial Public Class frmLeadHand
                     If I < dt.Rows.Count - 1 Then
                         If dt.Rows(I + 1)("CompletingLocatorID") <> LocatorID Then
                             .Rows.Add()
-                            .Rows(Current).Cells(0).Value = LocatorID
-                            .Rows(Current).Cells(1).Value = LocatorsFullname
-                            .Rows(Current).Cells(3).Value = GrandTotalPType
-                            .Rows(Current).Cells(4).Value = GrandTotalMType
-                            .Rows(Current).Cells(5).Value = countAssignedLocates
-                            .Rows(Current).Cells(2).Value = CountExcavationDate
+                            .Rows(Current).Cells(TeamGridPosition.ID).Value = LocatorID
+                            .Rows(Current).Cells(TeamGridPosition.Name).Value = LocatorsFullname
+                            .Rows(Current).Cells(TeamGridPosition.LacUnits).Value = GrandTotalPType
+                            .Rows(Current).Cells(TeamGridPosition.NonLacUnits).Value = GrandTotalMType
+                            .Rows(Current).Cells(TeamGridPosition.NumLates).Value = countAssignedLocates
+                            .Rows(Current).Cells(TeamGridPosition.NumRequests).Value = CountExcavationDate
                             Current += 1
                             LocatorsFullname = dtr("FirstName") & " " & dtr("LastName")
                             LocatorID = dtr("CompletingLocatorID")
@@ -203,12 +203,12 @@ Partial Public Class frmLeadHand
                 ' Writes the final locator's row. On an empty result this still adds one row, with
                 ' ID 0, an empty name and zero counts.
                 .Rows.Add()
-                .Rows(Current).Cells(0).Value = LocatorID
-                .Rows(Current).Cells(1).Value = LocatorsFullname
-                .Rows(Current).Cells(3).Value = GrandTotalPType
-                .Rows(Current).Cells(4).Value = GrandTotalMType
-                .Rows(Current).Cells(5).Value = countAssignedLocates
-                .Rows(Current).Cells(2).Value = CountExcavationDate
+                .Rows(Current).Cells(TeamGridPosition.ID).Value = LocatorID
+                .Rows(Current).Cells(TeamGridPosition.Name).Value = LocatorsFullname
+                .Rows(Current).Cells(TeamGridPosition.LacUnits).Value = GrandTotalPType
+                .Rows(Current).Cells(TeamGridPosition.NonLacUnits).Value = GrandTotalMType
+                .Rows(Current).Cells(TeamGridPosition.NumLates).Value = countAssignedLocates
+                .Rows(Current).Cells(TeamGridPosition.NumRequests).Value = CountExcavationDate
                 Current += 1
                 GrandTotalNumLines += GrandTotalPType
                 GrandTotalLates += GrandTotalMType
