@@ -119,8 +119,8 @@ Partial Friend Class frmCompletions
     Public Sub QueueExcavatorDocumentSending()
         Try
             Dim qString As String = "Select count(DocumentID) from tbCompletions_Documents where isSendable=true and AssignmentID=" & Assignment.GetFieldValue("AssignmentID")
-            Dim i As Integer = cnnDocConnection.SelectScalar(qString, True, False)
-            If i > 0 Then
+            Dim sendableCount As Integer = cnnDocConnection.SelectScalar(qString, True, False)
+            If sendableCount > 0 Then
                 If (Not Settings.ContainsKey(66) OrElse Settings(66) = 0) Then
                     Dim gq As New FaxQueue
                     Dim bMail As Boolean = False

@@ -63,8 +63,8 @@ Partial Friend Class frmCompletions
             ' auxiliary sheet and the autolog entry still follow.
             If Settings.ContainsKey(PrinterSettings.DontPrintMultiplePrimaryDrawingType) AndAlso Settings(PrinterSettings.DontPrintMultiplePrimaryDrawingType) = VistaRoleSwitchSetting.TurnedOn Then
                 Dim sSQL As String = "Select count(DrawingID) from tbCompletions_AssignmentDetailDrawings where AssignmentDrawingCategoryID in (1,4,5,7,9,10,19) and PrimaryID=" & Primary.GetFieldValue("PrimaryID")
-                Dim Response As Integer = cnn.SelectScalar(sSQL, True, False)
-                If Response = 1 Then
+                Dim primaryDrawingCount As Integer = cnn.SelectScalar(sSQL, True, False)
+                If primaryDrawingCount = 1 Then
                     ' The order is refresh, print, close: the viewer must hold a freshly loaded
                     ' report before PrintReport, and Close releases the document afterwards.
                     Call RefreshPrimarySheetTab(0)
@@ -100,7 +100,7 @@ Partial Friend Class frmCompletions
     End Sub
     ''' <summary>
     ''' Saves the current assignment before loading the next grid row. Cells(0) holds the assignment
-    ''' ID and Cells(2) the request number. On the last row nothing happens; with no selected row,
+    ''' ID and Cells(2) the primary ID. On the last row nothing happens; with no selected row,
     ''' SelectedRows(0) throws and only the cursor is reset.
     ''' </summary>
     Private Sub cmdNextLocate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -115,8 +115,8 @@ Partial Friend Class frmCompletions
             UpdateAssignment()
 
             Dim assignmentID As Long = dgvNavigationSideBar.Rows(dgvNavigationSideBar.SelectedRows(0).Index + 1).Cells(0).Value
-            Dim LCRequestNumber As Integer = dgvNavigationSideBar.Rows(dgvNavigationSideBar.SelectedRows(0).Index + 1).Cells(2).Value
-            LoadAssignment(assignmentID, LCRequestNumber)
+            Dim nextPrimaryID As Integer = dgvNavigationSideBar.Rows(dgvNavigationSideBar.SelectedRows(0).Index + 1).Cells(2).Value
+            LoadAssignment(assignmentID, nextPrimaryID)
 
             UpdateDisplay()
         Catch ex As Exception

@@ -220,7 +220,7 @@ Partial Friend Class frmCompletions
                         " (AssignmentDrawingCategoryID = 2 Or AssignmentDrawingCategoryID = 14)", True, False)
 
                 ' Held as one string so the primary and aux reports carry the same timestamp.
-                Dim ev As String = Now()
+                Dim completionTime As String = Now()
 
                 Dim locateType As String = "LOCATE COMPLETED"
                 If Assignment.GetFieldValue("LocateTypeID") = LocateCompletionModeTypes.Project Then locateType = "PROJECT FINISHED"
@@ -257,7 +257,7 @@ Partial Friend Class frmCompletions
                         ' Only the first row of the primary data is stamped, and these three
                         ' columns are assumed to exist.
                         ReportData.Rows(0)("Status") = locateType
-                        ReportData.Rows(0)("DateAndTime") = ev
+                        ReportData.Rows(0)("DateAndTime") = completionTime
                         ReportData.Rows(0)("IDNumber") = EmployeeID
                         PrimaryReport.SetDataSource(ReportData)
                         If Not ExportPDFUsingCrystalReports(PrimaryReport, PrimaryDocName, oldStatus) Then Exit Sub
@@ -294,7 +294,7 @@ Partial Friend Class frmCompletions
                             row("Status") = locateType
                         End If
                         If row.Table.Columns.Contains("DateAndTime") Then
-                            row("DateAndTime") = ev
+                            row("DateAndTime") = completionTime
                         End If
                         If row.Table.Columns.Contains("IDNumber") Then
                             row("IDNumber") = EmployeeID

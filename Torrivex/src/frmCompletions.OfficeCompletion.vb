@@ -267,7 +267,7 @@ Partial Class frmCompletions
         Try
             Dim CurrentCompletingLocator As New ComboItem
             Dim CurrentAssignmentID As String
-            Dim NewLocatorID As Integer
+            Dim NewPrimaryID As Integer
             Dim NewAssignmentID As String
             Dim CurrentPrimaryID As String
             Dim SQL As String
@@ -319,15 +319,15 @@ Partial Class frmCompletions
 
             ' The new primary is given to UnassignedUserID. The ID returned here is the second
             ' argument to the detail calls and to LoadAssignment, so those calls must follow it.
-            NewLocatorID = modUpload_AddNewPrimary(NewAssignmentID, UnassignedUserID)
-            If NewLocatorID <= 0 Then Exit Sub
-            modUpload_AddNewPrimaryDetails(NewAssignmentID, NewLocatorID)
-            modUpload_AddNewCommonDetails(NewAssignmentID, NewLocatorID)
-            modUpload_AddNewAuxilaryLocateDetails(NewAssignmentID, NewLocatorID)
+            NewPrimaryID = modUpload_AddNewPrimary(NewAssignmentID, UnassignedUserID)
+            If NewPrimaryID <= 0 Then Exit Sub
+            modUpload_AddNewPrimaryDetails(NewAssignmentID, NewPrimaryID)
+            modUpload_AddNewCommonDetails(NewAssignmentID, NewPrimaryID)
+            modUpload_AddNewAuxilaryLocateDetails(NewAssignmentID, NewPrimaryID)
 
             ' The form is reloaded onto the new primary so the fields shown belong to the new
             ' record rather than the archived one.
-            LoadAssignment(NewAssignmentID, NewLocatorID)
+            LoadAssignment(NewAssignmentID, NewPrimaryID)
             UpdateDisplay()
             LoadListViewWithRequestNumbers(0)
 

@@ -381,7 +381,7 @@ Partial Class frmCompletions
                 End Try
                 '*** Auxiliary Details
                 Dim strClearsText As String = ""
-                Dim strClears As Integer = 0
+                Dim clearCount As Integer = 0
                 dr("CommentsToExcavator") = CommentsToExcavator.Text
                 dr("IDNumber") = EmployeeID
                 For Each auxDetails As AuxiliaryDetail In Primary.auxiliaryDetailsCollection
@@ -421,10 +421,10 @@ Partial Class frmCompletions
                                 If CDbl(b.getValue) > 0 And dr("Marked" & strDesc) = 0 Then
                                     ' Uses the sub-category title of the first billing (Collection
                                     ' is 1-based). The Contains check adds each title once, so
-                                    ' strClears counts distinct titles.
+                                    ' clearCount counts distinct titles.
                                     If Not (strClearsText.Contains(auxDetails.billingCollection(1).getSubCatTitle.ToUpper)) Then
                                         strClearsText = strClearsText & auxDetails.billingCollection(1).getSubCatTitle.ToUpper & ", "
-                                        strClears += 1
+                                        clearCount += 1
                                     End If
                                     dr("Cleared" & strDesc) = 1
                                 End If
@@ -473,9 +473,9 @@ Partial Class frmCompletions
                 ' not 1 or setting 81 is absent or 0.
                 If (showcleartext = 1 And (UserCategoryID <> EnumUserCategoryID.Locator Or Not (Settings.ContainsKey(81) AndAlso Not Settings(81) = 0))) Then
                     Try
-                        If strClears > 0 Then
+                        If clearCount > 0 Then
                             Dim strAre As String = " are "
-                            If strClears = 1 Then
+                            If clearCount = 1 Then
                                 strAre = " is "
                             End If
                             ' Remove drops the trailing ", ". E.g. "GAS, WATER, " with 2 clears

@@ -641,8 +641,8 @@ Partial Friend Class frmCompletions
             If Not checkUtilitiesForExtraBilling(ClearOption.BillingCategoryID) Then
                 ' With the default OK-only box the result is always Ok, so a conflict always ends
                 ' the operation.
-                Dim injjer = MsgBox("One or more utilities in this ticket have conflicting billing information.", MsgBoxStyle.Information, "Cannot clear ticket")
-                Select Case injjer
+                Dim answer = MsgBox("One or more utilities in this ticket have conflicting billing information.", MsgBoxStyle.Information, "Cannot clear ticket")
+                Select Case answer
                     Case MsgBoxResult.Ok
                         Exit Sub
                 End Select

@@ -340,12 +340,12 @@ Partial Friend Class frmCompletions
             Dim sAssignmentID As String
             Dim sPrimaryID As String
             Dim ReportTypeID As Integer
-            Dim sProductCode As String = Assignment.GetFieldValue("CallTypeID")
+            Dim sCallTypeID As String = Assignment.GetFieldValue("CallTypeID")
             ' Call type W maps to the Warranty report, Rebel_WG to Rebel, and every other call
             ' type to Standard.
-            If sProductCode = CallType.W Then
+            If sCallTypeID = CallType.W Then
                 ReportTypeID = PrimaryReportType.Warranty
-            ElseIf sProductCode = CallType.Rebel_WG Then
+            ElseIf sCallTypeID = CallType.Rebel_WG Then
                 ReportTypeID = PrimaryReportType.Rebel
             Else
                 ReportTypeID = PrimaryReportType.Standard

@@ -7,7 +7,7 @@ Partial Friend Class frmCompletions
 
     Private Sub ClearTicket(Optional ByVal BillingCatID = 5)
         Dim OriginalLocateStatusID As Integer
-        Dim PriID As String
+        Dim OriginalAssignmentID As String
 #Region "Checking for any utilities that Cannot be office cleared - exit sub"
         If modGV.UserCategoryID <> EnumUserCategoryID.Locator Then
             ' A configured billing ID replaces the default category 5 for all later steps.
@@ -90,7 +90,7 @@ Partial Friend Class frmCompletions
 
                 ' Both IDs are read before reloading so the field-user path can load the same
                 ' ticket again.
-                PriID = Assignment.GetFieldValue("AssignmentID")
+                OriginalAssignmentID = Assignment.GetFieldValue("AssignmentID")
                 Dim OriginalPriID As String = Primary.GetFieldValue("PrimaryID")
 
                 Dim auxClear As String = ""
@@ -145,7 +145,7 @@ Partial Friend Class frmCompletions
                 ' frmDispatchOverview; other categories refresh neither.
                 If modGV.UserCategoryID = EnumUserCategoryID.Locator Then
                     frmLocatorOverview.RefreshFormData()
-                    LoadAssignment(PriID, OriginalPriID)
+                    LoadAssignment(OriginalAssignmentID, OriginalPriID)
                     UpdateDisplay()
                 ElseIf UserCategoryID = EnumUserCategoryID.GarteVoLite Or UserCategoryID = EnumUserCategoryID.GARTEVO Then
                     Assignment = Nothing

@@ -130,7 +130,7 @@ Partial Public Class frmLeadHand
             Dim dr As DataRow
 
             Dim dtLeadHands As DataTable
-            Dim drHAZWOPPER As DataRow
+            Dim drArea As DataRow
             Dim CurrentSupervisor As String
             Dim CurrentSupervisorID As String = ""
             Dim result As DBResult
@@ -173,10 +173,10 @@ Partial Public Class frmLeadHand
             ' "STARTING" marks that no row has been read yet. The first data row replaces it with
             ' that supervisor's name.
             CurrentSupervisor = "STARTING"
-            drHAZWOPPER = dtLeadHands.NewRow
+            drArea = dtLeadHands.NewRow
 
-            drHAZWOPPER.BeginEdit()
-            drHAZWOPPER("Area") = CurrentSupervisor
+            drArea.BeginEdit()
+            drArea("Area") = CurrentSupervisor
 
             ' Rows must arrive sorted by supervisor, because a new area row starts only when the
             ' supervisor's UserID changes.
@@ -185,46 +185,46 @@ Partial Public Class frmLeadHand
                 If CurrentSupervisor = "STARTING" Then
 
                     CurrentSupervisorID = CStr(dr("SupervisorID"))
-                    drHAZWOPPER("Area") = dr("FirstName")
-                    drHAZWOPPER("NumTickets") = 0
-                    drHAZWOPPER("NumLates") = 0
-                    drHAZWOPPER("NumOneDayLeft") = 0
-                    drHAZWOPPER("NumTwoDaysLeft") = 0
-                    drHAZWOPPER("NumThreeDaysLeft") = 0
-                    drHAZWOPPER("NumFourDaysLeft") = 0
-                    drHAZWOPPER("NumFiveDaysLeft") = 0
+                    drArea("Area") = dr("FirstName")
+                    drArea("NumTickets") = 0
+                    drArea("NumLates") = 0
+                    drArea("NumOneDayLeft") = 0
+                    drArea("NumTwoDaysLeft") = 0
+                    drArea("NumThreeDaysLeft") = 0
+                    drArea("NumFourDaysLeft") = 0
+                    drArea("NumFiveDaysLeft") = 0
 
                 End If
 
 
                 ' This takes the name from the row being built.
-                CurrentSupervisor = drHAZWOPPER("Area")
+                CurrentSupervisor = drArea("Area")
 
 
                 If CStr(dr("SupervisorID")) <> CurrentSupervisorID Then
                     ' The finished area row is added before a new one starts. The last area is
                     ' added after the loop.
-                    drHAZWOPPER.EndEdit()
-                    dtLeadHands.Rows.Add(drHAZWOPPER)
+                    drArea.EndEdit()
+                    dtLeadHands.Rows.Add(drArea)
 
-                    drHAZWOPPER = dtLeadHands.NewRow
+                    drArea = dtLeadHands.NewRow
                     CurrentSupervisorID = CStr(dr("SupervisorID"))
 
-                    drHAZWOPPER("Area") = dr("FirstName")
-                    drHAZWOPPER("NumTickets") = 0
-                    drHAZWOPPER("NumLates") = 0
-                    drHAZWOPPER("NumOneDayLeft") = 0
-                    drHAZWOPPER("NumTwoDaysLeft") = 0
-                    drHAZWOPPER("NumThreeDaysLeft") = 0
-                    drHAZWOPPER("NumFourDaysLeft") = 0
-                    drHAZWOPPER("NumFiveDaysLeft") = 0
+                    drArea("Area") = dr("FirstName")
+                    drArea("NumTickets") = 0
+                    drArea("NumLates") = 0
+                    drArea("NumOneDayLeft") = 0
+                    drArea("NumTwoDaysLeft") = 0
+                    drArea("NumThreeDaysLeft") = 0
+                    drArea("NumFourDaysLeft") = 0
+                    drArea("NumFiveDaysLeft") = 0
 
                 End If
 
                 ' Rows with no assignment add nothing to the ticket count.
                 If IsDBNull(dr("AssignmentID")) Then
                 Else
-                    drHAZWOPPER("NumTickets") = drHAZWOPPER("NumTickets") + 1
+                    drArea("NumTickets") = drArea("NumTickets") + 1
                 End If
 
                 If IsDBNull(dr("ExcavationDate")) Then
@@ -235,22 +235,22 @@ Partial Public Class frmLeadHand
                     ' example, an excavation 30 hours ahead fails the one-day test and counts as
                     ' two days left.
                     If DateDiff(DateInterval.Minute, Now, CDate(dr("ExcavationDate"))) < 0 Then 'this will be late tickets
-                        drHAZWOPPER("NumLates") = drHAZWOPPER("NumLates") + 1
+                        drArea("NumLates") = drArea("NumLates") + 1
                     ElseIf DateDiff(DateInterval.Minute, DateAdd(DateInterval.Day, 1, Now), CDate(dr("ExcavationDate"))) < 0 Then 'one-day left tickets
-                        drHAZWOPPER("NumOneDayLeft") = drHAZWOPPER("NumOneDayLeft") + 1
+                        drArea("NumOneDayLeft") = drArea("NumOneDayLeft") + 1
                     ElseIf DateDiff(DateInterval.Minute, DateAdd(DateInterval.Day, 2, Now), CDate(dr("ExcavationDate"))) < 0 Then 'two-days left tickets
-                        drHAZWOPPER("NumTwoDaysLeft") = drHAZWOPPER("NumTwoDaysLeft") + 1
+                        drArea("NumTwoDaysLeft") = drArea("NumTwoDaysLeft") + 1
                     ElseIf DateDiff(DateInterval.Minute, DateAdd(DateInterval.Day, 3, Now), CDate(dr("ExcavationDate"))) < 0 Then 'three-days left tickets
-                        drHAZWOPPER("NumThreeDaysLeft") = drHAZWOPPER("NumThreeDaysLeft") + 1
+                        drArea("NumThreeDaysLeft") = drArea("NumThreeDaysLeft") + 1
                     ElseIf DateDiff(DateInterval.Minute, DateAdd(DateInterval.Day, 4, Now), CDate(dr("ExcavationDate"))) < 0 Then 'four-days left tickets
-                        drHAZWOPPER("NumFourDaysLeft") = drHAZWOPPER("NumFourDaysLeft") + 1
+                        drArea("NumFourDaysLeft") = drArea("NumFourDaysLeft") + 1
 
                     End If
 
                     ' The five-days bucket is whatever is left after the other buckets, so it
                     ' holds tickets four or more days out. For example, 10 tickets with 2 late and
                     ' 1 one day left gives 7.
-                    drHAZWOPPER("NumFiveDaysLeft") = drHAZWOPPER("NumTickets") - drHAZWOPPER("NumOneDayLeft") - drHAZWOPPER("NumTwoDaysLeft") - drHAZWOPPER("NumThreeDaysLeft") - drHAZWOPPER("NumFourDaysLeft") - drHAZWOPPER("NumLates")
+                    drArea("NumFiveDaysLeft") = drArea("NumTickets") - drArea("NumOneDayLeft") - drArea("NumTwoDaysLeft") - drArea("NumThreeDaysLeft") - drArea("NumFourDaysLeft") - drArea("NumLates")
 
                 End If
 
@@ -260,7 +260,7 @@ Partial Public Class frmLeadHand
             dgvAllLeadHandSummary.Rows.Clear()
 
             ' This adds the last area's row, which the loop never adds.
-            dtLeadHands.Rows.Add(drHAZWOPPER)
+            dtLeadHands.Rows.Add(drArea)
 
             NumLeadHandsRecords = 0
 
@@ -272,7 +272,7 @@ Partial Public Class frmLeadHand
             TotNumFourDaysLeft = 0
             TotNumFiveDaysLeft = 0
 
-            If drHAZWOPPER("Area") <> "STARTING" Then
+            If drArea("Area") <> "STARTING" Then
                 ' This adds three spare rows beyond the areas. With 3 areas the grid gets 6 rows:
                 ' areas at 0 to 2 and the total at 3.
                 dgvAllLeadHandSummary.Rows.Add(dtLeadHands.Rows.Count + 3)

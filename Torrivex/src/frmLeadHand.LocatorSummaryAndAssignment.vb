@@ -26,14 +26,14 @@ Partial Public Class frmLeadHand
             NewTable.Columns.Add("NumLates", Type.GetType("System.Int32"))
             NewTable.Columns.Add("NumNearLates", Type.GetType("System.Int32"))
 
-            Dim str = "SELECT tbLogin_Users.UserID, tbLogin_Users.FirstName,tbLogin_Users.LastName, tbCompletions_Assignments.AssignmentID, tbCompletions_Assignments.CallTypeID, tbCompletions_Assignments.ExcavationDate, tbCompletions_Assignments.AppointmentDate  FROM tbLogin_Users " & _
+            Dim assignmentsStr = "SELECT tbLogin_Users.UserID, tbLogin_Users.FirstName,tbLogin_Users.LastName, tbCompletions_Assignments.AssignmentID, tbCompletions_Assignments.CallTypeID, tbCompletions_Assignments.ExcavationDate, tbCompletions_Assignments.AppointmentDate  FROM tbLogin_Users " & _
                         "inner JOIN tbCompletions_Assignments ON tbLogin_Users.UserID = tbCompletions_Assignments.CurrentLocatorID inner join tbCompletions_Primary on tbCompletions_Assignments.AssignmentID = tbCompletions_Primary.AssignmentID where tbLogin_Users.Supervisor = " & _
                         UserID & " and tbCompletions_Primary.Archived = false and ExcavatorID<>0 ORDER BY LastName, UserID"
 
             ' Fetches one row per unarchived ticket held by a worker under this supervisor. The
             ' ORDER BY keeps each worker's rows together, which the grouping loop below depends
             ' on.
-            Dim db As DBResult = cnnServerConnection.SelectTable(str, True, False)
+            Dim db As DBResult = cnnServerConnection.SelectTable(assignmentsStr, True, False)
             Dim AssignmentData As DataTable = CType(db.result, DataTable)
 
             ' Fetches the same supervisor's workers who hold no such ticket, so they still appear
@@ -282,8 +282,8 @@ Partial Public Class frmLeadHand
                 ' LOOP THROUGH EACH SELECTED ROW AND CHANGE THE LOCATOR ID
                 For Each row As DataGridViewRow In ActiveGrid.SelectedRows
                     ' DEFINE OUR UPDATE STATEMENT
-                    Dim Assignment As String = row.Cells("AssignmentID").Value
-                    Dim Primary As String = row.Cells("SubNum").Value
+                    Dim assignmentID As String = row.Cells("AssignmentID").Value
+                    Dim primaryID As String = row.Cells("SubNum").Value
                     Dim CurrentUpdate As String
                     Dim StatusUpdate As String = String.Empty
                     Dim UpdatePrimary As String = String.Empty
@@ -312,16 +312,16 @@ Partial Public Class frmLeadHand
                                 End If
                             End While
                     End Select
-                    CurrentUpdate = "Update tbCompletions_Assignments Set tbCompletions_Assignments.CurrentLocatorID =" & fmSelectUser.SelectedUserID & StatusUpdate & "  where tbCompletions_Assignments.AssignmentID = " & CLng(Assignment)
+                    CurrentUpdate = "Update tbCompletions_Assignments Set tbCompletions_Assignments.CurrentLocatorID =" & fmSelectUser.SelectedUserID & StatusUpdate & "  where tbCompletions_Assignments.AssignmentID = " & CLng(assignmentID)
 
                     ' CREATE THE AUTOLOG FOR THIS CHANGE
 
-                    CreateNewAutolog(CInt(Assignment), modGV.UserID, CStr(modGV.AutologStatus.Assignment), "Lead Hand Assignment by " & modGV.UserName & " to " & fmSelectUser.SelectedUserID & If(TempDescription = String.Empty, "", ": " & TempDescription), Now, False)
+                    CreateNewAutolog(CInt(assignmentID), modGV.UserID, CStr(modGV.AutologStatus.Assignment), "Lead Hand Assignment by " & modGV.UserName & " to " & fmSelectUser.SelectedUserID & If(TempDescription = String.Empty, "", ": " & TempDescription), Now, False)
                     cnnServerConnection.ExecuteNonQuery(CurrentUpdate)
 
                     ' Rows without a SubNum have no primary record to reassign.
-                    If Primary <> String.Empty Then
-                        CurrentUpdate = "Update tbCompletions_Primary Set tbCompletions_Primary.UserID =" & fmSelectUser.SelectedUserID & UpdatePrimary & " where tbCompletions_Primary.PrimaryID = " & CLng(Primary)
+                    If primaryID <> String.Empty Then
+                        CurrentUpdate = "Update tbCompletions_Primary Set tbCompletions_Primary.UserID =" & fmSelectUser.SelectedUserID & UpdatePrimary & " where tbCompletions_Primary.PrimaryID = " & CLng(primaryID)
 
                         cnnServerConnection.ExecuteNonQuery(CurrentUpdate)
                     End If
@@ -462,12 +462,12 @@ Partial Public Class frmLeadHand
 
         Dim grid As CustomDataGridView = CType(sender, CustomDataGridView)
 
-        Dim Assignment As String = grid.Rows(e.RowIndex).Cells(0).Value
-        Dim Primary As String = grid.Rows(e.RowIndex).Cells("SubNum").Value
+        Dim assignmentID As String = grid.Rows(e.RowIndex).Cells(0).Value
+        Dim primaryID As String = grid.Rows(e.RowIndex).Cells("SubNum").Value
 
         ' CHECK TO SEE IF WE ARE FORCING AN ASSIGNMENT CHECK OUT
         If Not frmCompletion.Assignment Is Nothing And Not frmCompletion.Primary Is Nothing Then
-            If frmCompletion.Assignment.GetFieldValue("AssignmentID") = Assignment And frmCompletion.Primary.GetFieldValue("PrimaryID") = Primary Then
+            If frmCompletion.Assignment.GetFieldValue("AssignmentID") = assignmentID And frmCompletion.Primary.GetFieldValue("PrimaryID") = primaryID Then
                 frmCompletion.RestoreWindowState()
                 frmCompletion.Activate()
                 Exit Sub
@@ -477,11 +477,11 @@ Partial Public Class frmLeadHand
 
 
         ' ONLY LOAD THE ASSIGNMENT IF WE HAVE BOTH AN ASSIGNMENT AND A PRIMARY
-        If Not Assignment = String.Empty And Not Primary = String.Empty Then
+        If Not assignmentID = String.Empty And Not primaryID = String.Empty Then
 
             ' LOAD THE ASSIGNMENT ON THE APPROPRIATE FORM
             frmCompletion.UpdateAssignment()
-            frmCompletion.LoadAssignment(CLng(Assignment), CLng(Primary))
+            frmCompletion.LoadAssignment(CLng(assignmentID), CLng(primaryID))
             frmCompletion.DisplayAssignmentIfPossible(True)
             frmCompletion.UpdateDisplay()
             frmCompletion.RestoreWindowState()

@@ -30,20 +30,20 @@ Partial Friend Class frmPrivateField
             ' One PrimaryDetails row is added for each detail field in the category that matches
             ' the utility's type. A utility with no fields adds no rows.
             For Each row As DataRow In dt.Rows
-                Dim UPDATE As String = String.Empty
+                Dim insertSQL As String = String.Empty
 
                 ' Only category 1 users get FieldValue 0 and bFieldAdded 1. Other users leave
                 ' FieldValue to the column default and get bFieldAdded 0.
                 If UserCategoryID = EnumUserCategoryID.Locator Then
                     ' for utility manager additions default to billable.
-                    UPDATE = "insert into tbCompletions_PrimaryDetails (PrimaryID,PrimaryDetailsFieldID,FieldValue,bFieldAdded) values (" & _
+                    insertSQL = "insert into tbCompletions_PrimaryDetails (PrimaryID,PrimaryDetailsFieldID,FieldValue,bFieldAdded) values (" & _
                                   PrimaryID & "," & row("PrimaryDetailsFieldID") & ",0,1)" ' PRIVATE LOCATE
                 Else
-                    UPDATE = "insert into tbCompletions_PrimaryDetails (PrimaryID,PrimaryDetailsFieldID,bFieldAdded) values (" & _
+                    insertSQL = "insert into tbCompletions_PrimaryDetails (PrimaryID,PrimaryDetailsFieldID,bFieldAdded) values (" & _
                                  PrimaryID & "," & row("PrimaryDetailsFieldID") & ",0)" ' PRIVATE LOCATE
                 End If
 
-                cnn.ExecuteNonQuery(UPDATE)
+                cnn.ExecuteNonQuery(insertSQL)
             Next
 
         Catch ex As Exception
