@@ -125,9 +125,9 @@ Partial Class frmCompletions
         End Try
     End Function
 
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PrintPrimarySheet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' *** *** *** *** *** *** *** *** *** *** *** *** *** *** *** *** *** *** *
-        ' *** ROUTINE:  Button4_Click
+        ' *** ROUTINE:  PrintPrimarySheet_Click
         ' *** CREATED:  11/26/2008
         ' *** MODIFIED: 11/26/2008
         ' *** DESCRIP:  Sends a PrimarySheet to printer

@@ -217,7 +217,7 @@ Partial Friend Class frmCompletions
     ''' Rebuilds a drawing or document tab when it is selected. With no assignment loaded, switching
     ''' tabs does nothing.
     ''' </summary>
-    Private Sub SSTab1_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles tabControl_Completions.SelectedIndexChanged
+    Private Sub tabControl_Completions_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles tabControl_Completions.SelectedIndexChanged
         Try
             If Not Assignment Is Nothing Then
                 If tabControl_Completions.SelectedTab.Name = "tpAuxilaryDrawings" Then
