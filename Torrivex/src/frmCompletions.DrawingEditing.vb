@@ -75,7 +75,7 @@ Partial Class frmCompletions
                         Me.Assignment.SetFieldValue("email", modGV.AutoEmailAddress)
                     End If
 
-                    'get the private email and fax numbers --- COMP-108
+                    'get the private email and fax numbers
                     If Settings.ContainsKey(EnumSettings.e_RequesterEmailFAX) _
                         AndAlso (Settings(EnumSettings.e_RequesterEmailFAX) = 1) Then
                         Assignment.SetFieldValue("email", email.Text)
@@ -392,10 +392,8 @@ Partial Class frmCompletions
                         Exit Function
                     End If
             End Select
-            'COMP-477
             'This function basically addes a drawing to the assignment drawing bj diagramming module
             Primary.AddLocateDrawing(locateType, Name, baseMapID, SourceFilePath, ReloadDrawings)
-            'COMP-477
             'This function basically resets the dgvDrawingDetails to avoid the error message:
             'An CurrencyManager is attempted to establish a binding twice. This is due to improper refreshing environment within the datagrid.
             'The error is caused when we try to add a diagram to a locate that already has a diagram. For stability reason, such action is 

@@ -248,7 +248,7 @@ Partial Friend Class frmCompletions
                     txtAssignedArea.Text = cnn.SelectScalar(tempsql, True, False)
                 End If
 
-                'QC-0015 Populate Assigned Area Field with the value from DispatchAreas, that is indicated by AreaID from the the que ticket record 
+                'Populate Assigned Area Field with the value from DispatchAreas, that is indicated by AreaID from the the que ticket record 
                 If Settings.ContainsKey(EnumSettings.e_ManagerArea) AndAlso Settings(EnumSettings.e_ManagerArea) = 1 AndAlso UserCategoryID <> EnumUserCategoryID.Locator Then
 
                     Dim tempAreaIDfromtheQuetable As Integer = Assignment.GetFieldValue("AreaID")
