@@ -21,7 +21,7 @@ Partial Friend Class frmCompletions
 
                 ' Users outside category 1 have the ticket unassigned and archived on completion.
                 If UserCategoryID <> EnumUserCategoryID.Locator Then
-                    Call Primary.SetFieldValue("UserID", 0)
+                    Call Primary.SetFieldValue("UserID", UnassignedUserID)
                     Call Primary.SetFieldValue("Archived", 1)
                 End If
 

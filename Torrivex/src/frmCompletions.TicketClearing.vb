@@ -79,8 +79,8 @@ Partial Friend Class frmCompletions
                 Primary.SetFieldValue("CompletingLocatorID", UserID)
 
                 If modGV.UserCategoryID <> EnumUserCategoryID.Locator Then
-                    Assignment.SetFieldValue("CurrentLocatorID", 0)
-                    Primary.SetFieldValue("UserID", 0)
+                    Assignment.SetFieldValue("CurrentLocatorID", UnassignedUserID)
+                    Primary.SetFieldValue("UserID", UnassignedUserID)
                     ' Archives unless DontArchiveTickets exists and is nonzero; a missing key
                     ' means archive.
                     If Not modGV.Settings.ContainsKey(SettingType.DontArchiveTickets) OrElse modGV.Settings(SettingType.DontArchiveTickets) = 0 Then
