@@ -308,7 +308,7 @@ Partial Friend Class frmCompletions
     ''' <summary>
     ''' Any exception from the listener is swallowed, so a failed listener ends without notice.
     ''' </summary>
-    Private Sub DownloadThread_DoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs) Handles Multiview.DoWork
+    Private Sub Multiview_DoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs) Handles Multiview.DoWork
         Try
             ThisUpdateThread = New MultiViewListener()
             ThisUpdateThread.Run(Multiview)
@@ -569,7 +569,7 @@ Partial Friend Class frmCompletions
     ''' Returns True, which blocks clearing, when any drawing has a category other than 13. It also
     ''' returns True on any error, so a failure never lets the ticket be cleared.
     ''' </summary>
-    Private Function hasNonInternalNoDrawings() As Boolean
+    Private Function hasNonInternalDrawings() As Boolean
         Try
             Dim drawings As Integer
             For Each assDraw As AssignmentDrawings In Primary.assignmentDrawingCollection
@@ -605,7 +605,7 @@ Partial Friend Class frmCompletions
             End If
 
             ' Clearing adds a new drawing, so it stops if a non-internal drawing already exists.
-            If hasNonInternalNoDrawings() Then
+            If hasNonInternalDrawings() Then
                 Exit Sub
             End If
 
