@@ -429,7 +429,7 @@ Partial Friend Class frmCompletions
     Private Sub dgvAuxiliaryDetails_CellValueChanged(ByVal Sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvAuxiliaryDetails.CellValueChanged
         'Is the cell changing the Quantity Package
 
-        If Not isfgAuxilaryDetailDataPopulating Then
+        If Not isDgvAuxiliaryDetailsPopulating Then
             ' Column 6 holds the edited quantity and column 7 the key into billingCollection. Only
             ' the first auxiliary detail holding that key is updated, and the formatted text is
             ' what gets stored.

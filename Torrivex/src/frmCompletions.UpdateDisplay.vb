@@ -225,7 +225,7 @@ Partial Friend Class frmCompletions
                 End If
 
                 'AUXILARY INFORMATION
-                isfgAuxilaryDetailDataPopulating = True
+                isDgvAuxiliaryDetailsPopulating = True
                 SetupDetailDataGrid(dgvAuxiliaryDetails, Primary.getBillingCatList, Primary.getBillingSubCatList)
                 For Each detail As AuxiliaryDetail In Primary.auxiliaryDetailsCollection
                     If detail.GetFieldValue("isInvoiced") Then
@@ -233,7 +233,7 @@ Partial Friend Class frmCompletions
                     Else : PopulateDetailDataGrid(dgvAuxiliaryDetails, detail.billingCollection)
                     End If
                 Next
-                isfgAuxilaryDetailDataPopulating = False
+                isDgvAuxiliaryDetailsPopulating = False
 
                 If UserCategoryID = EnumUserCategoryID.Locator Then RefreshDrawingFormColors()
 
