@@ -33,7 +33,7 @@ Public Class LocatorDay
 
     Public Sub LoadUnCompletedWorkIndicator()
         Try
-            Dim OpenTickets As Object = MySql.Data.MySqlClient.MySqlHelper.ExecuteScalar(GetConnectionString(2), "Select count(*) from tbCompletions_Assignments inner join tbCompletions_Primary on tbCompletions_Primary.AssignmentID = tbCompletions_Assignments.AssignmentID where DateCompleted is null and CurrentLocatorID = @ID", New MySql.Data.MySqlClient.MySqlParameter("@ID", _Locator.ID))
+            Dim OpenTickets As Object = MySql.Data.MySqlClient.MySqlHelper.ExecuteScalar(GetConnectionString(ConnectionType.Server), "Select count(*) from tbCompletions_Assignments inner join tbCompletions_Primary on tbCompletions_Primary.AssignmentID = tbCompletions_Assignments.AssignmentID where DateCompleted is null and CurrentLocatorID = @ID", New MySql.Data.MySqlClient.MySqlParameter("@ID", _Locator.ID))
             lblLocator.Text = _Locator.Name & " (" & OpenTickets & " open)"
         Catch ex As Exception
             U2Error.DisplayError(ex)

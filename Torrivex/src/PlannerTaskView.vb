@@ -173,7 +173,7 @@ Public Class PlannerTaskView
     ''' "PRIV57". Errors are passed on to the caller.
     ''' </summary>
     Private Function GeneratePrivateWAP(ByVal AssignmentID As Long) As String
-        Dim dbLocal2 As New MySql.Data.MySqlClient.MySqlConnection(GetConnectionString(2))
+        Dim dbLocal2 As New MySql.Data.MySqlClient.MySqlConnection(GetConnectionString(ConnectionType.Server))
         Dim Trnx As MySql.Data.MySqlClient.MySqlTransaction = Nothing
         Try
 
@@ -221,7 +221,7 @@ Public Class PlannerTaskView
     ''' mode 1.
     ''' </summary>
     Private Sub UpdateWAP(ByVal AssignmentId As Int64, ByVal WAP As String)
-        Dim dbLocal2 As New MySql.Data.MySqlClient.MySqlConnection(GetConnectionString(2))
+        Dim dbLocal2 As New MySql.Data.MySqlClient.MySqlConnection(GetConnectionString(ConnectionType.Server))
         Try
             dbLocal2.Open()
 

@@ -20,7 +20,7 @@ Public Class SetComputerDateTime
     Private Declare Function SetLocalTime Lib "kernel32.dll" (ByRef lpSystemTime As SYSTEMTIME) As Boolean
 
     Public Shared Function UpdateSystemTime() As Boolean
-        Dim MysqlComputer As New MySqlConnection(GetConnectionString(2))
+        Dim MysqlComputer As New MySqlConnection(GetConnectionString(ConnectionType.Server))
         Try
             Dim PVSiSystemSetComputerTime As New MySqlCommand("Select now()", MysqlComputer)
             MysqlComputer.Open()

@@ -29,7 +29,7 @@ Public Class SetDateTime
 
     Public Shared Function UpdateSystemTime() As Boolean
         Dim cmdCommand As MySql.Data.MySqlClient.MySqlCommand
-        Dim cnnServerConnection As New MySql.Data.MySqlClient.MySqlConnection(GetConnectionString(2))
+        Dim cnnServerConnection As New MySql.Data.MySqlClient.MySqlConnection(GetConnectionString(ConnectionType.Server))
         Dim stUpdateTime As SYSTEMTIME
         Dim dtmSetDateTime As Date
         Dim blnOperationOutcome As Boolean

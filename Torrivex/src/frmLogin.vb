@@ -17,7 +17,7 @@ Public Class frmLogin
     ''' <summary>Each showing starts from the local database, an empty password and a fresh user list.</summary>
     Private Sub frmLogin_VisibleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.VisibleChanged
         If Not Visible Then Exit Sub
-        cnn = New SQLiteDB(GetConnectionString(1))
+        cnn = New SQLiteDB(GetConnectionString(ConnectionType.Local))
         txtPassword.Clear()
         PopulateUsers()
     End Sub

@@ -56,8 +56,8 @@ Friend Class frmMain
         frmOptions.DefInstance.ShowDialog()
         If frmOptions.DefInstance.WasDatabaseChanged Or frmOptions.DefInstance.WasDatabaseDocsChanged Then
 
-            ServerConnectionString = modGlobalFunctions.GetConnectionString(2)
-            DocumentsConnectionString = modGlobalFunctions.GetConnectionString(3)
+            ServerConnectionString = modGlobalFunctions.GetConnectionString(ConnectionType.Server)
+            DocumentsConnectionString = modGlobalFunctions.GetConnectionString(ConnectionType.Documents)
             ConnectedToServer = modStartup_ConnectToServerDatabase()
             cnnServerConnection.ConnectionString = ServerConnectionString
             EnableValidCmdButtons()

@@ -7,7 +7,7 @@ Imports VelviDex.CodeConstructionTools
 Public Class frmReports
 
     'Connection string for MySQL database
-    Public MySQLDriver As String = GetConnectionString(2)
+    Public MySQLDriver As String = GetConnectionString(ConnectionType.Server)
 
     Private Sub Main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call LoadCategories()

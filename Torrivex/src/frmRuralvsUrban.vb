@@ -72,7 +72,7 @@ Public Class frmRuralvsUrban
     End Sub
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        Dim conn As New MySqlConnection(GetConnectionString(2))
+        Dim conn As New MySqlConnection(GetConnectionString(ConnectionType.Server))
 
         Try
 

@@ -43,7 +43,7 @@ Public Class frmSoldaliaOEBReport
 
     Private Function GetStandardTable() As DataSet
 
-        Dim conStandardsReport As New MySql.Data.MySqlClient.MySqlConnection(GetConnectionString(2))
+        Dim conStandardsReport As New MySql.Data.MySqlClient.MySqlConnection(GetConnectionString(ConnectionType.Server))
         Try
             conStandardsReport.Open()
             ' Converts the index to MySQL's 1 to 12 month numbering, so index 2 (March) becomes 3.
@@ -182,7 +182,7 @@ Public Class frmSoldaliaOEBReport
     ''' GetStandardTable.
     ''' </summary>
     Private Function GetEmergencyCount() As Long
-        Dim con As New MySql.Data.MySqlClient.MySqlConnection(GetConnectionString(2))
+        Dim con As New MySql.Data.MySqlClient.MySqlConnection(GetConnectionString(ConnectionType.Server))
         Dim standardCount As Long
         Try
             con.Open()

@@ -82,9 +82,6 @@ Public Module modGV
         Documents = 3
         Drawing = 4
     End Enum
-    Public Enum Connections
-        OnlineDatabase = 2
-    End Enum
     Public Enum databaseType
         u2Data = 2
     End Enum

@@ -506,7 +506,7 @@ Module modGlobalFunctions
         Dim MySQLcmd As MySqlCommand
         Dim strSQL As String
 
-        MySQLConn = New MySqlConnection(GetConnectionString(Connections.OnlineDatabase))
+        MySQLConn = New MySqlConnection(GetConnectionString(ConnectionType.Server))
 
         Try
 
@@ -548,7 +548,7 @@ Module modGlobalFunctions
         Dim MySQLcmd As MySqlCommand
         Dim strSQL As String
 
-        MySQLConn = New MySqlConnection(GetConnectionString(Connections.OnlineDatabase))
+        MySQLConn = New MySqlConnection(GetConnectionString(ConnectionType.Server))
 
         Try
 
@@ -588,7 +588,7 @@ Module modGlobalFunctions
         Dim MySQLcmd As MySqlCommand
         Dim strSQL As String
 
-        MySQLConn = New MySqlConnection(GetConnectionString(Connections.OnlineDatabase))
+        MySQLConn = New MySqlConnection(GetConnectionString(ConnectionType.Server))
 
         Try
 
@@ -629,7 +629,7 @@ Module modGlobalFunctions
         Dim MySQLcmd As MySqlCommand
         Dim strSQL As String
 
-        MySQLConn = New MySqlConnection(GetConnectionString(Connections.OnlineDatabase))
+        MySQLConn = New MySqlConnection(GetConnectionString(ConnectionType.Server))
 
         Try
 

@@ -22,11 +22,11 @@ Module modStartup
         ' Nothing else makes the time-log tables; every statement there is CREATE TABLE IF NOT EXISTS.
         If File.Exists(Application.StartupPath & "\Database\timelog.sql") Then LocalTimeDB.ExecuteNonQuery(File.ReadAllText(Application.StartupPath & "\Database\timelog.sql"))
 
-        ServerConnectionString = GetConnectionString(2)
-        DocumentsConnectionString = GetConnectionString(3)
+        ServerConnectionString = GetConnectionString(ConnectionType.Server)
+        DocumentsConnectionString = GetConnectionString(ConnectionType.Documents)
         cnnServerConnection = New MySQLDB(ServerConnectionString)
         cnnDocConnection = New MySQLDB(DocumentsConnectionString)
-        cnn = New SQLiteDB(GetConnectionString(1))
+        cnn = New SQLiteDB(GetConnectionString(ConnectionType.Local))
         ConnectedToServer = modStartup_ConnectToServerDatabase()
 
         ' Under Mono an exception out of an event handler ends Application.Run; it is shown as ReportError shows
@@ -61,7 +61,7 @@ Module modStartup
     ''' </summary>
     Public Function modStartup_ConnectToLocalDatabase() As Boolean
         Try
-            cnn = New SQLiteDB(GetConnectionString(1))
+            cnn = New SQLiteDB(GetConnectionString(ConnectionType.Local))
             If Not cnn.ManualOpen() Then Return False
             cnn.ManualClose()
             Return True
