@@ -92,10 +92,10 @@ Public Class frmLocatorOverview
             Dim sExtraColumns As String = ""
             ' A missing setting key counts as off. Setting 19 = 1 adds InternalMapRef and 83 = 1
             ' adds Township.
-            If modGV.Settings.ContainsKey(19) AndAlso modGV.Settings(19) = 1 Then
+            If modGV.Settings.ContainsKey(Setting.ShowMapRefInApps) AndAlso modGV.Settings(Setting.ShowMapRefInApps) = 1 Then
                 sExtraColumns = " tbCompletions_Assignments.InternalMapRef, "
             End If
-            If modGV.Settings.ContainsKey(83) AndAlso modGV.Settings(83) = 1 Then
+            If modGV.Settings.ContainsKey(Setting.ShowTownshipInAppsPages) AndAlso modGV.Settings(Setting.ShowTownshipInAppsPages) = 1 Then
                 sExtraColumns += " tbCompletions_Assignments.Township, "
             End If
             ' The aliases here are the column names that ColumnOrderDict, ColumnWidth,

@@ -71,8 +71,8 @@ Friend Class frmMain
     ''' </summary>
     Private Sub cmdEnterCompletions_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdEnterCompletions.Click
         ''THIS IS TO SAY IF A CLEAR OPTION HAS BEEN CHOSEN, LOAD THEM
-        If Settings.ContainsKey(35) Then
-            If Settings.Item(35) = 1 Then
+        If Settings.ContainsKey(EnumSettings.e_ClearMethod) Then
+            If Settings.Item(EnumSettings.e_ClearMethod) = 1 Then
                 If UserCategoryID <> 5 Then
                     LoadClearOptions()
                 End If
