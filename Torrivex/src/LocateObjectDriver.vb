@@ -122,7 +122,7 @@ Friend Class SupplementalDocument
             Fields = New Collection
             ' Category 1 reads through the default connection. All other users read the same query
             ' through cnnDocConnection.
-            If UserCategoryID = 1 Then
+            If UserCategoryID = guUserCategory.Locator Then
                 LocateObjectsFactory.LoadFieldColectionFromSQL(ID, "SELECT " & _
                 "  tbCompletions_Documents.DocumentID," & _
                 " tbCompletions_Documents.CreationDate, " & _

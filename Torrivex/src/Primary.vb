@@ -351,7 +351,7 @@ Friend Class Primary
 
                         ' Reported only for user category 1, and only when at least one field in
                         ' the group holds a value.
-                        If Not displayNames Is Nothing AndAlso (filledCount > 0 And UserCategoryID = 1) Then
+                        If Not displayNames Is Nothing AndAlso (filledCount > 0 And UserCategoryID = guUserCategory.Locator) Then
                             detailsList = detailsList & " - '" & title & "' - (" & displayNames.Trim().Replace(" ", ", ") & ")" & vbCrLf
                         End If
                     End If
@@ -472,7 +472,7 @@ Friend Class Primary
 
         ' Only the non-category-1 branch passes Data. Category 1 always reads the main fields from
         ' the database.
-        If UserCategoryID = 1 Then
+        If UserCategoryID = guUserCategory.Locator Then
             Success = LoadFieldColectionFromSQL(ID, " SELECT tbCompletions_Primary.*, " & _
                                                 " tbAdmin_ExcavatorCopyStatus.ExcavatorCopyStatus," & _
                                                 "tbLogin_Users.LastName AS CompletedBy FROM tbCompletions_Primary  " & _
@@ -500,7 +500,7 @@ Friend Class Primary
         AssignmentDrawings.ClearAll()
         ' Drawings are loaded only for user category 1. Other users keep an empty drawing
         ' collection.
-        If UserCategoryID = 1 Then
+        If UserCategoryID = guUserCategory.Locator Then
             Success = LoadSubCollection(ID, "tbCompletions_AssignmentDetailDrawings", "PrimaryID", "DrawingID", "AssignmentDrawings", assignmentDrawingCollection, Nothing, Data)
         End If
 
@@ -647,7 +647,7 @@ Err:
             Sql = String.Empty
 
             ' bFieldAdded is stored as 1 for user category 1 and as 0 for all other users.
-            If UserCategoryID = 1 Then
+            If UserCategoryID = guUserCategory.Locator Then
                 Sql = "insert into tbCompletions_AuxiliaryDetails (PrimaryID,UtilityID,bFieldAdded) values (" & CInt(Me.GetFieldValue("PrimaryID")) & "," & utilityID & ",1)"
             Else
                 Sql = "insert into tbCompletions_AuxiliaryDetails (PrimaryID,UtilityID,bFieldAdded) values (" & CInt(Me.GetFieldValue("PrimaryID")) & "," & utilityID & ",0)"
@@ -657,7 +657,7 @@ Err:
             ' off it.
             NewKey = cnn.InsertWithNewKey(Sql)
 
-            If UserCategoryID = 1 Then
+            If UserCategoryID = guUserCategory.Locator Then
                 modUpload.modUpload_AddNewAuxilaryBillingRecords(NewKey, utilityID, True)
             Else
                 modUpload.modUpload_AddNewAuxilaryBillingRecords(NewKey, utilityID, False)
@@ -681,7 +681,7 @@ Err:
 
                 For Each drPrimary In dtPrimary.Rows
                     Dim SqlInsert As String = String.Empty
-                    If UserCategoryID = 1 Then
+                    If UserCategoryID = guUserCategory.Locator Then
                         ' For user category 1, fields of type 2 start as an empty string and all
                         ' others as 0. Other users insert no FieldValue.
                         If drPrimary("FieldTypeID") = 2 Then
@@ -737,7 +737,7 @@ Err:
             FieldAdded = True
             ' Users outside category 1 may delete any utility. Category 1 users may delete only
             ' field-added ones.
-            If UserCategoryID = 1 Then
+            If UserCategoryID = guUserCategory.Locator Then
                 FieldAdded = cnn.SelectScalar("select bFieldAdded from tbCompletions_AuxiliaryDetails where AuxiliaryDetailID =" & AuxiliaryDetailID, True).result
             End If
             If FieldAdded Then
@@ -807,7 +807,7 @@ Err:
             ' For user category 1, call types 9 and 12 and request numbers starting with "3" skip
             ' the bFieldAdded check, so those utilities can always be deleted. An empty or Nothing
             ' RequestNumber makes Substring throw, which lands in the Catch and returns False.
-            If UserCategoryID = 1 AndAlso
+            If UserCategoryID = guUserCategory.Locator AndAlso
                 (CallTypeID <> 9 And
                 CallTypeID <> 12 And
                 Not RequestNumber.Substring(0, 1) = "3") Then

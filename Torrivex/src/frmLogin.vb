@@ -102,7 +102,7 @@ Public Class frmLogin
         CodeConstructionTools.UserID = UserID
         If ConnectedToServer Then
             registerComputerID(If(CStr(VelviDex.Settings.VolumeSerial) <> "", CStr(VelviDex.Settings.VolumeSerial), Environment.MachineName), UserID)
-            If UserCategoryID = 1 OrElse UserCategoryID = 5 Then SaveSettingsLocally()
+            If UserCategoryID = guUserCategory.Locator OrElse UserCategoryID = guUserCategory.Administrator Then SaveSettingsLocally()
         End If
         Dim lastUser As XElement = <U2><ConfigValues><OptionName>LastUserID</OptionName><OptionValue><%= UserID %></OptionValue></ConfigValues></U2>
         lastUser.Save(Application.StartupPath & "\localSettings.dat")

@@ -73,13 +73,13 @@ Friend Class frmMain
         ''THIS IS TO SAY IF A CLEAR OPTION HAS BEEN CHOSEN, LOAD THEM
         If Settings.ContainsKey(EnumSettings.e_ClearMethod) Then
             If Settings.Item(EnumSettings.e_ClearMethod) = 1 Then
-                If UserCategoryID <> 5 Then
+                If UserCategoryID <> guUserCategory.Administrator Then
                     LoadClearOptions()
                 End If
 
             End If
         End If
-        If UserCategoryID = 1 OrElse UserCategoryID = 2 Then
+        If UserCategoryID = guUserCategory.Locator OrElse UserCategoryID = guUserCategory.Leadhand Then
             Dim newform As New frmCompletions()
             newform.Show()
         Else
@@ -183,7 +183,7 @@ Friend Class frmMain
 
             ConnectedToServer = modStartup_ConnectToServerDatabase()
 
-            If (UserCategoryID = 1 Or UserCategoryID = 5) Then
+            If (UserCategoryID = guUserCategory.Locator Or UserCategoryID = guUserCategory.Administrator) Then
 
                 If ConnectedToServer = False Then
                     txtServerConnectionStatus.Text = "The system is currently unable to connect to the server database.  Without this there is no way for the system to download new assignments, or upload completed work."
@@ -207,7 +207,7 @@ Friend Class frmMain
 
             End If
 
-            If UserCategoryID = 1 And ConnectedToServer Then
+            If UserCategoryID = guUserCategory.Locator And ConnectedToServer Then
                 'Start System and test.
                 Dim DBConnected As Boolean
                 DBConnected = modStartup_ConnectToLocalDatabase()
@@ -268,7 +268,7 @@ Friend Class frmMain
             Dim cOptions As ClearOptions
             Dim sqlstr As String
             Dim operator1 As String = ""
-            If UserCategoryID = 1 Then
+            If UserCategoryID = guUserCategory.Locator Then
                 operator1 = "="
             Else
                 operator1 = "<>"
@@ -411,7 +411,7 @@ Friend Class frmMain
             End If
 
             cmdMaintanceModule.Visible = True
-            If UserCategoryID <> 3 Then
+            If UserCategoryID <> guUserCategory.Dispatcher Then
                 cmdAppointments.Visible = True
             Else
                 cmdAppointments.Visible = False
@@ -2001,7 +2001,7 @@ Friend Class frmMain
     ''' </summary>
     Private Sub frmMain_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Try
-            If UserCategoryID = 1 Then
+            If UserCategoryID = guUserCategory.Locator Then
                 Dim nCount As Integer
                 Dim sqlStr As String
                 sqlStr = "Select count(*) from tbAdmin_CallType"
@@ -2027,7 +2027,7 @@ Friend Class frmMain
 
                 ' A locator's local work is uploaded before the update runs, so completed tickets
                 ' reach the server before the program exits.
-                If UserCategoryID = 1 Then
+                If UserCategoryID = guUserCategory.Locator Then
                     MsgBox("Urgent! This Program requires an update.  We will now perform an upload and do the update.", MsgBoxStyle.Exclamation)
                     cmdUpload_Click(Me, New System.EventArgs)
                     updater.UpdateMe(System.Windows.Forms.Application.StartupPath, System.Windows.Forms.Application.ProductVersion, True)

@@ -593,12 +593,12 @@ Partial Public Class frmMeetScheduler
         cbChoseLocator.Items.Clear()
 
         Dim sSql As String
-        Dim intCategoryID As Integer = 1
+        Dim intCategoryID As Integer = guUserCategory.Locator
 
         ' When setting 40 is 1, users are taken from category 2 instead of category 1.
         If Settings.ContainsKey(40) AndAlso _
            Settings(40) = 1 Then
-            intCategoryID = 2
+            intCategoryID = guUserCategory.Leadhand
         End If
 
         sSql = " SELECT tbLogin_Users.UserID, tbLogin_Users.FirstName, tbLogin_Users.LastName " & _

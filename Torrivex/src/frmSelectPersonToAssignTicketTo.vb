@@ -317,8 +317,7 @@ Public Class frmSelectPersonToAssignTicketTo
                             ' For a combo choice, SelectedUserName is the display text "LastName,
                             ' FirstName EmployeeID", not the login name used for "yourself".
                             SelectedUserName = citem.name
-                            ' A literal 1 is used here, not the guUserCategory constant.
-                            SelectedUserCategory = 1
+                            SelectedUserCategory = guUserCategory.Locator
                             SelectedName = citem.name
                         End If
                     ElseIf rbSelectLeadhand.Checked Then
@@ -333,7 +332,7 @@ Public Class frmSelectPersonToAssignTicketTo
                             citem = cbLeadHands.SelectedItem
                             SelectedUserID = citem.ID
                             SelectedUserName = citem.name
-                            SelectedUserCategory = 2
+                            SelectedUserCategory = guUserCategory.Leadhand
                             SelectedName = citem.name
                         End If
                     Else
@@ -360,7 +359,7 @@ Public Class frmSelectPersonToAssignTicketTo
                             SelectedUserID = citem.ID
                             SelectedUserName = citem.name
                             ' Fixed at 1 whatever category the chosen team member actually has.
-                            SelectedUserCategory = 1  'Assume she selects a member, not a leadhand
+                            SelectedUserCategory = guUserCategory.Locator  'Assume she selects a member, not a leadhand
                             SelectedName = citem.name
                         End If
                     ElseIf rbLeadHand_AnyLocator.Checked Then
@@ -375,20 +374,20 @@ Public Class frmSelectPersonToAssignTicketTo
                             citem = cbLocators1.SelectedItem
                             SelectedUserID = citem.ID
                             SelectedUserName = citem.name
-                            SelectedUserCategory = 1
+                            SelectedUserCategory = guUserCategory.Locator
                             SelectedName = citem.name
                         End If
                     ElseIf rbLeadHand_Unassign.Checked Then
                         'Assign to myself
                         SelectedUserID = UserID
                         SelectedUserName = UserName
-                        SelectedUserCategory = 2
+                        SelectedUserCategory = guUserCategory.Leadhand
                         SelectedName = UserName
                     ElseIf rbLeadHand_ReturnToDispatch.Checked Then
                         'Return to dispatch
                         SelectedUserID = 0
                         SelectedUserName = "UNASSIGNED"
-                        SelectedUserCategory = 3  'Probably a dispatcher.
+                        SelectedUserCategory = guUserCategory.Dispatcher  'Probably a dispatcher.
                         SelectedName = "return to dispatch"
                     Else
                         MsgBox("You have not selected someone to assign the selected tickets to. " & vbCrLf & _

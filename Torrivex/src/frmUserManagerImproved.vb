@@ -59,7 +59,7 @@ Public Class frmUserManagerImproved
         Dim dbres As DBResult
         Dim sql As String = "SELECT * FROM tbLogin_UserCategories"
         ' Category 5 appears in the list only for users who are themselves in category 5.
-        If UserCategoryID <> 5 Then
+        If UserCategoryID <> guUserCategory.Administrator Then
             sql &= " WHERE UserCategoyID <> 5"
         End If
         dbres = cnnServerConnection.SelectTable(sql, True, False)
@@ -88,7 +88,7 @@ Public Class frmUserManagerImproved
 
         'EXCLUDING SYSTEM ACCOUNTS FROM ALL QUERIES
 
-        If UserCategoryID = 4 Then
+        If UserCategoryID = guUserCategory.Supervisor Then
             ' Category 4 users see only their own row.
             sql &= " AND UserID = " & UserID
         End If
