@@ -808,8 +808,8 @@ Err:
             ' the bFieldAdded check, so those utilities can always be deleted. An empty or Nothing
             ' RequestNumber makes Substring throw, which lands in the Catch and returns False.
             If UserCategoryID = guUserCategory.Locator AndAlso
-                (CallTypeID <> 9 And
-                CallTypeID <> 12 And
+                (CallTypeID <> CallType.PrivateCall And
+                CallTypeID <> CallType.SewerLateral And
                 Not RequestNumber.Substring(0, 1) = "3") Then
                 FieldAdded = CBool(dt.Rows(0).Item(1))
             End If

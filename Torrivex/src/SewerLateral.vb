@@ -6,12 +6,12 @@ Public Class SewerLateral
     ''' A dialog closed after ShowDialog stays alive, so the caller can read PrimaryFormSelected afterward.
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStop.Click
-        Me.PrimaryFormSelected = 10
+        Me.PrimaryFormSelected = DrawingType.StopPrimarySewer
         Me.Close()
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProceed.Click
-        Me.PrimaryFormSelected = 7
+        Me.PrimaryFormSelected = DrawingType.ProceedPrimarySewer
         Me.Close()
     End Sub
 

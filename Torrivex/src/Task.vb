@@ -208,7 +208,7 @@ Public Class Task
                     Throw New Exception
                 End If
                 'Need to Autolog of change....
-                CreateNewAutolog(CInt(Me.AssignmentID), modGV.UserID, 6, "Assigned by " & modGV.UserName & " to " & Me.Locator.Name, Now, False)
+                CreateNewAutolog(CInt(Me.AssignmentID), modGV.UserID, LogDescription.AssignedBy, "Assigned by " & modGV.UserName & " to " & Me.Locator.Name, Now, False)
                 Return True
             End If
             Return False

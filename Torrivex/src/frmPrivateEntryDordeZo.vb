@@ -234,7 +234,7 @@ Friend Class frmPrivateEntryDordeZo
             UpdatePolygon(newRequestID, PolygonCode)
             ProcessNewAssignments(newRequestID)
 
-            CreateNewAutolog(newRequestID, UserID, AutologOption.Home, "Private Created", Now, False)
+            CreateNewAutolog(newRequestID, UserID, AutologTypes.PrivateCreated, "Private Created", Now, False)
 
             Return True
         Catch ex As Exception

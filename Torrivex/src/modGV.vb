@@ -311,9 +311,6 @@ Public Module modGV
         PrivateCreated = 66
         Security = 66
     End Enum
-    Public Enum AutologOption
-        Home = 66
-    End Enum
     Public Enum AutoLogStatus
         Assignment = 6
         FaxCompleted = 24
