@@ -234,19 +234,19 @@ Public Class frmTimeLogTabs
                     CurrentBillCatID = dr.Item("BillingCategoryID")
                 ElseIf CurrentBillCatID <> dr.Item("BillingCategoryID") Then
                     dgvInvoice.Rows.Add(New DataGridViewRow)
-                    dgvInvoice.Rows(currentrow).Cells(2).Value = "Total"
-                    dgvInvoice.Rows(currentrow).Cells(3).Value = CurrentRate
-                    dgvInvoice.Rows(currentrow).Cells(4).Value = BlockMinutes / 60
+                    dgvInvoice.Rows(currentrow).Cells(Columns.Resource).Value = "Total"
+                    dgvInvoice.Rows(currentrow).Cells(Columns.Rate).Value = CurrentRate
+                    dgvInvoice.Rows(currentrow).Cells(Columns.Hours).Value = BlockMinutes / 60
                     ' Amount is rate times minutes over 60, for example 85 * 90 / 60 = 127.5.
-                    dgvInvoice.Rows(currentrow).Cells(5).Value = (CurrentRate * BlockMinutes) / 60
+                    dgvInvoice.Rows(currentrow).Cells(Columns.Amount).Value = (CurrentRate * BlockMinutes) / 60
                     BlockMinutes = 0
                     CurrentBillCatID = dr.Item("BillingCategoryID")
                     currentrow = currentrow + 1
                 End If
                 If dr.Item("Duration") <> 0 Then
                     dgvInvoice.Rows.Add(New DataGridViewRow)
-                    dgvInvoice.Rows(currentrow).Cells(1).Value = dr.Item("FirstName") & " " & dr.Item("LastName")
-                    dgvInvoice.Rows(currentrow).Cells(2).Value = dr.Item("DisplayText")
+                    dgvInvoice.Rows(currentrow).Cells(Columns.Item).Value = dr.Item("FirstName") & " " & dr.Item("LastName")
+                    dgvInvoice.Rows(currentrow).Cells(Columns.Resource).Value = dr.Item("DisplayText")
                     CurrentRate = dr.Item("Rate")
                     BlockMinutes += dr.Item("Duration")
                     currentrow = currentrow + 1
@@ -254,10 +254,10 @@ Public Class frmTimeLogTabs
                 ' DataRow.Equals compares references, so only the final row matches.
                 If dr.Equals(dt.Rows(dt.Rows.Count - 1)) Then
                     dgvInvoice.Rows.Add(New DataGridViewRow)
-                    dgvInvoice.Rows(currentrow).Cells(2).Value = "SubTotal"
-                    dgvInvoice.Rows(currentrow).Cells(3).Value = CurrentRate
-                    dgvInvoice.Rows(currentrow).Cells(4).Value = BlockMinutes / 60
-                    dgvInvoice.Rows(currentrow).Cells(5).Value = (CurrentRate * BlockMinutes) / 60
+                    dgvInvoice.Rows(currentrow).Cells(Columns.Resource).Value = "SubTotal"
+                    dgvInvoice.Rows(currentrow).Cells(Columns.Rate).Value = CurrentRate
+                    dgvInvoice.Rows(currentrow).Cells(Columns.Hours).Value = BlockMinutes / 60
+                    dgvInvoice.Rows(currentrow).Cells(Columns.Amount).Value = (CurrentRate * BlockMinutes) / 60
                     CurrentBillCatID = dr.Item("BillingCategoryID")
                 End If
             Next
@@ -377,16 +377,16 @@ Public Class frmTimeLogTabs
 
         For iRow = i2 To dgvInvoice.Rows.Count - 1
             drNew = dt.NewRow
-            drNew("Item") = dgvInvoice.Rows(iRow).Cells(1).Value
-            drNew("Resource") = dgvInvoice.Rows(iRow).Cells(2).Value
+            drNew("Item") = dgvInvoice.Rows(iRow).Cells(Columns.Item).Value
+            drNew("Resource") = dgvInvoice.Rows(iRow).Cells(Columns.Resource).Value
             drNew("BillTo") = TextBox1.Text
             drNew("Project") = TextBox2.Text
             drNew("Message") = TextBox4.Text
             drNew("PONumber") = txtPONumber.Text
             drNew("InvoiceNumber") = txtInvoiceNumber.Text
-            If IsNumeric(dgvInvoice.Rows(iRow).Cells(3).Value) Then drNew("Rate") = dgvInvoice.Rows(iRow).Cells(3).Value
-            If IsNumeric(dgvInvoice.Rows(iRow).Cells(4).Value) Then drNew("Hours") = dgvInvoice.Rows(iRow).Cells(4).Value
-            If IsNumeric(dgvInvoice.Rows(iRow).Cells(5).Value) Then drNew("Amount") = dgvInvoice.Rows(iRow).Cells(5).Value
+            If IsNumeric(dgvInvoice.Rows(iRow).Cells(Columns.Rate).Value) Then drNew("Rate") = dgvInvoice.Rows(iRow).Cells(Columns.Rate).Value
+            If IsNumeric(dgvInvoice.Rows(iRow).Cells(Columns.Hours).Value) Then drNew("Hours") = dgvInvoice.Rows(iRow).Cells(Columns.Hours).Value
+            If IsNumeric(dgvInvoice.Rows(iRow).Cells(Columns.Amount).Value) Then drNew("Amount") = dgvInvoice.Rows(iRow).Cells(Columns.Amount).Value
             dt.Rows.Add(drNew)
         Next
         Return dt
