@@ -89,7 +89,7 @@ Public Class MultipleTicketChangeSelectionForm
 
 #Region "Change Excavation Date"
 
-    Private Sub calExcavationDate_Load() Handles calExcavationDate.SelectedDateChanged
+    Private Sub calExcavationDate_SelectedDateChanged() Handles calExcavationDate.SelectedDateChanged
         tbExcavationDate.Text = calExcavationDate.SelectedDate.Date
         Dim strNameExcavation As String
         Dim excavationForm As frmInput

@@ -5,12 +5,12 @@ Public Class SewerLateral
     ''' <summary>
     ''' A dialog closed after ShowDialog stays alive, so the caller can read PrimaryFormSelected afterward.
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStop.Click
+    Private Sub btnStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStop.Click
         Me.PrimaryFormSelected = DrawingType.StopPrimarySewer
         Me.Close()
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProceed.Click
+    Private Sub btnProceed_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProceed.Click
         Me.PrimaryFormSelected = DrawingType.ProceedPrimarySewer
         Me.Close()
     End Sub

@@ -452,7 +452,7 @@ Public Class TimeLog
 
 #Region "EDITING SERVICES"
     Private ServicesEditable As Boolean = True
-    Private Sub ListBox1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstServices.Click
+    Private Sub lstServices_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstServices.Click
         Try
             If ServicesEditable Then
                 Dim thisServices As New ServiceItems
@@ -566,7 +566,7 @@ Public Class TimeLog
 
     End Sub
 
-    Private Sub Task_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove, lblAddress.MouseMove, lstServices.MouseMove, lblTitle.MouseMove
+    Private Sub TimeLog_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove, lblAddress.MouseMove, lstServices.MouseMove, lblTitle.MouseMove
         ' Mono still sends moves here during the drag, which must not start a second one.
         If mMouseDown = True AndAlso Not mDragging Then
             mDragging = True
@@ -576,7 +576,7 @@ Public Class TimeLog
         End If
     End Sub
 
-    Private Sub Task_QueryContinueDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.QueryContinueDragEventArgs) Handles Me.QueryContinueDrag
+    Private Sub TimeLog_QueryContinueDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.QueryContinueDragEventArgs) Handles Me.QueryContinueDrag
         If mMouseDown = True Then
 
         Else

@@ -69,7 +69,7 @@ Public Class VerticalLabel
     ''' <summary>
     ''' The rotation depends on the height, so a resize must repaint.
     ''' </summary>
-    Private Sub VTextBox_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub VerticalLabel_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Invalidate()
     End Sub
 

@@ -11,7 +11,7 @@ Public Class frmIncentiveRatesHourly
         frmMain.DefInstance.Show()
     End Sub
 
-    Private Sub frmBillingRates_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmIncentiveRatesHourly_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         PopulateIncentiveRates()
     End Sub
 

@@ -63,7 +63,7 @@ Public Class frmLocateRegionManager
         End Try
     End Sub
 
-    Private Function ValidateCustomerForm() As String
+    Private Function ValidateRegionForm() As String
         Dim sbMessage As New StringBuilder()
         ' Only the region is required. A new region may be saved without a municipality, but a
         ' known region then gets only a message.
@@ -92,7 +92,7 @@ Public Class frmLocateRegionManager
 
 
     Private Sub btnSaveRegion_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveRegion.Click
-        Dim validate As String = ValidateCustomerForm()
+        Dim validate As String = ValidateRegionForm()
 
         If Not String.IsNullOrEmpty(validate) Then
             Dim msgResult As MsgBoxResult = MsgBox("Please correct the following error(s) " & vbNewLine & vbNewLine & validate, MsgBoxStyle.Critical)

@@ -367,7 +367,7 @@ Public Class frmLocatorOverview
         Finally
         End Try
     End Function
-    Private Sub frmCompletions_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmLocatorOverview_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ExitLocatorOverview()
     End Sub
     Private Sub cmdExit_Click(sender As Object, e As System.EventArgs) Handles cmdExit.Click

@@ -615,7 +615,7 @@ Friend Class frmMain
 
     End Sub
 
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnIncentiveRates.Click
+    Private Sub btnIncentiveRates_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnIncentiveRates.Click
         Try
             Dim newFrm As Form = New frmIncentiveRates()
 
@@ -1408,7 +1408,7 @@ Friend Class frmMain
 
     End Sub
 
-    Private Sub cmdViewReports_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdViewReports.Click
+    Private Sub cmdViewReports_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdViewReports.Click
         Try
             Dim newFrm As Form = New frmReports
             newFrm.Show()
@@ -1944,7 +1944,7 @@ Friend Class frmMain
     ''' Reconnects first and returns silently when the server cannot be reached. This form is
     ''' hidden, not closed, so it stays as the default instance.
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, _
+    Private Sub btnSelfAssign_Click(ByVal sender As System.Object, _
                               ByVal e As System.EventArgs) Handles btnSelfAssign.Click
 
         ConnectedToServer = modStartup_ConnectToServerDatabase()

@@ -305,7 +305,7 @@ Partial Public Class frmMeetScheduler
     End Sub
 
     'Refresh the appointment overview when the tab selection changes.
-    Private Sub SSTab1_SelectedIndexChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles tabControl.SelectedIndexChanged
+    Private Sub tabControl_SelectedIndexChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles tabControl.SelectedIndexChanged
 
         Try
 

@@ -49,7 +49,7 @@ Public Class frmMonthYearPolygon
         End Try
     End Sub
 
-    Private Sub frmMonthSelector_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
+    Private Sub frmMonthYearPolygon_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
         If _CloseOnLoad Then
             Me.Close()
             Exit Sub

@@ -9,7 +9,7 @@ Public Class frmPasswordManager
 
     Public currentPassword As String
 
-    Private Sub frmUserManager_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmPasswordManager_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' POPULATE USER CATEGORIES
         PopulateListBox(UserCategoryID, "tbLogin_UserCategories", "UserCategoyID", "Title", "", "", True)
 

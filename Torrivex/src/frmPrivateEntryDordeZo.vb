@@ -10,7 +10,7 @@ Friend Class frmPrivateEntryDordeZo
 
     Public Assignment As Assignment
 
-    Private Sub frmPrivateEntry_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmPrivateEntryDordeZo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         formIsLoading = True
 
@@ -596,7 +596,7 @@ Friend Class frmPrivateEntryDordeZo
         End Try
     End Sub
 
-    Private Sub LocateRegionName_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbRegion.SelectedIndexChanged
+    Private Sub cbRegion_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbRegion.SelectedIndexChanged
         Try
             Dim regionCombo As ComboItem = New ComboItem()
 

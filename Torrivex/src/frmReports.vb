@@ -9,7 +9,7 @@ Public Class frmReports
     'Connection string for MySQL database
     Public MySQLDriver As String = GetConnectionString(ConnectionType.Server)
 
-    Private Sub Main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmReports_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call LoadCategories()
 
         Try

@@ -7,7 +7,7 @@ Public Class frmRuralvsUrban
     ''' </summary>
     Dim ChangedCombos As New Collection
 
-    Private Sub frmAutoDispatch_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmRuralvsUrban_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             Dim tb As DataTable
             Dim rec As DBResult
@@ -67,7 +67,7 @@ Public Class frmRuralvsUrban
     Private Sub CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         ChangedCombos.Add(sender)
     End Sub
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
+    Private Sub btnExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
         Me.Close()
     End Sub
 

@@ -113,7 +113,7 @@ Public Class frmTimeLogTabs
         f.ShowDialog()
         PopulateTravelGrid()
     End Sub
-    Private Sub TabControl1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tcTimeLogTabs.SelectedIndexChanged
+    Private Sub tcTimeLogTabs_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tcTimeLogTabs.SelectedIndexChanged
         RefreshFormData()
     End Sub
     ''' <summary>
