@@ -311,18 +311,18 @@ Public Class LocateObjectsFactory
                 dt = ds.Tables(3)
             End If
 
-            Dim Billing As CommonDetail
+            Dim detail As CommonDetail
             Dim count As Integer
             count = 0
             For Each r As DataRow In dt.Rows
-                Billing = New CommonDetail
+                detail = New CommonDetail
                 ' count must stay equal to the index of r in dt.Rows, because LoadRecord2 reads
                 ' the row by position rather than from r.
-                Billing.LoadRecord2(dt, count)
-                Billing.createUtilityAndCategoryLists(categoryList, subCategoryList)
+                detail.LoadRecord2(dt, count)
+                detail.createUtilityAndCategoryLists(categoryList, subCategoryList)
                 ' ChildKeyName must be one of the aliased columns of the query above, such as
                 ' CommonDetailID.
-                SubCollection.Add(Billing, r.Item(ChildKeyName))
+                SubCollection.Add(detail, r.Item(ChildKeyName))
                 count = count + 1
             Next
             Return True
@@ -361,16 +361,16 @@ Public Class LocateObjectsFactory
                 dt = ds.Tables(2)
             End If
 
-            Dim Billing As PrimaryDetail
+            Dim detail As PrimaryDetail
             Dim count As Integer
             count = 0
             For Each r As DataRow In dt.Rows
-                Billing = New PrimaryDetail
-                Billing.LoadRecord2(dt, count)
-                Billing.createUtilityAndCategoryLists(categoryList, subCategoryList)
+                detail = New PrimaryDetail
+                detail.LoadRecord2(dt, count)
+                detail.createUtilityAndCategoryLists(categoryList, subCategoryList)
                 ' ChildKeyName must name a selected alias, such as PrimaryDetailID or
                 ' PrimaryDetailsFieldID.
-                SubCollection.Add(Billing, r.Item(ChildKeyName))
+                SubCollection.Add(detail, r.Item(ChildKeyName))
                 count = count + 1
             Next
             Return True
@@ -409,15 +409,15 @@ Public Class LocateObjectsFactory
                 dt2 = ds.Tables(5)
             End If
 
-            Dim Fields As AuxiliaryDetail
+            Dim detail As AuxiliaryDetail
             Dim count As Integer
             count = 0
             For Each r As DataRow In dt.Rows
-                Fields = New AuxiliaryDetail
+                detail = New AuxiliaryDetail
                 ' Each auxiliary detail gets only its own rows from dt2, sorted by FieldOrder.
                 ' count is its position in dt.
-                Fields.LoadRecord3(CInt(r.Item(ChildKeyName)), dt, count, dt2.Select("AuxiliaryDetailID=" & r.Item(ChildKeyName), "FieldOrder ASC"), categoryList, subCategoryList)
-                SubCollection.Add(Fields, r.Item(ChildKeyName))
+                detail.LoadRecord3(CInt(r.Item(ChildKeyName)), dt, count, dt2.Select("AuxiliaryDetailID=" & r.Item(ChildKeyName), "FieldOrder ASC"), categoryList, subCategoryList)
+                SubCollection.Add(detail, r.Item(ChildKeyName))
                 count = count + 1
             Next
             Return True

@@ -44,31 +44,31 @@ Public Class LocatorTaskView
     ''' </summary>
     Private Function DisplayTime(ByVal thisdate As DateTime) As String
         Try
-            Dim retthuingy As String
+            Dim displayText As String
 
             If thisdate.Hour > 12 Then
                 ' PM
-                retthuingy = thisdate.Hour - 12
+                displayText = thisdate.Hour - 12
             ElseIf thisdate.Hour = 0 Then
-                retthuingy = "12"
+                displayText = "12"
             Else
-                retthuingy = thisdate.Hour
+                displayText = thisdate.Hour
 
             End If
-            retthuingy &= ":"
+            displayText &= ":"
             If thisdate.Minute < 10 Then
-                retthuingy &= "0" & thisdate.Minute
+                displayText &= "0" & thisdate.Minute
             Else
-                retthuingy &= thisdate.Minute
+                displayText &= thisdate.Minute
             End If
             ' Hour 12 counts as pm, so noon reads "12:00 pm".
             If thisdate.Hour > 11 Then
-                retthuingy &= " pm"
+                displayText &= " pm"
             Else
-                retthuingy &= " am"
+                displayText &= " am"
             End If
 
-            Return retthuingy
+            Return displayText
 
         Catch ex As Exception
             U2Error.DisplayError(ex)

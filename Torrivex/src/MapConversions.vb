@@ -62,8 +62,8 @@ Module MapConversions
         Dim Northing
         Dim MuH
         Dim MuHH
-        Dim Zero
-        Dim One
+        Dim GammaPrime
+        Dim GammaDoublePrime
         Dim SinLat
         Dim KPrime
         Dim KDoublePrime
@@ -162,9 +162,9 @@ Module MapConversions
         For mu As Integer = 1 To 6
             MuHH += 2 * mu * J(mu) * Sin(2 * mu * XiPrime) * Sinh(2 * mu * EtaPrime)
         Next
-        Zero = Atan(TauPrime / Sqrt(1 + TauPrime * TauPrime) * TanLambda)
-        One = Atan2(MuHH, MuH)
-        Gamma = Zero + One
+        GammaPrime = Atan(TauPrime / Sqrt(1 + TauPrime * TauPrime) * TanLambda)
+        GammaDoublePrime = Atan2(MuHH, MuH)
+        Gamma = GammaPrime + GammaDoublePrime
 
         SinLat = Sin(LatitudeRad)
         KPrime = Sqrt(1 - Ecc * Ecc * SinLat * SinLat) * Sqrt(1 + Tau * Tau) / Sqrt(TauPrime * TauPrime + CosLambda * CosLambda)

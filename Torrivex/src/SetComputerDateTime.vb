@@ -20,11 +20,11 @@ Public Class SetComputerDateTime
     Private Declare Function SetLocalTime Lib "kernel32.dll" (ByRef lpSystemTime As SYSTEMTIME) As Boolean
 
     Public Shared Function UpdateSystemTime() As Boolean
-        Dim MysqlComputer As New MySqlConnection(GetConnectionString(ConnectionType.Server))
+        Dim serverConnection As New MySqlConnection(GetConnectionString(ConnectionType.Server))
         Try
-            Dim PVSiSystemSetComputerTime As New MySqlCommand("Select now()", MysqlComputer)
-            MysqlComputer.Open()
-            Dim StdDate As Date = PVSiSystemSetComputerTime.ExecuteScalar
+            Dim serverTimeCommand As New MySqlCommand("Select now()", serverConnection)
+            serverConnection.Open()
+            Dim StdDate As Date = serverTimeCommand.ExecuteScalar
             ' Date.DayOfWeek counts Sunday as 0, as SYSTEMTIME does.
             Dim SysTime As New SYSTEMTIME With {.Day = StdDate.Day, .DayOfWeek = StdDate.DayOfWeek, .Hour = StdDate.Hour, .Milliseconds = StdDate.Millisecond, .Second = StdDate.Second, .Minute = StdDate.Minute, .Month = StdDate.Month, .Year = StdDate.Year}
             ' Windows applies this as local time, so the server's NOW() must already be in this
@@ -34,7 +34,7 @@ Public Class SetComputerDateTime
             If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "cmd360ProgramUpdate_Click: System was unable to complete the operation", "ERROR IN cmd360ProgramUpdate_Click")
             Return False
         Finally
-            MysqlComputer.Close()
+            serverConnection.Close()
         End Try
     End Function
 

@@ -5,8 +5,8 @@ Public Class Trash
 
             ' Any drag is shown as a Move on enter, but only a carried TimeLog is acted on here.
             If e.Data.GetDataPresent("TimeLog") Then
-                Dim myd As TimeLog = CType(e.Data.GetData("TimeLog"), TimeLog)      'Pass the reference over to the control 
-                myd.Delete()
+                Dim droppedLog As TimeLog = CType(e.Data.GetData("TimeLog"), TimeLog)      'Pass the reference over to the control 
+                droppedLog.Delete()
             End If
 
         Catch ex As Exception

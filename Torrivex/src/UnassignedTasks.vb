@@ -28,23 +28,23 @@ Public Class UnassignedTasks
             Dim SQL As String = "SELECT tbCompletions_Assignments.AssignmentID,  tbCompletions_Primary.PrimaryID,  tbCompletions_Assignments.RequestNumber, tbCompletions_Assignments.LocateSubDivision,  tbCompletions_Assignments.CurrentLocatorID, tbAdmin_Excavators.ExcavatorName, tbLogin_Users.FirstName  FROM (((((tbAdmin_CallType INNER JOIN ((tbAdmin_RegionList INNER JOIN tbCompletions_Assignments ON tbAdmin_RegionList.RegionID = tbCompletions_Assignments.RegionID) INNER JOIN tbLogin_Users ON tbCompletions_Assignments.CurrentLocatorID = tbLogin_Users.UserID) ON tbAdmin_CallType.CallTypeID = tbCompletions_Assignments.CallTypeID) INNER JOIN tbAdmin_SubRegionsList ON tbCompletions_Assignments.SubRegionID = tbAdmin_SubRegionsList.SubRegionID) INNER JOIN tbAdmin_LocateType ON tbCompletions_Assignments.LocateTypeID = tbAdmin_LocateType.LocateTypeID) INNER JOIN tbAdmin_LocateStatus ON tbCompletions_Assignments.LocateStatusID = tbAdmin_LocateStatus.LocateStatusID) LEFT JOIN tbCompletions_Primary ON tbCompletions_Assignments.AssignmentID = tbCompletions_Primary.AssignmentID) INNER JOIN tbAdmin_Excavators ON tbCompletions_Assignments.ExcavatorID = tbAdmin_Excavators.ExcavatorID where(tbCompletions_Primary.Archived = False And (CurrentLocatorID <> 12) And (CompletingLocatorID Is null Or CompletingLocatorID <> 11)) and DateCompleted is null Order by CurrentLocatorID,EntryDate Asc"
 
             ' If the query fails, the panel is left empty.
-            Dim dtcontacts As VelviDex.DBResult = cnnServerConnection.SelectTable(SQL, True, False)
+            Dim tickets As VelviDex.DBResult = cnnServerConnection.SelectTable(SQL, True, False)
             ' Rows come ordered by CurrentLocatorID, so a name label is added each time the ID
             ' changes. The starting value of -1 makes the first row start a group.
-            Dim [case] As Integer = -1
-            If dtcontacts.success Then
-                For Each dr As DataRow In dtcontacts.result.Rows
-                    If [case] <> dr.Item("CurrentLocatorID") Then
+            Dim currentLocatorID As Integer = -1
+            If tickets.success Then
+                For Each dr As DataRow In tickets.result.Rows
+                    If currentLocatorID <> dr.Item("CurrentLocatorID") Then
                         Dim lbl As New Label
                         lbl.Width = 140
                         lbl.TextAlign = ContentAlignment.MiddleCenter
                         lbl.Text = dr.Item("FirstName")
                         TaskContainer.Controls.Add(lbl)
 
-                        [case] = dr.Item("CurrentLocatorID")
+                        currentLocatorID = dr.Item("CurrentLocatorID")
                     End If
-                    Dim lolo As New PlannerTaskView(dr)
-                    TaskContainer.Controls.Add(lolo)
+                    Dim tile As New PlannerTaskView(dr)
+                    TaskContainer.Controls.Add(tile)
                 Next
             End If
         Catch ex As Exception

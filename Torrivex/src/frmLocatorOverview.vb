@@ -245,7 +245,7 @@ Public Class frmLocatorOverview
     End Sub
     Private Function PopulateLocatorSummary() As Boolean
         Try
-            Dim e As DataTable
+            Dim assignmentRows As DataTable
             Dim row As DataRow
             Dim resultTable As New DataTable
             resultTable.Columns.Add("LocatorID", System.Type.GetType("System.Int32"))
@@ -264,7 +264,7 @@ Public Class frmLocatorOverview
             Dim locateSummaryTable As New DataTable
             locateSummaryTable.Columns.Add("Column1", System.Type.GetType("System.String"))
             locateSummaryTable.Columns.Add("Column2", System.Type.GetType("System.String"))
-            e = cnn.SelectTable(locateSummaryTableQuery, True, False)
+            assignmentRows = cnn.SelectTable(locateSummaryTableQuery, True, False)
             ' -1 marks "no locator seen yet". The first data row replaces it with that row's
             ' UserID.
             Dim currentLocatorID As String = -1
@@ -272,7 +272,7 @@ Public Class frmLocatorOverview
             resultRow.BeginEdit()
             resultRow("LocatorID") = currentLocatorID
 
-            For Each row In e.Rows
+            For Each row In assignmentRows.Rows
                 If currentLocatorID = -1 Then
                     resultRow("LocatorID") = row("UserID")
                     resultRow("LocatorFirstName") = row("FirstName")

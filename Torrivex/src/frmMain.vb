@@ -1827,52 +1827,52 @@ Friend Class frmMain
     ''' run. Code 8 jumps to 100 and then resets the bar.
     ''' </summary>
     Private Sub DownloadThread_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles DownloadThread.ProgressChanged
-        Dim tem As String = txtServerConnectionStatus.Text
+        Dim statusLine As String = txtServerConnectionStatus.Text
         Select Case e.ProgressPercentage
             Case 0
-                tem = "Verfying the Database"
+                statusLine = "Verfying the Database"
                 prgsDownloadStatus.Value += 5
                 Me.Refresh()
             Case 1
-                tem = "Refreshing Admin Tables"
+                statusLine = "Refreshing Admin Tables"
                 prgsDownloadStatus.Value += 5
                 Me.Refresh()
             Case 2
-                tem = "Downloading Assignments"
+                statusLine = "Downloading Assignments"
                 prgsDownloadStatus.Value += 10
                 Me.Refresh()
             Case 3
-                tem = "Downloading Primary Sheets"
+                statusLine = "Downloading Primary Sheets"
                 prgsDownloadStatus.Value += 5
                 Me.Refresh()
             Case 4
-                tem = "Downloading Auxiliary Details"
+                statusLine = "Downloading Auxiliary Details"
                 prgsDownloadStatus.Value += 20
                 Me.Refresh()
             Case 5
-                tem = "Downloading Billing Details"
+                statusLine = "Downloading Billing Details"
                 prgsDownloadStatus.Value += 5
                 Me.Refresh()
             Case 6
-                tem = "Downloading Supplemental Documentation"
+                statusLine = "Downloading Supplemental Documentation"
                 prgsDownloadStatus.Value += 5
                 Me.Refresh()
             Case 8
-                tem = "Download Complete"
+                statusLine = "Download Complete"
                 prgsDownloadStatus.Value = 100
                 prgsDownloadStatus.Visible = False
                 prgsDownloadStatus.Value = 0
                 lblDownloadProgress.Visible = False
                 Me.Refresh()
             Case 9 ' time log message
-                tem = e.UserState.ToString()
+                statusLine = e.UserState.ToString()
             ' Codes that are not listed here, such as 7, put an empty line at the top of the
             ' status text.
             Case Else
-                tem = String.Empty
+                statusLine = String.Empty
         End Select
         ' New messages go on top, so the status box reads newest first.
-        txtServerConnectionStatus.Text = tem & vbCrLf & txtServerConnectionStatus.Text
+        txtServerConnectionStatus.Text = statusLine & vbCrLf & txtServerConnectionStatus.Text
 
     End Sub
 

@@ -153,7 +153,7 @@ Friend Class frmPrivateEntryDordeZo
 
     Private Function SaveNewAssignment() As Boolean
         Dim newRequestID As Integer
-        Dim winLogin As String
+        Dim customerID As String
         Dim appointmentDateString As String = Nothing
         Dim CreateDateString As String
         Dim excavationDateString As String = Nothing
@@ -161,16 +161,16 @@ Friend Class frmPrivateEntryDordeZo
         Dim cnnExecString As String
         Try
 
-            winLogin = String.Empty
+            customerID = String.Empty
             Dim cust As New ComboItem
             cust = cbCustomerID.SelectedItem
-            winLogin = cust.ID
+            customerID = cust.ID
 
 
             Dim excavator As New ComboItem
-            Dim excavatorWinLogin As String = String.Empty
+            Dim excavatorID As String = String.Empty
             excavator = cbExcavatorID.SelectedItem
-            excavatorWinLogin = excavator.ID
+            excavatorID = excavator.ID
 
             'Region
             Dim regionID As String = String.Empty
@@ -189,8 +189,8 @@ Friend Class frmPrivateEntryDordeZo
             subRegionName = sregion.Name
 
 
-            Dim callTypeID As Integer = 21
-            Dim primaryReport As Integer = 22
+            Dim primaryReportTypeID As Integer = 21
+            Dim auxiliaryReportTypeID As Integer = 22
 
             Dim privateCallType As CallType = CallType.PrivateCall
             Dim PolygonCode As String = "DORDEZO"
@@ -216,7 +216,7 @@ Friend Class frmPrivateEntryDordeZo
                 & Chr(39) & CleanString(LocateAddress.Text) & "','" & CleanString(ProjectNum.Text) & "','" & CleanString(PONum.Text) & _
                 "','" & CleanString(MetrolinksNum.Text) & "'," & Chr(39) & CleanString(txtMileage.Text) & "'," & Chr(39) & CleanString(StreetName.Text) & "'," & Chr(39) & CleanString(txtCrossRoad.Text) & "'," _
                 & Chr(39) & CleanString(Typeofwork.Text) & "','" & CleanString(WorkDoneFor.Text) & "','" & CleanString(ExtentOfWork.Text) & "'," _
-                & Chr(39) & winLogin & "','" & excavatorWinLogin & "','" & CleanString(CallerName.Text) & "'," & Chr(39) & CleanString(AlternateContact.Text) & "','" & Convert.ToByte(chkPremarked.Checked) & "','" & Convert.ToByte(chkWorkPlanSubmitted.Checked) & "'," _
+                & Chr(39) & customerID & "','" & excavatorID & "','" & CleanString(CallerName.Text) & "'," & Chr(39) & CleanString(AlternateContact.Text) & "','" & Convert.ToByte(chkPremarked.Checked) & "','" & Convert.ToByte(chkWorkPlanSubmitted.Checked) & "'," _
                 & Chr(39) & Convert.ToByte(chk3rdPartyLocates.Checked) & "','" & Convert.ToByte(chkGoTransitOther.Checked) & "'," _
                 & Chr(39) & Convert.ToByte(bSiteMeetRequired.Checked) & "','" & PhoneNumber.Text.Replace(" ", "") & "'," _
                 & Chr(39) & PhoneExtension.Text.Replace(" ", "") & "','" & AlternateNumber & "'," _
@@ -225,7 +225,7 @@ Friend Class frmPrivateEntryDordeZo
             cnnExecString = cnnExecString & IIf(IsNothing(excavationDateString), "Null", "'" & excavationDateString & "'") & ","
             cnnExecString = cnnExecString & IIf(IsNothing(excavationDateString), "Null", "'" & excavationDateString & "'") & ","
             cnnExecString = cnnExecString & IIf(IsNothing(appointmentDateString), "Null", "'" & appointmentDateString & "'") & ","
-            cnnExecString = cnnExecString & "'" & CallDateString & "','" & cnnServerConnection.ConvertDateAndTime(dpEndExcavationDate.Value) & "'," & callTypeID & "," & primaryReport & ")"
+            cnnExecString = cnnExecString & "'" & CallDateString & "','" & cnnServerConnection.ConvertDateAndTime(dpEndExcavationDate.Value) & "'," & primaryReportTypeID & "," & auxiliaryReportTypeID & ")"
 
             newRequestID = cnn.InsertWithNewKey(cnnExecString)
             cnnExecString = "update tbCompletions_Assignments set RequestNumber=3" & newRequestID & ",SubRequestNumber=" & newRequestID & " WHERE tbCompletions_Assignments.AssignmentID=" & newRequestID
@@ -300,8 +300,8 @@ Friend Class frmPrivateEntryDordeZo
                 If ctrl.GetType().FullName = "System.Windows.Forms.TextBox" Then
                     ctrl.Text = ""
                 ElseIf ctrl.GetType().FullName = "System.Windows.Forms.CheckBox" Then
-                    Dim ctekon As CheckBox = ctrl
-                    ctekon.Checked = False
+                    Dim box As CheckBox = ctrl
+                    box.Checked = False
                 ElseIf ctrl.GetType.FullName = "System.Windows.Forms.GroupBox" Then
                     Call ClearAllTextboxesAndCheckboxes(ctrl)
                 End If
@@ -320,9 +320,9 @@ Friend Class frmPrivateEntryDordeZo
     Private Sub cmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExit.Click
 
         Try
-            Dim clickta As MsgBoxResult
-            clickta = MsgBox("Are you sure you want to exit without saving?" & vbCrLf & "This will cancel the entry.", MsgBoxStyle.OkCancel, "PLEASE CONFIRM CANCELLATION")
-            If clickta = MsgBoxResult.Ok Then
+            Dim answer As MsgBoxResult
+            answer = MsgBox("Are you sure you want to exit without saving?" & vbCrLf & "This will cancel the entry.", MsgBoxStyle.OkCancel, "PLEASE CONFIRM CANCELLATION")
+            If answer = MsgBoxResult.Ok Then
                 Me.Close()
             Else
                 Exit Sub
@@ -472,8 +472,8 @@ Friend Class frmPrivateEntryDordeZo
             Dim privateLocateValidationString As String = ValidatePrivateLocateForm()
 
             If Not String.IsNullOrEmpty(privateLocateValidationString) Then
-                Dim clickta As MsgBoxResult
-                clickta = MsgBox("Please correct the following error(s) " & vbCrLf & vbCrLf & privateLocateValidationString, MsgBoxStyle.Critical)
+                Dim answer As MsgBoxResult
+                answer = MsgBox("Please correct the following error(s) " & vbCrLf & vbCrLf & privateLocateValidationString, MsgBoxStyle.Critical)
                 Exit Sub
             End If
 

@@ -24,8 +24,8 @@ Partial Public Class frmRouteSheet
 
     Private Sub Button9_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button9.Click
         'start button9_click sub
-        Dim d1 As String
-        Dim dw As String
+        Dim query As String
+        Dim dateRange As String
         Dim Changes As System.Data.DataTable
         Dim Report As ReportDocument
         Try
@@ -34,14 +34,14 @@ Partial Public Class frmRouteSheet
             ' Dates are built without zero padding, e.g. 2024-3-5. The range covers the start day
             ' but not the end day. A start of Mar 1 and an end of Mar 8 select Mar 1 through Mar
             ' 7.
-            dw = " DateCompleted < '" & EndDate.Year & "-" & EndDate.Month & "-" & EndDate.Day & "  00:00:00'  and DateCompleted >= '" & StartDate.Year & "-" & StartDate.Month & "-" & StartDate.Day & "  00:00:00'"
+            dateRange = " DateCompleted < '" & EndDate.Year & "-" & EndDate.Month & "-" & EndDate.Day & "  00:00:00'  and DateCompleted >= '" & StartDate.Year & "-" & StartDate.Month & "-" & StartDate.Day & "  00:00:00'"
             ' Only tickets still billed under category 1 with a positive value are picked. Beyond
             ' that, at least one of these must hold: private property only, a nonzero depth below
             ' 1, or hand digging with no machine or drilling. Group by PrimaryID gives one row per
             ' primary record.
-            d1 = "SELECT AssignmentID,AuxiliaryDetailID,RequestNumber, PrimaryID,LocateAddress,DateCompleted, UtilityID, bPrivateProperty,bPublicProperty,bDirectionalDrilling, DepthOfWork, bHandDig,bMachineDig,TypeOfWork, FieldValue as Units, concat(FirstName,' ',LastName) as Locator FROM `tbCompletions_Assignments` " & _
-                    " inner join tbCompletions_Primary using(AssignmentID) inner join tbCompletions_AuxiliaryDetails using(PrimaryID) inner join tbCompletions_Billing using(AuxiliaryDetailID) inner join tbLogin_Users on tbCompletions_Primary.CompletingLocatorID = tbLogin_Users.UserID WHERE tbCompletions_AuxiliaryDetails.UtilityID = 38 and ((bPrivateProperty = true and bPublicProperty=false) or (DepthOfWork <1 and DepthOfWork<>0) or (bHandDig=true and bMachineDig=false and bDirectionalDrilling=false)) and FieldValue>0 and UtilityBillingCatID=1 and " & dw & " group by PrimaryID"
-            Changes = cnnServerConnection.SelectTable(d1, True, False)
+            query = "SELECT AssignmentID,AuxiliaryDetailID,RequestNumber, PrimaryID,LocateAddress,DateCompleted, UtilityID, bPrivateProperty,bPublicProperty,bDirectionalDrilling, DepthOfWork, bHandDig,bMachineDig,TypeOfWork, FieldValue as Units, concat(FirstName,' ',LastName) as Locator FROM `tbCompletions_Assignments` " & _
+                    " inner join tbCompletions_Primary using(AssignmentID) inner join tbCompletions_AuxiliaryDetails using(PrimaryID) inner join tbCompletions_Billing using(AuxiliaryDetailID) inner join tbLogin_Users on tbCompletions_Primary.CompletingLocatorID = tbLogin_Users.UserID WHERE tbCompletions_AuxiliaryDetails.UtilityID = 38 and ((bPrivateProperty = true and bPublicProperty=false) or (DepthOfWork <1 and DepthOfWork<>0) or (bHandDig=true and bMachineDig=false and bDirectionalDrilling=false)) and FieldValue>0 and UtilityBillingCatID=1 and " & dateRange & " group by PrimaryID"
+            Changes = cnnServerConnection.SelectTable(query, True, False)
             ' The query runs before any update, so the report lists the tickets as they were
             ' billed before the change. Answering No leaves the data untouched.
             If MsgBox("Attention:: Do you wish to change the billing information for these tickets?" & vbNewLine & vbNewLine & " This will affect data.  Press 'No' to only get the report, Press 'Yes' to get the report and have the data changed.", vbYesNo) = vbYes Then ChangeMarks(Changes.Copy, "Water")
@@ -68,20 +68,20 @@ Partial Public Class frmRouteSheet
 
     Private Sub btnAuditFixMitator_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAuditFixHalton.Click
         'start btnAuditFixMitator_click sub
-        Dim d1 As String
-        Dim dw As String
+        Dim query As String
+        Dim dateRange As String
         Dim Changes As System.Data.DataTable
         Dim Report As ReportDocument
         Try
             Dim StartDate As DateTime = calStartDate.SelectedDate
             Dim EndDate As DateTime = calEndDate.SelectedDate
-            dw = " DateCompleted < '" & EndDate.Year & "-" & EndDate.Month & "-" & EndDate.Day & "  00:00:00'  and DateCompleted >= '" & StartDate.Year & "-" & StartDate.Month & "-" & StartDate.Day & "  00:00:00'"
+            dateRange = " DateCompleted < '" & EndDate.Year & "-" & EndDate.Month & "-" & EndDate.Day & "  00:00:00'  and DateCompleted >= '" & StartDate.Year & "-" & StartDate.Month & "-" & StartDate.Day & "  00:00:00'"
             ' Same selection as the water report, with a different utility ID. Any TypeOfWork
             ' containing "vacuum" also qualifies.
-            d1 = "SELECT AssignmentID,AuxiliaryDetailID,RequestNumber, PrimaryID,LocateAddress,DateCompleted, UtilityID, bPrivateProperty,bPublicProperty,bDirectionalDrilling, DepthOfWork, bHandDig,bMachineDig,TypeOfWork, FieldValue as Units, concat(FirstName,' ',LastName) as Locator FROM `tbCompletions_Assignments` " & _
+            query = "SELECT AssignmentID,AuxiliaryDetailID,RequestNumber, PrimaryID,LocateAddress,DateCompleted, UtilityID, bPrivateProperty,bPublicProperty,bDirectionalDrilling, DepthOfWork, bHandDig,bMachineDig,TypeOfWork, FieldValue as Units, concat(FirstName,' ',LastName) as Locator FROM `tbCompletions_Assignments` " & _
                     " inner join tbCompletions_Primary using(AssignmentID) inner join tbCompletions_AuxiliaryDetails using(PrimaryID) inner join tbCompletions_Billing using(AuxiliaryDetailID) inner join tbLogin_Users on tbCompletions_Primary.CompletingLocatorID = tbLogin_Users.UserID WHERE tbCompletions_AuxiliaryDetails.UtilityID = 39 and ((bPrivateProperty = true and bPublicProperty=false) or (DepthOfWork <1 and DepthOfWork<>0) or (bHandDig=true and bMachineDig=false and bDirectionalDrilling=false) or TypeOfWork like '%vacuum%') " & _
-                    " and FieldValue>0 and UtilityBillingCatID=1 and " & dw & " group by PrimaryID"
-            Changes = cnnServerConnection.SelectTable(d1, True, False)
+                    " and FieldValue>0 and UtilityBillingCatID=1 and " & dateRange & " group by PrimaryID"
+            Changes = cnnServerConnection.SelectTable(query, True, False)
             ' The utility label passed here appears in each log entry's text.
             If MsgBox("Attention:: Do you wish to change the billing information for these tickets?" & vbNewLine & vbNewLine & " This will affect data.  Press 'No' to only get the report, Press 'Yes' to get the report and have the data changed.", vbYesNo) = vbYes Then ChangeMarks(Changes.Copy, "Waste Water")
             If IsNothing(Changes) = False Then
@@ -111,14 +111,14 @@ Partial Public Class frmRouteSheet
         'start ChangeMarks sub
         Dim aID As Long
         Dim FCquery As String
-        Dim insertQuery As String
+        Dim zeroQuery As String
         Try
             ' The updates run without a transaction. A failure stops the loop, and rows already
             ' handled keep their changes and log entries.
             For Each r As DataRow In data.Rows
                 aID = r.Item("AuxiliaryDetailID")
-                insertQuery = "Update tbCompletions_Billing set FieldValue=0 where UtilityBillingCatID=1 and AuxiliaryDetailID=" & aID
-                cnnServerConnection.ExecuteNonQuery(insertQuery)
+                zeroQuery = "Update tbCompletions_Billing set FieldValue=0 where UtilityBillingCatID=1 and AuxiliaryDetailID=" & aID
+                cnnServerConnection.ExecuteNonQuery(zeroQuery)
                 FCquery = "Update tbCompletions_Billing set FieldValue=1 where UtilityBillingCatID=3 and AuxiliaryDetailID=" & aID
                 cnnServerConnection.ExecuteNonQuery(FCquery)
                 CreateNewAutolog(CInt(r.Item("AssignmentID")), 848779, 59, "Changed Mitator " & UtilityString & " main to Field Clear", Now, False)

@@ -5,7 +5,7 @@ Public Class frmRuralvsUrban
     ''' Holds every checkbox toggled since load. A box toggled twice appears twice, which is
     ''' harmless because each update writes the box's current state.
     ''' </summary>
-    Dim ChangedCombos As New Collection
+    Dim ChangedCheckBoxes As New Collection
 
     Private Sub frmRuralvsUrban_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
@@ -65,7 +65,7 @@ Public Class frmRuralvsUrban
         End Try
     End Sub
     Private Sub CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        ChangedCombos.Add(sender)
+        ChangedCheckBoxes.Add(sender)
     End Sub
     Private Sub btnExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
         Me.Close()
@@ -80,7 +80,7 @@ Public Class frmRuralvsUrban
 
             ' Updates run one by one without a transaction. If one fails, earlier rows stay saved
             ' and the form stays open.
-            For Each chk As CheckBox In ChangedCombos
+            For Each chk As CheckBox In ChangedCheckBoxes
 
                 Dim sql As String = "Update IncentiveMapReferences set isRural=@isRural where MapReferenceID=@MapReferenceID"
                 Dim cmd As New MySql.Data.MySqlClient.MySqlCommand(sql, conn)

@@ -108,11 +108,11 @@ Public Class frmSoldaliaOEBReport
             Dim totalSeven As Integer = 0
             Dim totalAbove8 As Integer = 0
             Dim totalNumberOfEmergencies As Long
-            For Each requestNumber As DataRow In data.Tables(0).Rows
+            For Each differenceRow As DataRow In data.Tables(0).Rows
                 Dim diff As Integer = 0
                 Dim numRequests As Long = 0
-                numRequests = CLng(requestNumber.Item("NumRequests"))
-                diff = CInt(requestNumber.Item("Difference"))
+                numRequests = CLng(differenceRow.Item("NumRequests"))
+                diff = CInt(differenceRow.Item("Difference"))
                 Select Case diff
                     Case Is < 0 'Add up the negative days into day 0.  If there are problems with completions, this is the only way to handle them.
                         totalZero = totalZero + numRequests

@@ -148,23 +148,23 @@ Public Class frmTimeLogTabs
             'Standby to locate 55
             'Non Bill adjustment 56
 
-            Dim thisdate As DateTime = New DateTime(datePayrollAdjustment.Value.Year, datePayrollAdjustment.Value.Month, datePayrollAdjustment.Value.Day, 12, 0, 0)
+            Dim adjustmentStart As DateTime = New DateTime(datePayrollAdjustment.Value.Year, datePayrollAdjustment.Value.Month, datePayrollAdjustment.Value.Day, 12, 0, 0)
             ' Empty or non-numeric text throws here into the Catch, and nothing is inserted.
             ' Fractions of a minute are rounded by the Integer conversion.
             Dim myMinutes As Integer = txtPayrollHours.Text * 60
-            Dim mysql3 As DateTime = New DateTime(datePayrollAdjustment.Value.Year, datePayrollAdjustment.Value.Month, datePayrollAdjustment.Value.Day, 12, 0, 0)
-            mysql3 = DateAdd(DateInterval.Minute, myMinutes, mysql3)
+            Dim adjustmentEnd As DateTime = New DateTime(datePayrollAdjustment.Value.Year, datePayrollAdjustment.Value.Month, datePayrollAdjustment.Value.Day, 12, 0, 0)
+            adjustmentEnd = DateAdd(DateInterval.Minute, myMinutes, adjustmentEnd)
             Dim cb As New ComboItem
             ' With no locator selected, cb is Nothing and cb.ID throws before any insert.
             cb = cbLocators.SelectedItem
-            Dim myitem As Integer
+            Dim serviceItemID As Integer
             If radioBillable.Checked = True Then
-                myitem = 55
+                serviceItemID = 55
             Else
-                myitem = 56
+                serviceItemID = 56
             End If
             ' RequestNumber '0' and no AssignmentID keep this entry off any job.
-            Dim sql As String = "Insert into TimeLogs (StartDate,EndDate,RequestNumber,Comments,UserID) values ('" & cnnServerConnection.ConvertDateAndTime(thisdate) & "','" & cnnServerConnection.ConvertDateAndTime(mysql3) & "','0',?Comments," & cb.ID & ")"
+            Dim sql As String = "Insert into TimeLogs (StartDate,EndDate,RequestNumber,Comments,UserID) values ('" & cnnServerConnection.ConvertDateAndTime(adjustmentStart) & "','" & cnnServerConnection.ConvertDateAndTime(adjustmentEnd) & "','0',?Comments," & cb.ID & ")"
             Dim command = New MySqlCommand(sql, cnn)
             command.Parameters.AddWithValue("?Comments", txtPayrollComments.Text.Replace("'", ""))
             command.ExecuteNonQuery()
@@ -176,7 +176,7 @@ Public Class frmTimeLogTabs
 
             ' The two inserts share no transaction. If this one fails, the TimeLogs row above
             ' remains.
-            sql = "Insert into TimeLog_ServiceItems (TimeLogID,ServiceItemID) values (" & insertid & "," & myitem & ")"
+            sql = "Insert into TimeLog_ServiceItems (TimeLogID,ServiceItemID) values (" & insertid & "," & serviceItemID & ")"
             Dim command3 = New MySqlCommand(sql, cnn)
             command3.ExecuteNonQuery()
 

@@ -46,22 +46,22 @@ Public Class frmTimeLogger
     Private Sub btnFuture_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFuture.Click
         Try
             StartDay = StartDay.AddDays(1)
-            Dim emaciated As Day = FlowLayoutPanel1.Controls(0)
-            Dim Fat As Day = FlowLayoutPanel1.Controls(FlowLayoutPanel1.Controls.Count - 1)
+            Dim firstDay As Day = FlowLayoutPanel1.Controls(0)
+            Dim lastDay As Day = FlowLayoutPanel1.Controls(FlowLayoutPanel1.Controls.Count - 1)
 
             ' Mirror of btnPast: when the strip reaches today again, two panels go in and one
             ' comes out.
-            If emaciated.MyDate > Now Then
-                Dim NewDay As New Day(Fat.MyDate.AddDays(1))
+            If firstDay.MyDate > Now Then
+                Dim NewDay As New Day(lastDay.MyDate.AddDays(1))
                 FlowLayoutPanel1.Controls.Add(NewDay)
             Else
                 'if you are already in the past
-                Dim NewDay As New Day(Fat.MyDate.AddDays(1))
+                Dim NewDay As New Day(lastDay.MyDate.AddDays(1))
                 FlowLayoutPanel1.Controls.Add(NewDay)
 
                 'conditionally add one more
-                If Fat.MyDate.AddDays(1) > Now Then
-                    Dim NewToday As New Day(Fat.MyDate.AddDays(2))
+                If lastDay.MyDate.AddDays(1) > Now Then
+                    Dim NewToday As New Day(lastDay.MyDate.AddDays(2))
                     FlowLayoutPanel1.Controls.Add(NewToday)
                 End If
             End If

@@ -22,19 +22,19 @@ Public Class frmUtilitySplitOptions
             Dim curUtilityID = UtilityIDs(i)
 
 
-            Dim myObj As New CheckBox
+            Dim utilityCheckBox As New CheckBox
             ' The ID is stored as the control's Name. getUtilityIDsSelected turns it back into an
             ' Integer.
-            myObj.Name = curUtilityID
-            myObj.Text = curName
-            utilityCheckedListBox.Controls.Add(myObj)
-            myObj.AutoSize = True
+            utilityCheckBox.Name = curUtilityID
+            utilityCheckBox.Text = curName
+            utilityCheckedListBox.Controls.Add(utilityCheckBox)
+            utilityCheckBox.AutoSize = True
             ' Boxes stack downward, one font height plus 5 pixels apart. With a 13-pixel font, the
             ' third box (Count 2) sits at y = 5 + 2*18 = 41.
-            myObj.Location = New System.Drawing.Point(6, 5 + checkBoxes.Count * (Control.DefaultFont.Height + 5))
-            myObj.TabIndex = checkBoxes.Count
-            myObj.UseVisualStyleBackColor = True
-            checkBoxes.Add(myObj)
+            utilityCheckBox.Location = New System.Drawing.Point(6, 5 + checkBoxes.Count * (Control.DefaultFont.Height + 5))
+            utilityCheckBox.TabIndex = checkBoxes.Count
+            utilityCheckBox.UseVisualStyleBackColor = True
+            checkBoxes.Add(utilityCheckBox)
         Next
     End Sub
 
