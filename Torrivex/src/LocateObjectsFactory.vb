@@ -287,7 +287,7 @@ Public Class LocateObjectsFactory
     End Function
     'Given a table find the record for an ID, then using the RecordFields construct a matching collection of 
     'Data fields, it is assumed that ID is the primary key to the table
-    Public Shared Function LoadSubCollection3(ByVal ID As Integer, ByVal TableName As String, ByVal ParentKeyName As String, ByVal ChildKeyName As String, ByVal ClassName As String, ByRef SubCollection As Collection, ByRef categoryList As ArrayList, ByRef subCategoryList As ArrayList, Optional ByRef DBconnection As IVelviDexDB = Nothing, Optional ByRef ds As DataSet = Nothing) As Boolean
+    Public Shared Function LoadCommonDetailsSubCollection(ByVal ID As Integer, ByVal TableName As String, ByVal ParentKeyName As String, ByVal ChildKeyName As String, ByVal ClassName As String, ByRef SubCollection As Collection, ByRef categoryList As ArrayList, ByRef subCategoryList As ArrayList, Optional ByRef DBconnection As IVelviDexDB = Nothing, Optional ByRef ds As DataSet = Nothing) As Boolean
 
         Try
             Dim sqlcmd As String = "SELECT tbAdmin_PrimaryDetailFields.PrimaryDetailsFieldID as PrimaryDetailsFieldID, tbAdmin_PrimaryDetailsCategories.Title as Title, " &
@@ -335,7 +335,7 @@ Public Class LocateObjectsFactory
     End Function
     'Given a table find the record for an ID, then using the RecordFields construct a matching collection of 
     'Data fields, it is assumed that ID is the primary key to the table
-    Public Shared Function LoadSubCollection4(ByVal ID As Integer, ByVal TableName As String, ByVal ParentKeyName As String, ByVal ChildKeyName As String, ByVal ClassName As String, ByRef SubCollection As Collection, ByRef categoryList As ArrayList, ByRef subCategoryList As ArrayList, Optional ByRef DBconnection As IVelviDexDB = Nothing, Optional ByRef ds As DataSet = Nothing) As Boolean
+    Public Shared Function LoadPrimaryDetailsSubCollection(ByVal ID As Integer, ByVal TableName As String, ByVal ParentKeyName As String, ByVal ChildKeyName As String, ByVal ClassName As String, ByRef SubCollection As Collection, ByRef categoryList As ArrayList, ByRef subCategoryList As ArrayList, Optional ByRef DBconnection As IVelviDexDB = Nothing, Optional ByRef ds As DataSet = Nothing) As Boolean
 
         Try
             ' DISTINCT collapses rows that the UtilityType join would otherwise repeat for the
@@ -383,7 +383,7 @@ Public Class LocateObjectsFactory
     End Function
     'Given a table find the record for an ID, then using the RecordFields construct a matching collection of 
     'Data fields, it is assumed that ID is the primary key to the table
-    Public Shared Function LoadSubCollection5(ByVal ID As Integer, ByVal TableName As String, ByVal ParentKeyName As String, ByVal ChildKeyName As String, ByVal ClassName As String, ByRef SubCollection As Collection, ByRef categoryList As ArrayList, ByRef subCategoryList As ArrayList, Optional ByRef DBconnection As IVelviDexDB = Nothing, Optional ByRef ds As DataSet = Nothing) As Boolean
+    Public Shared Function LoadAuxiliaryDetailsSubCollection(ByVal ID As Integer, ByVal TableName As String, ByVal ParentKeyName As String, ByVal ChildKeyName As String, ByVal ClassName As String, ByRef SubCollection As Collection, ByRef categoryList As ArrayList, ByRef subCategoryList As ArrayList, Optional ByRef DBconnection As IVelviDexDB = Nothing, Optional ByRef ds As DataSet = Nothing) As Boolean
 
         Try
             Dim sqlcmd As String = "select * from " & TableName & " where " & ParentKeyName & "=" & ID

@@ -493,9 +493,9 @@ Friend Class Primary
         ' ClearAll empties the category lists passed to the loaders below, so a reload starts from
         ' empty lists.
         ClearAll()
-        Success = LoadSubCollection4(ID, "tbCompletions_PrimaryDetails", "PrimaryID", "PrimaryDetailID", "PrimaryDetail", primaryDetailsCollection, primaryDetailsCategoryList, primaryDetailsSubCategoryList, Nothing, Data)
-        Success = LoadSubCollection3(ID, "tbCompletions_CommonDetails", "PrimaryID", "CommonDetailID", "CommonDetail", commonDetailsCollection, commonDetailsCategoryList, commonDetailsSubCategoryList, Nothing, Data)
-        Success = LoadSubCollection5(ID, "tbCompletions_AuxiliaryDetails", "PrimaryID", "AuxiliaryDetailID", "AuxiliaryDetail", auxiliaryDetailsCollection, billingCategoryList, billingSubCategoryList, Nothing, Data)
+        Success = LoadPrimaryDetailsSubCollection(ID, "tbCompletions_PrimaryDetails", "PrimaryID", "PrimaryDetailID", "PrimaryDetail", primaryDetailsCollection, primaryDetailsCategoryList, primaryDetailsSubCategoryList, Nothing, Data)
+        Success = LoadCommonDetailsSubCollection(ID, "tbCompletions_CommonDetails", "PrimaryID", "CommonDetailID", "CommonDetail", commonDetailsCollection, commonDetailsCategoryList, commonDetailsSubCategoryList, Nothing, Data)
+        Success = LoadAuxiliaryDetailsSubCollection(ID, "tbCompletions_AuxiliaryDetails", "PrimaryID", "AuxiliaryDetailID", "AuxiliaryDetail", auxiliaryDetailsCollection, billingCategoryList, billingSubCategoryList, Nothing, Data)
 
         AssignmentDrawings.ClearAll()
         ' Drawings are loaded only for user category 1. Other users keep an empty drawing
@@ -710,7 +710,7 @@ Err:
             ' mirrors the database.
             Me.ClearBilling()
             auxiliaryDetailsCollection = New Collection
-            Success = LoadSubCollection5(GetFieldValue("PrimaryID"), "tbCompletions_AuxiliaryDetails", "PrimaryID", "AuxiliaryDetailID", "AuxiliaryDetail", auxiliaryDetailsCollection, billingCategoryList, billingSubCategoryList, Nothing, Nothing)
+            Success = LoadAuxiliaryDetailsSubCollection(GetFieldValue("PrimaryID"), "tbCompletions_AuxiliaryDetails", "PrimaryID", "AuxiliaryDetailID", "AuxiliaryDetail", auxiliaryDetailsCollection, billingCategoryList, billingSubCategoryList, Nothing, Nothing)
         Catch ex As Exception
             MsgBox("Error reintizialing the collections after utility addition.  " & vbCrLf & Err.Description, MsgBoxStyle.Critical, "ERROR ADDING DRAWING")
         End Try
@@ -773,10 +773,10 @@ Err:
             ' The refusal branch also reaches this reload and returns True.
             Me.ClearBilling()
             auxiliaryDetailsCollection = New Collection
-            Success = LoadSubCollection5(GetFieldValue("PrimaryID"), "tbCompletions_AuxiliaryDetails", "PrimaryID", "AuxiliaryDetailID", "AuxiliaryDetail", auxiliaryDetailsCollection, billingCategoryList, billingSubCategoryList, Nothing, Nothing)
+            Success = LoadAuxiliaryDetailsSubCollection(GetFieldValue("PrimaryID"), "tbCompletions_AuxiliaryDetails", "PrimaryID", "AuxiliaryDetailID", "AuxiliaryDetail", auxiliaryDetailsCollection, billingCategoryList, billingSubCategoryList, Nothing, Nothing)
 
             primaryDetailsCollection = New Collection
-            Success = LoadSubCollection4(GetFieldValue("PrimaryID"), "tbCompletions_PrimaryDetails", "PrimaryID", "PrimaryDetailID", "PrimaryDetail", primaryDetailsCollection, primaryDetailsCategoryList, primaryDetailsSubCategoryList, Nothing, Nothing)
+            Success = LoadPrimaryDetailsSubCollection(GetFieldValue("PrimaryID"), "tbCompletions_PrimaryDetails", "PrimaryID", "PrimaryDetailID", "PrimaryDetail", primaryDetailsCollection, primaryDetailsCategoryList, primaryDetailsSubCategoryList, Nothing, Nothing)
 
             Return True
         Catch ex As Exception
@@ -846,10 +846,10 @@ Err:
             Me.ClearBilling()
             auxiliaryDetailsCollection = New Collection
             primaryDetailsCollection = New Collection
-            Success = LoadSubCollection5(GetFieldValue("PrimaryID"), "tbCompletions_AuxiliaryDetails", "PrimaryID", "AuxiliaryDetailID", "AuxiliaryDetail", auxiliaryDetailsCollection, billingCategoryList, billingSubCategoryList, Nothing, Nothing)
+            Success = LoadAuxiliaryDetailsSubCollection(GetFieldValue("PrimaryID"), "tbCompletions_AuxiliaryDetails", "PrimaryID", "AuxiliaryDetailID", "AuxiliaryDetail", auxiliaryDetailsCollection, billingCategoryList, billingSubCategoryList, Nothing, Nothing)
 
             primaryDetailsCollection = New Collection
-            Success = LoadSubCollection4(GetFieldValue("PrimaryID"), "tbCompletions_PrimaryDetails", "PrimaryID", "PrimaryDetailID", "PrimaryDetail", primaryDetailsCollection, primaryDetailsCategoryList, primaryDetailsSubCategoryList, Nothing, Nothing)
+            Success = LoadPrimaryDetailsSubCollection(GetFieldValue("PrimaryID"), "tbCompletions_PrimaryDetails", "PrimaryID", "PrimaryDetailID", "PrimaryDetail", primaryDetailsCollection, primaryDetailsCategoryList, primaryDetailsSubCategoryList, Nothing, Nothing)
 
             Return True
         Catch ex As Exception
