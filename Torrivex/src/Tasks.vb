@@ -20,7 +20,7 @@ Public Class Tasks
             End If
             incidentIDs = "AssignmentID in (" & incidentIDs.Substring(0, incidentIDs.Length - 1) & ")"
 
-            Dim dtTasks As New DataTable
+            Dim dtTasks As DataTable
 
             dtTasks = Databases.LocalTimeDB.SelectTable("Tasks", incidentIDs)
             For Each drTask As DataRow In dtTasks.Rows

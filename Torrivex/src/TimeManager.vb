@@ -210,7 +210,7 @@ Public Class TimeManager
 
             Init()
 
-            Dim dt As New DataTable
+            Dim dt As DataTable
             ' Rows are ordered by StartDate, so on overlap the earlier-starting log keeps the
             ' shared blocks.
             dt = Databases.LocalTimeDB.SelectTable("TimeLogs", " UserID=" & UserID & " and StartDate like '" & Databases.LocalTimeDB.ConvertDateOnly(Me.MyDay.MyDate) & "%' order by StartDate")

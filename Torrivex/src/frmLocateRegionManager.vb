@@ -50,7 +50,7 @@ Public Class frmLocateRegionManager
     ''' </summary>
     Private Sub cbSelectRegion_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbSelectRegion.SelectedIndexChanged
         Try
-            Dim comboItem = New ComboItem
+            Dim comboItem As ComboItem
             comboItem = CType(cbSelectRegion.SelectedItem, ComboItem)
             Dim ID As Integer = comboItem.ID
             Dim Name = comboItem.name
@@ -99,7 +99,7 @@ Public Class frmLocateRegionManager
             Exit Sub
         End If
 
-        Dim comboItem As ComboItem = New ComboItem
+        Dim comboItem As ComboItem
         comboItem = CType(cbSelectRegion.SelectedItem, ComboItem)
         Dim RegionID As Integer
         If Not IsNothing(comboItem) Then

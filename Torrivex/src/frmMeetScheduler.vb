@@ -345,7 +345,6 @@ Partial Public Class frmMeetScheduler
             ' Populate ignores the time part of both picked dates.
             StartDate = calStartDate.SelectedDate
             EndDate = calEndDate.SelectedDate
-            SelectedComboItem = New ComboItem
 
             'Gets the selected locator and generates the where clause to filter the request with just that locator.
             SelectedComboItem = CType(cbLocators.SelectedItem, ComboItem)

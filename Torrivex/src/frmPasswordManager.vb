@@ -60,7 +60,7 @@ line50:
                 PasswordText = GetMd5Hash(md5Hash, Password.Text)
             End If
 
-            Dim ComboItem As New ComboItem
+            Dim ComboItem As ComboItem
             ComboItem = UserCategoryID.SelectedItem
 
             SQL = "update tbLogin_Users set UserCategoryID=" & ComboItem.ID & ",Password='" & Replace(PasswordText, "'", "''") & _

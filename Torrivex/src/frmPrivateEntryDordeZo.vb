@@ -162,12 +162,12 @@ Friend Class frmPrivateEntryDordeZo
         Try
 
             customerID = String.Empty
-            Dim cust As New ComboItem
+            Dim cust As ComboItem
             cust = cbCustomerID.SelectedItem
             customerID = cust.ID
 
 
-            Dim excavator As New ComboItem
+            Dim excavator As ComboItem
             Dim excavatorID As String = String.Empty
             excavator = cbExcavatorID.SelectedItem
             excavatorID = excavator.ID
@@ -175,7 +175,7 @@ Friend Class frmPrivateEntryDordeZo
             'Region
             Dim regionID As String = String.Empty
             Dim regionName As String = String.Empty
-            Dim region As New ComboItem
+            Dim region As ComboItem
             region = cbRegion.SelectedItem
             regionID = region.ID
             regionName = region.Name
@@ -183,7 +183,7 @@ Friend Class frmPrivateEntryDordeZo
             'SubRegion
             Dim subRegionID As String = String.Empty
             Dim subRegionName As String = String.Empty
-            Dim sregion As New ComboItem
+            Dim sregion As ComboItem
             sregion = cbSubRegion.SelectedItem
             subRegionID = sregion.ID
             subRegionName = sregion.Name
@@ -503,7 +503,7 @@ Friend Class frmPrivateEntryDordeZo
     Private Sub cbExcavatorID_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbExcavatorID.SelectedIndexChanged
 
         Try
-            Dim Excavator As New ComboItem()
+            Dim Excavator As ComboItem
             Excavator = cbExcavatorID.SelectedItem
             Dim Counter As Long = 0
 
@@ -598,7 +598,7 @@ Friend Class frmPrivateEntryDordeZo
 
     Private Sub cbRegion_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbRegion.SelectedIndexChanged
         Try
-            Dim regionCombo As ComboItem = New ComboItem()
+            Dim regionCombo As ComboItem
 
             regionCombo = cbRegion.SelectedItem
 

@@ -129,7 +129,7 @@ Public Class frmReports
     Private Sub LoadReports(ByVal ReportCategory As Integer, Optional ByVal AccessLevel As Integer = 1)
         Dim report As IReport
         Dim repsource As New ReportSource(cnn)
-        Dim lrep As New Collection
+        Dim lrep As Collection
         Dim topcord As Integer
 
         lrep = repsource.GetList(ReportCategory, AccessLevel)

@@ -154,7 +154,7 @@ Public Class frmTimeLogTabs
             Dim myMinutes As Integer = txtPayrollHours.Text * 60
             Dim adjustmentEnd As DateTime = New DateTime(datePayrollAdjustment.Value.Year, datePayrollAdjustment.Value.Month, datePayrollAdjustment.Value.Day, 12, 0, 0)
             adjustmentEnd = DateAdd(DateInterval.Minute, myMinutes, adjustmentEnd)
-            Dim cb As New ComboItem
+            Dim cb As ComboItem
             ' With no locator selected, cb is Nothing and cb.ID throws before any insert.
             cb = cbLocators.SelectedItem
             Dim serviceItemID As Integer

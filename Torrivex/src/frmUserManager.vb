@@ -51,7 +51,7 @@ Public Class frmUserManager
 
         Try
             ' Not the most obvious way to do it but seems to work!
-            Dim resultItem As New ComboItem
+            Dim resultItem As ComboItem
             resultItem = lstEmployee.SelectedItem
 
             strEmp = "SELECT *    " & _

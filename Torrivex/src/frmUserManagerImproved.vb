@@ -108,7 +108,7 @@ Public Class frmUserManagerImproved
 
     Private Sub PopulateGrid(ByVal sql As String, Optional ByVal ReloadData As Boolean = True)
         Dim dbres As DBResult
-        Dim temptable As New DataTable
+        Dim temptable As DataTable
 
         If ReloadData = True Then
             ' Loads every non-system account, archived or not. Archive and search filters are

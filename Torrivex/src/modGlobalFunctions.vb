@@ -674,7 +674,7 @@ Module modGlobalFunctions
             Dim i As Integer
             For i = 0 To cb.Items.Count - 1
 
-                Dim li As New ComboItem
+                Dim li As ComboItem
                 If TypeOf cb.Items(i) Is String Then Continue For
 
                 li = CType(cb.Items.Item(i), ComboItem)
