@@ -275,7 +275,7 @@ Friend Class frmMain
             End If
             sqlstr = "Select * from tbAdmin_ClearOptions where UserCategoryID " & operator1 & 1
 
-            dt = CType(cnn.SelectTable(sqlstr, True, False), DataTable)
+            dt = cnn.SelectTable(sqlstr, True, False)
             MyClearOptions.Clear()
             For Each dr As DataRow In dt.Rows
 
@@ -1539,7 +1539,7 @@ Friend Class frmMain
 
                 ''Go through all the current assignments
                 Dim dtable As DataTable
-                dtable = CType(cnn.SelectTable("Select * from tbCompletions_Assignments", True, False), DataTable)
+                dtable = cnn.SelectTable("Select * from tbCompletions_Assignments", True, False)
                 For Each dr As DataRow In dtable.Rows
                     sSQL = sSQL & " and AssignmentID <> " & dr("AssignmentID")
                 Next
@@ -2011,7 +2011,7 @@ Friend Class frmMain
 
                     Dim dt As DataTable
                     sqlStr = "Select * from tbAdmin_XSDFields "
-                    dt = CType(cnn.SelectTable(sqlStr, True, False), DataTable)
+                    dt = cnn.SelectTable(sqlStr, True, False)
 
                     If Not IsNothing(dt) AndAlso dt.Rows.Count > 0 Then
                         cmdUpload_Click(Me, New System.EventArgs)

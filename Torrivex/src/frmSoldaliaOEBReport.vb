@@ -153,15 +153,15 @@ Public Class frmSoldaliaOEBReport
             totalNumberOfEmergencies = GetEmergencyCount()
             Dim row As DataRow = newtotals.NewRow
             row.Item("Emergencies") = totalNumberOfEmergencies
-            row.Item("Zero") = CInt(totalZero)
-            row.Item("One") = CInt(totalOne)
-            row.Item("Two") = CInt(totalTwo)
-            row.Item("Three") = CInt(totalThree)
-            row.Item("Four") = CInt(totalFour)
-            row.Item("Five") = CInt(totalFive)
-            row.Item("Six") = CInt(totalSix)
-            row.Item("Seven") = CInt(totalSeven)
-            row.Item("EightPlus") = CInt(totalAbove8)
+            row.Item("Zero") = totalZero
+            row.Item("One") = totalOne
+            row.Item("Two") = totalTwo
+            row.Item("Three") = totalThree
+            row.Item("Four") = totalFour
+            row.Item("Five") = totalFive
+            row.Item("Six") = totalSix
+            row.Item("Seven") = totalSeven
+            row.Item("EightPlus") = totalAbove8
             row.Item("Month") = StrMonth & "-" & Year.ToString()
             newtotals.Rows.Add(row)
             Return newtotals
