@@ -105,8 +105,7 @@ ERR_HANDLING:
         ' Records not flagged UPDATED report success without touching the database.
         If CBool(GetFieldValue("UPDATED")) Then
             ' The select names only PrimaryDetailID and FieldValue.
-            Dim updated As Boolean = LocateObjectsFactory.UpdateFieldColectionFromSQL(" Select tbCompletions_PrimaryDetails.PrimaryDetailID,  tbCompletions_PrimaryDetails.FieldValue from tbCompletions_PrimaryDetails ", "tbCompletions_PrimaryDetails", "PrimaryDetailID", Fields)
-            Return updated
+            Return LocateObjectsFactory.UpdateFieldColectionFromSQL(" Select tbCompletions_PrimaryDetails.PrimaryDetailID,  tbCompletions_PrimaryDetails.FieldValue from tbCompletions_PrimaryDetails ", "tbCompletions_PrimaryDetails", "PrimaryDetailID", Fields)
         Else
             Return True
         End If

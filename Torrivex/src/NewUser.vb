@@ -18,7 +18,7 @@ Public Class NewUser
         ' clause.
         If ListOfChangesToEnact.Count > 0 Then
             For Each command As String In ListOfChangesToEnact
-                Dim didWork = cnnServerConnection.ExecuteNonQuery(command & " Where UserID = " & UserID)
+                cnnServerConnection.ExecuteNonQuery(command & " Where UserID = " & UserID)
             Next
             ' Cleared so that the next Commit does not run these commands again.
             ListOfChangesToEnact.Clear()

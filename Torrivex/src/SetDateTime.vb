@@ -32,7 +32,6 @@ Public Class SetDateTime
         Dim cnnServerConnection As New MySql.Data.MySqlClient.MySqlConnection(GetConnectionString(ConnectionType.Server))
         Dim stUpdateTime As SYSTEMTIME
         Dim dtmSetDateTime As Date
-        Dim blnOperationOutcome As Boolean
 
         Try
             ' now() returns the server's local time and SetLocalTime expects local time, so no
@@ -51,8 +50,7 @@ Public Class SetDateTime
                 .Month = dtmSetDateTime.Month
                 .Year = dtmSetDateTime.Year
             End With
-            blnOperationOutcome = SetLocalTime(stUpdateTime)
-            Return blnOperationOutcome
+            Return SetLocalTime(stUpdateTime)
         Catch excError As Exception
             If GetDebugMode() = DebugModeTypes.reportError Then ReportError(excError, "UpdateSystemTime: System was unable to complete the operation", "ERROR IN UpdateSystemTime")
             ' Any exception returns False, and the Finally still closes the connection.

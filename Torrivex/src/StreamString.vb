@@ -61,7 +61,6 @@ Public Class StreamString
 
     Public Function byteArrayToImage(byteArrayIn As Byte()) As Image
         Dim ms As New MemoryStream(byteArrayIn)
-        Dim returnImage As Image = Image.FromStream(ms)
-        Return returnImage
+        Return Image.FromStream(ms)
     End Function
 End Class

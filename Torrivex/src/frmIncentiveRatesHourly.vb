@@ -83,10 +83,8 @@ Public Class frmIncentiveRatesHourly
 
     Private Sub cmdAccept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAccept.Click
 
-        Dim bolRetVal As Boolean = UpdateIncentiveRates()
-
         ' The form closes only after a full save; on failure it stays open with the edits intact.
-        If bolRetVal Then
+        If UpdateIncentiveRates() Then
             frmMain.DefInstance.Show()
             Me.Dispose()
         Else

@@ -95,7 +95,7 @@ Public Class frmLocateRegionManager
         Dim validate As String = ValidateRegionForm()
 
         If Not String.IsNullOrEmpty(validate) Then
-            Dim msgResult As MsgBoxResult = MsgBox("Please correct the following error(s) " & vbNewLine & vbNewLine & validate, MsgBoxStyle.Critical)
+            MsgBox("Please correct the following error(s) " & vbNewLine & vbNewLine & validate, MsgBoxStyle.Critical)
             Exit Sub
         End If
 
@@ -135,7 +135,6 @@ Public Class frmLocateRegionManager
     End Sub
 
     Private Function UpdateRegion(ByVal RegionID As Integer) As Boolean
-        Dim SQLQuery As String = String.Empty
         Dim Result As Boolean = False
         Try
             ' An empty municipality on a known region saves nothing.

@@ -87,7 +87,6 @@ Public Class frmLocatorOverview
     End Sub
     Private Function PopulateGrid(ByVal grid As CustomDataGridView, ByVal whereClause As String, ByVal orderbyClause As String, Optional ByVal selectedTickets As ArrayList = Nothing) As DataTable
         Try
-            Dim count As Integer = 0
             'This handles extra user customizable columns.
             Dim sExtraColumns As String = ""
             ' A missing setting key counts as off. Setting 19 = 1 adds InternalMapRef and 83 = 1
@@ -261,9 +260,6 @@ Public Class frmLocatorOverview
             ' whenever UserID changes.
             Dim locateSummaryTableQuery As String = "SELECT bSiteMeetRequired,tbLogin_Users.UserID, tbLogin_Users.FirstName,tbLogin_Users.LastName, tbCompletions_Assignments.AssignmentID, tbCompletions_Assignments.CallTypeID, tbCompletions_Assignments.ExcavationDate, tbCompletions_Assignments.AppointmentDate  FROM tbLogin_Users inner JOIN tbCompletions_Assignments ON tbLogin_Users.UserID = tbCompletions_Assignments.CurrentLocatorID  INNER JOIN tbAdmin_RegionList ON tbAdmin_RegionList.RegionID = tbCompletions_Assignments.RegionID inner join tbCompletions_Primary on tbCompletions_Assignments.AssignmentID = tbCompletions_Primary.AssignmentID where tbCompletions_Primary.Archived = 0 and ExcavatorID<>0 " & _
                 "ORDER BY LastName, tbLogin_Users.UserID"
-            Dim locateSummaryTable As New DataTable
-            locateSummaryTable.Columns.Add("Column1", System.Type.GetType("System.String"))
-            locateSummaryTable.Columns.Add("Column2", System.Type.GetType("System.String"))
             assignmentRows = cnn.SelectTable(locateSummaryTableQuery, True, False)
             ' -1 marks "no locator seen yet". The first data row replaces it with that row's
             ' UserID.

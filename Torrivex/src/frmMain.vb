@@ -51,8 +51,6 @@ Friend Class frmMain
     ''' and 3, reconnects, and re-evaluates the buttons for the new server state.
     ''' </summary>
     Private Sub cmdAdjustSystemOptions_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdAdjustSystemOptions.Click
-        Dim Index As Short = cmdAdjustSystemOptions.GetIndex(eventSender)
-
         frmOptions.DefInstance.ShowDialog()
         If frmOptions.DefInstance.WasDatabaseChanged Or frmOptions.DefInstance.WasDatabaseDocsChanged Then
 
@@ -94,14 +92,10 @@ Friend Class frmMain
     End Sub
 
     Private Sub cmdExit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdExit.Click
-        Dim Index As Short = cmdExit.GetIndex(eventSender)
-
         Me.Close()
     End Sub
 
     Private Sub cmdPrepareLocatorAssignments_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdPrepareLocatorAssignments.Click
-        Dim Index As Short = cmdPrepareLocatorAssignments.GetIndex(eventSender)
-
         frmCompletions.DefInstance.Show()
         fullExit = False
         Close()

@@ -472,8 +472,7 @@ Friend Class frmPrivateEntryDordeZo
             Dim privateLocateValidationString As String = ValidatePrivateLocateForm()
 
             If Not String.IsNullOrEmpty(privateLocateValidationString) Then
-                Dim answer As MsgBoxResult
-                answer = MsgBox("Please correct the following error(s) " & vbCrLf & vbCrLf & privateLocateValidationString, MsgBoxStyle.Critical)
+                MsgBox("Please correct the following error(s) " & vbCrLf & vbCrLf & privateLocateValidationString, MsgBoxStyle.Critical)
                 Exit Sub
             End If
 

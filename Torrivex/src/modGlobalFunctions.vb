@@ -68,8 +68,7 @@ Module modGlobalFunctions
         Try
             Dim ExcavatorID As Long = cnnServerConnection.SelectScalar("Select Code From tbAdmin_Excavators Join tbCompletions_Assignments Using (ExcavatorID) Where AssignmentID = " & AssignmentID, True, False)
             'Required parameters as of now: ExcavatorID, NNX.
-            Dim suggestedUser As Object = AutoDispatch.bd(ExcavatorID, NNX)
-            Return CLng(suggestedUser)
+            Return AutoDispatch.bd(ExcavatorID, NNX)
 
         Catch ex As Exception
             Return 0
