@@ -280,7 +280,7 @@ Public Class frmTimeLogTabs
             Dim dtFileID As New MySqlDataAdapter("Select DataFileID from PrivateInvoice where ID=" & InvoiceID, cnn)
             FileID = dtFileID.SelectCommand.ExecuteScalar
             ' No PrivateInvoice row makes ExecuteScalar return Nothing, which becomes 0. A row
-            ' created at 1415 also holds 0 until a document is linked.
+            ' created by CreateInvoiceID also holds 0 until a document is linked.
             If FileID = 0 Then Return Nothing
             Dim mystore As DBFile = New DBFile
             Dim myfiledata() As Byte = mystore.RetrieveFile("Select File from tbCompletions_Documents where DocumentID=" & FileID)
@@ -402,8 +402,8 @@ Public Class frmTimeLogTabs
         Dim cnn As New MySqlConnection(GetConnectionString(ConnectionType.Server))
         cnn.Open()
         Try
-            ' The document is found by a file name containing "<ID>.xml", so the name built at
-            ' 1521 must keep that form.
+            ' The document is found by a file name containing "<ID>.xml", so the name built in
+            ' btnSaveInvoice_Click must keep that form.
             Dim cmd As New MySqlCommand("update PrivateInvoice set DataFileID=(select DocumentID from tbCompletions_Documents where FileName like '%" & InvoiceID & ".xml%') where ID=" & InvoiceID, cnn)
             Dim da As New MySqlDataAdapter("select * from PrivateInvoice", cnn)
             da.UpdateCommand = cmd
@@ -787,7 +787,7 @@ Public Class frmTimeLogTabs
                 cnn = New MySqlConnection(GetConnectionString(ConnectionType.Server))
                 cnn.Open()
                 ' DocumentID 0 makes MySQL assign the next auto-increment value, unless the
-                ' server's SQL mode includes NO_AUTO_VALUE_ON_ZERO. The link at 1850 uses docID
+                ' server's SQL mode includes NO_AUTO_VALUE_ON_ZERO. The link below uses docID
                 ' directly, so this file name is never used to find the document.
                 Dim mySQL As String = "Insert into tbCompletions_Documents (DocumentID,CreationDate,Description,FileName,DocumentTypeID,RequestNumber,bFieldAdded) Values(0,NULL,'XML Worksheet','" & WorksheetID & ".xml',4,NULL,false)"
                 updatecommand = New MySqlCommand(mySQL, cnn)
