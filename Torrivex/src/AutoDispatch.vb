@@ -8,7 +8,7 @@ Public Class AutoDispatch
         End Try
     End Sub
 
-    Public Shared Function bd(ByVal ExcavatorOneCallCode As Long, ByVal NNX As String) As Integer
+    Public Shared Function SuggestedLocatorID(ByVal ExcavatorOneCallCode As Long, ByVal NNX As String) As Integer
         Try
             Dim LocatorIDCommand As String = "Select LocatorID from DispatchExcavator where ExcavatorCode=" & ExcavatorOneCallCode
             Dim thatLocatorID As Long = modGV.cnnServerConnection.SelectScalar(LocatorIDCommand, True, False)

@@ -526,7 +526,7 @@ Friend Class AuxiliaryDetail
         ' first load the collection of fields...this is just the fields that are associated with the record.  NOT THE VALUES!
         rVal = LocateObjectsFactory.LoadFieldColectionFromTable2(data, i, "tbCompletions_AuxiliaryDetails", "AuxiliaryDetailID", Fields)
 
-        rVal = LocateObjectsFactory.LoadSubCollection6(BillingRows, billingCollection, categoryList, subCategoryList, Nothing)
+        rVal = LocateObjectsFactory.LoadBillingSubCollection(BillingRows, billingCollection, categoryList, subCategoryList, Nothing)
         Exit Function
 
     ErrorHandler:

@@ -264,7 +264,7 @@ Public Class LocateObjectsFactory
         End Try
     End Function
 
-    Public Shared Function LoadSubCollection6(ByVal rows As Array, ByRef SubCollection As Collection, ByRef categoryList As ArrayList, ByRef subCategoryList As ArrayList, Optional ByRef DBconnection As IVelviDexDB = Nothing) As Boolean
+    Public Shared Function LoadBillingSubCollection(ByVal rows As Array, ByRef SubCollection As Collection, ByRef categoryList As ArrayList, ByRef subCategoryList As ArrayList, Optional ByRef DBconnection As IVelviDexDB = Nothing) As Boolean
         Try
             Dim Billing As Billing
             Dim count As Integer

@@ -162,7 +162,7 @@ Partial Public Class frmRouteSheet
                 ' Latitude goes in X and longitude in Y, so the boundary points must use the same
                 ' order. Casting to Single keeps about seven significant digits. A null Longitude
                 ' fails the cast and ends in the Catch.
-                If Not IsPointInPolygon4(boundaryArea, New PointF(CType(drow.Item("Latitude"), Single), CType(drow.Item("Longitude"), Single))) Then
+                If Not IsPointInPolygon(boundaryArea, New PointF(CType(drow.Item("Latitude"), Single), CType(drow.Item("Longitude"), Single))) Then
                     tb.Rows.Remove(drow)
                 End If
             Next

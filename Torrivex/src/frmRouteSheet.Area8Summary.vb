@@ -67,7 +67,7 @@ Partial Public Class frmRouteSheet
         For Each dr In dtCompletions.Select()
             ' Latitude goes in X and Longitude in Y; the polygon points must use the same order.
             Dim tempPoint As New PointF(dr.Item("Latitude"), dr.Item("Longitude"))
-            If IsPointInPolygon4(points, tempPoint) = False Then
+            If IsPointInPolygon(points, tempPoint) = False Then
                 dtCompletions.Rows.Remove(dr)
             End If
         Next

@@ -489,7 +489,7 @@ Partial Public Class frmRouteSheet
     ''' the left flips the result. Example: in the square (0,0),(2,0),(2,2),(0,2), the point (1,1)
     ''' crosses only the edge at x = 0, so the result is True.
     ''' </summary>
-    Public Shared Function IsPointInPolygon4(ByVal polygon() As System.Drawing.PointF, ByVal testPoint As System.Drawing.PointF) As Boolean
+    Public Shared Function IsPointInPolygon(ByVal polygon() As System.Drawing.PointF, ByVal testPoint As System.Drawing.PointF) As Boolean
         Try
             Dim result As Boolean = False
             ' j trails i, so the first edge checked is the closing edge from the last vertex back

@@ -68,7 +68,7 @@ Module modGlobalFunctions
         Try
             Dim ExcavatorID As Long = cnnServerConnection.SelectScalar("Select Code From tbAdmin_Excavators Join tbCompletions_Assignments Using (ExcavatorID) Where AssignmentID = " & AssignmentID, True, False)
             'Required parameters as of now: ExcavatorID, NNX.
-            Return AutoDispatch.bd(ExcavatorID, NNX)
+            Return AutoDispatch.SuggestedLocatorID(ExcavatorID, NNX)
 
         Catch ex As Exception
             Return 0
@@ -761,7 +761,7 @@ Module modGlobalFunctions
 
     End Function
 
-    Function IsPointInPolygon4(ByVal polygon As PointF(), ByVal testPoint As PointF) As Boolean
+    Function IsPointInPolygon(ByVal polygon As PointF(), ByVal testPoint As PointF) As Boolean
         Dim result As Boolean = False
         Dim j = polygon.Length() - 1
         For i As Integer = 0 To polygon.Length() - 1
