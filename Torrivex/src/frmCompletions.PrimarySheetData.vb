@@ -119,7 +119,7 @@ Partial Class frmCompletions
                 dr("PhoneNumber") = Assignment.GetFieldValue("PhoneNumber") & Assignment.GetFieldValue("PhoneExtension")
                 dr("FaxNumber") = Assignment.GetFieldValue("FaxNumber")
                 If Not (IsDBNull(Assignment.GetFieldValue("AppointmentDate")) Or Assignment.GetFieldValue("AppointmentDate") = String.Empty) Then
-                    dr("AppointmentDate") = Assignment.GetFieldValue("AppointmentDate")
+                    dr("AppointmentDate") = CStr(Assignment.GetFieldValue("AppointmentDate"))
                 End If
 
                 ' CDbl accepts the flag whether it arrives as text or as a number.

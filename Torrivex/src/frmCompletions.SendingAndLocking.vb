@@ -631,7 +631,7 @@ Partial Friend Class frmCompletions
                     ' Apostrophes are doubled so the request number stays inside the N'' literal.
                     ' SubStatusID is set both on the in-memory assignment and directly in the
                     ' table.
-                    Dim sqlString As String = "Update tbCompletions_Assignments set SubStatusID=11 where RequestNumber=N'" & Assignment.GetFieldValue("RequestNumber").Replace("'", "''") & "'"
+                    Dim sqlString As String = "Update tbCompletions_Assignments set SubStatusID=11 where RequestNumber=N'" & CStr(Assignment.GetFieldValue("RequestNumber")).Replace("'", "''") & "'"
                     cnn.ExecuteNonQuery(sqlString)
                 End If
             End If
