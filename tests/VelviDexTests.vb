@@ -133,6 +133,13 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
+    Public Sub DeleteWithTombDeletesNothingWhenTheCopyFails()
+        Exec("CREATE TABLE IF NOT EXISTS Untombed LIKE Items; DELETE FROM Untombed; INSERT INTO Untombed (Name) VALUES ('a')")
+        Assert.False(server.DeleteWithTomb("Untombed", "Name = 'a'"))
+        Assert.Equal(1L, Scalar("select count(*) from Untombed"))
+    End Sub
+
+    <Fact>
     Public Sub StoredProcedureTakesEachParameter()
         Exec("DROP PROCEDURE IF EXISTS AddUp; CREATE PROCEDURE AddUp(IN a INT, IN b INT) SELECT a + b AS Total")
         Dim result = server.StoredProcedure("AddUp", New SQLParameter("a", "2"), New SQLParameter("b", "3"))

@@ -372,7 +372,7 @@ Public Class MySQLDB
             Dim rows As DBResult = SelectTable("Select distinct * from " & table & " where " & WhereClause)
             Dim resultTable As DataTable = rows.result
             For Each row As DataRow In resultTable.Rows
-                InsertRow(row, table & "_tomb")
+                If Not InsertRow(row, table & "_tomb") Then Return False
             Next
             ExecuteNonQuery("Delete from " & table & " where " & WhereClause)
             Return True
