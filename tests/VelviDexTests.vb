@@ -183,6 +183,14 @@ Public Class VelviDexTests
     End Sub
 
     <Fact>
+    Public Sub SQLiteDeleteWithTombDeletesNothingWhenTheCopyFails()
+        Dim local As New SQLiteDB("Data Source=" & Path.Combine(db.Folder, "libs.db") & ";Version=3;")
+        Assert.True(local.ExecuteNonQuery("create table if not exists Untombed (ID integer primary key, Name text); delete from Untombed; insert into Untombed (Name) values ('a')"))
+        Assert.False(local.DeleteWithTomb("Untombed", "Name = 'a'"))
+        Assert.Equal(1L, local.SelectScalar("select count(*) from Untombed").result)
+    End Sub
+
+    <Fact>
     Public Sub DocumentsAreStoredCompressedAndReadBack()
         Exec("CREATE TABLE IF NOT EXISTS Docs (ID INT, File LONGBLOB); DELETE FROM Docs")
         Dim content = Text.Encoding.UTF8.GetBytes(New String("z"c, 5000))

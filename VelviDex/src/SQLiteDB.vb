@@ -292,7 +292,7 @@ Public Class SQLiteDB
 			Dim DeletedRows As DataTable = SelectTable("Select distinct * from " & table & " where " & WhereClause)
 
 			For Each row As DataRow In DeletedRows.Rows
-				InsertRow(row, table & "_tomb")
+				If Not InsertRow(row, table & "_tomb") Then Return False
 			Next
 
 			ExecuteNonQuery("Delete from " & table & " where " & WhereClause)
