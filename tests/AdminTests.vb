@@ -58,6 +58,24 @@ Public Class AdminTests
     End Sub
 
     <Fact>
+    Public Sub PriorityDispatchDescriptionIsSavedAsTyped()
+        db.Execute("INSERT IGNORE INTO DispatchExcavator (ID, ExcavatorCode, Description, LocatorID) VALUES (9101, 9101, 'Old', 9104)")
+        Dim f As New frmPriorityDispatch
+        f.Show()
+        Try
+            f.cbContractors.SelectedValue = 9101
+            For Each typed In {"Plain crew", "a\""b"}
+                f.btnEditDesc.PerformClick()
+                f.tbDescription.Text = typed
+                f.btnEditDesc.PerformClick()
+                Assert.Equal(typed, db.Scalar("SELECT Description FROM DispatchExcavator WHERE ExcavatorCode = 9101"))
+            Next
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ArchivedUserIsSavedAndOnlyTheArchivedListOffersUnarchive()
         db.Execute("INSERT INTO tbLogin_Users (UserID, UserCategoryID, FirstName, LastName) VALUES (9105, 1, 'Ann', 'Archivable') ON DUPLICATE KEY UPDATE Archived = 0")
         Dim f As New frmUserManagerImproved

@@ -22,7 +22,7 @@ Public Class frmPriorityDispatch
 			If Not tbDescription.Text = EditText Then
 				Dim SelectedIndex
 				Dim DataRow As DataRowView = cbContractors.SelectedItem
-				cnn.ExecuteNonQuery("UPDATE DispatchExcavator SET Description = """ & Replace(tbDescription.Text, """", """""") & """ WHERE ExcavatorCode = " & DataRow("ExcavatorCode"))
+				cnn.ExecuteParameterizedNonQuery("UPDATE DispatchExcavator SET Description = @Description WHERE ExcavatorCode = " & DataRow("ExcavatorCode"), New Dictionary(Of String, Object) From {{"@Description", tbDescription.Text}}, False)
 				ContractorTable = cnn.SelectTable("Select ExcavatorCode, Description, LocatorID FROM DispatchExcavator Order By ID", True, False)
 				formloading = True
 				SelectedIndex = cbContractors.SelectedIndex
