@@ -238,6 +238,15 @@ Public Class SyncTests
     End Sub
 
     <Fact>
+    Public Sub CustomerEditedOfflineReachesTheServerAsTyped()
+        NewTicket()
+        Download()
+        cnn.ExecuteNonQuery("update tbAdmin_Excavators set ExcavatorName = 'SYNC C:\x a\''b', bFieldEdited = 1 where ExcavatorID = 8501")
+        Click(OpenMenu(Locator, 1).cmdUpload(0))
+        Assert.Equal("SYNC C:\x a\'b", db.Scalar("select ExcavatorName from tbAdmin_Excavators where ExcavatorID = 8501"))
+    End Sub
+
+    <Fact>
     Public Sub DownloadInTheFieldRekeysAFieldAddedUtilityThatClashesWithADownloadedOne()
         NewTicket()
         Download()

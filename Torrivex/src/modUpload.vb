@@ -29,23 +29,26 @@ Partial Module modUpload
                     Dim UpdateNum As Integer = cnnServerConnection.SelectScalar("Select Max(UpdateNum) From tbAdmin_Excavators", True, False).result + 1
                     For Each dr As DataRow In dt.Rows
                         Dim updateSQL As String = "Update tbAdmin_Excavators Set "
+                        Dim values As New Dictionary(Of String, Object)
                         For Each col As DataColumn In dt.Columns
                             ' ExcavatorID is left out of SET because it is the WHERE key.
                             ' bFieldAdded is still sent, and the query guarantees it is 0.
                             If col.ColumnName <> "bFieldEdited" AndAlso col.ColumnName <> "ExcavatorID" Then
                                 If col.ColumnName = "UpdateNum" Then
-                                    updateSQL &= col.ColumnName & "= '" & UpdateNum & "',"
+                                    updateSQL &= col.ColumnName & "= @" & col.ColumnName & ","
+                                    values.Add("@" & col.ColumnName, UpdateNum)
                                 Else
                                     ' Concatenating with "" turns DBNull into an empty string, so
-                                    ' a NULL local value is written as ''. Single quotes are
-                                    ' doubled to keep the literal intact.
-                                    updateSQL &= col.ColumnName & "= '" & CStr(dr(col.ColumnName) & "").Replace("'", "''") & "',"
+                                    ' a NULL local value is written as ''. The value goes as a
+                                    ' parameter, so the server stores the text as it is.
+                                    updateSQL &= col.ColumnName & "= @" & col.ColumnName & ","
+                                    values.Add("@" & col.ColumnName, CStr(dr(col.ColumnName) & ""))
                                 End If
                             End If
                         Next
                         updateSQL = updateSQL.Remove(updateSQL.Length - 1, 1)
                         updateSQL &= " Where ExcavatorID = " & dr("ExcavatorID")
-                        cnnServerConnection.ExecuteNonQuery(updateSQL)
+                        cnnServerConnection.ExecuteParameterizedNonQuery(updateSQL, values, False)
                     Next
                 End If
             End If
