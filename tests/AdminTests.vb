@@ -58,6 +58,22 @@ Public Class AdminTests
     End Sub
 
     <Fact>
+    Public Sub UserManagerShowsNoStoredPasswordAndSavesATypedOne()
+        db.Execute("INSERT INTO tbLogin_Users (UserID, UserCategoryID, FirstName, LastName, Password) VALUES (9106, 1, 'Pat', 'Private', 'Hidden9x') ON DUPLICATE KEY UPDATE Password = 'Hidden9x'")
+        Dim f As New frmUserManagerImproved
+        f.Show()
+        Try
+            Dim row = f.dgvUsers.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("UserID").Value) = 9106)
+            Assert.Equal("", CStr(row.Cells("Password").Value))
+            TypeInto(f.dgvUsers, row.Index, "Password", "Secret9x")
+            Assert.StartsWith("Saving Complete", MessageOf(Sub() f.btnSaveChanges.PerformClick()))
+            Assert.Equal("8d5de4529f61245f96279dbadc6addaf", CStr(db.Scalar("SELECT Password FROM tbLogin_Users WHERE UserID = 9106")))
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub PriorityDispatchDescriptionIsSavedAsTyped()
         db.Execute("INSERT IGNORE INTO DispatchExcavator (ID, ExcavatorCode, Description, LocatorID) VALUES (9101, 9101, 'Old', 9104)")
         Dim f As New frmPriorityDispatch

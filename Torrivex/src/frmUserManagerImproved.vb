@@ -32,9 +32,10 @@ Public Class frmUserManagerImproved
     ''' <summary>
     ''' The order here fixes the column order of data, the grid and DefaultValues, since cells are
     ''' copied by index. "-1 as LocalID" marks rows loaded from the database; rows added on this
-    ''' screen get LocalID 0, 1, 2 and so on.
+    ''' screen get LocalID 0, 1, 2 and so on. "'' as Password" loads no stored password: the column
+    ''' is only for typing a new one.
     ''' </summary>
-    Private Columns As String = "UserID, EmployeeID, UserCategoryID, Supervisor, FirstName, MiddleName, LastName, Password, TruckNum, TwoWayNum, EmailAddress, FirstLog, Archived, -1 as LocalID, SystemAccount"
+    Private Columns As String = "UserID, EmployeeID, UserCategoryID, Supervisor, FirstName, MiddleName, LastName, '' as Password, TruckNum, TwoWayNum, EmailAddress, FirstLog, Archived, -1 as LocalID, SystemAccount"
 
     Private LockedColumns As List(Of String) = New List(Of String)({"Archived"})
 
