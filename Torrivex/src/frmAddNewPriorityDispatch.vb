@@ -9,15 +9,15 @@ Public Class frmAddNewPriorityDispatch
         Close()
     End Sub
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        ' A non-numeric code is turned away before anything is inserted. Doubled quotes keep the
-        ' description inside its double-quoted literal.
+        ' A non-numeric code is turned away before anything is inserted. The description goes as a
+        ' parameter, so it is stored as typed.
         Dim code As Integer
         If Not Integer.TryParse(tbContractor.Text, code) Then
             Me.DialogResult = DialogResult.None
             MessageBox.Show("Contractor code must be a number.")
             Return
         End If
-        cnn.ExecuteNonQuery("INSERT INTO DispatchExcavator (ExcavatorCode, Description) VALUES (" & code & ", """ & tbDescription.Text.Replace("""", """""") & """)")
+        cnn.ExecuteParameterizedNonQuery("INSERT INTO DispatchExcavator (ExcavatorCode, Description) VALUES (" & code & ", @Description)", New Dictionary(Of String, Object) From {{"@Description", tbDescription.Text}}, False)
         Close()
     End Sub
 End Class
