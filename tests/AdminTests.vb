@@ -65,6 +65,9 @@ Public Class AdminTests
         Try
             Dim row = f.dgvUsers.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("UserID").Value) = 9106)
             Assert.Equal("", CStr(row.Cells("Password").Value))
+            TypeInto(f.dgvUsers, row.Index, "Password", "")
+            Assert.StartsWith("No Changes", MessageOf(Sub() f.btnSaveChanges.PerformClick()))
+            Assert.Equal("Hidden9x", CStr(db.Scalar("SELECT Password FROM tbLogin_Users WHERE UserID = 9106")))
             TypeInto(f.dgvUsers, row.Index, "Password", "Secret9x")
             Assert.StartsWith("Saving Complete", MessageOf(Sub() f.btnSaveChanges.PerformClick()))
             Assert.Equal("8d5de4529f61245f96279dbadc6addaf", CStr(db.Scalar("SELECT Password FROM tbLogin_Users WHERE UserID = 9106")))

@@ -204,6 +204,8 @@ Public Class frmUserManagerImproved
         Dim sql As String
 
         newvalue = dgv.Item(e.ColumnIndex, e.RowIndex).Value
+        ' A password cell left empty keeps the stored password, which the grid does not load.
+        If dgv.Columns(e.ColumnIndex).Name = "Password" AndAlso newvalue & "" = "" Then Exit Sub
         ' Stored as the login compares it: its MD5 hash when setting 12 is 1, as frmPasswordManager saves it.
         If dgv.Columns(e.ColumnIndex).Name = "Password" AndAlso Settings.ContainsKey(12) AndAlso Settings(12) = 1 Then newvalue = GetMd5Hash(Security.Cryptography.MD5.Create(), If(newvalue, ""))
         ' Every value, numbers included, is written as a quoted string, so backslashes and single
