@@ -143,10 +143,10 @@ Partial Friend Class frmCompletions
 
                 report.Load(Application.StartupPath & "\Reports\" & GetReportFile(DrawingToDisplayTypeID))
                 dt = PreparePrimaryDrawingsForViewingNew(report)
-                report = New CrystalDecisions.CrystalReports.Engine.ReportDocument()
+                Dim reportAux As New CrystalDecisions.CrystalReports.Engine.ReportDocument()
 
-                report.Load(Application.StartupPath & "\Reports\" & GetReportFile(DrawingType.AuxSewer))
-                dtAux = PrepareAuxilaryDrawingsForViewing(report, DrawingType.AuxSewer, False)
+                reportAux.Load(Application.StartupPath & "\Reports\" & GetReportFile(DrawingType.AuxSewer))
+                dtAux = PrepareAuxilaryDrawingsForViewing(reportAux, DrawingType.AuxSewer, False)
 
                 If Not usesPdfs Then
                     If IsNothing(dt) Then
@@ -205,8 +205,8 @@ Partial Friend Class frmCompletions
                     Exit Sub
                 ElseIf Not IsNothing(dtAux) Then
                     sDocFileName = Assignment.GetFieldValue("AssignmentID") & "_" & Primary.GetFieldValue("PrimaryID") & "_aux.pdf"
-                    report.SetDataSource(dtAux)
-                    report.ExportToDisk(ExportFormatType.PortableDocFormat, Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & sDocFileName)
+                    reportAux.SetDataSource(dtAux)
+                    reportAux.ExportToDisk(ExportFormatType.PortableDocFormat, Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & sDocFileName)
                     If System.IO.File.Exists(Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & sDocFileName) Then
                     Else
                         MsgBox("Due to an report generation error the system is unable to complete " & vbCrLf &
