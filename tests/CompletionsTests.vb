@@ -686,6 +686,35 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
+    Public Sub ClearingATicketThatHasAnInternalDrawingStampsTheNewStickerNotTheInternalDrawing()
+        Dim id = NewTicket(Office)
+        db.Execute("INSERT INTO tbCompletions_AssignmentDetailDrawings (PrimaryID, AssignmentDrawingCategoryID, DrawingName) SELECT PrimaryID, 13, 'Internal' FROM tbCompletions_Primary WHERE AssignmentID = " & id & ";" &
+                   "INSERT INTO tbAdmin_ClearOptions (ImageFile, BillingCategoryID, Description, UserCategoryID) VALUES ('clear.jpg', 5, 'Clear - no facilities', 4)")
+        Dim internal = Path.Combine(Application.StartupPath, "Drawings", CLng(db.Scalar("SELECT MAX(DrawingID) FROM tbCompletions_AssignmentDetailDrawings")) & ".jpg")
+        Dim stamp = Path.Combine(Application.StartupPath, "images", "Stamps", "clear.jpg")
+        Directory.CreateDirectory(Path.GetDirectoryName(stamp))
+        Using picture As New Drawing.Bitmap(50, 50)
+            picture.Save(stamp, Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
+        Using picture As New Drawing.Bitmap(30, 20)
+            picture.Save(internal, Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
+        Dim internalBytes = File.ReadAllBytes(internal)
+        modGV.Settings(35) = 1
+        MyClearOptions.Clear()
+        For Each row As DataRow In CType(cnnServerConnection.SelectTable("SELECT * FROM tbAdmin_ClearOptions WHERE UserCategoryID <> 1", True, False), DataTable).Rows
+            MyClearOptions.Add(New ClearOptions(row))
+        Next
+        Dim f = Open(Office)
+        f.cbCompletionMethod.SelectedItem = f.cbCompletionMethod.Items.Cast(Of ClearOptions).Last(Function(o) o.Description = "Clear - no facilities")
+        Click(f, f.cmdCompletionMethod)
+        Assert.Contains("Office Cleared", Logged(id, 40))
+        Dim sticker = CLng(db.Scalar("SELECT DrawingID FROM tbCompletions_AssignmentDetailDrawings JOIN tbCompletions_Primary USING (PrimaryID) WHERE DrawingName = 'Clear Option Sticker' AND AssignmentID = " & id))
+        Assert.Equal(internalBytes, File.ReadAllBytes(internal))
+        Assert.Equal(File.ReadAllBytes(stamp), File.ReadAllBytes(Path.Combine(Application.StartupPath, "Drawings", sticker & ".jpg")))
+    End Sub
+
+    <Fact>
     Public Sub OfficeSetsAnAppointmentThroughTheMeetSchedulerAndCancelsIt()
         Dim id = NewTicket(Office)
         Dim f = Open(Office)

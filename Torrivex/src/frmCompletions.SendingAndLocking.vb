@@ -613,10 +613,10 @@ Partial Friend Class frmCompletions
             ' The sticker drawing must exist before the query below can find its DrawingID.
             Call AddDrawingToLocate(1, -1, "Clear Option Sticker", Nothing, False)
 
-            ' Rows(0) is taken to be the sticker just added. If no row comes back, Rows(0) throws
+            ' Rows(0), the highest DrawingID, is the sticker just added. If no row comes back, Rows(0) throws
             ' and the Catch handles it. CLng(Val()) keeps the value numeric, so non-numeric text
             ' becomes 0.
-            Dim dt As DataTable = cnn.SelectTable("SELECT DrawingID FROM tbCompletions_AssignmentDetailDrawings WHERE PrimaryID = " & CLng(Val(PrimaryID.Text)), True, False)
+            Dim dt As DataTable = cnn.SelectTable("SELECT DrawingID FROM tbCompletions_AssignmentDetailDrawings WHERE PrimaryID = " & CLng(Val(PrimaryID.Text)) & " ORDER BY DrawingID DESC", True, False)
 
             Dim ClearOption As ClearOptions = cbCompletionMethod.SelectedItem
             ' The stamp is saved as <DrawingID>.jpg under Drawings. Overwrite is True, so an
