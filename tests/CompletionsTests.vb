@@ -715,6 +715,18 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
+    Public Sub KeyPadButtonsEnterTheirOwnKey()
+        NewTicket(Office)
+        Dim f = Open(Office)
+        Dim press = Sub(key As Button) f.GetType().GetMethod("cmdKeyPad_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, {key, EventArgs.Empty})
+        f.txtKeyPadResult.Text = "25"
+        press(f._cmdKeyPad_9)
+        Assert.Equal("250", f.txtKeyPadResult.Text)
+        press(f._cmdKeyPad_12)
+        Assert.Equal("0", f.txtKeyPadResult.Text)
+    End Sub
+
+    <Fact>
     Public Sub OfficeSetsAnAppointmentThroughTheMeetSchedulerAndCancelsIt()
         Dim id = NewTicket(Office)
         Dim f = Open(Office)

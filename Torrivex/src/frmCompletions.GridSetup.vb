@@ -30,7 +30,7 @@ Partial Friend Class frmCompletions
 	Private WithEvents bmb As System.Windows.Forms.BindingManagerBase
 
 	Private Sub cmdKeyPad_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
-		Dim index As Integer
+		Dim index As Integer = CInt(Mid(eventSender.Name, Len("_cmdKeyPad_") + 1))
 		Select Case index
 			Case 0, 1, 2, 3, 4, 5, 6, 7, 8
 				If txtKeyPadResult.Text = "0" Then
