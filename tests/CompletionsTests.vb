@@ -727,6 +727,14 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
+    Public Sub LoadingATicketWithoutAPrimaryKeepsTheAssignment()
+        Dim id = NewTicket(Office)
+        Dim f = Open(Office)
+        Assert.True(f.LoadAssignment(id, -1))
+        Assert.Equal(id, CLng(f.Assignment.GetFieldValue("AssignmentID")))
+    End Sub
+
+    <Fact>
     Public Sub OfficeSetsAnAppointmentThroughTheMeetSchedulerAndCancelsIt()
         Dim id = NewTicket(Office)
         Dim f = Open(Office)

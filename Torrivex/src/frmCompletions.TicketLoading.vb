@@ -196,7 +196,7 @@ Partial Class frmCompletions
                 End If
 
                 AcceptedBy.Text = Me.Assignment.GetFieldValue("AcceptedBy")
-                Dim excavatorStatus As String = Me.Primary.GetFieldValue("ExcavatorCopyStatusID")
+                Dim excavatorStatus As String = If(Me.Primary Is Nothing, "", Me.Primary.GetFieldValue("ExcavatorCopyStatusID"))
 
                 If excavatorStatus = CStr(ExcavatorStatusCopyStatus.LeftOnSite) Then
                     rbLeftOnSite.Checked = True
