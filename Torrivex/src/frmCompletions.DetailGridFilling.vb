@@ -18,8 +18,8 @@ Partial Friend Class frmCompletions
     Private Sub PopulateDetailDataGrid(ByRef grid As DataGridView, ByRef details As Collection, Optional ByVal isInvoicedDisabled As Boolean = False)
         Try
 
-            ' Suspends painting so each row insert doesn't redraw the grid; EndSuspend below
-            ' resumes it.
+            ' Suspends painting so each row insert doesn't redraw the grid; EndSuspend in the
+            ' Finally resumes it, also on the early exit and after a swallowed exception.
             SuspendUpdate.Suspend(grid)
 
             If details Is Nothing Then Exit Sub
@@ -107,13 +107,12 @@ Partial Friend Class frmCompletions
             ' Set after the rows are filled so the description column takes the remaining width.
             grid.Columns(5).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
 
-            SuspendUpdate.EndSuspend(grid)
-
             grid.ClearSelection()
             grid.Refresh()
 
         Catch ex As Exception
         Finally
+            SuspendUpdate.EndSuspend(grid)
         End Try
     End Sub
 
