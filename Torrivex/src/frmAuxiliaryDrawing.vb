@@ -271,7 +271,6 @@ Friend Class frmAuxiliaryDrawing
                 End While
             Next
             grid.Columns(5).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
-            SuspendUpdate.EndSuspend(grid)
             grid.ClearSelection()
             grid.Refresh()
         Catch ex As Exception
@@ -279,7 +278,7 @@ Friend Class frmAuxiliaryDrawing
                 Call VelviDex.CodeConstructionTools.ReportError(ex, "PopulateDetailDataGrid: System was unable to complete the operation", "ERROR IN PopulateDetailDataGrid")
             End If
         Finally
-            'Purpose:   Just as place holder at the moment
+            SuspendUpdate.EndSuspend(grid)
         End Try
     End Sub
 
