@@ -92,6 +92,20 @@ Public Class PlannerTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub AListTileIsColouredByItsTicketsLocateStatus()
+        Dim fresh = NewTicket(), dispatched = NewTicket(9302)
+        db.Execute("UPDATE tbCompletions_Assignments SET LocateStatusID = 17 WHERE AssignmentID = " & dispatched)
+        Dim view As New PlannerView(Nothing)
+        view.Show()
+        Try
+            Assert.Equal(Drawing.Color.PaleGreen, ListTile(fresh).BackColor)
+            Assert.Equal(Drawing.Color.Red, ListTile(dispatched).BackColor)
+        Finally
+            view.Dispose()
+        End Try
+    End Sub
+
     ''' <summary>Plans the ticket for Lars today at 08:00-09:00 and opens the planner; returns Lars's tile.</summary>
     Private Function PlannedTile(ByVal id As Long, ByRef view As PlannerView, Optional ByVal overview As frmDispatchOverviewScreen = Nothing) As PlannerTaskView
         db.Execute("INSERT INTO Tasks (StartDate, EndDate, ExcavatorName, LocateSubDivision, RequestNumber, AssignmentID, PrimaryID, Comments, UserID) SELECT '" &

@@ -14,6 +14,8 @@ Public Class PlannerTaskView
     ''' </summary>
     Private _MouseisDown As Boolean = False
     Private _Dragging As Boolean = False
+    ' The assignment's LocateStatusID. Rows of the Tasks table carry none, so their tiles keep 14 (NOT STARTED).
+    Private _LocateStatusID As Integer = 14
 
     Public Sub New(ByVal TaskDataRow As DataRow, ByVal MyDate As DateTime)
         InitializeComponent()
@@ -36,6 +38,7 @@ Public Class PlannerTaskView
         InitializeComponent()
         Try
             Task = New Task(LocateRow)
+            _LocateStatusID = LocateRow("LocateStatusID")
             ColourbyStatus()
             lblSubDivision.Text = Task.SubDivision
             lblExcavatorName.Text = Task.ExcavatorName
@@ -52,7 +55,7 @@ Public Class PlannerTaskView
     Public Sub ColourbyStatus()
         Try
             Dim BackColor As Color
-            Select Case 14
+            Select Case _LocateStatusID
                 Case 18, 20
                     BackColor = Color.Blue
                 Case 16, 17, 22, 24
