@@ -267,6 +267,29 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
+    Public Sub CancellingATicketLeavesTheSubStatusOfAnotherOpenTicket()
+        For Each folder In {"images", "Reports", "Drawings"} ' the runner is the program here
+            My.Computer.FileSystem.CopyDirectory(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, folder), Path.Combine(Application.StartupPath, folder), True)
+        Next
+        Dim lookup = NewTicket(), ticket = NewTicket()
+        db.Execute("UPDATE tbCompletions_Assignments SET SubStatusID = 4 WHERE AssignmentID = " & lookup)
+        Dim f = Overview()
+        Try
+            f.OpenTicket(CStr(lookup), CStr(Field(lookup, "PrimaryID", "tbCompletions_Primary")), True)
+            Dim window = Application.OpenForms.OfType(Of frmCompletions).Single()
+            SelectOnly(f.dgvOverviewScreen, ticket)
+            Reply("duplicate request", Sub() Answer("OK", Sub() f.btnCancelTicket.PerformClick()))
+            Assert.Equal(25, CInt(Field(ticket, "LocateStatusID")))
+            Assert.Equal(4, CInt(window.Assignment.GetFieldValue("SubStatusID")))
+        Finally
+            For Each window In Application.OpenForms.OfType(Of frmCompletions).ToList()
+                window.Dispose()
+            Next
+            Done(f)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub PutOnHold()
         Dim ticket = NewTicket()
         Dim f = Overview()

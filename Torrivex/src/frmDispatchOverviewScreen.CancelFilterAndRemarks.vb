@@ -30,10 +30,10 @@ Partial Public Class frmDispatchOverviewScreen
                 For Each frmComp As frmCompletions In frmCompletionCollection
 
                     If Not frmComp.Assignment Is Nothing And Not frmComp.Primary Is Nothing Then
-                        If frmComp.Assignment.GetFieldValue("SubStatusID") = 4 Or frmComp.Assignment.GetFieldValue("SubStatusID") = 10 Then frmComp.Assignment.SetFieldValue("SubStatusID", 0)
 
                         If (frmComp.Assignment.GetFieldValue("AssignmentID") = row.Cells("AssignmentID").Value) And (frmComp.Primary.GetFieldValue("PrimaryID") = row.Cells("SubNum").Value) Then
 
+                            If frmComp.Assignment.GetFieldValue("SubStatusID") = 4 Or frmComp.Assignment.GetFieldValue("SubStatusID") = 10 Then frmComp.Assignment.SetFieldValue("SubStatusID", 0)
                             frmComp.Assignment = Nothing
                             frmComp.DisplayAssignmentIfPossible(False)
                         End If
