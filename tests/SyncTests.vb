@@ -264,4 +264,16 @@ Public Class SyncTests
         Assert.NotEqual(serverAux, CLng(moved))
         Assert.Equal(3L, Local("select count(*) from tbCompletions_Billing where bFieldAdded = 1 and AuxiliaryDetailID = " & moved))
     End Sub
+
+    <Fact>
+    Public Sub AFailedTimeLogTransferGivesTheDownloadButtonBack()
+        NewTicket()
+        modGV.Settings(54) = 1
+        LocalTimeDB = New VelviDex.SQLiteDB("Data Source=" & Path.Combine(db.Folder, "no such folder", "timelog2.db") & ";Version=3;") ' cannot be opened, so the transfer fails
+        Dim m = OpenMenu(Locator, 1)
+        Click(m.cmdDownloadAssignments, done:=Function() True)
+        Assert.True(m.cmdDownloadAssignments.Visible)
+        Assert.False(m.prgsDownloadStatus.Visible)
+        Assert.Equal(0L, CLng(Local("select count(*) from sqlite_master where name = 'tbCompletions_Assignments'")))
+    End Sub
 End Class

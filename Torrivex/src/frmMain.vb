@@ -1756,6 +1756,10 @@ Friend Class frmMain
             Me.Refresh()
         Catch s As Exception
             If GetDebugMode() = DebugModeTypes.reportError Then ReportError(s, "frmMain.cmdDownloadAssignments.Click: System was unable to complete the operation", "ERROR IN frmMain.cmdDownloadAssignments.Click")
+            prgsDownloadStatus.Visible = False
+            prgsDownloadStatus.Value = 0
+            lblDownloadProgress.Visible = False
+            EnableValidCmdButtons()
 
         Finally
             Me.Cursor = Cursors.Default
