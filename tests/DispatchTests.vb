@@ -432,6 +432,12 @@ Public Class DispatchTests
             f.cbLocators.SelectedValue = 9004
             f.btnAssignLocator.PerformClick()
             Assert.Equal(9004, CInt(db.Scalar("SELECT LocatorID FROM DispatchExcavator WHERE ExcavatorCode = " & code)))
+            WhenShown(Of frmAddNewPriorityDispatch)(Sub(d)
+                                                        d.tbContractor.Text = code & "0"
+                                                        d.tbDescription.Text = "C:\new ""crew"""
+                                                        d.btnSave.PerformClick()
+                                                    End Sub, Sub() f.btnAddNew.PerformClick())
+            Assert.Equal("C:\new ""crew""", db.Scalar("SELECT Description FROM DispatchExcavator WHERE ExcavatorCode = " & code & "0"))
         Finally
             f.Dispose()
         End Try
