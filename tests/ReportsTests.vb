@@ -270,6 +270,17 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
         Assert.NotNull(row.Cells(2).Value)
     End Sub
 
+    <Fact>
+    Public Sub ZeroesReportShowsEachTicketsOwnTypeAndStatus()
+        Dim f = Open(Of frmRouteSheet)()
+        SelectRows(f.fgLateUtilities, 12)
+        Press(f, "btnZeroes")
+        Pump(Function() f.lblZeroes.Text = "Reports complete", 20)
+        ' 20197103's CPVS1 line (utility 5) totals 0 units; the ticket is a locate, completed.
+        Dim line = File.ReadAllLines(Path.Combine(late, "Zeroes.csv")).Single(Function(l) l.StartsWith("20197103,"))
+        Assert.Equal({"LOCATE", "LOCATE COMPLETED"}, line.Split(","c).Skip(2).Take(2))
+    End Sub
+
     ''' <summary>Presses an Alronia/EVBENOR report button and waits for its worker; returns the CSV it wrote (header, rows).</summary>
     Private Function RunCsv(ByVal f As Form, ByVal button As String, ByVal file As String, Optional ByVal answer As String = Nothing) As String()
         Dim status = Find(Of Label)(f, "lblLacDetails")
