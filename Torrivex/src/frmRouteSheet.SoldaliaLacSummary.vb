@@ -80,7 +80,7 @@ Partial Public Class frmRouteSheet
                  " tbAdmin_Excavators ON tbCompletions_Assignments.ExcavatorID = tbAdmin_Excavators.ExcavatorID  WHERE " & MSGSTRING & " and " & dateFilter
 
             Else
-                sqlDueDateReport = " SELECT tbCompletions_Assignments.ExcavationDate, tbCompletions_Primary.PrimaryID, tbCompletions_Primary.DateCompleted, tbCompletions_Assignments.CallTypeID," & _
+                sqlDueDateReport = " SELECT tbCompletions_Assignments.ExcavationDate, tbCompletions_Assignments.OriginalExcavationDate, tbCompletions_Assignments.CallDate, tbCompletions_Assignments.LocateSubRegionName, tbCompletions_Assignments.AssignmentID, tbCompletions_Primary.TimeIn, tbCompletions_Primary.Timeout, tbCompletions_Primary.PrimaryID, tbCompletions_Primary.DateCompleted, tbCompletions_Assignments.CallTypeID," & _
                                     "tbCompletions_Assignments.LocateStatusID, tbCompletions_Assignments.SubRegionID, tbCompletions_Assignments.TransmitDate, tbCompletions_Primary.CompletingLocatorID, " & _
                                     "tbLogin_Users.LastName, tbLogin_Users.FirstName, tbCompletions_Assignments.RequestNumber, " & _
                                     " tbCompletions_Assignments.CallTypeID, tbCompletions_AuxiliaryDetails.UtilityID, tbAdmin_Utilities.UtilityName, tbAdmin_UtilityBillingCategories.UtilityBillingCatID, " & _
