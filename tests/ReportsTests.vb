@@ -193,6 +193,19 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
         Assert.Equal("1,0", Column(Shown(f), "NumLates"))
     End Sub
 
+    <Theory>
+    <InlineData("cmdIncentiveProgramReport")>
+    <InlineData("Button2")>
+    Public Sub SpecificLocatorIncentiveReportLoadsItsLayout(ByVal button As String)
+        Dim f = Open(Of frmRouteSheet)()
+        f.rbSelectedLocator.Checked = True
+        Pick(f.cbSpecificLocator, 7103)
+        f.radHamilton.Checked = True
+        Press(f, button)
+        ' The report shown has its layout (the Hamilton one chosen beside the locator list), as Crystal needs.
+        Assert.True(CType(Find(Of CrystalReportViewer)(f, "CrystalReportViewer1").ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument).IsLoaded)
+    End Sub
+
     <Fact>
     Public Sub Area8ReportsKeepTicketsInsideTheArea()
         Dim areas = Path.Combine(Application.StartupPath, "Reports", "GPSAreas.xml")

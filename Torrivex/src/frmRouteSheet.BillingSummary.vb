@@ -33,9 +33,9 @@ Partial Public Class frmRouteSheet
             If IsNothing(rsDT) = False Then
                 Me.CrystalReportViewer1.Visible = True
                 Dim cryRpt As New ReportDocument
-                If rbHamiliton.Checked Then
+                If Not IsNiagaraRouteSheet() Then
                     cryRpt.Load(Application.StartupPath & "\Reports\Route\IncentiveHamilton8.rpt")
-                ElseIf rbNiagram.Checked Then
+                Else
                     cryRpt.Load(Application.StartupPath & "\Reports\Route\IncentiveNiagara4.rpt")
                 End If
 

@@ -418,12 +418,13 @@ Partial Public Class frmRouteSheet
                 CrystalReportViewer1.Visible = True
                 Dim myReport As New ReportDocument
 
-                ' A layout is loaded only for the Hamilton or Niagara option.
-                If rbHamiliton.Checked = True Then
+                ' The layout is the region the data was built for: Niagara's for the Niagara option or
+                ' a specific locator with Niagara chosen beside the list, Hamilton's otherwise.
+                If Not IsNiagaraRouteSheet() Then
 
                     myReport.Load(Application.StartupPath & "\Reports\Route\IncentiveHamilton.rpt")
 
-                ElseIf rbNiagram.Checked = True Then
+                Else
 
                     myReport.Load(Application.StartupPath & "\Reports\Route\IncentiveNiagara.rpt")
 
