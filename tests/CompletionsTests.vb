@@ -665,10 +665,39 @@ Public Class CompletionsTests
     <Fact>
     Public Sub OfficeClearsWithACompletionMethodStampingTheDrawing()
         Dim id = NewTicket(Office)
+        ClearWithCompletionMethod()
+        Assert.Contains("Office Cleared", Logged(id, 40))
+        Assert.Equal(20, CInt(Server(id, "LocateStatusID")))
+        Dim sticker = CLng(db.Scalar("SELECT DrawingID FROM tbCompletions_AssignmentDetailDrawings JOIN tbCompletions_Primary USING (PrimaryID) WHERE DrawingName = 'Clear Option Sticker' AND AssignmentID = " & id))
+        Assert.True(File.Exists(Path.Combine(Application.StartupPath, "Drawings", sticker & ".jpg")))
+    End Sub
+
+    <Fact>
+    Public Sub ClearingATicketThatHasAnInternalDrawingStampsTheNewStickerNotTheInternalDrawing()
+        Dim id = NewTicket(Office)
+        db.Execute("INSERT INTO tbCompletions_AssignmentDetailDrawings (PrimaryID, AssignmentDrawingCategoryID, DrawingName) SELECT PrimaryID, 13, 'Internal' FROM tbCompletions_Primary WHERE AssignmentID = " & id)
+        Dim internal = Path.Combine(Application.StartupPath, "Drawings", CLng(db.Scalar("SELECT MAX(DrawingID) FROM tbCompletions_AssignmentDetailDrawings")) & ".jpg")
+        Using picture As New Drawing.Bitmap(30, 20)
+            picture.Save(internal, Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
+        Dim internalBytes = File.ReadAllBytes(internal)
+        Dim stamp = ClearWithCompletionMethod()
+        Assert.Contains("Office Cleared", Logged(id, 40))
+        Dim sticker = CLng(db.Scalar("SELECT DrawingID FROM tbCompletions_AssignmentDetailDrawings JOIN tbCompletions_Primary USING (PrimaryID) WHERE DrawingName = 'Clear Option Sticker' AND AssignmentID = " & id))
+        Assert.Equal(internalBytes, File.ReadAllBytes(internal))
+        Assert.Equal(File.ReadAllBytes(stamp), File.ReadAllBytes(Path.Combine(Application.StartupPath, "Drawings", sticker & ".jpg")))
+    End Sub
+
+    ''' <summary>
+    ''' Offers the office the clear option "Clear - no facilities" (a 50x50 stamp, clear.jpg) and clears the
+    ''' office's open ticket with it in the completions screen. Returns the stamp's path.
+    ''' </summary>
+    Private Function ClearWithCompletionMethod() As String
         db.Execute("INSERT INTO tbAdmin_ClearOptions (ImageFile, BillingCategoryID, Description, UserCategoryID) VALUES ('clear.jpg', 5, 'Clear - no facilities', 4)")
-        Directory.CreateDirectory(Path.Combine(Application.StartupPath, "images", "Stamps"))
-        Using stamp As New Drawing.Bitmap(50, 50)
-            stamp.Save(Path.Combine(Application.StartupPath, "images", "Stamps", "clear.jpg"), Drawing.Imaging.ImageFormat.Jpeg)
+        Dim stamp = Path.Combine(Application.StartupPath, "images", "Stamps", "clear.jpg")
+        Directory.CreateDirectory(Path.GetDirectoryName(stamp))
+        Using picture As New Drawing.Bitmap(50, 50)
+            picture.Save(stamp, Drawing.Imaging.ImageFormat.Jpeg)
         End Using
         modGV.Settings(35) = 1
         MyClearOptions.Clear()
@@ -679,40 +708,8 @@ Public Class CompletionsTests
         ' the user picks this option (other classes' options may stand first in the list)
         f.cbCompletionMethod.SelectedItem = f.cbCompletionMethod.Items.Cast(Of ClearOptions).Last(Function(o) o.Description = "Clear - no facilities")
         Click(f, f.cmdCompletionMethod)
-        Assert.Contains("Office Cleared", Logged(id, 40))
-        Assert.Equal(20, CInt(Server(id, "LocateStatusID")))
-        Dim sticker = CLng(db.Scalar("SELECT DrawingID FROM tbCompletions_AssignmentDetailDrawings JOIN tbCompletions_Primary USING (PrimaryID) WHERE DrawingName = 'Clear Option Sticker' AND AssignmentID = " & id))
-        Assert.True(File.Exists(Path.Combine(Application.StartupPath, "Drawings", sticker & ".jpg")))
-    End Sub
-
-    <Fact>
-    Public Sub ClearingATicketThatHasAnInternalDrawingStampsTheNewStickerNotTheInternalDrawing()
-        Dim id = NewTicket(Office)
-        db.Execute("INSERT INTO tbCompletions_AssignmentDetailDrawings (PrimaryID, AssignmentDrawingCategoryID, DrawingName) SELECT PrimaryID, 13, 'Internal' FROM tbCompletions_Primary WHERE AssignmentID = " & id & ";" &
-                   "INSERT INTO tbAdmin_ClearOptions (ImageFile, BillingCategoryID, Description, UserCategoryID) VALUES ('clear.jpg', 5, 'Clear - no facilities', 4)")
-        Dim internal = Path.Combine(Application.StartupPath, "Drawings", CLng(db.Scalar("SELECT MAX(DrawingID) FROM tbCompletions_AssignmentDetailDrawings")) & ".jpg")
-        Dim stamp = Path.Combine(Application.StartupPath, "images", "Stamps", "clear.jpg")
-        Directory.CreateDirectory(Path.GetDirectoryName(stamp))
-        Using picture As New Drawing.Bitmap(50, 50)
-            picture.Save(stamp, Drawing.Imaging.ImageFormat.Jpeg)
-        End Using
-        Using picture As New Drawing.Bitmap(30, 20)
-            picture.Save(internal, Drawing.Imaging.ImageFormat.Jpeg)
-        End Using
-        Dim internalBytes = File.ReadAllBytes(internal)
-        modGV.Settings(35) = 1
-        MyClearOptions.Clear()
-        For Each row As DataRow In CType(cnnServerConnection.SelectTable("SELECT * FROM tbAdmin_ClearOptions WHERE UserCategoryID <> 1", True, False), DataTable).Rows
-            MyClearOptions.Add(New ClearOptions(row))
-        Next
-        Dim f = Open(Office)
-        f.cbCompletionMethod.SelectedItem = f.cbCompletionMethod.Items.Cast(Of ClearOptions).Last(Function(o) o.Description = "Clear - no facilities")
-        Click(f, f.cmdCompletionMethod)
-        Assert.Contains("Office Cleared", Logged(id, 40))
-        Dim sticker = CLng(db.Scalar("SELECT DrawingID FROM tbCompletions_AssignmentDetailDrawings JOIN tbCompletions_Primary USING (PrimaryID) WHERE DrawingName = 'Clear Option Sticker' AND AssignmentID = " & id))
-        Assert.Equal(internalBytes, File.ReadAllBytes(internal))
-        Assert.Equal(File.ReadAllBytes(stamp), File.ReadAllBytes(Path.Combine(Application.StartupPath, "Drawings", sticker & ".jpg")))
-    End Sub
+        Return stamp
+    End Function
 
     <Fact>
     Public Sub KeyPadButtonsEnterTheirOwnKey()

@@ -102,6 +102,13 @@ Public Class DispatchTests
         Return grid.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) CLng(r.Cells("AssignmentID").Value) = id)
     End Function
 
+    ''' <summary>The completions screen loads images, reports and drawings from the program's folder, which here is the runner's.</summary>
+    Private Shared Sub CopyProgramFolders()
+        For Each folder In {"images", "Reports", "Drawings"}
+            My.Computer.FileSystem.CopyDirectory(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, folder), Path.Combine(Application.StartupPath, folder), True)
+        Next
+    End Sub
+
     Private Shared Sub SelectOnly(ByVal grid As DataGridView, ParamArray ids() As Long)
         grid.ClearSelection()
         For Each id In ids
@@ -268,9 +275,7 @@ Public Class DispatchTests
 
     <Fact>
     Public Sub CancellingATicketLeavesTheSubStatusOfAnotherOpenTicket()
-        For Each folder In {"images", "Reports", "Drawings"} ' the runner is the program here
-            My.Computer.FileSystem.CopyDirectory(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, folder), Path.Combine(Application.StartupPath, folder), True)
-        Next
+        CopyProgramFolders()
         Dim lookup = NewTicket(), ticket = NewTicket()
         db.Execute("UPDATE tbCompletions_Assignments SET SubStatusID = 4 WHERE AssignmentID = " & lookup)
         Dim f = Overview()
@@ -818,9 +823,7 @@ Public Class DispatchTests
 
     <Fact>
     Public Sub DoubleClickOpensTheTicketInACompletionsWindow()
-        For Each folder In {"images", "Reports", "Drawings"} ' the runner is the program here
-            My.Computer.FileSystem.CopyDirectory(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, folder), Path.Combine(Application.StartupPath, folder), True)
-        Next
+        CopyProgramFolders()
         Dim ticket = NewTicket()
         Dim f = Overview()
         Try
