@@ -717,6 +717,7 @@ Public Class DispatchTests
             Assert.True(client.Upload(local, "/incoming/response.xml"))
             Assert.Equal("<LocateCollection />", File.ReadAllText(Path.Combine(root, "incoming", "response.xml")))
             Assert.False(client.Upload(local, "/missing/response.xml"))
+            Assert.False(client.FtpCreateDirectory("/missing/sub"))
         Finally
             server.Kill()
         End Try

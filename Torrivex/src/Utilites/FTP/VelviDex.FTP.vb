@@ -653,12 +653,10 @@ Public Class FTPclient
                 resp.Close()
             End Using
 
-            ' On any failure the error is shown and an empty string is returned, so callers cannot
-            ' tell a failure from an empty reply.
+            ' A failure is raised to the caller, which reports it or returns False.
             Return result
         Catch ex As Exception
-            CodeConstructionTools.DisplayError(ex, "GetStringResponse: System was unable to complete the operation ")
-            Return String.Empty
+            Throw
         Finally
         End Try
     End Function
