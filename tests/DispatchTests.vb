@@ -704,7 +704,7 @@ Public Class DispatchTests
         Process.Start("chown", "ftp " & Path.Combine(root, "incoming")).WaitForExit()
         Dim conf = Path.Combine(root, "..", "vsftpd" & nextRequest & ".conf")
         File.WriteAllText(conf, "listen=YES" & vbLf & "listen_port=2121" & vbLf & "anonymous_enable=YES" & vbLf & "no_anon_password=YES" & vbLf &
-                          "write_enable=YES" & vbLf & "anon_upload_enable=YES" & vbLf & "anon_root=" & root & vbLf & "local_enable=NO" & vbLf &
+                          "write_enable=YES" & vbLf & "anon_upload_enable=YES" & vbLf & "anon_other_write_enable=YES" & vbLf & "anon_root=" & root & vbLf & "local_enable=NO" & vbLf &
                           "seccomp_sandbox=NO" & vbLf & "secure_chroot_dir=/var/run/vsftpd/empty" & vbLf & "pasv_min_port=30100" & vbLf & "pasv_max_port=30200" & vbLf)
         Directory.CreateDirectory("/var/run/vsftpd/empty")
         Dim server = Process.Start("vsftpd", conf)
@@ -718,6 +718,7 @@ Public Class DispatchTests
             Assert.Equal("<LocateCollection />", File.ReadAllText(Path.Combine(root, "incoming", "response.xml")))
             Assert.False(client.Upload(local, "/missing/response.xml"))
             Assert.False(client.FtpCreateDirectory("/missing/sub"))
+            Assert.True(client.FtpRename("/incoming/response.xml", "/incoming/renamed.xml"))
         Finally
             server.Kill()
         End Try

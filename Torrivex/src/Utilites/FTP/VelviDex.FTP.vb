@@ -422,9 +422,8 @@ Public Class FTPclient
             ' plus some other info, so read the content-length header instead
             Return GetSize(ftp)
         Catch ex As Exception
-            CodeConstructionTools.DisplayError(ex, "GetFileSize: System was unable to complete the operation ")
-            ' A failure returns 0, the same value an empty file gives.
-            Return 0
+            ' A failure is raised to the caller; FtpFileExists reads a 550 reply as "does not exist".
+            Throw
         Finally
         End Try
     End Function
