@@ -173,6 +173,7 @@ Public Class VelviDexTests
         Dim row As DataRow = local.SelectTable("Items", "Name = 'a'").Rows(0)
         row("Name") = "b"
         Assert.True(local.UpdateWithRow(row, "Items", "ID"))
+        Assert.False(local.UpdateWithRow(row, "NoSuchTable", "ID"))
         Dim result = local.SelectTable("select * from Items")
         Assert.True(result.success)
         Assert.Equal("b", local.SelectScalar("select Name from Items where Qty = 2").result)

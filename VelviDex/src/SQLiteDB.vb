@@ -468,7 +468,7 @@ Public Class SQLiteDB
 
 			Dim keyParamName As String = "@p" & values.Count
 			values.Add(keyParamName, row(PrimaryKeyName))
-			ExecuteParameterizedNonQuery(UpdateSql.Substring(0, UpdateSql.Length - 1) & " where " & PrimaryKeyName & "=" & keyParamName, values, False)
+			If ExecuteParameterizedNonQuery(UpdateSql.Substring(0, UpdateSql.Length - 1) & " where " & PrimaryKeyName & "=" & keyParamName, values, False) = -1 Then Return False
 			Return True
 
 		Catch ex As Exception
