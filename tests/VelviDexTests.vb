@@ -150,9 +150,10 @@ Public Class VelviDexTests
     Public Sub ManualOpenHoldsOneTransactionUntilClose()
         Assert.True(server.ManualOpen(True))
         server.ExecuteParameterizedNonQuery("insert into Items (Name) values (@n)", New Dictionary(Of String, Object) From {{"@n", "t"}}, False)
+        Assert.True(server.ExecuteNonQuery("insert into Items (Name) values ('t')"))
         Assert.Equal(0L, Scalar("select count(*) from Items where Name = 't'"))
         Assert.True(server.ManualClose())
-        Assert.Equal(1L, Scalar("select count(*) from Items where Name = 't'"))
+        Assert.Equal(2L, Scalar("select count(*) from Items where Name = 't'"))
     End Sub
 
     <Fact>

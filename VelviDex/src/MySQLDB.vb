@@ -63,9 +63,12 @@ Public Class MySQLDB
         End If
         Dim connectionOpenManually As Boolean = False
         Try
-            Using Connection As MySqlConnection = New MySqlConnection(ConnectionString)
-                Using cmd As MySqlCommand = New MySqlCommand(SQL, Connection)
-                    Connection.Open()
+            Using ownConnection As MySqlConnection = New MySqlConnection(ConnectionString)
+                ' Inside a ManualOpen(True) transaction the statement runs on its connection, so it
+                ' commits or rolls back with the rest; otherwise it runs on a connection of its own.
+                Dim inTransaction As Boolean = Connection IsNot Nothing AndAlso Transaction IsNot Nothing AndAlso Transaction.Connection Is Connection
+                Using cmd As MySqlCommand = New MySqlCommand(SQL, If(inTransaction, Connection, ownConnection))
+                    If Not inTransaction Then ownConnection.Open()
                     cmd.ExecuteNonQuery()
                 End Using
             End Using
