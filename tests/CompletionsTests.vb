@@ -881,4 +881,20 @@ Public Class CompletionsTests
             Assert.Equal("point,43.25,-79.875,1000," & f.PrimaryID.Text, New StreamString(viewer).ReadString())
         End Using
     End Sub
+
+    <Fact>
+    Public Sub TheGisButtonGivesUpWhenTheViewerIsNotRunning()
+        NewTicket(Office)
+        Dim file = Path.Combine(db.Folder, "gis.dat")
+        IO.File.WriteAllText(file, "<DocumentElement><ConfigValues><OptionName>GIS</OptionName><OptionValue>MultiView</OptionValue></ConfigValues></DocumentElement>")
+        AppSettings = New LocalSettings(file)
+        db.PointSettings()
+        modGV.Settings(EnumSettings.e_Kml) = 1
+        Dim f = Open(Office)
+        ' the viewer starts only well after the click, so a click that waits for it is seen, not hung
+        Dim late = Threading.Tasks.Task.Delay(10000).ContinueWith(Function(t) New IO.Pipes.NamedPipeServerStream("LACMultiViewerNamedPipe"))
+        Record.Exception(Sub() Click(f, f.btnKMLMap))
+        Assert.False(late.IsCompleted, "the click waited for a viewer that was not running")
+        late.Result.Dispose()
+    End Sub
 End Class

@@ -273,8 +273,9 @@ Partial Friend Class frmCompletions
         ElseIf GIS = "MultiView" Then
             If Not IsNothing(Assignment) Then
                 Dim namedPipeClient As New IO.Pipes.NamedPipeClientStream(".", "LACMultiViewerNamedPipe", IO.Pipes.PipeDirection.InOut)
-                ' Connect has no timeout and blocks until the viewer's pipe is listening.
-                namedPipeClient.Connect()
+                ' Connect waits at most five seconds for the viewer's pipe; a viewer that is not
+                ' running gives a TimeoutException instead of a screen that never answers again.
+                namedPipeClient.Connect(5000)
                 Dim ss As New StreamString(namedPipeClient)
                 ' Format is point,latitude,longitude,1000,PrimaryID. Latitude comes first here,
                 ' unlike the KML and URL branches.
