@@ -799,6 +799,20 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
+    Public Sub ARefusedSendToTheLspLeavesTheTicketWithItsLocatorWhenTheSubStatusIsSavedAfter()
+        Dim id = NewTicket(Office)
+        modGV.Settings(EnumSettings.e_LspAPI) = 1
+        Open(Office)
+        db.Execute("UPDATE tbCompletions_Assignments SET CurrentLocatorID = " & Other & " WHERE AssignmentID = " & id)
+        Dim second As frmCompletions = Nothing
+        Answering("OK", Sub() second = Open(Other)) ' he may look, not save
+        Assert.Contains("unable to complete", Answering("OK", Sub() Click(second, second.btnSendToLSP)))
+        Pick(second.SubStatus, 4)
+        Dialogs(Of Form)(Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(second.SubStatus, {EventArgs.Empty}), reply:="owner's call")
+        Assert.Equal(Office & "|0", CStr(Server(id, "CONCAT(UserID, '|', Archived)", "tbCompletions_Primary")))
+    End Sub
+
+    <Fact>
     Public Sub ClickingUpdateOfOpensTheRelatedTicket_AnUnknownNumberIsReported()
         Dim older = NewTicket(Other)
         Dim request = CStr(Server(older, "RequestNumber"))

@@ -106,6 +106,7 @@ Partial Class frmCompletions
                         ' nothing is exported or filed and the form fields are reset.
                         If UpdateAssignment() = False Then
                             Primary.SetFieldValue("CompletingLocatorID", "")
+                            Primary.SetFieldValue("Archived", 0)
                             Assignment.SetFieldValue("LocateStatusID", locateStatus)
                             DateCompleted.Text = ""
                             MsgBox("Due to an update error the system is unable to complete " & vbNewLine & _

@@ -12,9 +12,12 @@ Partial Friend Class frmCompletions
     Private Sub btnSendToLSP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSendToLSP.Click
         Try
             If isOkaytoSendToLSP() Then 'check that the billing variables are filled out
-                ' Captured before the update so the status can be restored if UpdateAssignment
-                ' fails.
+                ' Captured before the update so the status, completing locator, owner and
+                ' archive flag can be restored if UpdateAssignment fails.
                 Dim LocateStatusID As Integer = Assignment.GetFieldValue("LocateStatusID")
+                Dim CompletingLocatorID As String = Primary.GetFieldValue("CompletingLocatorID")
+                Dim PrimaryUserID As String = Primary.GetFieldValue("UserID")
+                Dim Archived As String = Primary.GetFieldValue("Archived")
 
                 DateCompleted.Text = Now 'Add the timestamp for when the ticket was completed.
                 Call Primary.SetFieldValue("CompletingLocatorID", UserID)
@@ -27,9 +30,11 @@ Partial Friend Class frmCompletions
 
                 'Update the assignment and refresh the form data to reflect the changes.
                 If Not UpdateAssignment() Then
-                    ' Rolls back the completing locator, status and completion time set above.
-                    ' UserID and Archived are not restored here.
-                    Call Primary.SetFieldValue("CompletingLocatorID", "")
+                    ' Rolls back the completing locator, owner, archive flag, status and
+                    ' completion time set above, so a later save keeps the ticket as it was.
+                    Call Primary.SetFieldValue("CompletingLocatorID", CompletingLocatorID)
+                    Call Primary.SetFieldValue("UserID", PrimaryUserID)
+                    Call Primary.SetFieldValue("Archived", Archived)
                     Call Assignment.SetFieldValue("LocateStatusID", LocateStatusID)
                     DateCompleted.Text = ""
 
