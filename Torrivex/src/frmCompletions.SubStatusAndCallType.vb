@@ -98,7 +98,7 @@ Partial Friend Class frmCompletions
                 Dim printrow As DataRow = printTable.NewRow
                 ' A DBNull date throws here and ends the whole print.
                 Dim tempDate As Date = tmpRow("Date")
-                printrow("Date") = Format(tempDate, "yy-MMMM-d h:m tt")
+                printrow("Date") = tempDate
                 printrow("Description") = tmpRow("Desc")
                 printrow("Name") = tmpRow("Name")
                 printrow("Explanation") = tmpRow("Explanation")
