@@ -18,6 +18,7 @@ Partial Friend Class frmCompletions
         Dim LastStatusID As Integer
         Dim sPostFix As String
         Dim usesPdfs As Boolean
+        Dim completionSaved As Boolean
         Try
             Dim f As UDraw.frmDrawing
             f = UDraw.frmDrawing.GetInstance()
@@ -124,6 +125,7 @@ Partial Friend Class frmCompletions
                             MsgBoxStyle.Critical, "ERROR: UNABLE TO UPDATE TICKET")
                     Exit Sub
                 End If
+                completionSaved = True
                 Dim AssignmentID As String = Assignment.GetFieldValue("AssignmentID")
                 Dim PrimaryID As String = Primary.GetFieldValue("PrimaryID")
                 Dim sDocFileName As String
@@ -153,6 +155,7 @@ Partial Friend Class frmCompletions
                         Primary.SetFieldValue("CompletingLocatorID", "")
                         Assignment.SetFieldValue("LocateStatusID", LastStatusID)
                         DateCompleted.Text = ""
+                        UpdateAssignment()
                         MsgBox("Due to an report generation error the system is unable to complete " & vbCrLf &
                                "this ticket. Please contact your support personnel for " & vbCrLf &
                                "assistance.  The ticket will not be marked as completed.",
@@ -164,8 +167,8 @@ Partial Friend Class frmCompletions
                         report.ExportToDisk(ExportFormatType.PortableDocFormat, Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & sDocFileName)
                         report.Close()
                         ' By this point UpdateAssignment has already succeeded once. The failure
-                        ' branches below restore CompletingLocatorID, status and date in memory
-                        ' only, and exit with no further save.
+                        ' branches below restore CompletingLocatorID, status and date and save
+                        ' them again, so the ticket is not left completed.
                         If System.IO.File.Exists(Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & sDocFileName) Then
                         Else
                             MsgBox("Due to an report generation error the system is unable to complete " & vbCrLf &
@@ -176,6 +179,7 @@ Partial Friend Class frmCompletions
                             DateCompleted.Text = ""
                             Primary.SetFieldValue("CompletingLocatorID", "")
                             Assignment.SetFieldValue("LocateStatusID", LastStatusID)
+                            UpdateAssignment()
                             Exit Sub
                         End If
                         AddSupplementalDocumentToLocalTable(Assignment.GetFieldValue("AssignmentID"), sDocFileName, "Completed Locate Document", True, SupplementalDocumentTypes.CompletionLocateDocument)
@@ -198,6 +202,7 @@ Partial Friend Class frmCompletions
                     Primary.SetFieldValue("CompletingLocatorID", "")
                     Assignment.SetFieldValue("LocateStatusID", LastStatusID)
                     DateCompleted.Text = ""
+                    UpdateAssignment()
                     MsgBox("Due to an report generation error the system is unable to complete " & vbCrLf &
                            "this ticket. Please contact your support personnel for " & vbCrLf &
                            "assistance.  The ticket will not be marked as completed.",
@@ -217,6 +222,7 @@ Partial Friend Class frmCompletions
                         DateCompleted.Text = ""
                         Primary.SetFieldValue("CompletingLocatorID", "")
                         Assignment.SetFieldValue("LocateStatusID", LastStatusID)
+                        UpdateAssignment()
                         Exit Sub
                     End If
                     AddSupplementalDocumentToLocalTable(Assignment.GetFieldValue("AssignmentID"), sDocFileName, "Completed Locate Document", True, SupplementalDocumentTypes.CompletionLocateDocument)
@@ -244,11 +250,12 @@ Partial Friend Class frmCompletions
                 ReportError(ex, "frmCompletions.cmdMarkAsLocateCompleted_Click: System was unable to complete the operation", _
                                     "ERROR IN frmCompletions.cmdMarkAsLocateCompleted_Click")
             End If
-            ' Any exception undoes the in-memory completion fields. The error is reported only in
-            ' production reporting mode.
+            ' Any exception undoes the completion fields, and saves them again once the completion
+            ' was saved. The error is reported only in production reporting mode.
             DateCompleted.Text = ""
             Primary.SetFieldValue("CompletingLocatorID", "")
             Assignment.SetFieldValue("LocateStatusID", LastStatusID)
+            If completionSaved Then UpdateAssignment()
         Finally
             ' Runs on every Exit Sub after the wait cursor is set, so the cursor is always
             ' restored.
