@@ -389,6 +389,10 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
             lac.ReadXml(Path.Combine(db.Folder, weekly))
             Assert.Equal(bell, Column(lac.Tables(0), "TimeCompleted") & "|" & Column(lac.Tables(0), "OnPremise") & "|" & Column(lac.Tables(0), "EmergArrivedWithinTwoHrs"))
         Next
+        ' Bell Toronto's last ticket, three billed Bell lines and so a project, takes a Toronto project code as the others do.
+        Dim toronto As New DataSet
+        toronto.ReadXml(Path.Combine(db.Folder, "BellTorontoWeeklyLacReport.xml"))
+        Assert.Equal("084457NM", Column(toronto.Tables(0), "ProductCode"))
     End Sub
 
     <Fact>

@@ -465,8 +465,7 @@ Partial Public Class frmEVBENORInvoicing
             End While
 
             ' The loop closes a ticket only when the next one starts, so the last ticket is
-            ' closed here. Unlike the in-loop block, this one takes its product code from
-            ' GetBellProductCode.
+            ' closed here.
             If Not r1 Is Nothing AndAlso (TotalBilledUnits > 0 Or PreviouslyCharged) Then
 
                 Dim EffectiveNumUtils As Integer = 0
@@ -486,7 +485,7 @@ Partial Public Class frmEVBENORInvoicing
                     FiveUtilityTickets += 1
                 End If
 
-                r1("ProductCode") = GetBellProductCode(r1("TicketType"), EffectiveNumUtils, TransmitDate)
+                r1("ProductCode") = GetBellTorontoProductCode(r1("TicketType"), EffectiveNumUtils, TransmitDate, isTorontoProject(r1("Dash"), TotalBilledUnits))
                 r1("NumOfUtilities") = EffectiveNumUtils
 
                 If IsDBNull(r1("DateCompleted")) = False Then
