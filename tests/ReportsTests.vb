@@ -420,11 +420,15 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
         Dim d = Application.OpenForms.OfType(Of frmDamageComplianceReport).First()
         d.calStartDate.SelectedDate = #3/1/2019#
         d.calEndDate.SelectedDate = #3/8/2019#
+        ' The workers' figures are written on the grid's own thread, so no cell change runs off it.
+        Dim offThread = False
+        AddHandler d.dgvReportDetails.CellValueChanged, Sub() offThread = offThread OrElse d.dgvReportDetails.InvokeRequired
         d.btnStartReport.PerformClick()
         ' Every utility gets its LAC units, those of ids 96 and 97 too (the second worker then runs).
         Dim milton = d.dgvReportDetails.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) = "MiltonHydro")
         Pump(Function() CInt(milton.Cells(2).Value) > 0 AndAlso Not d.threadGetLACUnits.IsBusy, 15)
         Assert.Equal(2, CInt(milton.Cells(2).Value))
+        Assert.False(offThread)
         ' Each utility is one row, counted once: the Total row is the sum of the others.
         Dim rows = d.dgvReportDetails.Rows.Cast(Of DataGridViewRow).ToList()
         Assert.Equal(rows.Take(rows.Count - 1).Sum(Function(r) CInt(r.Cells(2).Value)), CInt(rows.Last().Cells(2).Value))

@@ -169,6 +169,11 @@ Public Class frmDamageComplianceReport
     ''' Throws if UtilityID is not a value of modGV.Utilities, since UtilityRow has no key for it.
     ''' </summary>
     Private Sub UpdateUtility(ByVal UtilityID As Integer, ByVal number As Integer)
+        ' The workers call this; the grid is changed on the form's own thread.
+        If Me.InvokeRequired Then
+            Me.Invoke(New Action(Of Integer, Integer)(AddressOf UpdateUtility), UtilityID, number)
+            Return
+        End If
         Dim GridPosition As Integer = UtilityRow.Item(UtilityID.ToString)
         dgvReportDetails.Rows(GridPosition).Cells(2).Value = number
         ' The light blue background marks cells filled from the database rather than typed in.
