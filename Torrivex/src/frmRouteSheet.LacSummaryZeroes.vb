@@ -197,7 +197,7 @@ Partial Public Class frmRouteSheet
                             thisRow("BilledUnits") = BilledUnit
                         End If
 
-                        If thisRow("TicketType") = "Emergency" Then
+                        If Not IsDBNull(thisRow("TicketType")) AndAlso thisRow("TicketType") = "Emergency" Then
                             If Not IsDBNull(thisRow("ArriveTime")) AndAlso Not IsDBNull(thisRow("TransmitDate")) Then
                                 Dim dtm As Date = thisRow("TransmitDate")
                                 Dim arrivedtm As Date = thisRow("ArriveTime")
@@ -231,7 +231,7 @@ Partial Public Class frmRouteSheet
                         ' With LatesOnly, a row is kept when it is late by date or when an
                         ' emergency arrived late.
                         If LatesOnly Then
-                            If thisRow("LocatedBeforeWorkBeginDate") = "N" Then
+                            If Not IsDBNull(thisRow("LocatedBeforeWorkBeginDate")) AndAlso thisRow("LocatedBeforeWorkBeginDate") = "N" Then
                                 ds.Tables(0).Rows.Add(thisRow)
                             End If
                             If Not IsDBNull(thisRow("EmergArrivedWithinTwoHrs")) Then
@@ -277,14 +277,14 @@ Partial Public Class frmRouteSheet
 
                         ' Lates for call types 7 through 10 are counted together; Priority lates,
                         ' call types 2 through 6, are kept apart on the next check.
-                        If thisRow("LocatedBeforeWorkBeginDate") = "N" And (CTType >= CallTypes.Standard) And (CTType < CallTypes.EveningShift) Then
+                        If Not IsDBNull(thisRow("LocatedBeforeWorkBeginDate")) AndAlso thisRow("LocatedBeforeWorkBeginDate") = "N" And (CTType >= CallTypes.Standard) And (CTType < CallTypes.EveningShift) Then
                             numLates = numLates + 1
                             ' prevRequestNum still holds the closing ticket's number here because
                             ' it is only overwritten further down, after the new ticket has
                             ' started.
                             CsvOut = CsvOut & vbCrLf & prevRequestNum
                         End If
-                        If thisRow("LocatedBeforeWorkBeginDate") = "N" And (CTType >= CallTypes.Highpriority) And (CTType <= CallTypes.EmergencyEvening) Then
+                        If Not IsDBNull(thisRow("LocatedBeforeWorkBeginDate")) AndAlso thisRow("LocatedBeforeWorkBeginDate") = "N" And (CTType >= CallTypes.Highpriority) And (CTType <= CallTypes.EmergencyEvening) Then
                             numPriorityLates = numPriorityLates + 1
                         End If
 
@@ -396,7 +396,7 @@ Partial Public Class frmRouteSheet
                         MsgBox(row("RequestNumber"))
                 End Select
 
-                If thisRow("LocatedBeforeWorkBeginDate") = "N" Then
+                If Not IsDBNull(thisRow("LocatedBeforeWorkBeginDate")) AndAlso thisRow("LocatedBeforeWorkBeginDate") = "N" Then
                 End If
 
 
@@ -539,7 +539,7 @@ Partial Public Class frmRouteSheet
                         thisRow("BilledUnits") = BilledUnit
                     End If
 
-                    If thisRow("TicketType") = "Emergency" Then
+                    If Not IsDBNull(thisRow("TicketType")) AndAlso thisRow("TicketType") = "Emergency" Then
                         thisRow("EmergArrivedWithinTwoHrs") = "Y"
                     Else
                         thisRow("EmergArrivedWithinTwoHrs") = " "
@@ -560,7 +560,7 @@ Partial Public Class frmRouteSheet
                     End If
 
                     If LatesOnly Then
-                        If thisRow("LocatedBeforeWorkBeginDate") = "N" Then
+                        If Not IsDBNull(thisRow("LocatedBeforeWorkBeginDate")) AndAlso thisRow("LocatedBeforeWorkBeginDate") = "N" Then
                             ds.Tables(0).Rows.Add(thisRow)
                         End If
                         If Not IsDBNull(thisRow("EmergArrivedWithinTwoHrs")) Then
@@ -602,11 +602,11 @@ Partial Public Class frmRouteSheet
 
                     numIncomplete = numIncomplete + 1
 
-                    If thisRow("LocatedBeforeWorkBeginDate") = "N" And (CTType >= CallTypes.Standard) And (CTType < CallTypes.EveningShift) Then
+                    If Not IsDBNull(thisRow("LocatedBeforeWorkBeginDate")) AndAlso thisRow("LocatedBeforeWorkBeginDate") = "N" And (CTType >= CallTypes.Standard) And (CTType < CallTypes.EveningShift) Then
                         numLates = numLates + 1
                         CsvOut = CsvOut & vbCrLf & prevRequestNum
                     End If
-                    If thisRow("LocatedBeforeWorkBeginDate") = "N" And (CTType >= CallTypes.Highpriority) And (CTType <= CallTypes.EmergencyEvening) Then
+                    If Not IsDBNull(thisRow("LocatedBeforeWorkBeginDate")) AndAlso thisRow("LocatedBeforeWorkBeginDate") = "N" And (CTType >= CallTypes.Highpriority) And (CTType <= CallTypes.EmergencyEvening) Then
                         numPriorityLates = numPriorityLates + 1
                     End If
 
