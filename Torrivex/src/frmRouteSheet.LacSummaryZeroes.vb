@@ -540,7 +540,7 @@ Partial Public Class frmRouteSheet
                     End If
 
                     If Not IsDBNull(thisRow("TicketType")) AndAlso thisRow("TicketType") = "Emergency" Then
-                        thisRow("EmergArrivedWithinTwoHrs") = "Y"
+                        thisRow("EmergArrivedWithinTwoHrs") = EmergArrivedWithinTwoHrs(thisRow)
                     Else
                         thisRow("EmergArrivedWithinTwoHrs") = " "
                     End If
