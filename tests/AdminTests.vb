@@ -355,6 +355,21 @@ Public Class AdminTests
     End Sub
 
     <Fact>
+    Public Sub ClosingDuringACustomerEditAndAnsweringCancelKeepsTheEditOpen()
+        Dim f As New frmCustomers
+        f.Show()
+        Try
+            f.btnAddCustomer.PerformClick()
+            f.txtExcavatorName.Text = "UNSAVED CUSTOMER"
+            WhenShown(Of Form)(Sub(box) box.Controls.OfType(Of Button).First(Function(b) b.Text = "Cancel").PerformClick(), Sub() f.Close(), "MessageBoxForm")
+            Assert.False(f.IsDisposed)
+            Assert.Equal("UNSAVED CUSTOMER", f.txtExcavatorName.Text)
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub TheFirstCustomerOfANewDatabaseIsAdded()
         Dim fresh = db.CreateDatabase("fresh")
         db.LoadSchema(fresh)

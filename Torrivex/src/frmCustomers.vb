@@ -417,10 +417,10 @@ Public Class frmCustomers
     End Sub
 
     Private Sub frmCustomers_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        ExitForm()
+        e.Cancel = Not ExitForm()
     End Sub
 
-    Private Sub ExitForm()
+    Private Function ExitForm() As Boolean
         Dim closeAction As Boolean = True
 
         'If the form is being edited then prompt the user
@@ -433,7 +433,8 @@ Public Class frmCustomers
         If closeAction Then
             Close()
         End If
-    End Sub
+        Return closeAction
+    End Function
 
     Private Sub rbAllCustomers_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbAllCustomers.CheckedChanged
         If rbAllCustomers.Checked Then
