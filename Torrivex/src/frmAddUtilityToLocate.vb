@@ -154,11 +154,14 @@ Friend Class frmAddUtilityToLocate
     End Sub
 
     ''' <summary>
-    ''' Closing the window without Add or Cancel is vetoed and routed through Cancel, which ends the
-    ''' dialog with its result; this instance keeps its fields for the caller.
+    ''' The user's close without Add or Cancel is vetoed and routed through Cancel, which ends the
+    ''' dialog with its result; this instance keeps its fields for the caller. Any other close (the
+    ''' program exiting, Windows shutting down) goes ahead and counts as a cancel.
     ''' </summary>
     Private Sub frmAddUtilityToLocate_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If DialogResult <> DialogResult.None Then Exit Sub
+        cancelled = True
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         cmdCancel.PerformClick()
     End Sub
