@@ -539,15 +539,16 @@ Public Class DispatchTests
 
     <Fact>
     Public Sub FaxCheckSeparatesCompletedTicketsWithAndWithoutAFaxLog()
-        Dim faxed = NewTicket(), notFaxed = NewTicket()
+        Dim faxed = NewTicket(), notFaxed = NewTicket(), noFax = NewTicket()
         db.Execute("UPDATE tbCompletions_Assignments SET FaxNumber = '9055551234' WHERE AssignmentID IN (" & faxed & "," & notFaxed & ");" &
-                   "UPDATE tbCompletions_Primary SET DateCompleted = NOW() WHERE AssignmentID IN (" & faxed & "," & notFaxed & ");" &
+                   "UPDATE tbCompletions_Primary SET DateCompleted = NOW() WHERE AssignmentID IN (" & faxed & "," & notFaxed & "," & noFax & ");" &
                    "INSERT INTO tbCompletions_Autolog (AssignmentID, UserID, DescID, logDate) VALUES (" & faxed & ", 9001, 24, NOW())")
         Dim f = Overview("tpFaxCheck")
         Try
             Assert.NotNull(Row(f.dgvFaxed, faxed))
             Assert.Null(Row(f.dgvFaxed, notFaxed))
             Assert.NotNull(Row(f.dgvFaxCheck, notFaxed))
+            Assert.Null(Row(f.dgvFaxCheck, noFax))
         Finally
             Done(f)
         End Try
