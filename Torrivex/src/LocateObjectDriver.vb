@@ -159,7 +159,7 @@ Friend Class SupplementalDocument
         On Error GoTo ERR_HANDLING
 
         If CBool(GetFieldValue("UPDATED")) Then
-            Return LocateObjectsFactory.UpdateFieldColectionFromTable("tbCompletions_SupplementalDocument", "DocumentID", Fields)
+            Return LocateObjectsFactory.UpdateFieldColectionFromSQL(" Select tbCompletions_Documents.DocumentID, tbCompletions_Documents.CreationDate, tbCompletions_Documents.Description, tbCompletions_Documents.FileName, tbCompletions_Documents.DocumentTypeID, tbCompletions_Documents.isSendable from tbCompletions_Documents ", "tbCompletions_Documents", "DocumentID", Fields)
         Else
             Return True
         End If
