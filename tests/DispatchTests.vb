@@ -37,8 +37,12 @@ Public Class DispatchTests
         VelviDex.CodeConstructionTools.DebugMode = VelviDex.CodeConstructionTools.DebugModeTypes.runSilent
     End Sub
 
-    ''' <summary>Closes the overview once its summary worker has finished, so no query outlives the test.</summary>
+    ''' <summary>Closes the overview once its summary worker has finished, so no query outlives the test, and any
+    ''' completions window it opened.</summary>
     Private Shared Sub Done(ByVal f As frmDispatchOverviewScreen)
+        For Each window In Application.OpenForms.OfType(Of frmCompletions).ToList()
+            window.Dispose()
+        Next
         Pump(Function() Not f.BackgroundWorker1.IsBusy)
         f.NotifyIcon1.Visible = False ' as leaving the overview does
         f.Dispose()
@@ -287,9 +291,6 @@ Public Class DispatchTests
             Assert.Equal(25, CInt(Field(ticket, "LocateStatusID")))
             Assert.Equal(4, CInt(window.Assignment.GetFieldValue("SubStatusID")))
         Finally
-            For Each window In Application.OpenForms.OfType(Of frmCompletions).ToList()
-                window.Dispose()
-            Next
             Done(f)
         End Try
     End Sub
@@ -834,9 +835,6 @@ Public Class DispatchTests
             Dim window = Application.OpenForms.OfType(Of frmCompletions).Single()
             Assert.Equal(CStr(Field(ticket, "RequestNumber")), CStr(window.Assignment.GetFieldValue("RequestNumber")))
         Finally
-            For Each window In Application.OpenForms.OfType(Of frmCompletions).ToList()
-                window.Dispose()
-            Next
             Done(f)
         End Try
     End Sub
