@@ -170,7 +170,7 @@ Partial Public Class frmRouteSheet
                         thisRow("NumOfUtilities") = NumUtilities
 
                         If Not IsDBNull(thisRow("DateCompleted")) Then
-                            Dim TimeComp As Date = thisRow("DateCompleted")
+                            Dim TimeComp As Date = prevCompDate
                             thisRow("TimeCompleted") = FormatDateTime(TimeComp, DateFormat.ShortTime)
                         Else
                             thisRow("TimeCompleted") = String.Empty
@@ -516,7 +516,7 @@ Partial Public Class frmRouteSheet
                     thisRow("NumOfUtilities") = NumUtilities
 
                     If Not IsDBNull(thisRow("DateCompleted")) Then
-                        Dim TimeComp As Date = thisRow("DateCompleted")
+                        Dim TimeComp As Date = prevCompDate
                         thisRow("TimeCompleted") = FormatDateTime(TimeComp, DateFormat.ShortTime)
                     Else
                         thisRow("TimeCompleted") = String.Empty
