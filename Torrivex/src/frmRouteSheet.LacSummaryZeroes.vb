@@ -323,7 +323,8 @@ Partial Public Class frmRouteSheet
                 thisRow("WorkBeginDate") = FormatDateTime(row("OriginalExcavationDate"), DateFormat.ShortDate)
                 thisRow("CreateDate") = FormatDateTime(row("CallDate"), DateFormat.ShortDate)
                 thisRow("RenegotiatedDate") = FormatDateTime(row("ExcavationDate"), DateFormat.ShortDate)
-                thisRow("OnPremise") = row("Timeout")
+                thisRow("TimeIn") = row("TimeIn")
+                thisRow("Timeout") = row("Timeout")
                 If Not IsDBNull(row("TimeIn")) Then
                     thisRow("ArriveTime") = FormatDateTime(row("TimeIn"), DateFormat.GeneralDate)
                 Else
