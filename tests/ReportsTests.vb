@@ -539,6 +539,14 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
         Pick(april.cbUtility, 26)
         Press(april, "cmdCreateLACReport")
         Assert.Equal("20197109|" & FormatDateTime(#1:00:00 PM#, DateFormat.ShortTime) & "|0.75", String.Join("|", {"RequestNum", "TimeCompleted", "OnPremise"}.Select(Function(c) Column(Shown(april), c))))
+        ' Of a call type the builder does not list (11), it is still reported.
+        db.Execute("UPDATE tbCompletions_Assignments SET CallTypeID = 11 WHERE AssignmentID = 71009")
+        Try
+            Press(april, "cmdCreateLACReport")
+        Finally
+            db.Execute("UPDATE tbCompletions_Assignments SET CallTypeID = 7 WHERE AssignmentID = 71009")
+        End Try
+        Assert.Equal("20197109", Column(Shown(april), "RequestNum"))
     End Sub
 
     <Fact>

@@ -218,7 +218,7 @@ Partial Public Class frmRouteSheet
                         drPrimary("BilledUnits") = currentBilledunits
                     End If
 
-                    If drPrimary("TicketType") = "Emergency" Then
+                    If Not IsDBNull(drPrimary("TicketType")) AndAlso drPrimary("TicketType") = "Emergency" Then
                         drPrimary("EmergArrivedWithinTwoHrs") = EmergArrivedWithinTwoHrs(drPrimary)
                     End If
                     drPrimary("Marked") = 0
@@ -235,7 +235,7 @@ Partial Public Class frmRouteSheet
                     ' With LatesOnly, only late or late-emergency rows go into the table. The
                     ' totals below still count every ticket.
                     If LatesOnly Then
-                        If drPrimary("LocatedBeforeWorkBeginDate") = "N" Then
+                        If Not IsDBNull(drPrimary("LocatedBeforeWorkBeginDate")) AndAlso drPrimary("LocatedBeforeWorkBeginDate") = "N" Then
                             myDataSet.Tables(0).Rows.Add(drPrimary)
                         End If
                         If Not IsDBNull(drPrimary("EmergArrivedWithinTwoHrs")) Then
@@ -284,12 +284,12 @@ Partial Public Class frmRouteSheet
 
                     ' Late counts cover types 7 to 10. Type 9 is always set to "Y" and so is never
                     ' counted here. Priority types 2 to 6 are counted separately below.
-                    If drPrimary("LocatedBeforeWorkBeginDate") = "N" And origTicketType >= CallTypes.Standard And origTicketType < CallTypes.EveningShift Then
+                    If Not IsDBNull(drPrimary("LocatedBeforeWorkBeginDate")) AndAlso drPrimary("LocatedBeforeWorkBeginDate") = "N" And origTicketType >= CallTypes.Standard And origTicketType < CallTypes.EveningShift Then
                         lateTickets += 1
                         txt = txt & vbNewLine & lastRequestNum
                     End If
 
-                    If drPrimary("LocatedBeforeWorkBeginDate") = "N" And origTicketType >= CallTypes.Highpriority And origTicketType <= CallTypes.EmergencyEvening Then
+                    If Not IsDBNull(drPrimary("LocatedBeforeWorkBeginDate")) AndAlso drPrimary("LocatedBeforeWorkBeginDate") = "N" And origTicketType >= CallTypes.Highpriority And origTicketType <= CallTypes.EmergencyEvening Then
                         totalPriorityWithEmerg += 1
                     End If
 
@@ -554,9 +554,9 @@ Partial Public Class frmRouteSheet
                     drPrimary("BilledUnits") = currentBilledunits
                 End If
 
-                If drPrimary("TicketType") = "Emergency" Then
+                If Not IsDBNull(drPrimary("TicketType")) AndAlso drPrimary("TicketType") = "Emergency" Then
                     drPrimary("EmergArrivedWithinTwoHrs") = EmergArrivedWithinTwoHrs(drPrimary)
-                Else 'TicketTypeID is 12 (Sewer), 8 (Project), 7 (Standard) or 2-6 (Priority)
+                Else 'TicketTypeID is 12 (Sewer), 8 (Project), 7 (Standard), 2-6 (Priority), or none for a call type not listed
                     drPrimary("EmergArrivedWithinTwoHrs") = " "
                 End If
                 drPrimary("Marked") = 0
@@ -572,7 +572,7 @@ Partial Public Class frmRouteSheet
                 End If
 
                 If LatesOnly Then
-                    If drPrimary("LocatedBeforeWorkBeginDate") = "N" Then
+                    If Not IsDBNull(drPrimary("LocatedBeforeWorkBeginDate")) AndAlso drPrimary("LocatedBeforeWorkBeginDate") = "N" Then
                         myDataSet.Tables(0).Rows.Add(drPrimary)
                     End If
                     If Not IsDBNull(drPrimary("EmergArrivedWithinTwoHrs")) Then
@@ -614,12 +614,12 @@ Partial Public Class frmRouteSheet
                 End Select
                 totalRecs += 1
 
-                If drPrimary("LocatedBeforeWorkBeginDate") = "N" And origTicketType >= CallTypes.Standard And origTicketType < CallTypes.EveningShift Then
+                If Not IsDBNull(drPrimary("LocatedBeforeWorkBeginDate")) AndAlso drPrimary("LocatedBeforeWorkBeginDate") = "N" And origTicketType >= CallTypes.Standard And origTicketType < CallTypes.EveningShift Then
                     lateTickets += 1
                     txt = txt & vbNewLine & lastRequestNum
                 End If
 
-                If drPrimary("LocatedBeforeWorkBeginDate") = "N" And origTicketType >= CallTypes.Highpriority And origTicketType <= CallTypes.EmergencyEvening Then
+                If Not IsDBNull(drPrimary("LocatedBeforeWorkBeginDate")) AndAlso drPrimary("LocatedBeforeWorkBeginDate") = "N" And origTicketType >= CallTypes.Highpriority And origTicketType <= CallTypes.EmergencyEvening Then
                     totalPriorityWithEmerg += 1
                 End If
                 If Not IsDBNull(drPrimary("EmergArrivedWithinTwoHrs")) Then
