@@ -393,6 +393,18 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
         Dim toronto As New DataSet
         toronto.ReadXml(Path.Combine(db.Folder, "BellTorontoWeeklyLacReport.xml"))
         Assert.Equal("084457NM", Column(toronto.Tables(0), "ProductCode"))
+        ' Of a call type the builder does not list (11), 20197109 is still in SoldaliaHydro's LAC.
+        For Each old In Directory.GetFiles(late, "LAC*Soldalia*.csv")
+            File.Delete(old)
+        Next
+        SelectRows(f.fgLateUtilities, 26)
+        db.Execute("UPDATE tbCompletions_Assignments SET CallTypeID = 11 WHERE AssignmentID = 71009")
+        Try
+            RunInvoicing(f)
+        Finally
+            db.Execute("UPDATE tbCompletions_Assignments SET CallTypeID = 7 WHERE AssignmentID = 71009; DELETE FROM InvoiceReports WHERE EndDate >= '2019-04-01'")
+        End Try
+        Assert.Equal(FormatDateTime(#1:00:00 PM#, DateFormat.ShortTime) & "|0.75| ", lacCsv("LAC*Soldalia*.csv", "20197109"))
     End Sub
 
     <Fact>

@@ -187,7 +187,7 @@ Partial Public Class frmEVBENORInvoicing
                             InvoicingRows.Item("BilledUnits") = utilitiesCounter
                         End If
 
-                        If (InvoicingRows.Item("TicketType") = "Emergency") Then
+                        If Not IsDBNull(InvoicingRows.Item("TicketType")) AndAlso (InvoicingRows.Item("TicketType") = "Emergency") Then
                             InvoicingRows.Item("EmergArrivedWithinTwoHrs") = EmergArrivedWithinTwoHrs(InvoicingRows)
                         End If
 
@@ -207,7 +207,7 @@ Partial Public Class frmEVBENORInvoicing
                         ' two hours go into the table. The totals below still count every written
                         ' ticket.
                         If LatesOnly = True Then
-                            If InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N" Then
+                            If Not IsDBNull(InvoicingRows.Item("LocatedBeforeWorkBeginDate")) AndAlso InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N" Then
                                 dataLac.Tables(0).Rows.Add(InvoicingRows)
                             End If
                             If Not IsDBNull(InvoicingRows.Item("EmergArrivedWithinTwoHrs")) Then
@@ -259,11 +259,11 @@ Partial Public Class frmEVBENORInvoicing
                         ' Types 7 to 10 count as lates, and their request number is added to
                         ' cstring. Priority types 2 to 6 are counted separately below. Private
                         ' tickets are always "Y", so they never count here.
-                        If InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N" And CallTypeID >= CallTypes.Standard And CallTypeID < CallTypes.EveningShift Then
+                        If Not IsDBNull(InvoicingRows.Item("LocatedBeforeWorkBeginDate")) AndAlso InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N" And CallTypeID >= CallTypes.Standard And CallTypeID < CallTypes.EveningShift Then
                             lates = lates + 1
                             cstring = cstring + vbCrLf + CStr(locNewRequestNum)
                         End If
-                        If InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N" And CallTypeID >= CallTypes.Highpriority And CallTypeID <= CallTypes.EmergencyEvening Then
+                        If Not IsDBNull(InvoicingRows.Item("LocatedBeforeWorkBeginDate")) AndAlso InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N" And CallTypeID >= CallTypes.Highpriority And CallTypeID <= CallTypes.EmergencyEvening Then
                             numPriorityLates = numPriorityLates + 1
                         End If
                         If Not IsDBNull(InvoicingRows.Item("EmergArrivedWithinTwoHrs")) Then
@@ -537,7 +537,7 @@ Partial Public Class frmEVBENORInvoicing
                 End If
 
                 ' Emergency arrival is timed as in the loop. Other types get a single space.
-                If InvoicingRows.Item("TicketType") = "Emergency" Then
+                If Not IsDBNull(InvoicingRows.Item("TicketType")) AndAlso InvoicingRows.Item("TicketType") = "Emergency" Then
                     InvoicingRows.Item("EmergArrivedWithinTwoHrs") = EmergArrivedWithinTwoHrs(InvoicingRows)
                 Else
                     InvoicingRows.Item("EmergArrivedWithinTwoHrs") = " "
@@ -556,7 +556,7 @@ Partial Public Class frmEVBENORInvoicing
                 End If
 
                 If LatesOnly = True Then
-                    If InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N" Then
+                    If Not IsDBNull(InvoicingRows.Item("LocatedBeforeWorkBeginDate")) AndAlso InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N" Then
                         dataLac.Tables(0).Rows.Add(InvoicingRows)
                     End If
                     If Not IsDBNull(InvoicingRows.Item("EmergArrivedWithinTwoHrs")) Then
@@ -601,11 +601,11 @@ Partial Public Class frmEVBENORInvoicing
                 End Select
                 TotalNumTickets = TotalNumTickets + 1
 
-                If InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N" And CallTypeID >= CallTypes.Standard And CallTypeID < CallTypes.EveningShift Then
+                If Not IsDBNull(InvoicingRows.Item("LocatedBeforeWorkBeginDate")) AndAlso InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N" And CallTypeID >= CallTypes.Standard And CallTypeID < CallTypes.EveningShift Then
                     lates = lates + 1
                     cstring = cstring + vbCrLf + CStr(locNewRequestNum)
                 End If
-                If InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N" And CallTypeID >= CallTypes.Highpriority And CallTypeID <= CallTypes.EmergencyEvening Then
+                If Not IsDBNull(InvoicingRows.Item("LocatedBeforeWorkBeginDate")) AndAlso InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N" And CallTypeID >= CallTypes.Highpriority And CallTypeID <= CallTypes.EmergencyEvening Then
                     numPriorityLates = numPriorityLates + 1
                 End If
                 If Not IsDBNull(InvoicingRows.Item("EmergArrivedWithinTwoHrs")) Then
