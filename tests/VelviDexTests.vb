@@ -182,6 +182,17 @@ Public Class VelviDexTests
         Assert.True(local.DeleteWithTomb("Items", "Name = 'c'"))
         Assert.Equal(1L, local.SelectScalar("select count(*) from Items_tomb").result)
         Assert.Equal("2024-03-05 19:08:09", local.ConvertDateAndTime(#3/5/2024 7:08:09 PM#))
+        ' A commit the file refuses while another connection reads it (busy) is not shown as saved.
+        Dim busyFile = Path.Combine(db.Folder, "busy.db")
+        Dim busy As New SQLiteDB("Data Source=" & busyFile & ";Version=3;Default Timeout=1;")
+        Assert.True(busy.ExecuteNonQuery("create table if not exists Items (Name text)"))
+        Using reader As New Data.SQLite.SQLiteConnection("Data Source=" & busyFile & ";Version=3;"), read As New Data.SQLite.SQLiteCommand("begin; select count(*) from Items", reader)
+            reader.Open()
+            read.ExecuteScalar()
+            Assert.True(busy.ManualOpen(True))
+            Assert.True(busy.ExecuteNonQuery("insert into Items values ('d')"))
+            Assert.False(busy.ManualClose())
+        End Using
     End Sub
 
     <Fact>

@@ -64,18 +64,23 @@ Public Class SQLiteDB
 	End Function
 
 	''' <summary>
-	''' Commit errors are swallowed so the connection is still closed when no transaction was begun.
+	''' A failed commit (e.g. on a busy database) returns False; the connection is still closed,
+	''' which rolls the work back. With no transaction begun there is nothing to commit.
 	''' </summary>
 	Public Function ManualClose() As Boolean Implements IVelviDexDB.ManualClose
+		Dim committed As Boolean = True
 		Try
 			Try
-				Transaction.Commit()
+				If Not IsNothing(Transaction) Then Transaction.Commit()
 			Catch
+				committed = False
 			End Try
+			' Cleared so that a later close without a transaction does not commit this one again.
+			Transaction = Nothing
 			Connection.Close()
 			' Clearing Connection makes later calls open and close their own connections again.
 			Connection = Nothing
-			Return True
+			Return committed
 		Catch
 			Return False
 		End Try
