@@ -436,6 +436,8 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
         Dim offThread = False
         AddHandler d.dgvReportDetails.CellValueChanged, Sub() offThread = offThread OrElse d.dgvReportDetails.InvokeRequired
         d.btnStartReport.PerformClick()
+        ' A second press while the workers run leaves the run as it is.
+        d.btnStartReport.PerformClick()
         ' Every utility gets its LAC units, those of ids 96 and 97 too (the second worker then runs).
         Dim milton = d.dgvReportDetails.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) = "MiltonHydro")
         Pump(Function() CInt(milton.Cells(2).Value) > 0 AndAlso Not d.threadGetLACUnits.IsBusy, 15)

@@ -308,6 +308,8 @@ Public Class frmDamageComplianceReport
     End Sub
 
     Private Sub btnStartReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStartReport.Click
+        ' A press while a run is still under way is ignored; Start works again once both workers are done.
+        If threadCalculateGas.IsBusy OrElse threadGetLACUnits.IsBusy Then Return
         ProgressBar1.Value = 0
         ' The dates are copied into fields before the workers start, because both workers build
         ' their date filters from these fields.
