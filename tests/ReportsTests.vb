@@ -453,6 +453,18 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
         Dim report = Shown(d)
         Assert.Equal(d.dgvReportDetails.Rows.Count - 1, report.Rows.Count)
         Assert.Equal(1.5, CDbl(report.Rows(0)("Compliance")))
+        ' Once the run is over Start runs again; a query the server cannot answer is reported, in the program's own mode.
+        VelviDex.CodeConstructionTools.DebugMode = VelviDex.CodeConstructionTools.DebugModeTypes.reportError
+        cnn = New VelviDex.MySQLDB(TestDatabase.ConnectionStringFor(db.CreateDatabase("notables")))
+        Dim reported As String = Nothing
+        WhenShown(Of VelviDex.frmBugForm)(Sub(bug)
+                                              reported = bug.preMesg
+                                              bug.BeginInvoke(New Action(AddressOf bug.Close))
+                                          End Sub, Sub()
+                                                       d.btnStartReport.PerformClick()
+                                                       Pump(Function() reported IsNot Nothing AndAlso Not d.threadCalculateGas.IsBusy, 15)
+                                                   End Sub)
+        Assert.Contains("threadCalculateGas", reported)
     End Sub
 
     <Fact>

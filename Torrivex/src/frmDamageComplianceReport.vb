@@ -66,8 +66,8 @@ Public Class frmDamageComplianceReport
         Dim whereCreteria As String = " DateCompleted >= '" & StartDate.Year & "-" & StartDate.Month & "-" & StartDate.Day & "  00:00:00' and DateCompleted <= '" & EndDate.Year & "-" & EndDate.Month & "-" & EndDate.Day & "  23:59:59'"
         Dim SQL As String
         Dim AssignmentID As Long
-        ' If any query fails, the remaining queries and the second worker are skipped, and no
-        ' message is shown.
+        ' If any query fails, the remaining queries and the second worker are skipped, and the
+        ' error is reported as CalculateUnits reports its own.
         Try
 
             SQL = "Select RequestNumber,tbCompletions_Assignments.AssignmentID, Sum(FieldValue) as FieldValue from " & _
@@ -161,7 +161,7 @@ Public Class frmDamageComplianceReport
             ' needs it complete.
             threadGetLACUnits.RunWorkerAsync()
         Catch ex As Exception
-
+            If GetDebugMode() = DebugModeTypes.reportError Then ReportError(ex, "frmDamageCompliance.threadCalculateGas_DoWork: System was unable to complete the operation", "ERROR IN frmDamageCompliance.threadCalculateGas_DoWork")
         End Try
     End Sub
 
