@@ -341,6 +341,10 @@ Public Class AdminTests
         Try
             Pick(f.cbCustomers, id)
             f.btnEdit.PerformClick()
+            f.txtExcavatorName.Text = "J23 DROPPED"
+            WhenShown(Of Form)(Sub(box) box.Controls.OfType(Of Button).First(Function(b) b.Text = "Yes").PerformClick(), Sub() f.btnCancel.PerformClick(), "MessageBoxForm")
+            Assert.Equal("J23 OLD NAME", f.txtExcavatorName.Text)
+            f.btnEdit.PerformClick()
             f.txtExcavatorName.Text = "J23 NEW NAME"
             f.btnSave.PerformClick()
             Assert.Equal("J23 NEW NAME|Jo|2", CStr(db.Scalar("SELECT CONCAT(ExcavatorName, '|', ContactName, '|', NotificationMethod) FROM tbAdmin_Excavators WHERE ExcavatorID = " & id)))

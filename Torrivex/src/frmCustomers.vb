@@ -405,6 +405,8 @@ Public Class frmCustomers
                 Next
 
                 BlankFields()
+            ElseIf cbCustomers.SelectedItem IsNot Nothing Then
+                cbSelectionChanged()
             End If
             isAddingCustomer = False
             isEditingCustomer = False
