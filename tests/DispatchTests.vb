@@ -234,11 +234,16 @@ Public Class DispatchTests
             Assert.NotNull(Row(f.dgvSearch1, ticket))
             Assert.Null(Row(f.dgvSearch1, other))
             ' full search, excluding the ticket's request number: every other ticket, not an SQL error
+            Dim statusKept As Integer
             WhenShown(Of frmFullSearchCriteria)(Sub(d)
+                                                    ' an arrow key on a list leaves its choice as it is
+                                                    GetType(Control).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(d.cbLocateStatus, {New KeyEventArgs(Keys.Down)})
+                                                    statusKept = d.cbLocateStatus.SelectedIndex
                                                     d.txtSearchRequestNum.Text = request
                                                     d.cbRequestNumberExclude.Checked = True
                                                     d.cmdAccept.PerformClick()
                                                 End Sub, Sub() f.cmdFullSearch.PerformClick())
+            Assert.Equal(0, statusKept)
             Assert.Null(Row(f.dgvSearch1, ticket))
             Assert.NotNull(Row(f.dgvSearch1, other))
             Assert.True(f.Enabled)

@@ -645,15 +645,17 @@ Public Class frmFullSearchCriteria
     ''' <summary>
     ''' Shared by all listed combos, so they share one Static buffer as well.
     ''' </summary>
-    Private Sub cb_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cbLocators.KeyUp, cbLocateStatus.KeyUp, cbLocateType.KeyUp, cbCallType.KeyUp, cbCompletedBy.KeyUp, cbSubRegion.KeyUp, cbUtility.KeyUp, cbRegion.KeyUp, cbSubStatus.KeyUp, cbArea.KeyUp, cbCustomers.KeyUp
+    Private Sub cb_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cbLocators.KeyPress, cbLocateStatus.KeyPress, cbLocateType.KeyPress, cbCallType.KeyPress, cbCompletedBy.KeyPress, cbSubRegion.KeyPress, cbUtility.KeyPress, cbRegion.KeyPress, cbSubStatus.KeyPress, cbArea.KeyPress, cbCustomers.KeyPress
         'Some combo boxes items do not start with "Any" so they cannot be the end user cannot automatically select without being tested here
         Static ai As String
         ' Keystrokes build up a prefix across calls. For example, J then O searches for "JO", and
-        ' a following X with no match restarts the search from "X".
-        ai = ai & Convert.ToChar(e.KeyValue)
+        ' a following X with no match restarts the search from "X". Keys such as Enter or Backspace
+        ' type no character and leave the selection as it is.
+        If Char.IsControl(e.KeyChar) Then Exit Sub
+        ai = ai & e.KeyChar
         Dim nTest As Integer = CInt(sender.FindString(ai))
         If nTest = -1 Then
-            ai = Convert.ToChar(e.KeyValue)
+            ai = e.KeyChar
             sender.SelectedIndex = sender.FindString(ai)
         Else
             sender.SelectedIndex = nTest
