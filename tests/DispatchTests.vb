@@ -455,6 +455,24 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
+    Public Sub PriorityDispatchButtonsDoNothingOnceTheLastContractorIsDeleted()
+        Dim fresh = db.CreateDatabase("nocontractors")
+        db.LoadSchema(fresh)
+        cnnServerConnection = New VelviDex.MySQLDB(TestDatabase.ConnectionStringFor(fresh))
+        cnn = cnnServerConnection
+        cnn.ExecuteNonQuery("INSERT INTO DispatchExcavator (ExcavatorCode, Description, LocatorID) VALUES (5, 'Last crew', 0)")
+        Dim f As New frmPriorityDispatch
+        f.Show()
+        Try
+            Answer("Yes", Sub() f.btnDelete.PerformClick())
+            Assert.Equal(0, f.cbContractors.Items.Count)
+            f.btnDelete.PerformClick()
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SubRegionGivenToALeadHand()
         db.Execute("INSERT INTO DispatchLookup (SubRegion, SubDivision, LeadhandID) VALUES ('WELLAND', 'NORTH END', 0)")
         Dim id = CInt(db.Scalar("SELECT MAX(ID) FROM DispatchLookup"))

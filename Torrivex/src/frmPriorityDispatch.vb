@@ -85,6 +85,7 @@ Public Class frmPriorityDispatch
 	End Sub
 
 	Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
+		If cbContractors.SelectedItem Is Nothing Then Exit Sub
 		Dim DataRow As DataRowView = cbContractors.SelectedItem
 		Dim result As DialogResult = MsgBox("This action cannot be undone. Do you wish to continue?", MsgBoxStyle.YesNo, "Deleting Excavator " & DataRow("ExcavatorCode"))
 		If result = Windows.Forms.DialogResult.Yes Then
