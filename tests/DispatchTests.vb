@@ -467,6 +467,7 @@ Public Class DispatchTests
             Answer("Yes", Sub() f.btnDelete.PerformClick())
             Assert.Equal(0, f.cbContractors.Items.Count)
             f.btnDelete.PerformClick()
+            f.btnAssignLocator.PerformClick()
         Finally
             f.Dispose()
         End Try

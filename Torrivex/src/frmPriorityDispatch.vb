@@ -99,6 +99,7 @@ Public Class frmPriorityDispatch
 	End Sub
 
 	Private Sub btnAssignLocator_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAssignLocator.Click
+		If cbLocators.SelectedItem Is Nothing OrElse cbContractors.SelectedItem Is Nothing Then Exit Sub
 		Dim DataRow As DataRowView = cbLocators.SelectedItem
 		Dim ContractorCodeRow As DataRowView = cbContractors.SelectedItem
 		Dim LocatorID As Integer = DataRow("UserID")
