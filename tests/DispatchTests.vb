@@ -468,6 +468,9 @@ Public Class DispatchTests
             Assert.Equal(0, f.cbContractors.Items.Count)
             f.btnDelete.PerformClick()
             f.btnAssignLocator.PerformClick()
+            f.btnEditDesc.PerformClick()
+            f.tbDescription.Text = "No crew"
+            f.btnEditDesc.PerformClick()
         Finally
             f.Dispose()
         End Try

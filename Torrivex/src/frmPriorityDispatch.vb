@@ -19,7 +19,7 @@ Public Class frmPriorityDispatch
 			btnEditDesc.Text = "Save"
 		Else
 			btnCancelEdit.Visible = False
-			If Not tbDescription.Text = EditText Then
+			If Not tbDescription.Text = EditText AndAlso cbContractors.SelectedItem IsNot Nothing Then
 				Dim SelectedIndex
 				Dim DataRow As DataRowView = cbContractors.SelectedItem
 				cnn.ExecuteParameterizedNonQuery("UPDATE DispatchExcavator SET Description = @Description WHERE ExcavatorCode = " & DataRow("ExcavatorCode"), New Dictionary(Of String, Object) From {{"@Description", tbDescription.Text}}, False)
