@@ -203,7 +203,7 @@ Public Class frmUserManagerImproved
         Dim newvalue As String = ""
         Dim sql As String
 
-        newvalue = dgv.Item(e.ColumnIndex, e.RowIndex).Value
+        newvalue = dgv.Item(e.ColumnIndex, e.RowIndex).Value & ""
         ' A password cell left empty keeps the stored password, which the grid does not load.
         If dgv.Columns(e.ColumnIndex).Name = "Password" AndAlso newvalue & "" = "" Then Exit Sub
         ' Stored as the login compares it: its MD5 hash when setting 12 is 1, as frmPasswordManager saves it.
