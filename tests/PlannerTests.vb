@@ -368,6 +368,7 @@ Public Class PlannerTests
             Assert.False(tabs.btnLoadSaved.Enabled)
             tabs.txtMessage.Text = "Site left clean"
             tabs.btnSave.PerformClick()
+            Assert.DoesNotContain(CByte(0), New VelviDex.DBFile().RetrieveFile("SELECT File FROM tbCompletions_Documents WHERE Description = 'XML Worksheet' ORDER BY DocumentID DESC LIMIT 1")) ' the XML alone
 
             tabs.dgvWorksheet.Rows.Clear()
             tabs.txtMessage.Text = ""

@@ -425,7 +425,7 @@ Public Class frmTimeLogTabs
         dt.WriteXmlSchema("D:\WelrolorInvoice.xsd")
         Dim newstream As New IO.MemoryStream
         dt.WriteXml(newstream)
-        Dim myfile() As Byte = newstream.GetBuffer
+        Dim myfile() As Byte = newstream.ToArray
         Dim mystore As DBFile = New DBFile
         If isNew = True Then
             Dim mySQL As String = "Insert into tbCompletions_Documents (DocumentID,AssignmentID,CreationDate,Description,FileName,DocumentTypeID,RequestNumber,bFieldAdded,`File`) Values(?ID,0,NULL,'XML Invoice','" & InvoiceID & ".xml',4,NULL,false,?File)"
@@ -776,7 +776,7 @@ Public Class frmTimeLogTabs
             Dim dt As DataTable = LoadDataTableWorksheet()
             Dim newstream As New IO.MemoryStream
             dt.WriteXml(newstream)
-            Dim myfile() As Byte = newstream.GetBuffer
+            Dim myfile() As Byte = newstream.ToArray
             Dim mystore As DBFile = New DBFile
             If isNew = True Then
                 Dim mystatus As Boolean
