@@ -286,6 +286,22 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
+    Public Sub AFailedOwnershipCheckIsShownOnceNotOnEveryMouseMove()
+        NewTicket(Office)
+        Dim f = Open(Office)
+        GetType(Timer).GetMethod("OnTick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f.TicketTimeout, {EventArgs.Empty}) ' idle: the lock is given up
+        Dim server = cnnServerConnection
+        cnnServerConnection = New VelviDex.MySQLDB(ServerConnectionString.Replace(db.Name, "gone")) ' the server stops answering
+        Dim move = Sub() GetType(Control).GetMethod("OnMouseMove", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, {New MouseEventArgs(MouseButtons.None, 0, 5, 5, 0)})
+        Dim shown = Answering("OK", Sub()
+                                        move()
+                                        move()
+                                        cnnServerConnection = server ' back before the display's own mouse moves
+                                    End Sub)
+        Assert.Equal(1, shown.Split("|"c).Count(Function(t) t.Contains("error connecting to the server")))
+    End Sub
+
+    <Fact>
     Public Sub OfficeEditsRemarksCommentsCopyStatusAndBilling()
         Dim id = NewTicket(Office)
         Dim f = Open(Office)

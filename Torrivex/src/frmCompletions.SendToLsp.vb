@@ -387,6 +387,7 @@ Partial Class frmCompletions
                 Dim CurrentLockingUserID As Long = CheckTicketOwnership(AssignmentID)
                 If CurrentLockingUserID = 0 Then
                     MsgBox("There has been an error connecting to the server" & vbCrLf & vbCrLf & "Please check your connection and attempt to load another ticket", , "Connection Error")
+                    CheckOwnership = False
                     Return False
                 End If
                 If CurrentLockingUserID <> UserID Then
