@@ -335,6 +335,18 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
+    Public Sub OfficeCompletionWhosePdfCannotBeStoredLeavesTheTicketOpen()
+        Dim id = NewTicket(Office, reportType:=14)
+        Dim f = Open(Office)
+        Tick(f, "MARKED")
+        VelviDex.Settings.DocumentsDBName = "gone" ' the documents server refuses the PDF
+        Dim shown = Answering("OK", Sub() Click(f, f.cmdOfficeCompletions))
+        Assert.Equal(17, CInt(Server(id, "LocateStatusID")))
+        Assert.Equal("0|0", CStr(Server(id, "CONCAT(Archived, '|', CompletingLocatorID)", "tbCompletions_Primary")))
+        Assert.Contains("The ticket will not be marked as completed", shown)
+    End Sub
+
+    <Fact>
     Public Sub CompletingWithoutChoosingWhoCompletedIsRefused()
         Dim id = NewTicket(Office)
         Dim f = Open(Office)

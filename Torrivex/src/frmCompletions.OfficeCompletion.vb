@@ -172,11 +172,19 @@ Partial Class frmCompletions
                                 UpdateAssignment()
                                 Exit Sub
                             End If
-                            ' A failed upload throws into the Catch below, so the database
-                            ' updates, excavator queueing and Queue360 call that follow are all
-                            ' skipped.
+                            ' A failed upload resets the form fields and saves them again, as a
+                            ' missing file does, so the database updates, excavator queueing and
+                            ' Queue360 call that follow are all skipped.
                             If Not AddSupplementalDocumentToSever(PrimaryDrawingFileName, Application.StartupPath & "\Documents\" & Assignment.GetFieldValue("AssignmentID") & "\" & PrimaryDrawingFileName, True, "Completed Locate Document", SupplementalDocumentTypes.CompletionLocateDocument) Then
-                                Throw New Exception
+                                MsgBox("Due to an update error the system is unable to complete " & vbNewLine & _
+                                  "this ticket. Please contact your support personnel for " & vbNewLine & _
+                                  "assistance.  The ticket will not be marked as completed.", MsgBoxStyle.Critical, "ERROR: UNABLE TO UPDATE TICKET")
+                                DateCompleted.Text = ""
+                                Primary.SetFieldValue("CompletingLocatorID", 0)
+                                Primary.SetFieldValue("Archived", 0)
+                                Assignment.SetFieldValue("LocateStatusID", locateStatus)
+                                UpdateAssignment()
+                                Exit Sub
                             End If
 
 
