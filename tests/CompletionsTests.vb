@@ -461,6 +461,31 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
+    Public Sub AReassignmentTheServerRefusesIsReported()
+        NewTicket(Office)
+        Dim f = Open(Office)
+        VelviDex.CodeConstructionTools.DebugMode = VelviDex.CodeConstructionTools.DebugModeTypes.reportError ' the program's own mode
+        db.Execute("CREATE TRIGGER refuse BEFORE UPDATE ON tbCompletions_Assignments FOR EACH ROW IF NEW.CurrentLocatorID <> OLD.CurrentLocatorID THEN SIGNAL SQLSTATE '45000'; END IF")
+        Dim shown As String = ""
+        Try
+            Dialogs(Of Form)(Sub() Click(f, f.cmdReassignLocate), fill:=Sub(d)
+                                                                          If TypeOf d Is VelviDex.frmBugForm Then
+                                                                              shown &= CType(d, VelviDex.frmBugForm).preMesg
+                                                                              d.Close()
+                                                                              Return
+                                                                          End If
+                                                                          Dim chooser = CType(d, frmSelectPersonToAssignTicketTo)
+                                                                          chooser.rbSelectLocator.Checked = True
+                                                                          Pick(chooser.cbLocators, Locator)
+                                                                          Press(chooser.cmdAccept)
+                                                                      End Sub)
+        Finally
+            db.Execute("DROP TRIGGER refuse")
+        End Try
+        Assert.Contains("cmdReassignLocate_Click", shown)
+    End Sub
+
+    <Fact>
     Public Sub OfficeClearCompletesTheTicketInTheBackgroundWithTheClearedBillingAndPdf()
         Dim id = NewTicket(Office)
         Dim f = Open(Office)

@@ -183,12 +183,12 @@ Partial Friend Class frmCompletions
                     Call AutoDispatchTicket(Assignment.GetFieldValue("AssignmentID"), Primary.GetFieldValue("PrimaryID"), Assignment.GetFieldValue("MapReference"))
                 Else
                     sqlText = "Update tbCompletions_Assignments Set tbCompletions_Assignments.CurrentLocatorID =" & frmSelectLocate.SelectedUserID & " where tbCompletions_Assignments.AssignmentID = " & Assignment.GetFieldValue("AssignmentID")
-                    cnnServerConnection.ExecuteNonQuery(sqlText)
+                    If Not cnnServerConnection.ExecuteNonQuery(sqlText) Then Throw New Exception(sqlText)
                     ' The primary record is un-archived and given the new user in the same
                     ' statement. For supervisors this statement also carries the DateCompleted
                     ' reset.
                     sqlText = "Update tbCompletions_Primary Set Archived = 0, tbCompletions_Primary.UserID =" & frmSelectLocate.SelectedUserID & StatusChangeText & " where tbCompletions_Primary.PrimaryID = " & Primary.GetFieldValue("PrimaryID")
-                    cnnServerConnection.ExecuteNonQuery(sqlText)
+                    If Not cnnServerConnection.ExecuteNonQuery(sqlText) Then Throw New Exception(sqlText)
                 End If
                 ' The current assignment is dropped before the list reloads.
                 Assignment = Nothing
