@@ -347,6 +347,25 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
+    Public Sub OfficeCompletionWhoseHandBackTheServerRefusesIsReported()
+        NewTicket(Office, reportType:=14)
+        Dim f = Open(Office)
+        Tick(f, "MARKED")
+        VelviDex.CodeConstructionTools.DebugMode = VelviDex.CodeConstructionTools.DebugModeTypes.reportError ' the program's own mode
+        db.Execute("CREATE TRIGGER refuse BEFORE UPDATE ON tbCompletions_Assignments FOR EACH ROW IF NEW.CurrentLocatorID <> OLD.CurrentLocatorID THEN SIGNAL SQLSTATE '45000'; END IF")
+        Dim shown As String = ""
+        Try
+            Dialogs(Of VelviDex.frmBugForm)(Sub() Click(f, f.cmdOfficeCompletions), fill:=Sub(b)
+                                                                                              shown &= b.preMesg
+                                                                                              b.Close()
+                                                                                          End Sub)
+        Finally
+            db.Execute("DROP TRIGGER refuse")
+        End Try
+        Assert.Contains("cmdOfficeCompletions_Click", shown)
+    End Sub
+
+    <Fact>
     Public Sub CompletingWithoutChoosingWhoCompletedIsRefused()
         Dim id = NewTicket(Office)
         Dim f = Open(Office)

@@ -202,9 +202,9 @@ Partial Class frmCompletions
             ' These direct updates run after the save and hand the ticket back to
             ' UnassignedUserID. The second statement also marks the primary as archived.
             SQL = "Update tbCompletions_Assignments Set tbCompletions_Assignments.CurrentLocatorID =" & UnassignedUserID & " where tbCompletions_Assignments.AssignmentID = " + Assignment.GetFieldValue("AssignmentID")
-            cnnServerConnection.ExecuteNonQuery(SQL)
+            If Not cnnServerConnection.ExecuteNonQuery(SQL) Then Throw New Exception(SQL)
             SQL = "Update tbCompletions_Primary Set tbCompletions_Primary.UserID =" & UnassignedUserID & ", Archived =  " & True & " where tbCompletions_Primary.PrimaryID = " + Primary.GetFieldValue("PrimaryID")
-            cnnServerConnection.ExecuteNonQuery(SQL)
+            If Not cnnServerConnection.ExecuteNonQuery(SQL) Then Throw New Exception(SQL)
 
             ' The outside notification is queued only after the database has been updated, so a
             ' failure above never sends a completed-ticket notice.
