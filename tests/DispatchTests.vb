@@ -700,6 +700,30 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
+    Public Sub LeadHandQuickAssignTheServerRefusesIsReported()
+        Dim ticket = NewTicket()
+        db.Execute("UPDATE tbCompletions_Assignments SET CurrentLocatorID = 9002 WHERE AssignmentID = " & ticket)
+        LogIn(9002, 2, "Lee Leadhand")
+        VelviDex.CodeConstructionTools.DebugMode = VelviDex.CodeConstructionTools.DebugModeTypes.reportError ' the program's own mode
+        Dim f As New frmLeadHand
+        f.Show()
+        db.Execute("CREATE TRIGGER refuse BEFORE UPDATE ON tbCompletions_Assignments FOR EACH ROW IF NEW.CurrentLocatorID <> OLD.CurrentLocatorID THEN SIGNAL SQLSTATE '45000'; END IF")
+        Dim shown As String = Nothing
+        Try
+            SelectOnly(f.dgvLocatesToAssign, ticket)
+            Pick(f.cbTeamMembers, 9004)
+            WhenShown(Of VelviDex.frmBugForm)(Sub(b)
+                                                  shown = b.errorText
+                                                  b.Close()
+                                              End Sub, Sub() f.cmdQuickAssign.PerformClick())
+        Finally
+            db.Execute("DROP TRIGGER refuse")
+            f.Dispose()
+        End Try
+        Assert.StartsWith("Update tbCompletions_Assignments", shown)
+    End Sub
+
+    <Fact>
     Public Sub TeamPerformanceTotalsIncludeTheLastLocator()
         For Each locator In {9003, 9004}
             Dim ticket = NewTicket()

@@ -96,14 +96,14 @@ Partial Public Class frmLeadHand
                     strLocatorID + strAddFields + _
                     " where tbCompletions_Assignments.AssignmentID = " & strAssignmentID
                 CreateNewAutolog(CInt(strAssignmentID), UserID, CStr(AutoLogStatus.Assignment), "Lead Hand Quick Assignment by " & UserName & " to " & strLocator, Now, False)
-                cnnServerConnection.ExecuteNonQuery(strUpdateSQL)
+                If Not cnnServerConnection.ExecuteNonQuery(strUpdateSQL) Then Throw New Exception(strUpdateSQL)
                 'Modify the tickets in the completions table
                 If Not strSubNum = String.Empty Then
                     strUpdateSQL = "Update tbCompletions_Primary" &
                     " Set tbCompletions_Primary.UserID =" &
                     strLocatorID + strWAPField +
                     " where tbCompletions_Primary.PrimaryID = " & strSubNum
-                    cnnServerConnection.ExecuteNonQuery(strUpdateSQL)
+                    If Not cnnServerConnection.ExecuteNonQuery(strUpdateSQL) Then Throw New Exception(strUpdateSQL)
                 End If
             Next
             RefreshFormData(False)
@@ -147,18 +147,19 @@ Partial Public Class frmLeadHand
             strAddFields = String.Empty
             strWAPField = String.Empty
             intAssignmentID = CInt(cnnServerConnection.SelectScalar(strSelectSQL, True, False))
+            If intAssignmentID = 0 Then Throw New Exception(strSelectSQL)
             strWAPField = ", DateCompleted=Null "
             strUpdateSQL = "Update tbCompletions_Assignments" &
             " Set tbCompletions_Assignments.CurrentLocatorID =" &
             locatorID & strAddFields &
             " where tbCompletions_Assignments.AssignmentID = " & intAssignmentID
-            cnnServerConnection.ExecuteNonQuery(strUpdateSQL)
+            If Not cnnServerConnection.ExecuteNonQuery(strUpdateSQL) Then Throw New Exception(strUpdateSQL)
             CreateNewAutolog(intAssignmentID, UserID, CStr(AutoLogStatus.Assignment), "Lead Hand Quick Assignment by " & UserName & " to " & locatorName, Now, False)
             strUpdateSQL = "Update tbCompletions_Primary" &
                     " Set tbCompletions_Primary.UserID =" &
                     locatorID & strWAPField &
                     " where tbCompletions_Primary.PrimaryID = " & primaryID
-            cnnServerConnection.ExecuteNonQuery(strUpdateSQL)
+            If Not cnnServerConnection.ExecuteNonQuery(strUpdateSQL) Then Throw New Exception(strUpdateSQL)
             Return True
         Catch ex As Exception
             If GetDebugMode() = DebugModeTypes.reportError Then
