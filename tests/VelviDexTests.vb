@@ -154,6 +154,11 @@ Public Class VelviDexTests
         Assert.Equal(0L, Scalar("select count(*) from Items where Name = 't'"))
         Assert.True(server.ManualClose())
         Assert.Equal(2L, Scalar("select count(*) from Items where Name = 't'"))
+        ' A failed open leaves no connection behind: once the database is reachable, calls work again.
+        server.ConnectionString = TestDatabase.ConnectionStringFor("no_such_database")
+        Assert.False(server.ManualOpen())
+        server.ConnectionString = TestDatabase.ConnectionStringFor(libs)
+        Assert.Equal(1L, server.ExecuteParameterizedNonQuery("insert into Items (Name) values (@n)", New Dictionary(Of String, Object) From {{"@n", "u"}}, False))
     End Sub
 
     <Fact>
@@ -182,6 +187,12 @@ Public Class VelviDexTests
         Assert.True(local.DeleteWithTomb("Items", "Name = 'c'"))
         Assert.Equal(1L, local.SelectScalar("select count(*) from Items_tomb").result)
         Assert.Equal("2024-03-05 19:08:09", local.ConvertDateAndTime(#3/5/2024 7:08:09 PM#))
+        ' A failed open (the file's folder is missing) leaves no connection behind: once the folder is there, calls work.
+        Dim laterFolder = Path.Combine(db.Folder, "later")
+        Dim later As New SQLiteDB("Data Source=" & Path.Combine(laterFolder, "later.db") & ";Version=3;")
+        Assert.False(later.ManualOpen())
+        Directory.CreateDirectory(laterFolder)
+        Assert.True(later.ExecuteNonQuery("create table Items (Name text)"))
         ' A commit the file refuses while another connection reads it (busy) is not shown as saved.
         Dim busyFile = Path.Combine(db.Folder, "busy.db")
         Dim busy As New SQLiteDB("Data Source=" & busyFile & ";Version=3;Default Timeout=1;")

@@ -27,7 +27,10 @@ Public Class MySQLDB
             If CreateTransaction Then Transaction = Connection.BeginTransaction()
             Return True
         Catch
-
+            ' Cleared so that later calls open their own connections instead of this failed one.
+            If Connection IsNot Nothing Then Connection.Dispose()
+            Connection = Nothing
+            Transaction = Nothing
         End Try
 
         Return False

@@ -47,7 +47,8 @@ Public Class SQLiteDB
 
 	''' <summary>
 	''' Each call assigns a new Connection, so call ManualClose before opening again. Returns False
-	''' if the open or BeginTransaction fails.
+	''' if the open or BeginTransaction fails; the connection is then closed and cleared, so later
+	''' calls open their own.
 	''' </summary>
 	Public Function ManualOpen(Optional ByVal CreateTransaction As Boolean = False) As Boolean Implements IVelviDexDB.ManualOpen
 		Try
@@ -58,7 +59,9 @@ Public Class SQLiteDB
 			End If
 			Return True
 		Catch
-
+			If Not IsNothing(Connection) Then Connection.Dispose()
+			Connection = Nothing
+			Transaction = Nothing
 			Return False
 		End Try
 	End Function
