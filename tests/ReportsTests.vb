@@ -269,6 +269,8 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
         SelectRows(f.fgLateUtilities, 12)
         Dim name = CStr(f.fgLateUtilities.SelectedRows(0).Cells(1).Value)
         Press(f, "btnLatetReportThread")
+        ' A second press while the run is busy leaves the run as it is.
+        Press(f, "btnLatetReportThread")
         Pump(Function() f.lblLates.Text = "Reports complete")
         SelectRows(f.fgLateUtilities, 12)
         Press(f, "btnLacDetailsThread")

@@ -279,6 +279,8 @@ Partial Public Class frmRouteSheet
     End Sub
 
     Private Sub btnStartReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLatetReportThread.Click
+        ' A press while the previous late run is still under way is ignored.
+        If threadRunLates.IsBusy Then Return
         ProgressBarLates.Value = 0
         lblLates.Text = "Running Late reports"
         lblLates.ForeColor = Color.SkyBlue
@@ -303,8 +305,7 @@ Partial Public Class frmRouteSheet
             row.Cells(1).Style.BackColor = Color.White
         Next
         threadArgs = New ReportThreadArguments(utilities, calStartDate.SelectedDate, calEndDate.SelectedDate, 0)
-        ' RunWorkerAsync throws InvalidOperationException if the previous late run is still busy.
-        ' ReportProgress in DoWork also needs WorkerReportsProgress set on this worker.
+        ' ReportProgress in DoWork needs WorkerReportsProgress set on this worker.
         threadRunLates.RunWorkerAsync(threadArgs)
         ' Selection can be cleared here because the worker already has its own ComboItem objects
         ' holding the ID and name.
