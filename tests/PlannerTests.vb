@@ -247,6 +247,9 @@ Public Class PlannerTests
         tabs.Show()
         Try
             tabs.dgvUnassignedTravel.ClearSelection()
+            ' Assign with no row selected opens nothing.
+            tabs.btnTravelAssign.PerformClick()
+            Assert.Empty(Application.OpenForms.OfType(Of frmTravelAssign)())
             tabs.dgvUnassignedTravel.Rows.Cast(Of DataGridViewRow).First(Function(r) CLng(r.Cells(0).Value) = log).Selected = True
             ' No hours, then a request number that has no ticket, are refused with the form left open.
             Dim refused As String = Nothing

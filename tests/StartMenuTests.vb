@@ -223,7 +223,8 @@ Public Class StartMenuTests
                                        tabs = New frmTimeLogTabs ' as the dispatch overview opens it
                                        tabs.Show()
                                        tabs.dgvUnassignedTravel.ClearSelection()
-                                       UserClick(tabs.btnTravelAssign) ' Assign with no row chosen, run from Application.Run's loop
+                                       AddHandler tabs.btnTravelAssign.Click, Sub() Throw New InvalidOperationException("a mistake in a click handler")
+                                       UserClick(tabs.btnTravelAssign) ' a handler that throws, run from Application.Run's loop
                                        start.Start()
                                    ElseIf stage = 4 Then
                                        carriedOn = tabs.Visible AndAlso frmMain.DefInstance.Visible

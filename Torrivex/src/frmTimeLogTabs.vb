@@ -105,8 +105,9 @@ Public Class frmTimeLogTabs
         End Try
     End Function
     Private Sub btnTravelAssign_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTravelAssign.Click
-        ' Needs a selected row. Cell 0 is the hidden TimeLogID and cell 5 is the hours left. The
-        ' grid is reloaded afterwards so fully assigned logs drop out.
+        ' Does nothing when no row is selected. Cell 0 is the hidden TimeLogID and cell 5 is the
+        ' hours left. The grid is reloaded afterwards so fully assigned logs drop out.
+        If dgvUnassignedTravel.SelectedRows.Count = 0 Then Exit Sub
         Dim TimeLogID As Long = dgvUnassignedTravel.SelectedRows(0).Cells(0).Value
         Dim UnassignedHours As Double = dgvUnassignedTravel.SelectedRows(0).Cells(5).Value
         Dim f As New frmTravelAssign(TimeLogID, UnassignedHours)
