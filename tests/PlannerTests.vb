@@ -273,6 +273,9 @@ Public Class PlannerTests
             tabs.txtEditTravel.Text = CStr(Field(first, "RequestNumber"))
             tabs.btnLoadTravel.PerformClick()
             Assert.Equal(split, CLng(tabs.dgvEditTravel.Rows(0).Cells(0).Value))
+            tabs.dgvEditTravel.ClearSelection()
+            tabs.btnEditTravelAssign.PerformClick()
+            Assert.Empty(Application.OpenForms.OfType(Of frmTravelEditAssign)())
             tabs.dgvEditTravel.Rows(0).Selected = True
             WhenShown(Of frmTravelEditAssign)(Sub(f)
                                                   f.txtRequestNumber.Text = CStr(Field(second, "RequestNumber"))

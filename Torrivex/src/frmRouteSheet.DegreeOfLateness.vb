@@ -185,6 +185,8 @@ Partial Public Class frmRouteSheet
     End Sub
 
     Private Sub btnZeroes_Click(sender As System.Object, e As System.EventArgs) Handles btnZeroes.Click
+        ' A press while the previous zeroes run is still under way is ignored.
+        If threadZeroes.IsBusy Then Return
         ProgressBarZeroes.Value = 0
         ProgressBarZeroes.MarqueeAnimationSpeed = 20
         lblZeroes.Text = "Running Zeroes reports"
@@ -206,8 +208,6 @@ Partial Public Class frmRouteSheet
             row.Cells(1).Style.BackColor = Color.White
         Next
         objRTA = New ReportThreadArguments(locCol, calStartDate.SelectedDate, calEndDate.SelectedDate, 0)
-        ' RunWorkerAsync throws InvalidOperationException if the worker is still busy, so a second
-        ' click before completion fails here.
         threadZeroes.RunWorkerAsync(objRTA)
         fgLateUtilities.ClearSelection()
 

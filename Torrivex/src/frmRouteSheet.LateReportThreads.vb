@@ -481,6 +481,8 @@ Partial Public Class frmRouteSheet
     End Sub
 
     Private Sub btnLacDetailsThread_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLacDetailsThread.Click
+        ' A press while the previous billing run is still under way is ignored.
+        If threadRunLacDetails.IsBusy Then Return
         ProgressBarLacDetails.Value = 0
         lblLacDetails.Text = "Running Billing reports"
         lblLacDetails.ForeColor = Color.SkyBlue

@@ -129,6 +129,7 @@ Public Class frmTimeLogTabs
         PopulateEditTravelGrid(txtEditTravel.Text)
     End Sub
     Private Sub btnEditTravelAssign_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEditTravelAssign.Click
+        If dgvEditTravel.SelectedRows.Count = 0 Then Exit Sub
         Dim TimeLogID As Long = dgvEditTravel.SelectedRows(0).Cells(0).Value
         Dim UnassignedHours As Double = dgvEditTravel.SelectedRows(0).Cells(5).Value
         Dim f As New frmTravelEditAssign(TimeLogID, UnassignedHours)
