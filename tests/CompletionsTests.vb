@@ -335,6 +335,18 @@ Public Class CompletionsTests
     End Sub
 
     <Fact>
+    Public Sub OfficeCompletionOfAClearedUtilityPutsTheClearSentenceOnTheSheet()
+        Dim id = NewTicket(Office, reportType:=14)
+        Dim f = Open(Office)
+        modGV.Settings(SettingType.AddAuxClearMessageToTickets) = 1
+        Tick(f, "CLEARED")
+        Click(f, f.cmdOfficeCompletions)
+        Pump(seconds:=2)
+        Dim sheet = File.ReadAllText(Directory.GetFiles(Path.Combine(Application.StartupPath, "Documents", CStr(id)), "*_pri.pdf").Single())
+        Assert.Contains("Based on the requester's description: ", sheet)
+    End Sub
+
+    <Fact>
     Public Sub OfficeCompletionWhosePdfCannotBeStoredLeavesTheTicketOpen()
         Dim id = NewTicket(Office, reportType:=14)
         Dim f = Open(Office)

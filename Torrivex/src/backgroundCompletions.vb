@@ -590,6 +590,7 @@ Public Class backgroundCompletions
                                 tempClear = " is "
                             End If
                             clearItems = "Based on the requester's description: " + clearItems.Remove(clearItems.Length - 2) + tempClear + "clear."
+                            If ds.Tables(0).Columns.Contains("ClearMessage") Then newrow("ClearMessage") = clearItems
                         End If
                     Catch ex As Exception
                     End Try

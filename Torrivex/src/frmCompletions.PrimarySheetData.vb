@@ -481,6 +481,7 @@ Partial Class frmCompletions
                             ' Remove drops the trailing ", ". E.g. "GAS, WATER, " with 2 clears
                             ' gives "Based on the requester's description: GAS, WATER are clear."
                             strClearsText = "Based on the requester's description: " & strClearsText.Remove(strClearsText.Length - 2) & strAre & "clear."
+                            If ds.Tables(0).Columns.Contains("ClearMessage") Then dr("ClearMessage") = strClearsText
                         End If
                     Catch
                     End Try
