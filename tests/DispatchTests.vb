@@ -176,6 +176,31 @@ Public Class DispatchTests
     End Sub
 
     <Fact>
+    Public Sub AnAssignmentTheServerRefusesIsReportedAndNotLogged()
+        Dim ticket = NewTicket()
+        VelviDex.CodeConstructionTools.DebugMode = VelviDex.CodeConstructionTools.DebugModeTypes.reportError ' the program's own mode
+        Dim f = Overview()
+        db.Execute("CREATE TRIGGER refuse BEFORE UPDATE ON tbCompletions_Assignments FOR EACH ROW IF NEW.CurrentLocatorID = 9003 THEN SIGNAL SQLSTATE '45000'; END IF")
+        Dim shown As String = Nothing
+        Try
+            SelectOnly(f.dgvOverviewScreen, ticket)
+            WhenShown(Of VelviDex.frmBugForm)(Sub(b)
+                                                  shown = b.errorText
+                                                  b.Close()
+                                              End Sub, Sub() AssignTo(f, Sub(d)
+                                                                             d.rbSelectLocator.Checked = True
+                                                                             Pick(d.cbLocators, 9003)
+                                                                             d.cmdAccept.PerformClick()
+                                                                         End Sub))
+        Finally
+            db.Execute("DROP TRIGGER refuse")
+            Done(f)
+        End Try
+        Assert.StartsWith("update tbCompletions_Assignments", shown)
+        Assert.DoesNotContain("Assigned by", If(Autologs(ticket), ""))
+    End Sub
+
+    <Fact>
     Public Sub AutoDispatchGivesTheTicketToTheExcavatorsOrTheAreasLocator()
         Dim byExcavator = NewTicket(excavator:=9002), byArea = NewTicket()
         Dim f = Overview()

@@ -317,10 +317,10 @@ Partial Public Class frmDispatchOverviewScreen
                             "tbCompletions_Assignments.AssignmentID = " & dgvLocalRows.Cells("AssignmentID").Value
 
 
-                            cnnServerConnection.ExecuteNonQuery(strQueryString)
+                            If Not cnnServerConnection.ExecuteNonQuery(strQueryString) Then Throw New Exception(strQueryString)
                             ' DateCompleted lives on the primary record, not the assignment.
                             If sAdditionalSQL_AddlUpdate <> String.Empty Then
-                                cnnServerConnection.ExecuteParameterizedNonQuery("update tbCompletions_Primary set DateCompleted=Null where PrimaryID = @PrimaryID", New Dictionary(Of String, Object) From {{"@PrimaryID", CLng(primaryID)}}, False)
+                                If cnnServerConnection.ExecuteParameterizedNonQuery("update tbCompletions_Primary set DateCompleted=Null where PrimaryID = @PrimaryID", New Dictionary(Of String, Object) From {{"@PrimaryID", CLng(primaryID)}}, False) = -1 Then Throw New Exception("update tbCompletions_Primary set DateCompleted=Null where PrimaryID = " & primaryID)
                             End If
                             ' One autolog entry of type 6 is written per assigned row, naming both
                             ' the acting user and the new assignee.
