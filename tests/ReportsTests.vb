@@ -349,12 +349,12 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
     End Sub
 
     ''' <summary>Presses EVBENOR Billing for the selected utilities and waits for the run, closing its message boxes.</summary>
-    Private Shared Sub RunInvoicing(ByVal f As frmEVBENORInvoicing)
-        Messages(Sub()
-                     f.Button2.PerformClick()
-                     Pump(Function() f.lblLacDetails.Text = "Reports complete", 60)
-                 End Sub)
-    End Sub
+    Private Shared Function RunInvoicing(ByVal f As frmEVBENORInvoicing) As List(Of String)
+        Return Messages(Sub()
+                            f.Button2.PerformClick()
+                            Pump(Function() f.lblLacDetails.Text = "Reports complete", 60)
+                        End Sub)
+    End Function
 
     <Fact>
     Public Sub InvoicingRunStoresEachUtilitysFilesAndListsThem()
@@ -408,6 +408,19 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
         Finally
             db.Execute("UPDATE tbCompletions_Assignments SET CallTypeID = 7 WHERE AssignmentID = 71009; DELETE FROM InvoiceReports WHERE EndDate >= '2019-04-01'")
         End Try
+        Assert.Equal(FormatDateTime(#1:00:00 PM#, DateFormat.ShortTime) & "|0.75| ", lacCsv("LAC*Soldalia*.csv", "20197109"))
+        ' With no excavation dates, it is named in a message and still in the LAC.
+        For Each old In Directory.GetFiles(late, "LAC*Soldalia*.csv")
+            File.Delete(old)
+        Next
+        db.Execute("UPDATE tbCompletions_Assignments SET OriginalExcavationDate = NULL, ExcavationDate = NULL WHERE AssignmentID = 71009")
+        Dim texts As List(Of String)
+        Try
+            texts = RunInvoicing(f)
+        Finally
+            db.Execute("UPDATE tbCompletions_Assignments SET OriginalExcavationDate = '2019-04-04', ExcavationDate = '2019-04-04' WHERE AssignmentID = 71009; DELETE FROM InvoiceReports WHERE EndDate >= '2019-04-01'")
+        End Try
+        Assert.Contains(texts, Function(t) t.EndsWith("Nulldate 20197109"))
         Assert.Equal(FormatDateTime(#1:00:00 PM#, DateFormat.ShortTime) & "|0.75| ", lacCsv("LAC*Soldalia*.csv", "20197109"))
     End Sub
 
@@ -576,6 +589,16 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
         Finally
             db.Execute("UPDATE tbCompletions_Assignments SET CallTypeID = 7 WHERE AssignmentID = 71009")
         End Try
+        Assert.Equal("20197109", Column(Shown(april), "RequestNum"))
+        ' With no excavation dates, it is named in a message and still reported.
+        db.Execute("UPDATE tbCompletions_Assignments SET OriginalExcavationDate = NULL, ExcavationDate = NULL WHERE AssignmentID = 71009")
+        Dim texts As List(Of String)
+        Try
+            texts = Press(april, "cmdCreateLACReport")
+        Finally
+            db.Execute("UPDATE tbCompletions_Assignments SET OriginalExcavationDate = '2019-04-04', ExcavationDate = '2019-04-04' WHERE AssignmentID = 71009")
+        End Try
+        Assert.Contains(texts, Function(t) t.EndsWith("Nulldate 20197109"))
         Assert.Equal("20197109", Column(Shown(april), "RequestNum"))
     End Sub
 

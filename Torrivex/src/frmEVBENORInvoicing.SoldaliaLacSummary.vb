@@ -306,9 +306,15 @@ Partial Public Class frmEVBENORInvoicing
                 If Not IsDBNull(locFirstRow.Item("TransmitDate")) Then
                     InvoicingRows.Item("TransmitDate") = FormatDateTime(locFirstRow.Item("TransmitDate"), DateFormat.GeneralDate)
                 End If
-                InvoicingRows.Item("WorkBeginDate") = FormatDateTime(locFirstRow.Item("OriginalExcavationDate"), DateFormat.ShortDate)
-                InvoicingRows.Item("CreateDate") = FormatDateTime(locFirstRow.Item("CallDate"), DateFormat.ShortDate)
-                InvoicingRows.Item("RenegotiatedDate") = FormatDateTime(locFirstRow.Item("ExcavationDate"), DateFormat.ShortDate)
+                If Not IsDBNull(locFirstRow.Item("OriginalExcavationDate")) Then
+                    InvoicingRows.Item("WorkBeginDate") = FormatDateTime(locFirstRow.Item("OriginalExcavationDate"), DateFormat.ShortDate)
+                End If
+                If Not IsDBNull(locFirstRow.Item("CallDate")) Then
+                    InvoicingRows.Item("CreateDate") = FormatDateTime(locFirstRow.Item("CallDate"), DateFormat.ShortDate)
+                End If
+                If Not IsDBNull(locFirstRow.Item("ExcavationDate")) Then
+                    InvoicingRows.Item("RenegotiatedDate") = FormatDateTime(locFirstRow.Item("ExcavationDate"), DateFormat.ShortDate)
+                End If
                 InvoicingRows.Item("TimeIn") = locFirstRow.Item("TimeIn")
                 InvoicingRows.Item("Timeout") = locFirstRow.Item("Timeout")
                 If Not IsDBNull(locFirstRow.Item("TimeIn")) Then
@@ -317,8 +323,8 @@ Partial Public Class frmEVBENORInvoicing
                     InvoicingRows.Item("ArriveTime") = DBNull.Value
                 End If
 
-                WorkBeginDate = InvoicingRows.Item("WorkBeginDate")
-                RevisedWorkBeginDate = InvoicingRows.Item("RenegotiatedDate")
+                WorkBeginDate = InvoicingRows.Item("WorkBeginDate").ToString
+                RevisedWorkBeginDate = InvoicingRows.Item("RenegotiatedDate").ToString
                 CallTypeID = locFirstRow.Item("CallTypeID")
 
                 If IsDBNull(InvoicingRows.Item("RenegotiatedDate")) Then
@@ -344,14 +350,14 @@ Partial Public Class frmEVBENORInvoicing
                         InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "Y"
                     Case CallTypes.Project
                         InvoicingRows.Item("TicketType") = "Project"
-                        If DateDiff(DateInterval.Minute, InvoicingRows.Item("DateCompleted"), InvoicingRows.Item("RenegotiatedDate")) > 0 Then
+                        If IsDBNull(InvoicingRows.Item("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, InvoicingRows.Item("DateCompleted"), InvoicingRows.Item("RenegotiatedDate")) > 0 Then
                             InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N"
                         End If
                     Case CallTypes.Standard
                         InvoicingRows.Item("TicketType") = "Standard"
-                        If DateDiff(DateInterval.Minute, InvoicingRows.Item("DateCompleted"), InvoicingRows.Item("RenegotiatedDate")) > 0 Then
+                        If IsDBNull(InvoicingRows.Item("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, InvoicingRows.Item("DateCompleted"), InvoicingRows.Item("RenegotiatedDate")) > 0 Then
                             InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N"
@@ -359,11 +365,11 @@ Partial Public Class frmEVBENORInvoicing
                     Case CallTypes.Highpriority To CallTypes.EmergencyEvening
                         InvoicingRows.Item("TicketType") = "Priority"
                         Dim CompletedTime As Date = InvoicingRows.Item("DateCompleted")
-                        Dim RevisedTime As Date = InvoicingRows.Item("RenegotiatedDate")
+                        Dim RevisedTime As Date = If(IsDBNull(InvoicingRows.Item("RenegotiatedDate")), Nothing, InvoicingRows.Item("RenegotiatedDate"))
 
                         ' Priority tickets also count as on time when completed on the same day
                         ' and month as the renegotiated date. The year is not compared.
-                        If DateDiff(DateInterval.Minute, InvoicingRows.Item("DateCompleted"), InvoicingRows.Item("RenegotiatedDate")) > 0 _
+                        If IsDBNull(InvoicingRows.Item("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, InvoicingRows.Item("DateCompleted"), InvoicingRows.Item("RenegotiatedDate")) > 0 _
                         Or (CompletedTime.Day = RevisedTime.Day And CompletedTime.Month = RevisedTime.Month) Then
                             InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "Y"
                         Else
@@ -371,7 +377,7 @@ Partial Public Class frmEVBENORInvoicing
                         End If
                     Case CallTypes.Planning 'planning
                         InvoicingRows.Item("TicketType") = "Planning"
-                        If DateDiff(DateInterval.Minute, InvoicingRows.Item("DateCompleted"), InvoicingRows.Item("RenegotiatedDate")) > 0 Then
+                        If IsDBNull(InvoicingRows.Item("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, InvoicingRows.Item("DateCompleted"), InvoicingRows.Item("RenegotiatedDate")) > 0 Then
                             InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             InvoicingRows.Item("LocatedBeforeWorkBeginDate") = "N"

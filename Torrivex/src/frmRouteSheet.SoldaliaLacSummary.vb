@@ -319,9 +319,15 @@ Partial Public Class frmRouteSheet
                 If Not IsDBNull(rowPrimary("TransmitDate")) Then
                     drPrimary("TransmitDate") = FormatDateTime(CDate(rowPrimary("TransmitDate")), DateFormat.GeneralDate)
                 End If
-                drPrimary("WorkBeginDate") = FormatDateTime(CDate(rowPrimary("OriginalExcavationDate")), DateFormat.ShortDate)
-                drPrimary("CreateDate") = FormatDateTime(CDate(rowPrimary("CallDate")), DateFormat.ShortDate)
-                drPrimary("RenegotiatedDate") = FormatDateTime(CDate(rowPrimary("ExcavationDate")), DateFormat.ShortDate)
+                If Not IsDBNull(rowPrimary("OriginalExcavationDate")) Then
+                    drPrimary("WorkBeginDate") = FormatDateTime(CDate(rowPrimary("OriginalExcavationDate")), DateFormat.ShortDate)
+                End If
+                If Not IsDBNull(rowPrimary("CallDate")) Then
+                    drPrimary("CreateDate") = FormatDateTime(CDate(rowPrimary("CallDate")), DateFormat.ShortDate)
+                End If
+                If Not IsDBNull(rowPrimary("ExcavationDate")) Then
+                    drPrimary("RenegotiatedDate") = FormatDateTime(CDate(rowPrimary("ExcavationDate")), DateFormat.ShortDate)
+                End If
                 drPrimary("TimeIn") = rowPrimary("TimeIn")
                 drPrimary("Timeout") = rowPrimary("Timeout")
                 If Not IsDBNull(rowPrimary("TimeIn")) Then
@@ -331,8 +337,8 @@ Partial Public Class frmRouteSheet
                 End If
                 ' These are kept outside the row because the ticket is only finished on the next
                 ' pass, after rowPrimary has moved to the following ticket.
-                cleanWorkbegindate = drPrimary("WorkBeginDate")
-                cleanRenegotiatedDate = drPrimary("RenegotiatedDate")
+                cleanWorkbegindate = drPrimary("WorkBeginDate").ToString
+                cleanRenegotiatedDate = drPrimary("RenegotiatedDate").ToString
                 origTicketType = CInt(rowPrimary("CallTypeID"))
 
 
@@ -363,14 +369,14 @@ Partial Public Class frmRouteSheet
                         ' CDate gives midnight for both and only whole days count. If completed
                         ' the day before, the result is 1440 minutes and the ticket is "Y". If
                         ' completed on the renegotiated day, it is 0 and the ticket is "N".
-                        If DateDiff(DateInterval.Minute, CDate(drPrimary("DateCompleted")), CDate(drPrimary("RenegotiatedDate"))) > 0 Then
+                        If IsDBNull(drPrimary("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, CDate(drPrimary("DateCompleted")), CDate(drPrimary("RenegotiatedDate"))) > 0 Then
                             drPrimary("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             drPrimary("LocatedBeforeWorkBeginDate") = "N"
                         End If
                     Case CallTypes.Standard
                         drPrimary("TicketType") = "Standard"
-                        If DateDiff(DateInterval.Minute, CDate(drPrimary("DateCompleted")), CDate(drPrimary("RenegotiatedDate"))) > 0 Then
+                        If IsDBNull(drPrimary("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, CDate(drPrimary("DateCompleted")), CDate(drPrimary("RenegotiatedDate"))) > 0 Then
                             drPrimary("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             drPrimary("LocatedBeforeWorkBeginDate") = "N"
@@ -380,10 +386,10 @@ Partial Public Class frmRouteSheet
 
                         Dim completedDate, revisedWorkBeginDate As Date
                         completedDate = drPrimary("DateCompleted")
-                        revisedWorkBeginDate = drPrimary("RenegotiatedDate")
+                        revisedWorkBeginDate = If(IsDBNull(drPrimary("RenegotiatedDate")), Nothing, drPrimary("RenegotiatedDate"))
                         ' Priority tickets are also on time when completed on the renegotiated day
                         ' itself. Only day and month are compared, not year.
-                        If DateDiff(DateInterval.Minute, CDate(drPrimary("DateCompleted")), CDate(drPrimary("RenegotiatedDate"))) > 0 Or _
+                        If IsDBNull(drPrimary("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, CDate(drPrimary("DateCompleted")), CDate(drPrimary("RenegotiatedDate"))) > 0 Or _
                            (completedDate.Day = revisedWorkBeginDate.Day And completedDate.Month = revisedWorkBeginDate.Month) Then
 
                             drPrimary("LocatedBeforeWorkBeginDate") = "Y"
@@ -392,7 +398,7 @@ Partial Public Class frmRouteSheet
                         End If
                     Case CallTypes.Planning
                         drPrimary("TicketType") = "Planning"
-                        If DateDiff(DateInterval.Minute, CDate(drPrimary("DateCompleted")), CDate(drPrimary("RenegotiatedDate"))) > 0 Then
+                        If IsDBNull(drPrimary("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, CDate(drPrimary("DateCompleted")), CDate(drPrimary("RenegotiatedDate"))) > 0 Then
                             drPrimary("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             drPrimary("LocatedBeforeWorkBeginDate") = "N"
