@@ -324,6 +324,22 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
     End Sub
 
     <Fact>
+    Public Sub SuperOutstandingMarksTheLacAreaOfEachOfTheTicketsUtilities()
+        ' The open 20197104 has MiltonHydro (12, Hamilton LAC) and here also 15 (Niagara LAC).
+        db.Execute("INSERT INTO tbCompletions_AuxiliaryDetails (AuxiliaryDetailID, PrimaryID, UtilityID) VALUES (71027, 71004, 15); INSERT INTO tbCompletions_Billing (UtilityBillingCatID, AuxiliaryDetailID, FieldValue) VALUES (1, 71027, 1)")
+        Dim lines As String()
+        Try
+            lines = RunCsv(Open(Of frmAlroniaReports)(), "btnSuperOutstanding", "WorkForceSuperOutstanding.csv")
+        Finally
+            db.Execute("DELETE FROM tbCompletions_Billing WHERE AuxiliaryDetailID = 71027; DELETE FROM tbCompletions_AuxiliaryDetails WHERE AuxiliaryDetailID = 71027")
+        End Try
+        ' Cells are counted from the end, as the locator's name holds a comma.
+        Dim header = lines(0).Split(","c)
+        Dim cells = lines.First(Function(l) l.Contains("""20197104""")).Split(","c)
+        Assert.Equal("""X"",""X""", String.Join(",", {"Hamilton LAC", "Niagara LAC"}.Select(Function(c) cells(cells.Length - header.Length + Array.IndexOf(header, c)))))
+    End Sub
+
+    <Fact>
     Public Sub SuperInvoiceMarksLinesInvoicedStoresAndReopensTheFile()
         Dim f = Open(Of frmAlroniaReports)()
         SelectRows(f.fgLateUtilities, 26)
