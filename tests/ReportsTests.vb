@@ -425,19 +425,26 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
             db.Execute("UPDATE tbCompletions_Assignments SET CallTypeID = 7 WHERE AssignmentID = 71009; DELETE FROM InvoiceReports WHERE EndDate >= '2019-04-01'")
         End Try
         Assert.Equal(FormatDateTime(#1:00:00 PM#, DateFormat.ShortTime) & "|0.75| ", lacCsv("LAC*Soldalia*.csv", "20197109"))
-        ' With no excavation dates, it is named in a message and still in the LAC.
-        For Each old In Directory.GetFiles(late, "LAC*Soldalia*.csv")
+        ' With no excavation dates, it is named in a message and still in the LAC; so is the Bell ticket 20197110 in the Bell LACs.
+        For Each old In Directory.GetFiles(late, "LAC*Soldalia*.csv").Concat(Directory.GetFiles(late, "LAC*BellCanada.csv")).Concat({"BellWeeklyLacReport.xml", "BellTorontoWeeklyLacReport.xml"}.Select(Function(x) Path.Combine(db.Folder, x)))
             File.Delete(old)
         Next
-        db.Execute("UPDATE tbCompletions_Assignments SET OriginalExcavationDate = NULL, ExcavationDate = NULL WHERE AssignmentID = 71009")
+        SelectRows(f.fgLateUtilities, 26, 2, 6)
+        db.Execute("UPDATE tbCompletions_Assignments SET OriginalExcavationDate = NULL, ExcavationDate = NULL WHERE AssignmentID IN (71009, 71010)")
         Dim texts As List(Of String)
         Try
             texts = RunInvoicing(f)
         Finally
-            db.Execute("UPDATE tbCompletions_Assignments SET OriginalExcavationDate = '2019-04-04', ExcavationDate = '2019-04-04' WHERE AssignmentID = 71009; DELETE FROM InvoiceReports WHERE EndDate >= '2019-04-01'")
+            db.Execute("UPDATE tbCompletions_Assignments SET OriginalExcavationDate = '2019-04-04', ExcavationDate = '2019-04-04' WHERE AssignmentID IN (71009, 71010); DELETE FROM InvoiceReports WHERE EndDate >= '2019-04-01'")
         End Try
         Assert.Contains(texts, Function(t) t.EndsWith("Nulldate 20197109"))
         Assert.Equal(FormatDateTime(#1:00:00 PM#, DateFormat.ShortTime) & "|0.75| ", lacCsv("LAC*Soldalia*.csv", "20197109"))
+        Assert.Equal(FormatDateTime(#3:00:00 PM#, DateFormat.ShortTime) & "|1.5| ", lacCsv("LAC*BellCanada.csv", "20197110"))
+        For Each weekly In {"BellWeeklyLacReport.xml", "BellTorontoWeeklyLacReport.xml"}
+            Dim lac As New DataSet
+            lac.ReadXml(Path.Combine(db.Folder, weekly))
+            Assert.Equal("20197110", Column(lac.Tables(0), "RequestNum"))
+        Next
     End Sub
 
     <Fact>
@@ -606,16 +613,22 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
             db.Execute("UPDATE tbCompletions_Assignments SET CallTypeID = 7 WHERE AssignmentID = 71009")
         End Try
         Assert.Equal("20197109", Column(Shown(april), "RequestNum"))
-        ' With no excavation dates, it is named in a message and still reported.
+        ' With no excavation dates, it is named in a message and still reported; the other LAC builders, which read every
+        ' ticket of the dates, name it too and go on.
         db.Execute("UPDATE tbCompletions_Assignments SET OriginalExcavationDate = NULL, ExcavationDate = NULL WHERE AssignmentID = 71009")
-        Dim texts As List(Of String)
+        Dim texts, others As List(Of String)
         Try
+            Pick(april.cbUtility, 12)
+            others = Press(april, "cmdCreateLACReport")
+            others.AddRange(Press(april, "btnNewBellLAC"))
+            Pick(april.cbUtility, 26)
             texts = Press(april, "cmdCreateLACReport")
         Finally
             db.Execute("UPDATE tbCompletions_Assignments SET OriginalExcavationDate = '2019-04-04', ExcavationDate = '2019-04-04' WHERE AssignmentID = 71009")
         End Try
         Assert.Contains(texts, Function(t) t.EndsWith("Nulldate 20197109"))
         Assert.Equal("20197109", Column(Shown(april), "RequestNum"))
+        Assert.Equal(2, others.Where(Function(t) t.EndsWith("Nulldate 20197109")).Count())
     End Sub
 
     <Fact>

@@ -316,9 +316,15 @@ Partial Public Class frmEVBENORInvoicing
                     previousTicket("TransmitDate") = FormatDateTime(currentTicket("TransmitDate"), DateFormat.GeneralDate)
 
                 End If
-                previousTicket("WorkBeginDate") = FormatDateTime(currentTicket("OriginalExcavationDate"), DateFormat.ShortDate)
-                previousTicket("CreateDate") = FormatDateTime(currentTicket("CallDate"), DateFormat.ShortDate)
-                previousTicket("RenegotiatedDate") = FormatDateTime(currentTicket("ExcavationDate"), DateFormat.ShortDate)
+                If Not IsDBNull(currentTicket("OriginalExcavationDate")) Then
+                    previousTicket("WorkBeginDate") = FormatDateTime(currentTicket("OriginalExcavationDate"), DateFormat.ShortDate)
+                End If
+                If Not IsDBNull(currentTicket("CallDate")) Then
+                    previousTicket("CreateDate") = FormatDateTime(currentTicket("CallDate"), DateFormat.ShortDate)
+                End If
+                If Not IsDBNull(currentTicket("ExcavationDate")) Then
+                    previousTicket("RenegotiatedDate") = FormatDateTime(currentTicket("ExcavationDate"), DateFormat.ShortDate)
+                End If
                 previousTicket("TimeIn") = currentTicket("TimeIn")
                 previousTicket("Timeout") = currentTicket("Timeout")
                 If Not IsDBNull(currentTicket("TimeIn")) Then
@@ -326,8 +332,8 @@ Partial Public Class frmEVBENORInvoicing
                 Else
                     previousTicket("ArriveTime") = DBNull.Value
                 End If
-                workBeginDateString = previousTicket("WorkBeginDate")
-                renegotiatedDateString = previousTicket("RenegotiatedDate")
+                workBeginDateString = previousTicket("WorkBeginDate").ToString
+                renegotiatedDateString = previousTicket("RenegotiatedDate").ToString
                 callTypeID = currentTicket("CallTypeID")
                 If IsDBNull(previousTicket("RenegotiatedDate")) Then
                     MsgBox("Nulldate " & currentTicket("RequestNumber"))
@@ -355,14 +361,14 @@ Partial Public Class frmEVBENORInvoicing
                         ' difference is whole days in minutes. Completed on 3 May with a
                         ' renegotiated date of 4 May gives 1440, which is Y. Completing on the
                         ' renegotiated day itself gives 0, which is N.
-                        If DateDiff(DateInterval.Minute, CDate(previousTicket("DateCompleted")), CDate(previousTicket("RenegotiatedDate"))) > 0 Then
+                        If IsDBNull(previousTicket("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, CDate(previousTicket("DateCompleted")), CDate(previousTicket("RenegotiatedDate"))) > 0 Then
                             previousTicket("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             previousTicket("LocatedBeforeWorkBeginDate") = "N"
                         End If
                     Case CallTypes.Standard
                         previousTicket("TicketType") = "Standard"
-                        If DateDiff(DateInterval.Minute, CDate(previousTicket("DateCompleted")), CDate(previousTicket("RenegotiatedDate"))) > 0 Then
+                        If IsDBNull(previousTicket("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, CDate(previousTicket("DateCompleted")), CDate(previousTicket("RenegotiatedDate"))) > 0 Then
                             previousTicket("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             previousTicket("LocatedBeforeWorkBeginDate") = "N"
@@ -370,17 +376,17 @@ Partial Public Class frmEVBENORInvoicing
                     Case CallTypes.Highpriority To CallTypes.EmergencyEvening
                         previousTicket("TicketType") = "Priority"
                         Dim completedDate As Date = CDate(previousTicket("DateCompleted"))
-                        Dim renegotiatedDate As Date = CDate(previousTicket("RenegotiatedDate"))
+                        Dim renegotiatedDate As Date = If(IsDBNull(previousTicket("RenegotiatedDate")), Nothing, CDate(previousTicket("RenegotiatedDate")))
                         ' Priority tickets also count as on time when completed on the
                         ' renegotiated day. Only day and month are compared, not the year.
-                        If DateDiff(DateInterval.Minute, CDate(previousTicket("DateCompleted")), CDate(previousTicket("RenegotiatedDate"))) > 0 Or (completedDate.Day = renegotiatedDate.Day And completedDate.Month = renegotiatedDate.Month) Then
+                        If IsDBNull(previousTicket("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, CDate(previousTicket("DateCompleted")), CDate(previousTicket("RenegotiatedDate"))) > 0 Or (completedDate.Day = renegotiatedDate.Day And completedDate.Month = renegotiatedDate.Month) Then
                             previousTicket("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             previousTicket("LocatedBeforeWorkBeginDate") = "N"
                         End If
                     Case CallTypes.Planning
                         previousTicket("TicketType") = "Planning"
-                        If DateDiff(DateInterval.Minute, CDate(previousTicket("DateCompleted")), CDate(previousTicket("RenegotiatedDate"))) > 0 Then
+                        If IsDBNull(previousTicket("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, CDate(previousTicket("DateCompleted")), CDate(previousTicket("RenegotiatedDate"))) > 0 Then
                             previousTicket("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             previousTicket("LocatedBeforeWorkBeginDate") = "N"

@@ -394,9 +394,15 @@ Partial Public Class frmEVBENORInvoicing
                     transmitDateTime = Nothing
                 End If
 
-                record("WorkBeginDate") = CDate(ct("OriginalExcavationDate")).ToString("yyyy-MM-dd")
-                record("CreateDate") = CDate(ct("CallDate")).ToString("yyyy-MM-dd")
-                record("RenegotiatedDate") = CDate(ct("ExcavationDate")).ToString("yyyy-MM-dd")
+                If Not IsDBNull(ct("OriginalExcavationDate")) Then
+                    record("WorkBeginDate") = CDate(ct("OriginalExcavationDate")).ToString("yyyy-MM-dd")
+                End If
+                If Not IsDBNull(ct("CallDate")) Then
+                    record("CreateDate") = CDate(ct("CallDate")).ToString("yyyy-MM-dd")
+                End If
+                If Not IsDBNull(ct("ExcavationDate")) Then
+                    record("RenegotiatedDate") = CDate(ct("ExcavationDate")).ToString("yyyy-MM-dd")
+                End If
 
                 record("TimeIn") = ct("TimeIn")
                 record("Timeout") = ct("Timeout")
@@ -409,8 +415,8 @@ Partial Public Class frmEVBENORInvoicing
 
                 ' The SQL range filter has already been used by both queries, so the variable is
                 ' reused to hold the work begin date for the renegotiation test.
-                dtStartDate = record("WorkBeginDate")
-                dtEndDate = record("RenegotiatedDate")
+                dtStartDate = record("WorkBeginDate").ToString
+                dtEndDate = record("RenegotiatedDate").ToString
 
                 CallType = ct("CallTypeID")
                 If IsDBNull(record("RenegotiatedDate")) Then
@@ -437,7 +443,7 @@ Partial Public Class frmEVBENORInvoicing
                         ' Both values are date-only strings, so this is a day-level test. Example:
                         ' completed the day before renegotiation gives 1440 > 0, so Y. Completed
                         ' the same day gives 0, so N.
-                        If DateDiff(DateInterval.Minute, record("DateCompleted"), record("RenegotiatedDate")) > 0 Then
+                        If IsDBNull(record("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, record("DateCompleted"), record("RenegotiatedDate")) > 0 Then
                             record("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             record("LocatedBeforeWorkBeginDate") = "N"
@@ -445,7 +451,7 @@ Partial Public Class frmEVBENORInvoicing
 
                     Case CallTypes.Standard
                         record("TicketType") = "Standard"
-                        If DateDiff(DateInterval.Minute, record("DateCompleted"), record("RenegotiatedDate")) > 0 Then
+                        If IsDBNull(record("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, record("DateCompleted"), record("RenegotiatedDate")) > 0 Then
                             record("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             record("LocatedBeforeWorkBeginDate") = "N"
@@ -456,17 +462,17 @@ Partial Public Class frmEVBENORInvoicing
                         Dim dtCompleted As Date
                         Dim dtRenegotiated As Date
                         dtCompleted = record("DateCompleted")
-                        dtRenegotiated = record("RenegotiatedDate")
+                        dtRenegotiated = If(IsDBNull(record("RenegotiatedDate")), Nothing, record("RenegotiatedDate"))
                         ' Priority tickets are also "Y" when completed on the renegotiated day and
                         ' month.
-                        If DateDiff(DateInterval.Minute, record("DateCompleted"), record("RenegotiatedDate")) > 0 Or (dtCompleted.Day = dtRenegotiated.Day And dtCompleted.Month = dtRenegotiated.Month) Then
+                        If IsDBNull(record("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, record("DateCompleted"), record("RenegotiatedDate")) > 0 Or (dtCompleted.Day = dtRenegotiated.Day And dtCompleted.Month = dtRenegotiated.Month) Then
                             record("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             record("LocatedBeforeWorkBeginDate") = "N"
                         End If
                     Case CallTypes.Planning
                         record("TicketType") = "Planning"
-                        If DateDiff(DateInterval.Minute, record("DateCompleted"), record("RenegotiatedDate")) > 0 Then
+                        If IsDBNull(record("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, record("DateCompleted"), record("RenegotiatedDate")) > 0 Then
                             record("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             record("LocatedBeforeWorkBeginDate") = "N"

@@ -313,9 +313,15 @@ Partial Public Class frmEVBENORInvoicing
                 Else
                     TransmitDate = Nothing
                 End If
-                r1("WorkBeginDate") = CDate(r("OriginalExcavationDate")).ToString("yyyy-MM-dd")
-                r1("CreateDate") = CDate(r("CallDate")).ToString("yyyy-MM-dd")
-                r1("RenegotiatedDate") = CDate(r("ExcavationDate")).ToString("yyyy-MM-dd")
+                If IsDBNull(r("OriginalExcavationDate")) = False Then
+                    r1("WorkBeginDate") = CDate(r("OriginalExcavationDate")).ToString("yyyy-MM-dd")
+                End If
+                If IsDBNull(r("CallDate")) = False Then
+                    r1("CreateDate") = CDate(r("CallDate")).ToString("yyyy-MM-dd")
+                End If
+                If IsDBNull(r("ExcavationDate")) = False Then
+                    r1("RenegotiatedDate") = CDate(r("ExcavationDate")).ToString("yyyy-MM-dd")
+                End If
                 r1("TimeIn") = r("TimeIn")
                 r1("Timeout") = r("Timeout")
                 If IsDBNull(r("TimeIn")) = False Then
@@ -324,8 +330,8 @@ Partial Public Class frmEVBENORInvoicing
                     r1("ArriveTime") = String.Empty
                 End If
 
-                previousWorkBeginDate1 = r1("WorkBeginDate")
-                previousRenegotiatedDate1 = r1("RenegotiatedDate")
+                previousWorkBeginDate1 = r1("WorkBeginDate").ToString
+                previousRenegotiatedDate1 = r1("RenegotiatedDate").ToString
 
                 currentCallTypeID = CInt(r("CallTypeID"))
                 If IsDBNull(r1("RenegotiatedDate")) Then
@@ -349,14 +355,14 @@ Partial Public Class frmEVBENORInvoicing
                         ' whole days. A ticket completed on the 4th and renegotiated to the
                         ' 5th gives 1440 minutes and is Y. Completion on the same day gives 0
                         ' and is N.
-                        If DateDiff(DateInterval.Minute, CDate(r1("DateCompleted")), CDate(r1("RenegotiatedDate"))) > 0 Then
+                        If IsDBNull(r1("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, CDate(r1("DateCompleted")), CDate(r1("RenegotiatedDate"))) > 0 Then
                             r1("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             r1("LocatedBeforeWorkBeginDate") = "N"
                         End If
                     Case modGV.CallTypes.Standard
                         r1("TicketType") = "Standard"
-                        If DateDiff(DateInterval.Minute, CDate(r1("DateCompleted")), CDate(r1("RenegotiatedDate"))) > 0 Then
+                        If IsDBNull(r1("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, CDate(r1("DateCompleted")), CDate(r1("RenegotiatedDate"))) > 0 Then
                             r1("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             r1("LocatedBeforeWorkBeginDate") = "N"
@@ -364,10 +370,10 @@ Partial Public Class frmEVBENORInvoicing
                     Case modGV.CallTypes.Priority2Hr, modGV.CallTypes.Priority3Hr, modGV.CallTypes.Priority4Hr, modGV.CallTypes.Priority5Hr, modGV.CallTypes.Priority1Hr
                         r1("TicketType") = "Priority"
                         Dim tDateCompleted As DateTime = r1("DateCompleted")
-                        Dim RenegotiatedDate As DateTime = r1("RenegotiatedDate")
+                        Dim RenegotiatedDate As DateTime = If(IsDBNull(r1("RenegotiatedDate")), Nothing, r1("RenegotiatedDate"))
                         ' Priority tickets also count as on time when completed on the
                         ' renegotiated day and month. The year is not compared.
-                        If DateDiff(DateInterval.Minute, CDate(r1("DateCompleted")), CDate(r1("RenegotiatedDate"))) > 0 _
+                        If IsDBNull(r1("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, CDate(r1("DateCompleted")), CDate(r1("RenegotiatedDate"))) > 0 _
                             Or (tDateCompleted.Day = RenegotiatedDate.Day And tDateCompleted.Month = RenegotiatedDate.Month) Then
 
                             r1("LocatedBeforeWorkBeginDate") = "Y"
@@ -376,7 +382,7 @@ Partial Public Class frmEVBENORInvoicing
                         End If
                     Case modGV.CallTypes.Planning
                         r1("TicketType") = "Planning"
-                        If DateDiff(DateInterval.Minute, CDate(r1("DateCompleted")), CDate(r1("RenegotiatedDate"))) > 0 Then
+                        If IsDBNull(r1("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, CDate(r1("DateCompleted")), CDate(r1("RenegotiatedDate"))) > 0 Then
                             r1("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             r1("LocatedBeforeWorkBeginDate") = "N"

@@ -275,9 +275,15 @@ Partial Public Class frmRouteSheet
                     dr3("TransmitDate") = FormatDateTime(CDate(dt1Temp3.Rows(rownumber).Item("TransmitDate")), DateFormat.GeneralDate)
                 End If
 
-                dr3("WorkBeginDate") = FormatDateTime(CDate(dt1Temp3.Rows(rownumber).Item("OriginalExcavationDate")), DateFormat.ShortDate)
-                dr3("CreateDate") = FormatDateTime(CDate(dt1Temp3.Rows(rownumber).Item("CallDate")), DateFormat.ShortDate)
-                dr3("RenegotiatedDate") = FormatDateTime(CDate(dt1Temp3.Rows(rownumber).Item("ExcavationDate")), DateFormat.ShortDate)
+                If IsDBNull(dt1Temp3.Rows(rownumber).Item("OriginalExcavationDate")) = False Then
+                    dr3("WorkBeginDate") = FormatDateTime(CDate(dt1Temp3.Rows(rownumber).Item("OriginalExcavationDate")), DateFormat.ShortDate)
+                End If
+                If IsDBNull(dt1Temp3.Rows(rownumber).Item("CallDate")) = False Then
+                    dr3("CreateDate") = FormatDateTime(CDate(dt1Temp3.Rows(rownumber).Item("CallDate")), DateFormat.ShortDate)
+                End If
+                If IsDBNull(dt1Temp3.Rows(rownumber).Item("ExcavationDate")) = False Then
+                    dr3("RenegotiatedDate") = FormatDateTime(CDate(dt1Temp3.Rows(rownumber).Item("ExcavationDate")), DateFormat.ShortDate)
+                End If
                 dr3("TimeIn") = dt1Temp3.Rows(rownumber).Item("TimeIn")
                 dr3("Timeout") = dt1Temp3.Rows(rownumber).Item("Timeout")
                 If IsDBNull(dt1Temp3.Rows(rownumber).Item("TimeIn")) = False Then
@@ -286,10 +292,11 @@ Partial Public Class frmRouteSheet
                     dr3("ArriveTime") = DBNull.Value
                 End If
                 ' tempTICKETTYPE holds the original work-begin date and tempRenegotiated holds the
-                ' current excavation date, both as short-date strings. They differ only when the
-                ' date moved to another day, which the flush counts as revised.
-                tempTICKETTYPE = dr3("WorkBeginDate")
-                tempRenegotiated = dr3("RenegotiatedDate")
+                ' current excavation date, both as short-date strings, empty when the date is
+                ' missing. They differ when the date moved to another day or only one of them is
+                ' missing, which the flush counts as revised.
+                tempTICKETTYPE = dr3("WorkBeginDate").ToString
+                tempRenegotiated = dr3("RenegotiatedDate").ToString
                 typeint = CInt(dt1Temp3.Rows(rownumber).Item("CallTypeID"))
                 If IsDBNull(dr3("RenegotiatedDate")) Then
                     MsgBox("Nulldate " & dt1Temp3.Rows(rownumber).Item("RequestNumber"))
@@ -320,14 +327,14 @@ Partial Public Class frmRouteSheet
                         ' means the ticket was completed on a calendar day before
                         ' RenegotiatedDate. With RenegotiatedDate on the 10th, a completion on the
                         ' 9th is Y and one on the 10th is N.
-                        If DateDiff(DateInterval.Minute, CType(dr3("DateCompleted"), Date), CDate(dr3("RenegotiatedDate"))) > 0 Then
+                        If IsDBNull(dr3("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, CType(dr3("DateCompleted"), Date), CDate(dr3("RenegotiatedDate"))) > 0 Then
                             dr3("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             dr3("LocatedBeforeWorkBeginDate") = "N"
                         End If
                     Case CallTypes.Standard
                         dr3("TicketType") = "Standard"
-                        If DateDiff(DateInterval.Minute, CType(dr3("DateCompleted"), Date), CDate(dr3("RenegotiatedDate"))) > 0 Then
+                        If IsDBNull(dr3("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, CType(dr3("DateCompleted"), Date), CDate(dr3("RenegotiatedDate"))) > 0 Then
                             dr3("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             dr3("LocatedBeforeWorkBeginDate") = "N"
@@ -336,17 +343,17 @@ Partial Public Class frmRouteSheet
                     Case CallTypes.Highpriority To CallTypes.EmergencyEvening
                         dr3("TicketType") = "Priority"
                         Dim tocompare As DateTime = CType(dr3("DateCompleted"), Date)
-                        Dim renegotiatedcompare As DateTime = CDate(dr3("RenegotiatedDate"))
+                        Dim renegotiatedcompare As DateTime = If(IsDBNull(dr3("RenegotiatedDate")), Nothing, CDate(dr3("RenegotiatedDate")))
                         ' Priority tickets also count as on time when completed on the same day as
                         ' RenegotiatedDate. Only day and month are compared, not year.
-                        If (DateDiff(DateInterval.Minute, CType(dr3("DateCompleted"), Date), CDate(dr3("RenegotiatedDate"))) > 0 Or (tocompare.Day = renegotiatedcompare.Day And tocompare.Month = renegotiatedcompare.Month)) Then
+                        If (IsDBNull(dr3("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, CType(dr3("DateCompleted"), Date), CDate(dr3("RenegotiatedDate"))) > 0 Or (tocompare.Day = renegotiatedcompare.Day And tocompare.Month = renegotiatedcompare.Month)) Then
                             dr3("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             dr3("LocatedBeforeWorkBeginDate") = "N"
                         End If
                     Case CallTypes.Planning ' 10 is planning
                         dr3("TicketType") = "Planning"
-                        If DateDiff(DateInterval.Minute, CType(dr3("DateCompleted"), Date), CDate(dr3("RenegotiatedDate"))) > 0 Then
+                        If IsDBNull(dr3("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, CType(dr3("DateCompleted"), Date), CDate(dr3("RenegotiatedDate"))) > 0 Then
                             dr3("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             dr3("LocatedBeforeWorkBeginDate") = "N"

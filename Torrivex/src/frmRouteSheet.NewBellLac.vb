@@ -391,9 +391,15 @@ Partial Public Class frmRouteSheet
                     TempDateTransmit = Nothing
                 End If
 
-                TempDataRow("WorkBeginDate") = CType(TempReadRow("OriginalExcavationDate"), Date).ToString("yyyy-MM-dd")
-                TempDataRow("CreateDate") = CType(TempReadRow("CallDate"), Date).ToString("yyyy-MM-dd")
-                TempDataRow("RenegotiatedDate") = CType(TempReadRow("ExcavationDate"), Date).ToString("yyyy-MM-dd")
+                If Not IsDBNull(TempReadRow("OriginalExcavationDate")) Then
+                    TempDataRow("WorkBeginDate") = CType(TempReadRow("OriginalExcavationDate"), Date).ToString("yyyy-MM-dd")
+                End If
+                If Not IsDBNull(TempReadRow("CallDate")) Then
+                    TempDataRow("CreateDate") = CType(TempReadRow("CallDate"), Date).ToString("yyyy-MM-dd")
+                End If
+                If Not IsDBNull(TempReadRow("ExcavationDate")) Then
+                    TempDataRow("RenegotiatedDate") = CType(TempReadRow("ExcavationDate"), Date).ToString("yyyy-MM-dd")
+                End If
 
                 TempDataRow("TimeIn") = TempReadRow("TimeIn")
                 TempDataRow("Timeout") = TempReadRow("Timeout")
@@ -403,8 +409,8 @@ Partial Public Class frmRouteSheet
                     TempDataRow("ArriveTime") = String.Empty
                 End If
 
-                TempWorkBeginDate = TempDataRow("WorkBeginDate")
-                TempRenegDate = TempDataRow("RenegotiatedDate")
+                TempWorkBeginDate = TempDataRow("WorkBeginDate").ToString
+                TempRenegDate = TempDataRow("RenegotiatedDate").ToString
                 CallType = TempReadRow("CallTypeID")
                 If IsDBNull(TempDataRow("RenegotiatedDate")) Then
                     MsgBox("Nulldate " & TempReadRow("RequestNumber"))
@@ -430,7 +436,7 @@ Partial Public Class frmRouteSheet
                         ' midnight and this is a whole-day comparison. Completed on the 2nd with a
                         ' renegotiated date of the 3rd gives 1440 minutes, which is Y. Completed
                         ' and renegotiated on the same day gives 0, which is N.
-                        If DateDiff(DateInterval.Minute, CType(TempDataRow("DateCompleted"), DateTime), CType(TempDataRow("RenegotiatedDate"), DateTime)) > 0 Then
+                        If IsDBNull(TempDataRow("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, CType(TempDataRow("DateCompleted"), DateTime), CType(TempDataRow("RenegotiatedDate"), DateTime)) > 0 Then
                             TempDataRow("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             TempDataRow("LocatedBeforeWorkBeginDate") = "N"
@@ -438,7 +444,7 @@ Partial Public Class frmRouteSheet
 
                     Case CallTypes.Standard
                         TempDataRow("TicketType") = "Standard"
-                        If DateDiff(DateInterval.Minute, CType(TempDataRow("DateCompleted"), DateTime), CType(TempDataRow("RenegotiatedDate"), DateTime)) > 0 Then
+                        If IsDBNull(TempDataRow("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, CType(TempDataRow("DateCompleted"), DateTime), CType(TempDataRow("RenegotiatedDate"), DateTime)) > 0 Then
                             TempDataRow("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             TempDataRow("LocatedBeforeWorkBeginDate") = "N"
@@ -455,11 +461,11 @@ Partial Public Class frmRouteSheet
                         TempDateC = CType(TempDataRow("DateCompleted"), DateTime)
 
                         Dim TempDateR As DateTime
-                        TempDateR = CType(TempDataRow("RenegotiatedDate"), DateTime)
+                        TempDateR = If(IsDBNull(TempDataRow("RenegotiatedDate")), Nothing, CType(TempDataRow("RenegotiatedDate"), DateTime))
 
                         ' A priority ticket also counts as on time when it was completed on the
                         ' same day and month as the renegotiated date. The year is not compared.
-                        If DateDiff(DateInterval.Minute, CType(TempDataRow("DateCompleted"), DateTime), CType(TempDataRow("RenegotiatedDate"), DateTime)) > 0 Or _
+                        If IsDBNull(TempDataRow("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, CType(TempDataRow("DateCompleted"), DateTime), CType(TempDataRow("RenegotiatedDate"), DateTime)) > 0 Or _
                             (TempDateC.Day = TempDateR.Day And TempDateC.Month = TempDateR.Month) Then
                             TempDataRow("LocatedBeforeWorkBeginDate") = "Y"
                         Else
@@ -469,7 +475,7 @@ Partial Public Class frmRouteSheet
                     Case CallTypes.Planning
                         TempDataRow("TicketType") = "Planning"
 
-                        If DateDiff(DateInterval.Minute, CType(TempDataRow("DateCompleted"), DateTime), CType(TempDataRow("RenegotiatedDate"), DateTime)) > 0 Then
+                        If IsDBNull(TempDataRow("RenegotiatedDate")) OrElse DateDiff(DateInterval.Minute, CType(TempDataRow("DateCompleted"), DateTime), CType(TempDataRow("RenegotiatedDate"), DateTime)) > 0 Then
                             TempDataRow("LocatedBeforeWorkBeginDate") = "Y"
                         Else
                             TempDataRow("LocatedBeforeWorkBeginDate") = "N"
