@@ -191,6 +191,14 @@ INSERT INTO tbCompletions_AssignmentPolygons (AssignmentID, PolygonCode) VALUES 
         Press(f, "cmdCreateBellSummary")
         Assert.Equal("3,1", Column(Shown(f), "TotalLocates"))
         Assert.Equal("1,0", Column(Shown(f), "NumLates"))
+        ' With no excavation date, Lou's late ticket is still counted, and not as late.
+        db.Execute("UPDATE tbCompletions_Assignments SET ExcavationDate = NULL WHERE AssignmentID = 71005")
+        Try
+            Press(f, "cmdCreateBellSummary")
+        Finally
+            db.Execute("UPDATE tbCompletions_Assignments SET ExcavationDate = '2019-03-06' WHERE AssignmentID = 71005")
+        End Try
+        Assert.Equal("3,1|0,0", Column(Shown(f), "TotalLocates") & "|" & Column(Shown(f), "NumLates"))
     End Sub
 
     <Theory>

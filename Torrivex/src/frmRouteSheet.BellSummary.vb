@@ -195,7 +195,7 @@ Partial Public Class frmRouteSheet
                     transmitDate = currentRow("TransmitDate")
 
                     date_Completed = CDate(currentRow("DateCompleted"))
-                    excavationDate = CDate(currentRow("ExcavationDate"))
+                    excavationDate = If(IsDBNull(currentRow("ExcavationDate")), Nothing, CDate(currentRow("ExcavationDate")))
 
                     rn = CStr(currentRow.Item("RequestNumber"))
 
@@ -273,7 +273,7 @@ Partial Public Class frmRouteSheet
 
                             dr("NumStandard") = dr("NumStandard") + 1
                             'Check for lates
-                            If (DateDiff(DateInterval.Minute, date_Completed, excavationDate) < 0) Then
+                            If excavationDate <> Nothing AndAlso (DateDiff(DateInterval.Minute, date_Completed, excavationDate) < 0) Then
                                 NumLates = NumLates + 1
                             End If
 
